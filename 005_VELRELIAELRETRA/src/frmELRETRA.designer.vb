@@ -1,0 +1,56 @@
+Partial Class frmELRETRA
+    Inherits VELRELIA.Forms.FormTS
+
+    Friend WithEvents tsPeriodeHisto As VELRELIA.ControlsLook.TS_Periode
+    Friend WithEvents cboHistoEtab As ControlsLook.TS_ComboEtab
+    Friend WithEvents grpSelectionHisto As System.Windows.Forms.GroupBox
+    Friend WithEvents grdHistoConstat As ControlsLook.TS_Grid
+    Friend WithEvents lblTitreHisto As System.Windows.Forms.Label
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents TS_Periode2 As ControlsLook.TS_Periode
+    Friend WithEvents TS_SelectGrid3 As ControlsLook.TS_SelectGrid
+    Friend WithEvents UltraTabControl1 As Infragistics.Win.UltraWinTabControl.UltraTabControl
+    Friend WithEvents UltraTabSharedControlsPage5 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
+    Friend WithEvents cboEditionClefCategorie As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents UltraTabControl2 As Infragistics.Win.UltraWinTabControl.UltraTabControl
+    Friend WithEvents UltraTabSharedControlsPage6 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
+    Friend WithEvents tabPageConfigurationGlobal As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents chkBourseAvantRP As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents tabPageConfigurationEtab As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents tabPageConfigurationSourceTypeAvance As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents BoutonsTypeAvance As ControlsLook.TS_BoutonsEditDetail
+    Friend WithEvents grdTypeAvance As ControlsLook.TS_Grid
+    Friend WithEvents BoutonsSource As ControlsLook.TS_BoutonsEditDetail
+    Friend WithEvents grdSource As ControlsLook.TS_Grid
+    Friend WithEvents UltraLabel13 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel12 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel11 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel10 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel17 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel15 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cboTypeAvanceRappelsEncaiss As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents cboSourceBourse As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents cboCompteContentieux As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents cboCompteCreancePassee As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents cboCompteCreance As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents cboCompteHebergement As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents BoutonsGlobal As ControlsLook.TS_BoutonsEditDetail
+    Friend WithEvents BoutonsEtabConfig As ControlsLook.TS_BoutonsEditDetail
+    Friend WithEvents chkUseSubventionTaux As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents grpInfo As System.Windows.Forms.GroupBox
+    Friend WithEvents imgInfo As Infragistics.Win.UltraWinEditors.UltraPictureBox
+    Friend WithEvents lblTexteInfo1 As System.Windows.Forms.Label
+    Friend WithEvents grpConfig As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents grpEtabConfig As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents cboEtabConfig As ControlsLook.TS_ComboEtab
+    Friend WithEvents ErrorProvider As System.Windows.Forms.ErrorProvider
+    Friend WithEvents cmdCompteComptable As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents grpEditionBourSubvRap As System.Windows.Forms.GroupBox
+    Friend WithEvents lblTitreEditionBourSubvRapEtab As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cboEditionBourSubvRapEtab As ControlsLook.TS_ComboEtab
+    Friend WithEvents filterEditionRappelsAttribues As ControlsActif.TS_Filtrer
+    Friend WithEvents triEditionRappelsAttribues As ControlsLook.TS_ComboTri
+    Friend WithEvents triEditionStatistiquesBoursesSubventions As ControlsLook.TS_ComboTri
+    Friend WithEvents triEditionSubventionsAttribuees As ControlsLook.TS_ComboTri
+End Class

@@ -1,0 +1,52 @@
+Partial Class frmMain
+    Inherits VELRELIA.Forms.frmWizard
+
+    Friend WithEvents grdAssociation As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents grdApercuFinal As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents grdApercuFichier As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents UltraLabel9 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents lblInfoDiv2 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents grdAssociationDivision As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents toolTip As Infragistics.Win.UltraWinToolTip.UltraToolTipManager
+    Friend WithEvents pnlTypeFichier As System.Windows.Forms.Panel
+    Friend WithEvents cboTypeFichier As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents UltraLabel2 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtChemin As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents optTypeImport As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents cboSeparateurText As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents UltraLabel1 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents scrVertical As Infragistics.Win.UltraWinScrollBar.UltraScrollBar
+    Friend WithEvents pctApercu As System.Windows.Forms.PictureBox
+    Friend WithEvents scrHorizontal As Infragistics.Win.UltraWinScrollBar.UltraScrollBar
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents txtAutreSeparateur As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents optSeparateur As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents optTypeHote As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents cboEtab As VELRELIA.ControlsLook.TS_ComboEtab
+    Friend WithEvents lblEtab As System.Windows.Forms.Label
+    Friend WithEvents grdDivisionSelect As VELRELIA.ControlsLook.TS_SelectGrid
+    Friend WithEvents UltraLabel14 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblInfoDiv As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel8 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cmdActualiserPreview As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents grdPreview As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents lblNbFicheDoublon As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cmdAfficheHoteDoublon As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents lblNbFicheReconnue As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblNbFicheExistante As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblNbFicheNouvelle As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents chkFicheReconnue As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents cmdAfficheHoteTs As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents lblFicheNonReconnue As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents chkFicheNouvelle As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents lblFicheDoublon As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel17 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel15 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel10 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents grdDivisionSortante As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents cmdConfigTarif As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents cmdSuppressionData As Infragistics.Win.Misc.UltraButton
+End Class

@@ -1,0 +1,55 @@
+Partial Class frmMain
+    Inherits VELRELIA.Forms.frmWizard
+
+    Friend WithEvents UltraLabel11 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents optRecupMaj As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents cboTarif As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents grdDefautValue As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents UltraLabel3 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents grdRegimeModeTarif As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents UltraLabel6 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel16 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel12 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel13 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents grdAssociationMode As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents grdAssociationRedoublant As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents grdAssociationRegime As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents grdAssociationSexe As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents grdAssociationElecom As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents grdAssociationBoursePart As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents UltraLabel19 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents grdAssociationBourseTaux As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents UltraLabel20 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cmdConfigBourse As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents UltraLabel22 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel21 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents pnlRecupSolde As System.Windows.Forms.Panel
+    Friend WithEvents lblRecupSolde As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cboRecupSolde As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents cmdRestore As System.Windows.Forms.Button
+    Friend WithEvents cmdSave As System.Windows.Forms.Button
+    Friend WithEvents optTypeDonnees As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents UltraLabel7 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cboEncaissMoyPaiement As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents pnlEncaiss As System.Windows.Forms.Panel
+    Friend WithEvents UltraLabel23 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cboEncaissCompteCredit As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents pnlBourse As System.Windows.Forms.Panel
+    Friend WithEvents cboImportBoursePeriode As VELRELIA.ControlsLook.TS_ComboPeriode
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents pnlOpposition As System.Windows.Forms.Panel
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents lblTypeDonneesComplement As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents UltraLabel25 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cboOppositionUsage As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents UltraLabel24 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cboOppositionAppli As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents pnlIdentificationHote As System.Windows.Forms.Panel
+    Friend WithEvents chkIdentificationHote As System.Windows.Forms.CheckBox
+    Friend WithEvents cboChampIdentificationHote As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents cmdCreationRaccourci As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents UltraLabel4 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cmdConfigRegime As Infragistics.Win.Misc.UltraButton
+End Class

@@ -1,0 +1,65 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents pnlDetection As System.Windows.Forms.Panel
+    Friend WithEvents cmdPic_Detecter As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents cmdPic_SuppGridPic As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents cmdPic_SuppInconnue As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents cmdPic_RestaurConfig As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents cboGen_Prog As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents lblProg As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel13 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cmdSaveExit As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents lblMessage As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents GridPic As VELRELIA.GridPIC.GridPic
+    Friend WithEvents UltraGroupBox1 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents grpCheminLocal As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents grpCheminReseau As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents grpCodage As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents chkSelf_AutoArret As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents PictureBox11 As System.Windows.Forms.PictureBox
+    Friend WithEvents optGen_CheminLocalement As System.Windows.Forms.RadioButton
+    Friend WithEvents numGen_PeriodeRefresh As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents chkSelf_AutoStart As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents UltraToolTipManager As Infragistics.Win.UltraWinToolTip.UltraToolTipManager
+    Friend WithEvents UltraLabel23 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cmdFermer As System.Windows.Forms.Button
+    Friend WithEvents cmdSave As System.Windows.Forms.Button
+    Friend WithEvents chkSelf_TicketInconnu As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkSelf_ModePointage As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents cmdTestConnexion As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents chkSelf_ClavierVisuel As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents GroupBox11 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents txtGen_NotRefreshTo1 As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents txtGen_NotRefreshFrom2 As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents txtGen_NotRefreshFrom1 As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents Label45 As System.Windows.Forms.Label
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents Label46 As System.Windows.Forms.Label
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents txtGen_NotRefreshTo2 As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents chkSelf_SemiTempsReel As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkSelf_NoSoldeAfficheur As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents cmdFermerMessage As System.Windows.Forms.Button
+    Friend WithEvents chkRTD_TicketCommensaux As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkSelf_AvantPlan As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkACC_UseRelaisRC3 As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkCFT_AfficheMotifOpp As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents UltraTabPageControl17 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraLabel1 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel4 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents txtKSKCheminReseau As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents lblTitreCheminReseau As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+
+End Class

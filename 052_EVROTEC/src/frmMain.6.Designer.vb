@@ -1,0 +1,56 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+	Friend WithEvents cmdKSK_Raffraichir As Infragistics.Win.Misc.UltraButton
+	Friend WithEvents lblKSK_EtabIP As System.Windows.Forms.Label
+	Friend WithEvents chkKSK_IdentificationViaPwd As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+	Friend WithEvents Label61 As System.Windows.Forms.Label
+    Private WithEvents numKSK_SemainesReserv As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+	Friend WithEvents grpKSK_MaxAutorise As System.Windows.Forms.GroupBox
+	Friend WithEvents UltraTabPageControl22 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+	Friend WithEvents txtKSK_CBMaxMontant As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+	Friend WithEvents numKSK_NbMaxRepas As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+	Friend WithEvents optKSK_TypeAutorisation As Infragistics.Win.UltraWinEditors.UltraOptionSet
+	Friend WithEvents chkKSK_CBMinMaxAutorise As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+	Friend WithEvents lblA2 As System.Windows.Forms.Label
+	Friend WithEvents txtKSK_CBMinMontant As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+	Friend WithEvents lblA1 As System.Windows.Forms.Label
+	Friend WithEvents cboKSK_PortComImprimante As Infragistics.Win.UltraWinEditors.UltraComboEditor
+	Friend WithEvents UltraLabel17 As Infragistics.Win.Misc.UltraLabel
+	Friend WithEvents GroupBox22 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox35 As System.Windows.Forms.GroupBox
+	Friend WithEvents chkKSK_MonnayeurMinMaxAutorise As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+	Friend WithEvents numKSK_MonnayeurNbMiniRepas As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+	Friend WithEvents txtKSK_MonnayeurMinMontant As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+	Friend WithEvents txtKSK_MonnayeurMaxMontant As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+	Friend WithEvents numKSK_MonnayeurNbMaxRepas As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+	Friend WithEvents lblA1Monnayeur As System.Windows.Forms.Label
+	Friend WithEvents lblA2Monnayeur As System.Windows.Forms.Label
+    Friend WithEvents optKSK_MonnayeurTypeAutorisation As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents chkKSK_Monnayeur As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+	Friend WithEvents numKSK_CarteMaintenance As Infragistics.Win.UltraWinEditors.UltraTextEditor
+	Friend WithEvents chkSelf_TraceTempsTraitement As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+	Friend WithEvents cboKSK_MonnayeurTypeEncaiss As Infragistics.Win.UltraWinEditors.UltraComboEditor
+	Private WithEvents numKSK_BloqueReserv As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+	Friend WithEvents Label60 As System.Windows.Forms.Label
+	Friend WithEvents cboKSK_ModelKiosk As Infragistics.Win.UltraWinEditors.UltraComboEditor
+	Friend WithEvents UltraLabel18 As Infragistics.Win.Misc.UltraLabel
+	Friend WithEvents chkCFT_PtStdSelf As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+	Friend WithEvents pnlCFT_PtStdSelf As System.Windows.Forms.Panel
+	Private WithEvents spnCFT_PtStdSelfBorne As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+	Friend WithEvents Label62 As System.Windows.Forms.Label
+	Friend WithEvents txtKSKLogoPub As Infragistics.Win.UltraWinEditors.UltraTextEditor
+	Friend WithEvents lblTitreLogoPub As System.Windows.Forms.Label
+	Friend WithEvents optGen_ModeSynchro As Infragistics.Win.UltraWinEditors.UltraOptionSet
+	Friend WithEvents chkGen_NoSynchroRepas As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+	Friend WithEvents grpGen_Synchro As Infragistics.Win.Misc.UltraGroupBox
+	Friend WithEvents cmdSaveAs As Infragistics.Win.Misc.UltraButton
+	Friend WithEvents cmdLoadConfigEVROTEC As Infragistics.Win.Misc.UltraButton
+	Friend WithEvents lblInfoFileEVROTEC As System.Windows.Forms.Label
+	Friend WithEvents ProgressBar As System.Windows.Forms.ProgressBar
+	Friend WithEvents flwCmd As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents chkCFT_LecteurRS232 As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+	Friend WithEvents chkKSK_Photo As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+	Friend WithEvents GroupBox38 As System.Windows.Forms.GroupBox
+	Friend WithEvents chkSelf_ModePointageMultiPassage As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+End Class

@@ -1,0 +1,63 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents numSelf2_VerrouClavierAuto As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+    Friend WithEvents UltraLabel28 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel40 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtSelf2_PwdClavier As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents chkSelf2_VerrouClavierDemarrage As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents UltraLabel43 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cmdTestConnexion2 As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents txtGen2_PortReseau As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+    Friend WithEvents Label71 As System.Windows.Forms.Label
+    Friend WithEvents txtGen2_IpReseau As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents Label73 As System.Windows.Forms.Label
+    Friend WithEvents chkSelf2_AfficheMotifOpp As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkSelf2_CachePrenomCom As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents UltraLabel27 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cboSelf2_AfficheSolde As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents grpSplSelf As System.Windows.Forms.GroupBox
+    Friend WithEvents grpSplBDD As System.Windows.Forms.GroupBox
+    Friend WithEvents chkSelf2_SansLecteur As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents Label74 As System.Windows.Forms.Label
+    Friend WithEvents cboPortComSelf2 As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents PictureBox20 As System.Windows.Forms.PictureBox
+    Friend WithEvents numPic2_FiltragePassage As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+    Friend WithEvents Label75 As System.Windows.Forms.Label
+    Friend WithEvents UltraGroupBox2 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents UltraLabel24 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cboGen2_Prog As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents UltraLabel45 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents PictureBox17 As System.Windows.Forms.PictureBox
+    Friend WithEvents UltraLabel46 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents Control1 As System.Windows.Forms.Control
+    Friend WithEvents Control2 As System.Windows.Forms.Control
+    Friend WithEvents Control3 As System.Windows.Forms.Control
+    Friend WithEvents Control4 As System.Windows.Forms.Control
+    Friend WithEvents Control5 As System.Windows.Forms.Control
+    Friend WithEvents Control6 As System.Windows.Forms.Control
+    Friend WithEvents pnlCOMSelf As System.Windows.Forms.Panel
+    Friend WithEvents UltraTabPageControl24 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents chkKSK_GererErrI1 As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents lblKSK_ModelCB As System.Windows.Forms.Label
+    Friend WithEvents chkKSK_ReservFlash As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents txtKSK_FlashFin As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents txtKSK_FlashDebut As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents Label68 As System.Windows.Forms.Label
+    Friend WithEvents Label76 As System.Windows.Forms.Label
+    Private WithEvents txtKSK_Borne As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+    Friend WithEvents numACC_PassBack As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+    Friend WithEvents UltraLabel47 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents Label77 As System.Windows.Forms.Label
+    Friend WithEvents imgKiosk As System.Windows.Forms.PictureBox
+    Friend WithEvents imgCB As System.Windows.Forms.PictureBox
+    Friend WithEvents UltraTabPageControl25 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents PictureBox21 As System.Windows.Forms.PictureBox
+    Friend WithEvents UltraLabel48 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents numKSK_LimiteOubli As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+    Friend WithEvents chkSelf_AfficheMessagePerso As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkACC_AfficheMessagePerso As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkCFT_AfficheMessagePerso As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkKSK_AfficheMessagePerso As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+
+End Class

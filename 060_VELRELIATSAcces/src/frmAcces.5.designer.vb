@@ -1,0 +1,51 @@
+Partial Class frmAcces
+    Inherits VELRELIA.Forms.FormTS
+
+    Friend WithEvents grdGroupe As ControlsLook.TS_Grid
+    Friend WithEvents BoutonsGroupe As ControlsLook.TS_BoutonsEditDetail
+    Friend WithEvents grdAutorisationHote As ControlsLook.TS_Grid
+    Friend WithEvents lblGrille1 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents tabPagePouss As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents lblPouss1 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTimer As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents pctApercu As System.Windows.Forms.PictureBox
+    Friend WithEvents grpPhoto As System.Windows.Forms.GroupBox
+    Friend WithEvents dtHisto As ControlsLook.TS_Periode
+    Friend WithEvents cmdHistoAppliquer As ControlsLook.TS_BoutonAppliquer
+    Friend WithEvents cmdAccesMultiple As ControlsLook.TS_BoutonSelection
+    Friend WithEvents BoutonsHistoSupprimer As ControlsLook.TS_BoutonsEditDetail
+    Friend WithEvents cboHistoEtab As ControlsLook.TS_ComboEtab
+    Friend WithEvents tabPageEdition As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents cboEditionLecteur As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents lblTitreEditionLecteur As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents dtPeriodeEdition As VELRELIA.ControlsLook.TS_Periode
+    Friend WithEvents grpTypePassage As System.Windows.Forms.GroupBox
+    Friend WithEvents cmdEditionImprimer As ControlsLook.TS_BoutonPrint
+    Friend WithEvents cboImprimante As ControlsLook.TS_SelectPrinter
+    Friend WithEvents filterAbsent As ControlsActif.TS_Filtrer
+    Friend WithEvents filterSansPassage As ControlsActif.TS_Filtrer
+    Friend WithEvents filterRefuse As ControlsActif.TS_Filtrer
+    Friend WithEvents filterPresent As ControlsActif.TS_Filtrer
+    Friend WithEvents filterAccepte As ControlsActif.TS_Filtrer
+    Friend WithEvents optEditionAcces1 As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents triAbsent As ControlsLook.TS_ComboTri
+    Friend WithEvents triPresent As ControlsLook.TS_ComboTri
+    Friend WithEvents triSansPassage As ControlsLook.TS_ComboTri
+    Friend WithEvents triRefuse As ControlsLook.TS_ComboTri
+    Friend WithEvents triAccepte As ControlsLook.TS_ComboTri
+    Friend WithEvents lblTitreEdition As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents optEditionAcces2 As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents dtHeureEdition As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents lblTitreHeureEdition As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents dtDateEdition As Infragistics.Win.UltraWinEditors.UltraDateTimeEditor
+    Friend WithEvents lblTitreDateEdition As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents cboAutorisationLecteur As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents BoutonsAutorisationHote As ControlsLook.TS_BoutonsEditDetail
+    Friend WithEvents cboGroupe As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents cmdGroupeConfigGroupe As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents tabPageRecap As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents cboLecteurRecap As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents grdRecap As ControlsLook.TS_Grid
+End Class

@@ -1,0 +1,60 @@
+Partial Class frmConfigGlobal
+    Inherits VELRELIA.Forms.PopupTS
+
+    Friend WithEvents lblTitreCle As System.Windows.Forms.Label
+    Friend WithEvents chkConfigAccesCommun As System.Windows.Forms.CheckBox
+    Friend WithEvents chkConfigCafetCommun As System.Windows.Forms.CheckBox
+    Friend WithEvents chkConfigEtabCommun As System.Windows.Forms.CheckBox
+    Friend WithEvents chkConfigSelfCommun As System.Windows.Forms.CheckBox
+    Friend WithEvents chkConfigReservCommun As System.Windows.Forms.CheckBox
+    Friend WithEvents chkConfigCJCommun As System.Windows.Forms.CheckBox
+    Friend WithEvents grpMode As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents grpConfigCommun As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents grpFonctionnalite As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents lblConfigCommune As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents grpConfigGeneral As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents lblTitreConfig_PCRef_Time As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents chkConfig_Caution_Use As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents txtConfig_PCRef_Time As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents lblTitreConfig_Monnaie As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cboConfig_Monnaie As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents grpRepas As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents txtConfig_Pdj_Debut As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents lblAColl As System.Windows.Forms.Label
+    Friend WithEvents lblAPdj As System.Windows.Forms.Label
+    Friend WithEvents lblADej As System.Windows.Forms.Label
+    Friend WithEvents lblAGout As System.Windows.Forms.Label
+    Friend WithEvents lblADin As System.Windows.Forms.Label
+    Friend WithEvents txtConfig_Coll_Debut As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents txtConfig_Dej_Debut As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents txtConfig_Gout_Debut As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents txtConfig_Din_Debut As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents txtConfig_Pdj_Fin As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents txtConfig_Coll_Fin As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents txtConfig_Dej_Fin As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents txtConfig_Gout_Fin As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents txtConfig_Din_Fin As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents chkConfig_Pdj_Use As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkConfig_Coll_Use As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkConfig_Dej_Use As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkConfig_Gout_Use As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkConfig_Din_Use As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkConfig_Prioritaire_Use As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkUseAccesPeage As System.Windows.Forms.CheckBox
+    Friend WithEvents chkUseMajoration As System.Windows.Forms.CheckBox
+    Friend WithEvents ToolTip As Infragistics.Win.UltraWinToolTip.UltraToolTipManager
+    Friend WithEvents txtLicenceBail As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents lblTitreBail As System.Windows.Forms.Label
+    Friend WithEvents chkConfig_Extra_Use As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents txtLicenceKiosk As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents lblTitreKiosk As System.Windows.Forms.Label
+    Friend WithEvents txtLicenceCB As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents lblTitreCB As System.Windows.Forms.Label
+    Friend WithEvents grpLicences As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents txtLicenceELRETRA As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents lblTitreELRETRA As System.Windows.Forms.Label
+    Friend WithEvents chkConfigNumBeFqeCommun As System.Windows.Forms.CheckBox
+    Friend WithEvents txtLicencePDA As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents lblTitrePDA As System.Windows.Forms.Label
+
+End Class

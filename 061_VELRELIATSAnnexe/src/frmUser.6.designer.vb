@@ -1,0 +1,59 @@
+Partial Class frmUser
+    Inherits VELRELIA.Forms.FormTS
+
+    Friend WithEvents lblTitreAccesType0Self2 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreAccesType1Self2 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreAccesType2Self2 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cboEtablissementAfficherDemarrage As VELRELIA.ControlsLook.TS_ComboEtab
+    Friend WithEvents grdUser As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents BoutonsUser As VELRELIA.ControlsLook.TS_BoutonsEditDetail
+    Friend WithEvents UltraTabSharedControlsPage1 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
+    Friend WithEvents tabPageGroupe As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents tabPageUtilisateur As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents lblTitreUtilisateur As System.Windows.Forms.Label
+    Friend WithEvents tabUser As VELRELIA.ControlsLook.TS_TabControl
+    Friend WithEvents tabDroits As Infragistics.Win.UltraWinTabControl.UltraTabControl
+    Friend WithEvents UltraTabSharedControlsPage2 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
+    Friend WithEvents tabPageGeneral As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents lblTitreAccesType2General As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreAccesType1General As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreAccesType0General As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents optAdministrationUtilisateurs As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents optImportationDonnees As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents optOperationsDebutAnneeScolaire As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents optAdministrationBaseDonnees As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents optOutilsMaintenance As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents optConfigurationLogiciel As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents optGestionOppositions As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents lblTitreGestionOppositions As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreAdministrationUtilisateurs As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreImportationDonnees As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreOperationsDebutAnneeScolaire As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreAdministrationBaseDonnees As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreOutilsMaintenance As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreConfigurationLogiciel As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents tabPageCarteJetable As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents lblTitreAccesType2CarteJetable As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreAccesType1CarteJetable As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreAccesType0CarteJetable As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents optCarteJetableBrulage As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents optCarteJetableActivation As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents optCarteJetableConsommationManuelle As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents optCarteJetableEdition As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents lblTitreCarteJetableBrulage As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreCarteJetableActivation As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreCarteJetableConsommationManuelle As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreCarteJetableEdition As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreCarteJetable As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents tabPageSelf As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents lblTitreAccesType2Self As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreAccesType1Self As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreAccesType0Self As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents optSelfConfiguration As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents optSelfExecution As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents optSelfVisualisation As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents optSelfEdition As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents optSelfHistorique As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents optSelf As Infragistics.Win.UltraWinEditors.UltraOptionSet
+
+End Class

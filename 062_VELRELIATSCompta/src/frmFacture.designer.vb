@@ -1,0 +1,55 @@
+Partial Class frmFacture
+    Inherits VELRELIA.Forms.FormTS
+
+    Friend WithEvents tabFacture As VELRELIA.ControlsLook.TS_TabControl
+    Friend WithEvents UltraTabSharedControlsPage1 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
+    Friend WithEvents tabPageFacture As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents tabPageAppelReglement As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents cboEtabAppelReglement As VELRELIA.ControlsLook.TS_ComboEtab
+    Friend WithEvents grdHote As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents cmdImprimerAppelReglement As VELRELIA.ControlsLook.TS_BoutonPrint
+    Friend WithEvents lblTitreReglement As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents grdCompte As VELRELIA.ControlsLook.TS_SelectGrid
+    Friend WithEvents cmdAppliquer As VELRELIA.ControlsLook.TS_BoutonAppliquer
+    Friend WithEvents cmdEditerRTFAppelReg As VELRELIA.ControlsLook.TS_BoutonEditer
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents UltraPictureBox1 As Infragistics.Win.UltraWinEditors.UltraPictureBox
+    Friend WithEvents cmdAppliquerFacture As VELRELIA.ControlsLook.TS_BoutonAppliquer
+    Friend WithEvents grdFacture As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents UltraLabel1 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents grpPeriodeEdition As System.Windows.Forms.GroupBox
+    Friend WithEvents tsPeriodeFacture As VELRELIA.ControlsLook.TS_Periode
+    Friend WithEvents cboEtabFacture As VELRELIA.ControlsLook.TS_ComboEtab
+    Friend WithEvents lblTitreNumFacture As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents spnNumFacture As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents grpImprimer As System.Windows.Forms.GroupBox
+    Friend WithEvents cmdEditerRTFVisa As VELRELIA.ControlsLook.TS_BoutonEditer
+    Friend WithEvents cmdImprimerFacture As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents cboImprimante As VELRELIA.ControlsLook.TS_SelectPrinter
+    Friend WithEvents spnDelaiExigFacture As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents lblTitreDelaiExig As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreDelaiExig2 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents spnDelaiExigReglement As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents UltraLabel2 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel3 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cmdEditionDefinitive As VELRELIA.ControlsLook.TS_Bouton
+    Friend WithEvents grpSelectionFacture As System.Windows.Forms.GroupBox
+    Friend WithEvents filterHoteFacture As VELRELIA.ControlsActif.TS_Filtrer
+    Friend WithEvents grpSelectionAppelReglement As System.Windows.Forms.GroupBox
+    Friend WithEvents filterHoteAppelReglement As VELRELIA.ControlsActif.TS_Filtrer
+    Friend WithEvents grpDetailFacture As System.Windows.Forms.GroupBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents UltraPictureBox4 As Infragistics.Win.UltraWinEditors.UltraPictureBox
+    Friend WithEvents TS_BoutonEditer1 As VELRELIA.ControlsLook.TS_BoutonEditer
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents UltraPictureBox3 As Infragistics.Win.UltraWinEditors.UltraPictureBox
+    Friend WithEvents tabPageHisto As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents cboEtabHisto As VELRELIA.ControlsLook.TS_ComboEtab
+    Friend WithEvents grdHisto As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents lblTitreHisto As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents grpSelectionHisto As System.Windows.Forms.GroupBox
+End Class

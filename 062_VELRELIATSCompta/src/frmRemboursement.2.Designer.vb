@@ -1,0 +1,54 @@
+Partial Class frmRemboursement
+    Inherits VELRELIA.Forms.FormTS
+
+    Friend WithEvents lblTexteAstuce1 As System.Windows.Forms.Label
+    Friend WithEvents grdCompteHisto As VELRELIA.ControlsLook.TS_SelectGrid
+    Friend WithEvents grdModePaiement As VELRELIA.ControlsLook.TS_SelectGrid
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents imgInfo As Infragistics.Win.UltraWinEditors.UltraPictureBox
+    Friend WithEvents UltraTabPageControl1 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraLabel1 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents grdDiskTG As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents cboEtabDiskTG As VELRELIA.ControlsLook.TS_ComboEtab
+    Friend WithEvents BoutonsSupprimerDiskTG As VELRELIA.ControlsLook.TS_BoutonsEditDetail
+    Friend WithEvents cmdAppliquer As VELRELIA.ControlsLook.TS_BoutonAppliquer
+    Friend WithEvents cmdAppliquerHistorique As VELRELIA.ControlsLook.TS_BoutonAppliquer
+    Friend WithEvents UltraTabSharedControlsPage1 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
+    Friend WithEvents cmdImprimerHisto As VELRELIA.ControlsLook.TS_BoutonPrint
+    Friend WithEvents tabPageRemboursement As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents tabPageHistorique As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents tabRemboursement As VELRELIA.ControlsLook.TS_TabControl
+    Friend WithEvents grdHote As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents txtTotalRemboursement As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents lblTitreTotalRemboursement As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreRemboursement As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents grdCompte As VELRELIA.ControlsLook.TS_SelectGrid
+    Friend WithEvents cboEtab As VELRELIA.ControlsLook.TS_ComboEtab
+    Friend WithEvents cboMoyPaiement As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents lblTitreMoyPaiement As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cmdExecuter As VELRELIA.ControlsLook.TS_BoutonExecuter
+    Friend WithEvents grdHoteHisto As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents lblTitreHistorique As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents grpCritere As System.Windows.Forms.GroupBox
+    Friend WithEvents tsPeriode As VELRELIA.ControlsLook.TS_Periode
+    Friend WithEvents pnlDiskTGDateComp As System.Windows.Forms.Panel
+    Friend WithEvents lblDiskTGDateComp As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents BoutonsSupprimerRemb As VELRELIA.ControlsLook.TS_BoutonsEditDetail
+    Friend WithEvents cboEtabHisto As VELRELIA.ControlsLook.TS_ComboEtab
+    Friend WithEvents ToolTip As Infragistics.Win.UltraWinToolTip.UltraToolTipManager
+    Friend WithEvents UltraPictureBox1 As Infragistics.Win.UltraWinEditors.UltraPictureBox
+    Friend WithEvents UltraGroupBox1 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents cmdRegenererDiskTG As VELRELIA.ControlsLook.TS_Bouton
+    Friend WithEvents cmdValiderDiskTG As VELRELIA.ControlsLook.TS_Bouton
+    Friend WithEvents txtDetail As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents lblTitreDetail As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtDetailAttente As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents lblTitreDetailAttente As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cmdPropagerMontant As VELRELIA.ControlsLook.TS_Bouton
+    Friend WithEvents grpFiltre As System.Windows.Forms.GroupBox
+    Friend WithEvents filterHote As VELRELIA.ControlsActif.TS_Filtrer
+    Friend WithEvents optImprimerHisto As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents grpImprimerHisto As System.Windows.Forms.GroupBox
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmOptions
+    Inherits VELRELIA.Forms.PopupTS
+
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class frmClef
+    Inherits VELRELIA.Forms.FormTS
+End Class

@@ -1,0 +1,55 @@
+Partial Class frmHote
+    Inherits VELRELIA.Forms.FormTS
+
+    Friend WithEvents tabPagePhotocopie As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents tabPageCafeteria As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents tabPageIdentite As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraPictureBox9 As System.Windows.Forms.PictureBox
+    Friend WithEvents lblTitreIdentite As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents tabGeneral As Infragistics.Win.UltraWinTabControl.UltraTabControl
+    Friend WithEvents UltraTabSharedControlsPage2 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
+    Friend WithEvents tabPageGeneral2 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents ctrlHoteIdentite As TS_HoteIdentite
+    Friend WithEvents tabPageInfosFiche As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents chkFicheBloque As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents grdGroupe As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents lblTitreGroupe As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents BoutonsGroupe As VELRELIA.ControlsLook.TS_BoutonsEditDetail
+    Friend WithEvents cmdInfoFicheCacher As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents cmdInfoFicheType As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents imgTitreIdentiteInfosFiche As System.Windows.Forms.PictureBox
+    Friend WithEvents lblTitreIdentiteInfosFiche As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents tabPageEvenement As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraPictureBox22 As System.Windows.Forms.PictureBox
+    Friend WithEvents grpPeriodeEventFiche As System.Windows.Forms.GroupBox
+    Friend WithEvents dtEvenFiche As VELRELIA.ControlsLook.TS_Periode
+    Friend WithEvents cmdPrintModifFiche As VELRELIA.ControlsLook.TS_BoutonPrint
+    Friend WithEvents grdEvenFiche As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents tabPageExtraitCompte As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents tabPageSituationCompte As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents tabPageDocument As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraTabPageControl2 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents lblTitreIdentiteRecap As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents imgDocument As System.Windows.Forms.PictureBox
+    Friend WithEvents imgGroupe As System.Windows.Forms.PictureBox
+    Friend WithEvents imgPlanning As System.Windows.Forms.PictureBox
+    Friend WithEvents imgPhotocop As System.Windows.Forms.PictureBox
+    Friend WithEvents imgCasParticulier As System.Windows.Forms.PictureBox
+    Friend WithEvents imgQuota As System.Windows.Forms.PictureBox
+    Friend WithEvents imgCafet As System.Windows.Forms.PictureBox
+    Friend WithEvents imgClef As System.Windows.Forms.PictureBox
+    Friend WithEvents imgOpposition As System.Windows.Forms.PictureBox
+    Friend WithEvents imgAide As System.Windows.Forms.PictureBox
+    Friend WithEvents imgSelf As System.Windows.Forms.PictureBox
+    Friend WithEvents imgReservation As System.Windows.Forms.PictureBox
+    Friend WithEvents imgAcces As System.Windows.Forms.PictureBox
+    Friend WithEvents imgMajoration As System.Windows.Forms.PictureBox
+    Friend WithEvents UltraLabel14 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel13 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel11 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel4 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel9 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel8 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel12 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel15 As Infragistics.Win.Misc.UltraLabel
+End Class

@@ -1,0 +1,55 @@
+Partial Class frmJet
+    Inherits VELRELIA.Forms.FormTS
+
+    Friend WithEvents pnlActiveModif As System.Windows.Forms.Panel
+    Friend WithEvents pnlConsommation As System.Windows.Forms.Panel
+    Friend WithEvents txtVendu As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents txtPurge As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents UltraLabel18 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtBrule As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents UltraLabel4 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtActive As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents lblTitrePurge As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel3 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel19 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtSolde As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents grdConsommation As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents lblConsommation As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cmdRecherche As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents lblEtab As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cboTarifCJ As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents lblPrix_Montant As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents grpHistoSelection As System.Windows.Forms.GroupBox
+    Friend WithEvents chkHistoPhotocopie As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkHistoCafet As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkHistoSelf As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents cmdHistoAppliquer As VELRELIA.ControlsLook.TS_BoutonAppliquer
+    Friend WithEvents grpPeriodeHisto As System.Windows.Forms.GroupBox
+    Friend WithEvents tsPeriodeHisto As VELRELIA.ControlsLook.TS_Periode
+    Friend WithEvents expHote As Infragistics.Win.Misc.UltraExpandableGroupBox
+    Friend WithEvents UltraExpandableGroupBoxPanel1 As Infragistics.Win.Misc.UltraExpandableGroupBoxPanel
+    Friend WithEvents cboHistoEtab As VELRELIA.ControlsLook.TS_ComboEtab
+    Friend WithEvents UltraTabSharedControlsPage1 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
+    Friend WithEvents lblTitreHisto As System.Windows.Forms.Label
+    Friend WithEvents cmdImprimer As VELRELIA.ControlsLook.TS_BoutonPrint
+    Friend WithEvents lblTitre As System.Windows.Forms.Label
+    Friend WithEvents UltraLabel1 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents BoutonsJetDistrib As VELRELIA.ControlsLook.TS_BoutonsEditDetail
+    Friend WithEvents grdJetDistrib As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents tabJet As VELRELIA.ControlsLook.TS_TabControl
+    Friend WithEvents cboConfigEtab As VELRELIA.ControlsLook.TS_ComboEtab
+    Friend WithEvents grpEdition As System.Windows.Forms.GroupBox
+    Friend WithEvents grpPeriodeEdition As System.Windows.Forms.GroupBox
+    Friend WithEvents grdHistoCJ As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents optEditionCJ As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents grdEditionCJ As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents tabPageHistorique As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents tabPageEdition As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents tabPageConfiguration As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents tsPeriodeEdition As VELRELIA.ControlsLook.TS_Periode
+    Friend WithEvents UltraTabSharedControlsPage5 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
+    Friend WithEvents UltraTabPageControl1 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents tabConfiguration As Infragistics.Win.UltraWinTabControl.UltraTabControl
+    Friend WithEvents UltraLabel2 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel6 As Infragistics.Win.Misc.UltraLabel
+End Class

@@ -1,0 +1,53 @@
+Partial Public Class frmJet
+    Inherits VELRELIA.Forms.FormTS
+
+    Friend WithEvents txtUtilisateur As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents lblTitreUtilisateur As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreMemo As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel17 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblNumCarte As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel24 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents pnlFicheActivation As System.Windows.Forms.Panel
+    Friend WithEvents NavBarCJ As VELRELIA.ControlsActif.TS_NavBar
+    Friend WithEvents BoutonsFicheCJ As VELRELIA.ControlsLook.TS_BoutonsEditDetail
+    Friend WithEvents tabPageFiche As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents txtMemo As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents lblFicheTitre As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblFicheEtab As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cboFicheFiltreEtab As VELRELIA.ControlsLook.TS_ComboEtab
+    Friend WithEvents cboFicheEtab As VELRELIA.ControlsLook.TS_ComboEtab
+    Friend WithEvents dtLimiteValidite As Infragistics.Win.UltraWinEditors.UltraDateTimeEditor
+    Friend WithEvents pnlFicheCJ As Iocomp.Instrumentation.Professional.Panel
+    Friend WithEvents txtCarte As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+    Friend WithEvents txtCarteDebut As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+    Friend WithEvents txtCarteFin As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+    Friend WithEvents lblTarifCJ As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents Panel1 As Iocomp.Instrumentation.Professional.Panel
+    Friend WithEvents lblUsage As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtQuantite As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+    Friend WithEvents lblQuantite As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents pnlVenteCarteActive As Iocomp.Instrumentation.Professional.Panel
+    Friend WithEvents cboAppliCarteActive As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents UltraLabel11 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents grdCarte As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents cmdEditionAppliquer As VELRELIA.ControlsLook.TS_BoutonAppliquer
+    Friend WithEvents cboEditionEtab As VELRELIA.ControlsLook.TS_ComboEtab
+    Friend WithEvents ctrlEncaissement As VELRELIA.TSCompta.TS_Encaissement
+    Friend WithEvents chkAfficheCJPurgee As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents UltraLabel12 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cboAppli As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents cboUsage As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents cboDistributeur As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents txtTotalCJRepasNonConsommes As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents ToolTip As Infragistics.Win.UltraWinToolTip.UltraToolTipManager
+    Friend WithEvents lblNumTicket As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTicket As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraExpandableGroupBox2 As Infragistics.Win.Misc.UltraExpandableGroupBox
+    Friend WithEvents UltraExpandableGroupBoxPanel3 As Infragistics.Win.Misc.UltraExpandableGroupBoxPanel
+    Friend WithEvents BoutonsHistoSupprimer As VELRELIA.ControlsLook.TS_BoutonsEditDetail
+    Friend WithEvents cmdImprimerRecu As VELRELIA.ControlsLook.TS_BoutonPrint
+    Friend WithEvents pnlSupprimer As System.Windows.Forms.Panel
+    Friend WithEvents lblInfoSupOuVente As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents lblTexteInfo As System.Windows.Forms.Label
+End Class

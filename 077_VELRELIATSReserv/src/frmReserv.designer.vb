@@ -1,0 +1,61 @@
+Partial Class frmReserv
+    Inherits VELRELIA.Forms.FormTS
+
+    Friend WithEvents BoutonsReserv As VELRELIA.ControlsLook.TS_BoutonsEditDetail
+    Friend WithEvents grpRepas As System.Windows.Forms.GroupBox
+    Friend WithEvents chkConfig_Active_Pdj As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkConfig_Active_Gout As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkConfig_Active_Din As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkConfig_Active_Coll As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkConfig_Active_Dej As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents tabElvComStg As Infragistics.Win.UltraWinTabControl.UltraTabControl
+    Friend WithEvents tabSharedEleComStg As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
+    Friend WithEvents tabPageElv As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents chkElvAutoriseReservSoldeNeg As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkElvArg As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkElvFor As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkElvDebitSurReserv As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkElvAutoriseReservNonPrevu As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkElvAutoriseReservMulti As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents tabPageCom As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents chkComAutoriseReservSoldeNeg As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkComArg As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkComFor As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkComDebitSurReserv As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkComAutoriseReservNonPrevu As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkComAutoriseReservMulti As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents tabPageStg As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents chkStgAutoriseReservSoldeNeg As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkStgArg As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkStgFor As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkStgDebitSurReserv As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkStgAutoriseReservNonPrevu As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkStgAutoriseReservMulti As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents cboEtab As VELRELIA.ControlsLook.TS_ComboEtab
+    Friend WithEvents lblTitre As System.Windows.Forms.Label
+    Friend WithEvents grdReserv As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents tabReserv As VELRELIA.ControlsLook.TS_TabControl
+    Friend WithEvents tabPageConfiguration As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents grpEditionPeriode As System.Windows.Forms.GroupBox
+    Friend WithEvents cmdHistoAppliquer As VELRELIA.ControlsLook.TS_BoutonAppliquer
+    Friend WithEvents grpHistoPeriode As System.Windows.Forms.GroupBox
+    Friend WithEvents tsPeriodeHisto As VELRELIA.ControlsLook.TS_Periode
+    Friend WithEvents cboHistoEtab As VELRELIA.ControlsLook.TS_ComboEtab
+    Friend WithEvents grpHistoSelection As System.Windows.Forms.GroupBox
+    Friend WithEvents filterHistorique As VELRELIA.ControlsActif.TS_Filtrer
+    Friend WithEvents lblTitreHistorique As System.Windows.Forms.Label
+    Friend WithEvents tabPageHistorique As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents grdHistoReserv As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents cmdEditionImprimer As VELRELIA.ControlsLook.TS_BoutonPrint
+    Friend WithEvents cboImprimante As VELRELIA.ControlsLook.TS_SelectPrinter
+    Friend WithEvents optEditionReserv As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents tsPeriode As VELRELIA.ControlsLook.TS_Periode
+    Friend WithEvents filterReservationsRepas As VELRELIA.ControlsActif.TS_Filtrer
+    Friend WithEvents triReservationsRepas As VELRELIA.ControlsLook.TS_ComboTri
+    Friend WithEvents triRepasReservesNonConsommes As VELRELIA.ControlsLook.TS_ComboTri
+    Friend WithEvents filterRepasReservesNonConsommes As VELRELIA.ControlsActif.TS_Filtrer
+    Friend WithEvents triRepasPrisNonReserves As VELRELIA.ControlsLook.TS_ComboTri
+    Friend WithEvents filterRepasPrisNonReserves As VELRELIA.ControlsActif.TS_Filtrer
+    Friend WithEvents triConvivesDebitesPenalises As VELRELIA.ControlsLook.TS_ComboTri
+
+End Class

@@ -1,0 +1,53 @@
+Partial Class TS_HoteSelf
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents tabPageSelfAnnuel As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents imgTitreSelfAnnuel As Infragistics.Win.UltraWinEditors.UltraPictureBox
+    Friend WithEvents cmdPrintSelfAnnuel As VELRELIA.ControlsLook.TS_BoutonPrint
+    Friend WithEvents grdSelfAnnuel As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents lblTitreSelfAnnuel As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lnkPropagerPlageHoraire As VELRELIA.ControlsLook.TS_LinkPropager
+    Friend WithEvents lnkPropagerProfil As VELRELIA.ControlsLook.TS_LinkPropager
+    Friend WithEvents lnkPropagerAide As VELRELIA.ControlsLook.TS_LinkPropager
+    Friend WithEvents grpForfaitModule As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents grpProfil As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents grpTarif As System.Windows.Forms.GroupBox
+    Friend WithEvents cboSelfTarif As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents grdSelfTarif As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents ToolTip As Infragistics.Win.UltraWinToolTip.UltraToolTipManager
+    Friend WithEvents lblNbDiner As System.Windows.Forms.Label
+    Friend WithEvents lblNbGouter As System.Windows.Forms.Label
+    Friend WithEvents lblNbDejeuner As System.Windows.Forms.Label
+    Friend WithEvents lblNbCollation As System.Windows.Forms.Label
+    Friend WithEvents lblNbPetitDej As System.Windows.Forms.Label
+    Friend WithEvents pnlTotalPassage As System.Windows.Forms.Panel
+    Friend WithEvents lblTitreNbDiner As System.Windows.Forms.Label
+    Friend WithEvents lblTitreNbGouter As System.Windows.Forms.Label
+    Friend WithEvents lblTitreNbDejeuner As System.Windows.Forms.Label
+    Friend WithEvents lblTitreNbCollation As System.Windows.Forms.Label
+    Friend WithEvents lblTitreNbPetitDej As System.Windows.Forms.Label
+    Friend WithEvents lblTitreTotalPassage As System.Windows.Forms.Label
+    Friend WithEvents grdRecap As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents lblTitreHoteAide As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents grdAideHistorique As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents grpPeriodeAide As System.Windows.Forms.GroupBox
+    Friend WithEvents dtAideHisto As VELRELIA.ControlsLook.TS_Periode
+    Friend WithEvents cmdPrintHistoAide As VELRELIA.ControlsLook.TS_BoutonPrint
+    Friend WithEvents BoutonsAideHistorique As VELRELIA.ControlsLook.TS_BoutonsEditDetail
+    Friend WithEvents pnlAttribAide As System.Windows.Forms.Panel
+    Friend WithEvents cmdAvisAbsence As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents imgTitreSelfHistorique As Infragistics.Win.UltraWinEditors.UltraPictureBox
+    Friend WithEvents imgTitreSelfConfiguration As Infragistics.Win.UltraWinEditors.UltraPictureBox
+    Friend WithEvents cmdPrintHistoSelf As VELRELIA.ControlsLook.TS_BoutonPrint
+    Friend WithEvents chkHoteProfilSelf6 As VELRELIA.ControlsLook.TS_CheckPropager
+    Public WithEvents tabSelf As Infragistics.Win.UltraWinTabControl.UltraTabControl
+    Friend WithEvents tabPageSelfCongiguration As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents chkHoteProfilSelf4 As VELRELIA.ControlsLook.TS_CheckPropager
+    Friend WithEvents chkHoteProfilSelf5 As VELRELIA.ControlsLook.TS_CheckPropager
+    Friend WithEvents chkHoteProfilSelf2 As VELRELIA.ControlsLook.TS_CheckPropager
+    Friend WithEvents chkHoteProfilSelf1 As VELRELIA.ControlsLook.TS_CheckPropager
+    Friend WithEvents chkHoteProfilSelf3 As VELRELIA.ControlsLook.TS_CheckPropager
+    Friend WithEvents chkForfaitModuleDimanche As VELRELIA.ControlsLook.TS_CheckPropager
+    Friend WithEvents chkForfaitModuleSamedi As VELRELIA.ControlsLook.TS_CheckPropager
+    Friend WithEvents chkForfaitModuleVendredi As VELRELIA.ControlsLook.TS_CheckPropager
+End Class

@@ -1,0 +1,61 @@
+Imports VELRELIA.ControlsLook
+Partial Public Class frmRetard
+    Inherits VELRELIA.Forms.FormTS
+
+    Friend WithEvents cptNbRetardHisto As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+    Friend WithEvents lblTitreNbRetardHisto As System.Windows.Forms.Label
+    Friend WithEvents grdHistoRetard As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents tabPageConfig As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents BoutonsConfig As VELRELIA.ControlsLook.TS_BoutonsEditDetail
+    Friend WithEvents grdConfig As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents lblTitreConfig As System.Windows.Forms.Label
+    Friend WithEvents tabGrille As Infragistics.Win.UltraWinTabControl.UltraTabControl
+    Friend WithEvents UltraTabSharedControlsPage2 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
+    Friend WithEvents tabPageMatin As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents lblTitre13M As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitre12 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitre11 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitre10 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitre9 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitre8 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitre7 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitre6 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents GrilleM As VELRELIA.ControlsLook.TS_Grille
+    Friend WithEvents lblTitreGrilleDimM As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreGrilleSamM As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreGrilleVenM As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreGrilleJeuM As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreGrilleMerM As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreGrilleMarM As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreGrilleLunM As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents tabPageApresMidi As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents lblTitre20 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitre19 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitre18 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitre17 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitre16 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitre15 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitre14 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitre13AM As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents GrilleAP As VELRELIA.ControlsLook.TS_Grille
+    Friend WithEvents lblTitreGrilleDimAP As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreGrilleSamAP As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreGrilleVenAP As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreGrilleJeuAP As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreGrilleMerAP As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreGrilleMarAP As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreGrilleLunAP As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents grdGrille As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents BoutonsGrille As VELRELIA.ControlsLook.TS_BoutonsEditDetail
+    Friend WithEvents lblTitreGrille As System.Windows.Forms.Label
+    Friend WithEvents tabRetard As VELRELIA.ControlsLook.TS_TabControl
+    Friend WithEvents tabPageEdition As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents UltraPictureBox1 As Infragistics.Win.UltraWinEditors.UltraPictureBox
+    Friend WithEvents UltraGroupBox1 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents cmdSaisieRapide As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,65 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tabMain As System.Windows.Forms.TabControl
+    Friend WithEvents tabPageEVROTEC As System.Windows.Forms.TabPage
+    Friend WithEvents tabPageMateriel As System.Windows.Forms.TabPage
+    Friend WithEvents cmdFermer As System.Windows.Forms.Button
+    Friend WithEvents cmdDetecter As System.Windows.Forms.Button
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents pnlDetection As System.Windows.Forms.Panel
+    Friend WithEvents cmdFermerMessage As System.Windows.Forms.Button
+    Friend WithEvents lblLastDetect As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents tabPageMonnayeur As System.Windows.Forms.TabPage
+    Friend WithEvents tabPageCB As System.Windows.Forms.TabPage
+    Friend WithEvents lblMonnayeurMnt As System.Windows.Forms.Label
+    Friend WithEvents cmdMonnayeurOpen As System.Windows.Forms.Button
+    Friend WithEvents GridPic As VELRELIA.GridPIC.GridPic
+    Friend WithEvents lblCarte As System.Windows.Forms.Label
+    Friend WithEvents cboCodage As System.Windows.Forms.ComboBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents grpPhotocopie As System.Windows.Forms.GroupBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents cmdVisuTrans As System.Windows.Forms.Button
+    Friend WithEvents cmdMonnayeurRetour As System.Windows.Forms.Button
+    Friend WithEvents tmrScrut As System.Windows.Forms.Timer
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents cboAfficheurCOM As System.Windows.Forms.ComboBox
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents cboImprimateType As System.Windows.Forms.ComboBox
+    Friend WithEvents cboImprimanteCOM As System.Windows.Forms.ComboBox
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents optRs232 As System.Windows.Forms.RadioButton
+    Friend WithEvents optLecteurPIC As System.Windows.Forms.RadioButton
+    Friend WithEvents cboCOMLecteur As System.Windows.Forms.ComboBox
+    Friend WithEvents cboCOMCarteBleue As System.Windows.Forms.ComboBox
+    Friend WithEvents txtLogCB As System.Windows.Forms.TextBox
+    Friend WithEvents txtLogMateriel As System.Windows.Forms.TextBox
+    Friend WithEvents tabPageLectPortable As System.Windows.Forms.TabPage
+    Friend WithEvents cboCOMLectPortable As System.Windows.Forms.ComboBox
+    Friend WithEvents cboLecteurPortable As System.Windows.Forms.ComboBox
+    Friend WithEvents txtLogLectPortable As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents cmdMonnayeurClose As System.Windows.Forms.Button
+    Friend WithEvents tmrMonnaie As System.Windows.Forms.Timer
+    Public WithEvents fraStatus As System.Windows.Forms.GroupBox
+    Public WithEvents chkInhibitedPiece As System.Windows.Forms.CheckBox
+    Public WithEvents chkTubeFillPiece As System.Windows.Forms.CheckBox
+    Public WithEvents chkOnlinePiece As System.Windows.Forms.CheckBox
+    Public WithEvents chkDeviceBusyPiece As System.Windows.Forms.CheckBox
+    Public WithEvents chkPayoutBusyPiece As System.Windows.Forms.CheckBox
+    Public WithEvents grpInfosTubes As System.Windows.Forms.GroupBox
+    Public WithEvents chkTubeFull3 As System.Windows.Forms.CheckBox
+    Public WithEvents chkTubeFull4 As System.Windows.Forms.CheckBox
+    Public WithEvents chkTubeFull0 As System.Windows.Forms.CheckBox
+    Public WithEvents chkTubeFull1 As System.Windows.Forms.CheckBox
+    Public WithEvents chkTubeFull2 As System.Windows.Forms.CheckBox
+    Friend WithEvents chkTubeFull As System.Windows.Forms.Label
+    Friend WithEvents lblCoinCount As System.Windows.Forms.Label
+    Friend WithEvents optCoinValue As System.Windows.Forms.Label
+
+End Class
