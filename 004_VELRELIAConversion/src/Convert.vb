@@ -47,6 +47,94 @@ Public Class Convert
         Zero
         [Nothing]
         [False]
+        VieilleDate
+        DateMin
+        DateFuture
+        DateHeureNow
+        AucuneModif
+        Deux
+        RetourneMoinsUn
+        _4000000000_
+        'Les autres noms qu'emploient les appelants
+        _null_ = [Null]
+        ChaineVide = [Empty]
+        ChaîneVide = [Empty]
+        Chaine_Vide = [Empty]
+        RetChaineVide = [Empty]
+        retourVide = [Empty]
+        RetourneVide = [Empty]
+        RetourneValeurDefaut = [Empty]
+        Vide = [Empty]
+        EmptyString = [Empty]
+        DBNullToStringEmpty = [Empty]
+        ZeroLength = [Empty]
+        ZeroLengthString = [Empty]
+        Chaine = [Empty]
+        ChainePourLeBas = [Empty]
+        [String] = [Empty]
+        RetourString = [Empty]
+        Retour_String = [Empty]
+        RetourneString = [Empty]
+        Texte = [Empty]
+        Blank = [Empty]
+        Blanc = [Empty]
+        _0_ = Zero
+        Chaine0 = Zero
+        Valeur0 = Zero
+        AvecZero = Zero
+        eZero = Zero
+        RetourZero = Zero
+        retour_zero = Zero
+        RetourneZero = Zero
+        ZeroBigInt = Zero
+        ZeroLong = Zero
+        ZeroNombre = Zero
+        ZeroNumerique = Zero
+        ZeroOuBlanc = Zero
+        ZeroParDefaut = Zero
+        ZeroPourStringNumeric = Zero
+        ZeroText = Zero
+        ZéroEntier = Zero
+        DoubleZero = Zero
+        DBNullToZero = Zero
+        DBNullToIntegerZero = Zero
+        DBNullToDecimalZero = Zero
+        Entier = Zero
+        Int = Zero
+        [Integer] = Zero
+        IntegerDefaut0 = Zero
+        Numerique = Zero
+        ValeurNumParDefaut = Zero
+        RetourneValeurMini = Zero
+        NewDefault = Zero
+        Témoin = Zero
+        _nothing_ = [Nothing]
+        IsNothing = [Nothing]
+        RetourNothing = [Nothing]
+        Rien = [Nothing]
+        ValeurNulle = [Nothing]
+        Defaut = [Nothing]
+        ValeurParDefaut = [Nothing]
+        Indefini = [Nothing]
+        [Date] = [Nothing]
+        DateHeure = [Nothing]
+        DateTime = [Nothing]
+        DateVide = [Nothing]
+        DBNullToDateEmptyValue = [Nothing]
+        Faux = [False]
+        FalseBoolean = [False]
+        FalseBooleen = [False]
+        FalsePourNull = [False]
+        FaussePourDbNull = [False]
+        RetourneFalse = [False]
+        RetourneFaux = [False]
+        DBNullToBoolFalse = [False]
+        [Boolean] = [False]
+        Booleen = [False]
+        Aucun = [False]
+        ConvertDefaut = [False]
+        RienFaire = AucuneModif
+        RetourneNegatif = RetourneMoinsUn
     End Enum
 
     ''' <summary>
@@ -1321,6 +1409,16 @@ Public Class Convert
     End Function
 
     ''' <summary>
+    ''' Converti une date (sans l'heure) en chaine pour la base
+    ''' </summary>
+    ''' <param name="DateJour">Date à convertir</param>
+    ''' <returns>Valeur convertie</returns>
+    ''' <remarks></remarks>
+    Public Shared Function ToSimpleDateBDD(ByVal DateJour As Date) As String
+        Return "'" & Format(DateJour, "yyyy-MM-dd") & "'"
+    End Function
+
+    ''' <summary>
     ''' Converti une heure en chaine
     ''' </summary>
     ''' <param name="Heure">Heure à convertir</param>
@@ -1681,6 +1779,30 @@ Public Class Convert
 
                 Case RetourDbNull.False
                     Return False
+
+                Case RetourDbNull.VieilleDate
+                    Return New Date(1900, 1, 1)
+
+                Case RetourDbNull.DateMin
+                    Return Date.MinValue
+
+                Case RetourDbNull.DateFuture
+                    Return Date.MaxValue
+
+                Case RetourDbNull.DateHeureNow
+                    Return Now
+
+                Case RetourDbNull.AucuneModif
+                    Return Valeur
+
+                Case RetourDbNull.Deux
+                    Return 2
+
+                Case RetourDbNull.RetourneMoinsUn
+                    Return -1
+
+                Case RetourDbNull._4000000000_
+                    Return 4000000000L
 
             End Select
             Return Nothing
