@@ -120,7 +120,10 @@ Public Class frmCrystal
         Charger(New Edition With {.Etat = Etat, .Etab_Id = Etab_Id, .Titre = Titre, .Filtre = Filtre, .Parametres = Parametres})
     End Sub
 
-    ''' <summary>Tri : valeur de l'énumération Tri de VELRELIA.Global, appliqué par le modèle d'état.</summary>
+    ''' <summary>
+    ''' Tri : valeur de l'énumération Tri de VELRELIA.Global. Le tri se faisait dans le modèle d'état,
+    ''' qui n'est pas repris : les lignes restent dans l'ordre où l'appelant les a écrites.
+    ''' </summary>
     Public Sub PrintEtat(ByVal Etat As Integer, ByVal Etab_Id As Integer, ByVal Titre As String, ByVal Filtre As String, ByVal Tri As Integer)
         PrintEtat(Etat, Etab_Id, Titre, Filtre)
     End Sub
