@@ -37,4 +37,22 @@ Public Class ConfigTests
         End Try
     End Sub
 
+    ' Self automatique (070) : fenêtres des repas par jour, relues depuis SelfAuto.xml.
+    <Fact>
+    Public Sub SelfAutoDemarreEtArreteSelonLesRepas()
+        Dim sFichier As String = IO.Path.Combine(IO.Path.GetTempPath(), "SelfAuto_" & Guid.NewGuid.ToString("N") & ".xml")
+        Try
+            Dim Defauts As New XMLSelfAuto(sFichier)
+            Defauts.SaveData()
+            Dim SelfAuto As New XMLSelfAuto(sFichier)
+            Assert.True(SelfAuto.ConfigLoaded)
+            Assert.True(SelfAuto.StartSelfAuto(New Date(2026, 12, 14, 12, 0, 0)))   ' lundi, déjeuner
+            Assert.False(SelfAuto.StopSelfAuto(New Date(2026, 12, 14, 12, 0, 0)))
+            Assert.True(SelfAuto.StopSelfAuto(New Date(2026, 12, 14, 16, 0, 0)))
+            Assert.False(SelfAuto.StartSelfAuto(New Date(2026, 12, 19, 12, 0, 0)))  ' samedi
+        Finally
+            IO.File.Delete(sFichier)
+        End Try
+    End Sub
+
 End Class
