@@ -6,10 +6,10 @@ Public Class ConfigTests
     ' TS.CFG tel que la suite l'écrit : table appSettings (key, value), clés en majuscules.
     <Fact>
     Public Sub LitEtEcritUnTsCfg()
-        Dim sDossier As String = IO.Path.Combine(IO.Path.GetTempPath(), "velrelia_cfg_" & Guid.NewGuid.ToString("N"))
-        IO.Directory.CreateDirectory(sDossier)
-        Dim sFichier As String = IO.Path.Combine(sDossier, "TS.CFG")
-        IO.File.WriteAllText(sFichier,
+        Dim sDossier As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "velrelia_cfg_" & Guid.NewGuid.ToString("N"))
+        System.IO.Directory.CreateDirectory(sDossier)
+        Dim sFichier As String = System.IO.Path.Combine(sDossier, "TS.CFG")
+        System.IO.File.WriteAllText(sFichier,
             "<?xml version=""1.0"" standalone=""yes""?>" & vbCrLf &
             "<Config>" &
             "<appSettings><key>SCHEMINLOCAL</key><value>/srv/velrelia</value></appSettings>" &
@@ -33,14 +33,14 @@ Public Class ConfigTests
             Assert.False(Relu.GetValue(Of Boolean)("bSaveTaille"))
             Assert.Equal("/srv/velrelia", Relu.Value("sCheminLocal"))
         Finally
-            IO.Directory.Delete(sDossier, True)
+            System.IO.Directory.Delete(sDossier, True)
         End Try
     End Sub
 
     ' Self automatique (070) : fenêtres des repas par jour, relues depuis SelfAuto.xml.
     <Fact>
     Public Sub SelfAutoDemarreEtArreteSelonLesRepas()
-        Dim sFichier As String = IO.Path.Combine(IO.Path.GetTempPath(), "SelfAuto_" & Guid.NewGuid.ToString("N") & ".xml")
+        Dim sFichier As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "SelfAuto_" & Guid.NewGuid.ToString("N") & ".xml")
         Try
             Dim Defauts As New XMLSelfAuto(sFichier)
             Defauts.SaveData()
@@ -51,7 +51,7 @@ Public Class ConfigTests
             Assert.True(SelfAuto.StopSelfAuto(New Date(2026, 12, 14, 16, 0, 0)))
             Assert.False(SelfAuto.StartSelfAuto(New Date(2026, 12, 19, 12, 0, 0)))  ' samedi
         Finally
-            IO.File.Delete(sFichier)
+            System.IO.File.Delete(sFichier)
         End Try
     End Sub
 
