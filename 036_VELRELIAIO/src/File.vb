@@ -231,12 +231,29 @@ Public Class File
     End Function
 
     ''' <summary>
-    ''' Rebinds the instance to FilePath before deleting, replacing the path it held.
+    ''' Deletes FilePath through a new instance bound to it.
     ''' </summary>
-    Public Function Delete(ByVal FilePath As String, Optional ByVal RecycleBin As Boolean = False) As Boolean
-        m_FileName = FilePath
-        Return Delete(RecycleBin)
+    Public Shared Function Delete(ByVal FilePath As String, Optional ByVal RecycleBin As Boolean = False) As Boolean
+        Return New File(FilePath).Delete(RecycleBin)
     End Function
+
+    'Check si un fichier existe
+    Public Shared Function Exists(ByVal FileName As String) As Boolean
+        Return System.IO.File.Exists(FileName)
+    End Function
+
+    'Créer un fichier vide
+    Public Shared Function Create(ByVal FileName As String) As FileStream
+        Return System.IO.File.Create(FileName)
+    End Function
+
+    Public Shared Function GetLastWriteTime(ByVal FileName As String) As Date
+        Return System.IO.File.GetLastWriteTime(FileName)
+    End Function
+
+    Public Shared Sub WriteAllText(ByVal FileName As String, ByVal Texte As String)
+        System.IO.File.WriteAllText(FileName, Texte)
+    End Sub
 
     'Couper un fichier
     Public Shared Function CutFile(ByVal FileName As String, ByVal SizeCut As Long) As Boolean
