@@ -946,7 +946,9 @@ Public Class BddNpgsql
             If bOpen = False Then
                 ' The connection string is reapplied on each real open, so a change to
                 ' ConnectionString takes effect at the next Open and not before.
-                _Connexion.ConnectionString = _ConnectionString
+                ' For PostgreSQL UNICODE is UTF8, while Npgsql reads Encoding as a .NET encoding
+                ' name, where UNICODE is UTF-16.
+                _Connexion.ConnectionString = System.Text.RegularExpressions.Regex.Replace(_ConnectionString, "Encoding=UNICODE\b", "Encoding=UTF8", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
                 _Connexion.Open()
                 bOpen = True
                 _ConnectionError = False
@@ -1134,7 +1136,7 @@ Public Class BddNpgsql
     ''' <summary>
     ''' Logging must never raise, so any failure here is swallowed. The same pass sets
     ''' _ConnectionError when the exception message starts with "failed to establish a
-    ''' connection", ignoring case.
+    ''' connection" or, from Npgsql 4, "exception while connecting", ignoring case.
     ''' </summary>
     Private Sub LogErreur(ByVal except As Exception, ByVal sRequete As String)
         Dim sListeFonctions As String
@@ -1165,7 +1167,7 @@ Public Class BddNpgsql
             VELRELIA.IO.FileRW.AddToLogFile(_FichierLog, sLibelleErreur)
 
             ' Si une erreur de connection, on l'indique
-            _ConnectionError = (except.Message.Trim.Length > 0 AndAlso except.Message.Trim.ToLower().StartsWith("failed to establish a connection"))
+            _ConnectionError = (except.Message.Trim.Length > 0 AndAlso (except.Message.Trim.ToLower().StartsWith("failed to establish a connection") OrElse except.Message.Trim.ToLower().StartsWith("exception while connecting")))
 
         Catch
             ' En cas d'erreur aucune traitement on sort silencieusement sans lopgger
@@ -1187,7 +1189,7 @@ Public Class BddNpgsql
         ' 57014 is the PostgreSQL SQLSTATE for query_canceled, which is what CancelCommand
         ' produces on the running statement. It gets a French message instead of the server
         ' text.
-        If e.Code = "57014" Then
+        If TypeOf e Is PostgresException AndAlso CType(e, PostgresException).SqlState = "57014" Then
             _ErrorMessage = "Commande annulée par l'utilisateur."
             _CommandCanceled = True
         Else
