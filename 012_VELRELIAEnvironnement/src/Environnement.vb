@@ -8,9 +8,10 @@ Imports Microsoft.Win32
 
 ''' <summary>
 ''' Environnement du poste : réglages régionaux, réseau, programmes lancés, démarrage avec
-''' Windows, service PostgreSQL, date et heure du système.
+''' Windows, service PostgreSQL, date et heure du système. Module : les appelants écrivent
+''' Environnement.Environnement.X comme Environnement.X.
 ''' </summary>
-Public Class Environnement
+Public Module Environnement
 
     ''' <summary>
     ''' Raccourci de démarrage avec Windows : Ajouter, Desktop et StartUpAll le posent (StartUpAll
@@ -41,30 +42,30 @@ Public Class Environnement
     End Structure
 
     <DllImport("kernel32.dll", SetLastError:=True)>
-    Private Shared Function SetLocalTime(ByRef lpSystemTime As SYSTEMTIME) As Boolean
+    Private Function SetLocalTime(ByRef lpSystemTime As SYSTEMTIME) As Boolean
     End Function
 
 #Region " Réglages régionaux"
     'Symbole monétaire du poste (€)
-    Public Shared Function GetCurrencySymbol() As String
+    Public Function GetCurrencySymbol() As String
         Return NumberFormatInfo.CurrentInfo.CurrencySymbol
     End Function
 
     'Séparateur décimal du poste ("," en français)
-    Public Shared Function GetDecimalSeparator() As Char
+    Public Function GetDecimalSeparator() As Char
         Return NumberFormatInfo.CurrentInfo.NumberDecimalSeparator.Chars(0)
     End Function
 #End Region
 
 #Region " Réseau"
-    Public Shared Function GetMachineName() As String
+    Public Function GetMachineName() As String
         Return System.Environment.MachineName
     End Function
 
     ''' <summary>
     ''' Première adresse IPv4 du poste hors boucle locale, sinon 127.0.0.1.
     ''' </summary>
-    Public Shared Function GetIpAdresse() As String
+    Public Function GetIpAdresse() As String
         Try
             For Each ip As IPAddress In Dns.GetHostAddresses(Dns.GetHostName())
                 If ip.AddressFamily = AddressFamily.InterNetwork AndAlso Not IPAddress.IsLoopback(ip) Then Return ip.ToString
@@ -83,7 +84,7 @@ Public Class Environnement
     ''' <summary>
     ''' Adresse MAC de la première carte réseau active (hors boucle locale), en "00-1A-2B-3C-4D-5E".
     ''' </summary>
-    Public Shared Function GetMacAdresse() As String
+    Public Function GetMacAdresse() As String
         For Each carte As NetworkInterface In NetworkInterface.GetAllNetworkInterfaces()
             If carte.NetworkInterfaceType = NetworkInterfaceType.Loopback OrElse carte.OperationalStatus <> OperationalStatus.Up Then Continue For
             Dim octets() As Byte = carte.GetPhysicalAddress().GetAddressBytes()
@@ -97,26 +98,26 @@ Public Class Environnement
     ''' Vrai sur un poste de client ; faux sur un ordinateur VELRELIA (poste du domaine VELRELIA),
     ''' où les échanges avec les serveurs des clients ne doivent pas partir.
     ''' </summary>
-    Public Shared Function IsPcClient(ByVal Proxy As WebProxy) As Boolean
+    Public Function IsPcClient(ByVal Proxy As WebProxy) As Boolean
         Return Not String.Equals(System.Environment.UserDomainName, "VELRELIA", StringComparison.OrdinalIgnoreCase)
     End Function
 #End Region
 
 #Region " Programmes"
     'Lancer un programme ou un document
-    Public Shared Sub RunAppli(ByVal Fichier As String, Optional ByVal Arguments As String = "")
+    Public Sub RunAppli(ByVal Fichier As String, Optional ByVal Arguments As String = "")
         Process.Start(Fichier, Arguments)
     End Sub
 
     'Ouvrir un fichier avec le programme associé
-    Public Shared Sub ExecuteFile(ByVal Fichier As String)
+    Public Sub ExecuteFile(ByVal Fichier As String)
         Dim psi As New ProcessStartInfo(Fichier)
         psi.UseShellExecute = True
         Process.Start(psi)
     End Sub
 
     'Lancer une commande avec les droits administrateur (élévation demandée à l'utilisateur)
-    Public Shared Sub ExecuteCommandeEnTantQueAdmin(ByVal Commande As String, ByVal Arguments As String)
+    Public Sub ExecuteCommandeEnTantQueAdmin(ByVal Commande As String, ByVal Arguments As String)
         Dim psi As New ProcessStartInfo(Commande, Arguments)
         psi.UseShellExecute = True
         psi.Verb = "runas"
@@ -124,17 +125,17 @@ Public Class Environnement
         Process.Start(psi)
     End Sub
 
-    Public Shared Function IsAdmin() As Boolean
+    Public Function IsAdmin() As Boolean
         Return New WindowsPrincipal(WindowsIdentity.GetCurrent()).IsInRole(WindowsBuiltInRole.Administrator)
     End Function
 
     'Check si un programme tourne (nom du processus sans .exe)
-    Public Shared Function IsAppliRunning(ByVal NomAppli As String) As Boolean
+    Public Function IsAppliRunning(ByVal NomAppli As String) As Boolean
         Return Process.GetProcessesByName(NomAppli).Length > 0
     End Function
 
     'Arrêter toutes les instances d'un programme ; avec Attendre, jusqu'à leur fin
-    Public Shared Sub StopAppli(ByVal NomAppli As String, Optional ByVal Attendre As Boolean = True)
+    Public Sub StopAppli(ByVal NomAppli As String, Optional ByVal Attendre As Boolean = True)
         For Each p As Process In Process.GetProcessesByName(NomAppli)
             If p.Id = Process.GetCurrentProcess().Id Then Continue For
             Try
@@ -147,7 +148,7 @@ Public Class Environnement
     End Sub
 
     'Mettre au premier plan la fenêtre principale d'un programme lancé
-    Public Shared Sub SetFocusAppli(ByVal NomAppli As String)
+    Public Sub SetFocusAppli(ByVal NomAppli As String)
         For Each p As Process In Process.GetProcessesByName(NomAppli)
             If p.MainWindowHandle <> IntPtr.Zero Then
                 User32.SetForegroundWindow(p.MainWindowHandle.ToInt32())
@@ -160,7 +161,7 @@ Public Class Environnement
     ''' Numéro de processus d'un autre Self (bSelf) ou d'une autre Centrale lancé sur ce poste avec
     ''' la même configuration ("-evrotec N", 0 sans numéro) ; 0 s'il n'y en a pas.
     ''' </summary>
-    Public Shared Function GetOtherSelfOrCentraleRunningPID(ByVal bSelf As Boolean, ByVal NumEvrotec As Integer) As Integer
+    Public Function GetOtherSelfOrCentraleRunningPID(ByVal bSelf As Boolean, ByVal NumEvrotec As Integer) As Integer
         For Each p As Process In Process.GetProcessesByName(If(bSelf, "Self", "Centrale"))
             If p.Id = Process.GetCurrentProcess().Id Then Continue For
             If GetNumEvrotec(GetLigneDeCommande(p.Id)) = NumEvrotec Then Return p.Id
@@ -168,7 +169,7 @@ Public Class Environnement
         Return 0
     End Function
 
-    Private Shared Function GetLigneDeCommande(ByVal Pid As Integer) As String
+    Private Function GetLigneDeCommande(ByVal Pid As Integer) As String
         Dim sFichier As String = "/proc/" & Pid & "/cmdline"
         If System.IO.File.Exists(sFichier) Then Return System.IO.File.ReadAllText(sFichier).Replace(ControlChars.NullChar, " "c)
         Using req As New Management.ManagementObjectSearcher("SELECT CommandLine FROM Win32_Process WHERE ProcessId = " & Pid)
@@ -179,7 +180,7 @@ Public Class Environnement
         Return ""
     End Function
 
-    Private Shared Function GetNumEvrotec(ByVal LigneDeCommande As String) As Integer
+    Private Function GetNumEvrotec(ByVal LigneDeCommande As String) As Integer
         Dim args() As String = LigneDeCommande.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
         Dim i As Integer = Array.FindIndex(args, Function(a) a.ToLower = "-evrotec")
         Dim num As Integer = 0
@@ -190,7 +191,7 @@ Public Class Environnement
     ''' <summary>
     ''' Attente qui laisse l'interface se redessiner et traiter ses événements.
     ''' </summary>
-    Public Shared Sub xWait(ByVal MiliSecToWait As Long)
+    Public Sub xWait(ByVal MiliSecToWait As Long)
         Dim Fin As Date = Date.Now.AddMilliseconds(MiliSecToWait)
         Do While Date.Now < Fin
             System.Windows.Forms.Application.DoEvents()
@@ -202,7 +203,7 @@ Public Class Environnement
     ''' Pose ou enlève le lancement du programme à l'ouverture de la session (clé Run du registre,
     ''' de la machine pour StartUpAll, de l'utilisateur sinon).
     ''' </summary>
-    Public Shared Sub StartUpAppliWithWindows(ByVal Fichier As String, ByVal Mode As ShortCut)
+    Public Sub StartUpAppliWithWindows(ByVal Fichier As String, ByVal Mode As ShortCut)
         Dim Nom As String = System.IO.Path.GetFileNameWithoutExtension(Fichier)
         Dim Racine As RegistryKey = If(Mode = ShortCut.StartUpAll, Registry.LocalMachine, Registry.CurrentUser)
         Using cle As RegistryKey = Racine.CreateSubKey(CLE_DEMARRAGE)
@@ -223,7 +224,7 @@ Public Class Environnement
     ''' <summary>
     ''' Nom du service Windows de PostgreSQL, lu dans le registre de l'installation ("" s'il n'y en a pas).
     ''' </summary>
-    Public Shared Function GetPostgreSqlServiceName() As String
+    Public Function GetPostgreSqlServiceName() As String
         Using cle As RegistryKey = Registry.LocalMachine.OpenSubKey(CLE_POSTGRESQL & "\Services")
             If cle IsNot Nothing AndAlso cle.GetSubKeyNames().Length > 0 Then Return cle.GetSubKeyNames()(0)
         End Using
@@ -233,7 +234,7 @@ Public Class Environnement
     ''' <summary>
     ''' Répertoire d'installation de PostgreSQL ("" s'il est introuvable, la raison dans Erreur).
     ''' </summary>
-    Public Shared Function GetPostgreSqlBaseDirectory(ByRef Erreur As String) As String
+    Public Function GetPostgreSqlBaseDirectory(ByRef Erreur As String) As String
         Erreur = ""
         Try
             Using cle As RegistryKey = Registry.LocalMachine.OpenSubKey(CLE_POSTGRESQL & "\Installations")
@@ -259,7 +260,7 @@ Public Class Environnement
     ''' Met le système à la date et l'heure données (droits administrateur sous Windows). Hors
     ''' Windows (Mono), kernel32 manque : l'horloge reste celle que le système tient à jour.
     ''' </summary>
-    Public Shared Sub SetDateTime(ByVal DateHeure As Date)
+    Public Sub SetDateTime(ByVal DateHeure As Date)
         Dim st As New SYSTEMTIME
         st.wYear = CShort(DateHeure.Year) : st.wMonth = CShort(DateHeure.Month) : st.wDay = CShort(DateHeure.Day)
         st.wHour = CShort(DateHeure.Hour) : st.wMinute = CShort(DateHeure.Minute) : st.wSecond = CShort(DateHeure.Second)
@@ -271,4 +272,4 @@ Public Class Environnement
     End Sub
 #End Region
 
-End Class
+End Module
