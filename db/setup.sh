@@ -1,6 +1,7 @@
 #!/usr/bin/env bash
 # Starts the machine's PostgreSQL on localhost and (re)creates the suite's database "LorbeVo"
-# from the SQL files of this folder, in the order of their names.
+# from the SQL files of this folder, in the order of their names (psql variable pc_nom: this
+# machine's name, for the ZZZ_Pc row of the seed).
 # The password of the postgres account is the one the programs connect with (setting PGPASSWORD_TS).
 set -euo pipefail
 cd "$(dirname "$0")"
@@ -13,6 +14,6 @@ psql_su "-c \"ALTER USER postgres PASSWORD '${PGPASSWORD_TS:-DB_PASSWORD}'\""
 psql_su "-c 'DROP DATABASE IF EXISTS \"LorbeVo\"'"
 psql_su "-c \"CREATE DATABASE \\\"LorbeVo\\\" ENCODING 'UTF8' TEMPLATE template0\""
 for f in $(ls *.sql 2>/dev/null | sort); do
-  su postgres -c "psql -v ON_ERROR_STOP=1 -q -d LorbeVo -f '$PWD/$f'" >/dev/null
+  su postgres -c "psql -v ON_ERROR_STOP=1 -v pc_nom='$(hostname)' -q -d LorbeVo -f '$PWD/$f'" >/dev/null
 done
 echo "database LorbeVo ready"
