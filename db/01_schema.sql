@@ -1875,3 +1875,339 @@ CREATE TABLE cft_famille (
   famille_lib varchar(50),
   famille_rang int2
 );
+CREATE TABLE elretra_forfait (
+  forfait_id numeric PRIMARY KEY,
+  etab_id numeric,
+  periode_id numeric,
+  regime_id numeric,
+  categorie_id char(1),
+  forfait_nb_jour int2,
+  forfait_mnt_forfait int4,
+  forfait_mnt_1jro numeric,
+  forfait_constat int2,
+  forfait_id_precedent numeric,
+  forfait_avec_bareme bool DEFAULT false,
+  bareme_id numeric,
+  forfait_mnt_1j_reversement_solidaire int4
+);
+CREATE TABLE elretra_creance (
+  creance_id numeric PRIMARY KEY,
+  hote_id numeric,
+  periode_id numeric,
+  creance_lib varchar(50),
+  creance_modif timestamp,
+  creance_constat int2,
+  creance_contentieux int4,
+  creance_au_contentieux bool DEFAULT false,
+  creance_contentieux_benef int4,
+  creance_compte_benef numeric,
+  creance_avis_detail text,
+  creance_relance1 timestamp,
+  creance_relance2 timestamp,
+  creance_relance3 timestamp,
+  creance_id_prec numeric,
+  creance_revenu_fiscal_float float8,
+  hote_mode int2,
+  categorie_id char(1),
+  niveau_id int2,
+  division_divcod varchar(20),
+  regime_lib varchar(30),
+  forfait_id numeric,
+  etab_id numeric,
+  compte_id numeric,
+  blocagecreance_id numeric,
+  creance_coderolmre varchar(20),
+  creance_revenu_fiscal int4,
+  creance_nb_enfants_charge int2,
+  creance_infos_foyer_forcees bool DEFAULT false,
+  creance_typejustqf varchar(10),
+  creance_nom_utilisateur varchar(40) DEFAULT '',
+  creance_prenom_utilisateur varchar(40) DEFAULT '',
+  creance_statut varchar(10),
+  bareme_id numeric
+);
+CREATE TABLE elretra_bourse (
+  bourse_id numeric PRIMARY KEY,
+  bourse_code_gep varchar(10),
+  bourse_lib varchar(50),
+  bourse_lib_court varchar(20),
+  bourse_part int4,
+  bourse_nb_parttaux int2,
+  bourse_paiement_separe bool DEFAULT false,
+  bourse_avant_rp bool DEFAULT true
+);
+CREATE TABLE elretra_bourseattrib (
+  bourseattrib_id numeric PRIMARY KEY,
+  creance_id numeric,
+  bourse_id numeric,
+  bourseattrib_nb_part numeric,
+  bourseattrib_nb_jour int4,
+  bourseattrib_mnt_bourse_eleve int4,
+  bourseattrib_constat int2,
+  bourseattrib_paiement_separe bool DEFAULT false,
+  bourseattrib_avant_rp bool DEFAULT true
+);
+CREATE TABLE elretra_bourseperiode (
+  bourse_id numeric,
+  periode_id numeric,
+  bourseperiode_mnt_defo int4,
+  bourseperiode_nb_jours int4,
+  bourseperiode_paiement_separe bool DEFAULT false,
+  bourseperiode_avant_rp bool DEFAULT true,
+  bourseperiode_integrable bool DEFAULT false
+);
+CREATE TABLE elretra_constat (
+  constat_id numeric PRIMARY KEY,
+  periode_id numeric,
+  etab_id numeric,
+  constat_lib varchar(50),
+  constat_date_heure timestamp,
+  constat_ref varchar(50),
+  constat_num int2,
+  constat_reconstat bool DEFAULT false,
+  constat_filtre text DEFAULT 'Sans Filtre',
+  constat_total_forfait int4,
+  constat_total_ro int4,
+  constat_total_bourse int4,
+  constat_total_aide_avant_rp int4,
+  constat_total_rp int4,
+  constat_total_aide_apres_rp int4,
+  constat_total_a_verser int4,
+  constat_total_du_par int4,
+  constat_total_non_deductible int4
+);
+CREATE TABLE elretra_rappel (
+  rappel_id numeric PRIMARY KEY,
+  creance_id numeric,
+  rappel_lib varchar(50),
+  rappel_famille int2,
+  rappel_mnt_rappel int4,
+  rappel_constat int2,
+  subvention_id numeric,
+  rappel_motif varchar(40),
+  rappel_paiement_separe bool DEFAULT false,
+  rappel_avant_rp bool DEFAULT true
+);
+CREATE TABLE elretra_rmvar (
+  rmvar_id numeric PRIMARY KEY,
+  creance_id numeric,
+  rmvar_lib varchar(50),
+  rmvar_taux int4,
+  rmvar_constat int2,
+  rmvar_num int2
+);
+CREATE TABLE elretra_ro (
+  ro_id numeric PRIMARY KEY,
+  souscreance_id numeric,
+  ro_mnt_ro int4,
+  ro_motif_ro varchar(50),
+  ro_jour int4,
+  ro_constat int2,
+  ro_num int2
+);
+CREATE TABLE elretra_romotif (
+  romotif_id numeric PRIMARY KEY,
+  romotif_lib varchar(50),
+  romotif_actif bool DEFAULT true
+);
+CREATE TABLE elretra_statelretra (
+  statelretra_id numeric PRIMARY KEY,
+  statelretra_lib varchar(50)
+);
+CREATE TABLE elretra_statelretraforfait (
+  statelretra_id numeric,
+  forfait_id numeric,
+  statelretraforfait_taux int4
+);
+CREATE TABLE cft_article (
+  article_id numeric PRIMARY KEY,
+  famille_id numeric,
+  tva_id numeric,
+  article_nom varchar(50),
+  article_lib varchar(50),
+  article_code varchar(20),
+  article_nb_points int4,
+  article_note varchar(100),
+  article_prix_revient int4,
+  article_back_color int4,
+  article_fore_color int4,
+  article_font_size int2,
+  article_icon bytea,
+  article_detache bool DEFAULT false,
+  article_clavier int4,
+  article_article_du_jour int4 DEFAULT 127,
+  article_offert bool DEFAULT false,
+  article_stock int4,
+  article_precommandable bool DEFAULT false
+);
+CREATE TABLE cft_caisse (
+  caisse_id numeric PRIMARY KEY,
+  caisse_lib varchar(50),
+  caisse_num smallint,
+  caisse_ouvert bool DEFAULT false
+);
+CREATE TABLE cft_conso (
+  conso_id numeric PRIMARY KEY,
+  journal_id numeric,
+  article_id numeric,
+  conso_article varchar(50),
+  conso_mnt integer,
+  conso_prix_revient integer,
+  conso_nb_point int4,
+  conso_qte int4 DEFAULT 1,
+  conso_conso_id numeric,
+  tva_taux integer
+);
+CREATE TABLE cft_formule (
+  formule_id numeric PRIMARY KEY,
+  article_id numeric,
+  formule_plateau bool DEFAULT false
+);
+CREATE TABLE cft_formulearticle (
+  formule_id numeric,
+  article_id numeric
+);
+CREATE TABLE cft_precommande (
+  precommande_id numeric PRIMARY KEY,
+  precommande_num int4,
+  passage_id numeric
+);
+CREATE TABLE cft_precommandearticle (
+  precommandearticle_id numeric PRIMARY KEY,
+  precommande_id numeric,
+  article_id numeric,
+  quantite int4
+);
+CREATE TABLE gcl_batiment (
+  batiment_id numeric PRIMARY KEY,
+  etab_id numeric,
+  batiment_lib varchar(50)
+);
+CREATE TABLE gcl_porte (
+  porte_id numeric PRIMARY KEY,
+  batiment_id numeric,
+  porte_lib varchar(50),
+  porte_etage varchar(20),
+  porte_note varchar(100),
+  porte_serrure_nom varchar(50),
+  porte_serrure_ref varchar(50),
+  porte_serrure_dim varchar(50),
+  porte_serrure_note varchar(100)
+);
+CREATE TABLE gcl_categorieclef (
+  categorieclef_id numeric PRIMARY KEY,
+  categorieclef_lib varchar(50)
+);
+CREATE TABLE gcl_fournisseurclef (
+  fournisseurclef_id numeric PRIMARY KEY,
+  fournisseurclef_lib varchar(50),
+  fournisseurclef_adr1 varchar(40),
+  fournisseurclef_adr2 varchar(40),
+  fournisseurclef_cp varchar(6),
+  fournisseurclef_ville varchar(30),
+  fournisseurclef_tel varchar(20),
+  fournisseurclef_fax varchar(20),
+  fournisseurclef_interloc varchar(50),
+  fournisseurclef_note varchar(100)
+);
+CREATE TABLE gcl_familleclef (
+  familleclef_id numeric PRIMARY KEY,
+  fournisseurclef_id numeric,
+  categorieclef_id numeric,
+  familleclef_lib varchar(50),
+  familleclef_aspect varchar(50),
+  familleclef_lieu varchar(50),
+  familleclef_reference varchar(50),
+  familleclef_quantite int4,
+  familleclef_prix int4,
+  familleclef_note varchar(100)
+);
+CREATE TABLE gcl_clef (
+  clef_id numeric PRIMARY KEY,
+  familleclef_id numeric,
+  clef_etat int2
+);
+CREATE TABLE gcl_open (
+  familleclef_id numeric,
+  porte_id numeric
+);
+CREATE TABLE bai_bail (
+  bail_id numeric PRIMARY KEY,
+  bail_lib varchar(50),
+  bail_usage int2,
+  bail_capacite int4,
+  bail_numero varchar(20),
+  porte_id numeric,
+  bail_disktg bool DEFAULT false
+);
+CREATE TABLE bai_hotebail (
+  bail_id numeric,
+  hote_id numeric,
+  caution_id numeric
+);
+CREATE TABLE bai_articlefacture (
+  articlefacture_id numeric PRIMARY KEY,
+  tva_id numeric,
+  articlefacture_designation varchar(100),
+  articlefacture_reference varchar(50),
+  articlefacture_mnt int4
+);
+CREATE TABLE bai_fraisretenus (
+  fraisretenus_id numeric PRIMARY KEY,
+  caution_id numeric,
+  hote_id numeric,
+  fraisretenus_lib varchar(100),
+  fraisretenus_mnt int4,
+  fraisretenus_date date
+);
+CREATE TABLE tsc_be (
+  be_id numeric PRIMARY KEY,
+  etab_id numeric,
+  be_num int4,
+  be_titre varchar(100),
+  be_date date,
+  be_user varchar(20)
+);
+CREATE TABLE tsc_or (
+  or_id numeric PRIMARY KEY,
+  etab_id numeric,
+  or_num int4,
+  or_date date,
+  or_visa varchar(50),
+  or_user varchar(20)
+);
+CREATE TABLE tsc_journalreservation (
+  journalreservation_id numeric PRIMARY KEY,
+  journal_id numeric,
+  journalreservation_borne int2,
+  journalreservation_tag varchar(50),
+  journalreservation_rsv_penalite int4,
+  passage_id numeric
+);
+CREATE TABLE col_talsavoconfig (
+  etabconfig_id numeric PRIMARY KEY,
+  talsavoconfig_codeidentification varchar(50),
+  talsavoconfig_numdocument int4 DEFAULT 0,
+  talsavoconfig_reserv bool DEFAULT false,
+  talsavoconfig_conso bool DEFAULT false,
+  talsavoconfig_paiement bool DEFAULT false,
+  talsavoconfig_bornereserv int2
+);
+CREATE TABLE col_talsavohote (
+  hote_id numeric PRIMARY KEY,
+  talsavohote_login varchar(50),
+  talsavohote_pwd varchar(50),
+  talsavohote_reserv bool DEFAULT false,
+  talsavohote_datedataenvoye timestamp
+);
+CREATE TABLE acc_grilletype (
+  grilletype_id numeric PRIMARY KEY,
+  grilletype_lib varchar(50),
+  grilletype_grille_lun numeric,
+  grilletype_grille_mar numeric,
+  grilletype_grille_mer numeric,
+  grilletype_grille_jeu numeric,
+  grilletype_grille_ven numeric,
+  grilletype_grille_sam numeric,
+  grilletype_grille_dim numeric
+);

@@ -827,6 +827,14 @@ RETURN NEW;
 END$BODY$
 LANGUAGE plpgsql VOLATILE;
 
+-- group_concat (V6)
+CREATE AGGREGATE group_concat (
+    sfunc = concat,
+    basetype = text,
+    stype = text,
+    initcond = ''
+);
+
 -- hotecentrale (V42)
 CREATE OR REPLACE VIEW hotecentrale AS 
  SELECT tsf_hote.hote_carte, tsf_hote.hote_carte2, tsf_hote.hote_carte3, tsf_hote.hote_carte_codee, tsf_hote.hote_id, 
@@ -1113,6 +1121,176 @@ CREATE OR REPLACE VIEW web_vision_reserv AS
   JOIN tsf_borne ON tsf_borne.appli_id = tsf_appli.appli_id AND isbornelaplusbasse(rsv_passage.passage_borne_self::integer, tsf_borne.borne_num::integer, tsf_appli.appli_nb_bornes_used::integer)
   WHERE rsv_passage.passage_ok
   GROUP BY tsf_hote.etab_id, tsf_hote.hote_elecom, rsv_passage.appli_id, rsv_passage.passage_usage, tsf_borne.borne_num, rsv_passage.passage_reserv_pour;
+
+-- creancesolde (V26)
+CREATE OR REPLACE VIEW creancesolde AS 
+ SELECT CrSolde.Creance_Id, SUM( COALESCE(JSolde.Journal_Mnt_Credit,0) - COALESCE(JSolde.Journal_Mnt_Debit,0) ) As soldecreance
+  FROM ELRETRA_Creance AS CrSolde
+    INNER JOIN ELRETRA_EtabConfig AS ECSolde ON ECSolde.Etab_Id = CrSolde.Etab_Id 
+    INNER JOIN TSC_Periode AS PSolde ON PSolde.Periode_Id = CrSolde.Periode_Id 
+    LEFT  JOIN TSC_JournalCreance AS JCSolde ON JCSolde.Creance_Id = CrSolde.Creance_Id 
+    LEFT  JOIN TSC_Journal AS JSolde ON JSolde.Journal_Id = JCSolde.Journal_Id 
+  WHERE JSolde.Journal_Id IS NULL
+     OR
+     (
+       (  JSolde.Compte_Id = ECSolde.EtabConfig_CompteCreance 
+       OR JSolde.Compte_Id = ECSolde.EtabConfig_CompteCreancePassee 
+       OR JSolde.Compte_Id = ECSolde.EtabConfig_CompteContentieux 
+       OR JSolde.Compte_Id IN (SELECT ELRETRA_TypeAvance.Compte_Id FROM ELRETRA_TypeAvance) 
+       )
+     )
+  GROUP BY CrSolde.Creance_Id;
+
+-- creanceisboursier (V26)
+CREATE OR REPLACE VIEW creanceisboursier AS 
+SELECT CrBoursier.Creance_Id, 
+COUNT(
+          (
+            SELECT DISTINCT BABoursier.Creance_Id
+            FROM ELRETRA_BourseAttrib AS BABoursier
+            WHERE BABoursier.Creance_Id = CrBoursier.Creance_Id
+            GROUP BY BABoursier.Creance_Id
+            HAVING SUM(BABoursier.BourseAttrib_Nb_Part) > 0 
+            UNION 
+            SELECT DISTINCT SABoursier.Creance_Id
+            FROM ELRETRA_SubventionAttrib AS SABoursier
+              INNER JOIN ELRETRA_Subvention AS SBoursier ON SBoursier.Subvention_Id = SABoursier.Subvention_Id 
+              INNER JOIN ELRETRA_Creance AS CrSaBoursier ON CrSaBoursier.Creance_Id = SABoursier.Creance_Id 
+              INNER JOIN ELRETRA_EtabConfig AS ECBoursier ON CrSaBoursier.Etab_Id = ECBoursier.Etab_Id 
+            WHERE CrSaBoursier.Creance_Id = CrBoursier.Creance_Id
+              AND SBoursier.Source_Id = ECBoursier.EtabConfig_SourceBourse 
+            GROUP BY SABoursier.SubventionAttrib_Num, SABoursier.Creance_Id
+            HAVING (SUM(SABoursier.SubventionAttrib_Mnt) > 0 OR SUM(SABoursier.SubventionAttrib_Taux) > 0) 
+          )
+        ) > 0 as IsBoursier
+ FROM ELRETRA_Creance AS CrBoursier
+ GROUP BY CrBoursier.Creance_Id;
+
+-- hoteexport (V53)
+CREATE OR REPLACE VIEW hoteexport AS 
+ SELECT tsf_hote.hote_id AS hoteexport_id, tsf_hote.hote_elecom, tsf_hote.hote_elenom,
+ tsf_hote.hote_elepre, tsf_hote.hote_carte, tsf_hote.hote_carte2, tsf_hote.hote_carte3, tsf_hote.hote_mode, 
+ tsf_hote.hote_carte_pass, tsf_hote.hote_elesexe, tsf_hote.hote_photo, tsf_hote.hote_cas_particulier, tsf_hote.hote_naissance, 
+ tsf_hote.hote_fiche_bloque, tsf_hote.hote_supprime, tsf_hote.hote_cache, tsf_hote.hote_carte_codee, tsf_hote.hote_date_sortie,
+ tsf_hote.hote_carte_expiration, tsf_hote.hote_pwd, tsf_hoteinfos.hoteinfos_id, tsf_hoteinfos.hoteinfos_tel_dom, tsf_hoteinfos.hoteinfos_tel_bur,
+ tsf_hoteinfos.hoteinfos_erenom, tsf_hoteinfos.hoteinfos_erepre, tsf_hoteinfos.hoteinfos_ereadr1, tsf_hoteinfos.hoteinfos_ereadr2,
+ tsf_hoteinfos.hoteinfos_erelcom, tsf_hoteinfos.hoteinfos_erecld, tsf_hoteinfos.hoteinfos_elenoet, tsf_hoteinfos.hoteinfos_ereno,
+ tsf_hoteinfos.hoteinfos_ine, tsf_hoteinfos.hoteinfos_mail1, tsf_hoteinfos.hoteinfos_mail2, tsf_hoteinfos.hoteinfos_web,
+ tsf_hoteinfos.hoteinfos_identifiant, tsf_hoteinfos.hoteinfos_annexe, tsf_hoteinfos.hoteinfos_gsm,
+ tsf_hoteinfos.hoteinfos_gsm_tuteur, tsf_hoteinfos.hoteinfos_corres_debut, tsf_hoteinfos.hoteinfos_corres_fin,
+ tsf_hoteinfos.hoteinfos_redoublant, tsf_hoteinfos.hoteinfos_tag1, tsf_hoteinfos.hoteinfos_tag2, tsf_hoteinfos.hoteinfos_lastmodif,
+ tsf_hoteinfos.hoteinfos_bookmark1, tsf_hoteinfos.hoteinfos_bookmark2, tsf_hoteinfos.hoteinfos_bookmark3,
+ tsf_hoteinfos.hoteinfos_creation, tsf_hoteinfos.hoteinfos_immatriculation, tsf_hoteinfos.hoteinfos_tel_dom_bis,
+ tsf_hoteinfos.hoteinfos_tel_bur_bis, tsf_hoteinfos.hoteinfos_erenom_bis, tsf_hoteinfos.hoteinfos_erepre_bis,
+ tsf_hoteinfos.hoteinfos_ereadr1_bis, tsf_hoteinfos.hoteinfos_ereadr2_bis, tsf_hoteinfos.hoteinfos_erecld_bis,
+ tsf_hoteinfos.hoteinfos_erelcom_bis, tsf_hoteinfos.hoteinfos_mail2_bis, tsf_hoteinfos.hoteinfos_gsm_tuteur_bis,
+ tsf_hotememo.hotememo_memo1, tsf_hotememo.hotememo_memo2, tsf_hotememo.hotememo_memo3,
+ tsf_hoteprofil.hoteprofil_self, tsf_hoteprofil.hoteprofil_cafeteria, tsf_hoteprofil.hoteprofil_reserve,
+ tsf_hoteprofil.hoteprofil_acces, tsf_hoteprofil.hoteprofil_photocopie, 
+ ( SELECT tsc_hotecomptesolde.hotecomptesolde_solde
+ FROM tsc_hotecomptesolde
+ WHERE tsc_hotecomptesolde.hote_id = tsf_hote.hote_id AND tsc_hotecomptesolde.compte_id = (( SELECT tsc_cptaffect.compte_id
+ FROM tsc_cptaffect
+ JOIN tsc_compte ON tsc_cptaffect.compte_id = tsc_compte.compte_id
+ WHERE tsc_cptaffect.cptaffect_application =
+ CASE tsf_hote.hote_elecom
+ WHEN 0 THEN 10
+ WHEN 1 THEN 12
+ WHEN 2 THEN 11
+ ELSE NULL::integer
+ END AND tsc_compte.compte_cpt_affect::text ~~ '4%'::text AND tsc_cptaffect.etab_id = tsf_hote.etab_id
+ LIMIT 1))) AS solde_self,
+( SELECT tsc_hotecomptesolde.hotecomptesolde_solde
+ FROM tsc_hotecomptesolde
+ WHERE tsc_hotecomptesolde.hote_id = tsf_hote.hote_id AND tsc_hotecomptesolde.compte_id = (( SELECT tsc_cptaffect.compte_id
+ FROM tsc_cptaffect
+ JOIN tsc_compte ON tsc_cptaffect.compte_id = tsc_compte.compte_id
+ WHERE tsc_cptaffect.cptaffect_application =
+ CASE tsf_hote.hote_elecom
+ WHEN 0 THEN 20
+ WHEN 1 THEN 22
+ WHEN 2 THEN 21
+ ELSE NULL::integer
+ END AND tsc_compte.compte_cpt_affect::text ~~ '4%'::text AND tsc_cptaffect.etab_id = tsf_hote.etab_id
+ LIMIT 1))) AS solde_cafet,
+( SELECT tsc_hotecomptesolde.hotecomptesolde_solde
+ FROM tsc_hotecomptesolde
+ WHERE tsc_hotecomptesolde.hote_id = tsf_hote.hote_id AND tsc_hotecomptesolde.compte_id = (( SELECT tsc_cptaffect.compte_id
+ FROM tsc_cptaffect
+ JOIN tsc_compte ON tsc_cptaffect.compte_id = tsc_compte.compte_id
+ WHERE tsc_cptaffect.cptaffect_application = 
+ CASE tsf_hote.hote_elecom
+ WHEN 0 THEN 30
+ WHEN 1 THEN 32
+ WHEN 2 THEN 31
+ ELSE NULL::integer
+ END AND tsc_compte.compte_cpt_affect::text ~~ '4%'::text AND tsc_cptaffect.etab_id = tsf_hote.etab_id
+ LIMIT 1))) AS solde_photocopie,
+ (SELECT tsc_hotecomptesolde.hotecomptesolde_solde
+ FROM tsc_hotecomptesolde
+ WHERE tsc_hotecomptesolde.hote_id = tsf_hote.hote_id AND tsc_hotecomptesolde.compte_id = (( SELECT tsc_cptaffect.compte_id
+ FROM tsc_cptaffect
+ JOIN tsc_compte ON tsc_cptaffect.compte_id = tsc_compte.compte_id
+ WHERE tsc_cptaffect.cptaffect_application = 
+ CASE tsf_hote.hote_elecom
+ WHEN 0 THEN 50
+ WHEN 1 THEN 52
+ WHEN 2 THEN 51
+ ELSE NULL::integer
+ END AND tsc_compte.compte_cpt_affect::text ~~ '4%'::text AND tsc_cptaffect.etab_id = tsf_hote.etab_id
+ LIMIT 1))) AS solde_acces,
+ (SELECT tsc_hotecomptesolde.hotecomptesolde_solde
+ FROM tsc_hotecomptesolde
+ WHERE tsc_hotecomptesolde.hote_id = tsf_hote.hote_id AND tsc_hotecomptesolde.compte_id = (( SELECT tsc_cptaffect.compte_id
+ FROM tsc_cptaffect
+ JOIN tsc_compte ON tsc_cptaffect.compte_id = tsc_compte.compte_id
+ WHERE tsc_cptaffect.cptaffect_application = 
+ CASE tsf_hote.hote_elecom
+ WHEN 0 THEN 80
+ WHEN 1 THEN 82
+ WHEN 2 THEN 81
+ ELSE NULL::integer
+ END AND tsc_compte.compte_cpt_affect::text ~~ '4%'::text AND tsc_cptaffect.etab_id = tsf_hote.etab_id
+ LIMIT 1))) AS solde_article,
+ ( SELECT (tsc_tarif.tarif_num_tarif::text || ' - '::text) || tsc_tarif.tarif_lib::text
+ FROM tsc_tarif
+ LEFT JOIN tsc_hotetarif ON tsc_tarif.tarif_id = tsc_hotetarif.tarif_id
+          WHERE tsc_hotetarif.hote_id = tsf_hote.hote_id AND tsc_tarif.appli_id = 1::numeric) AS tarif_lib_self,
+   ( SELECT (tsc_tarif.tarif_num_tarif::text || ' - '::text) || tsc_tarif.tarif_lib::text
+      FROM tsc_tarif
+          LEFT JOIN tsc_hotetarif ON tsc_tarif.tarif_id = tsc_hotetarif.tarif_id
+          WHERE tsc_hotetarif.hote_id = tsf_hote.hote_id AND tsc_tarif.appli_id = 3::numeric) AS tarif_lib_cafet,
+   ( SELECT (tsc_tarif.tarif_num_tarif::text || ' - '::text) || tsc_tarif.tarif_lib::text
+      FROM tsc_tarif
+          LEFT JOIN tsc_hotetarif ON tsc_tarif.tarif_id = tsc_hotetarif.tarif_id
+          WHERE tsc_hotetarif.hote_id = tsf_hote.hote_id AND tsc_tarif.appli_id = 8::numeric) AS tarif_lib_photocop,
+  tsf_regime.regime_id, tsf_regime.regime_lib, tsf_regime.regime_num, tsf_division.division_id, 
+  tsf_division.division_divcod, tsf_division.division_lib, tsf_division.division_sortante, tsf_niveau.niveau_id, 
+  tsf_niveau.niveau_lib, tsf_niveau.categorie_id AS niveau_cat_forfait, tsf_etab.etab_id, tsf_etab.etab_nom, 
+  tsf_etabinfos.etabinfos_id, tsf_etabinfos.etabinfos_adr1, tsf_etabinfos.etabinfos_adr2, tsf_etabinfos.etabinfos_cp, 
+  tsf_etabinfos.etabinfos_ville, tsf_etabinfos.etabinfos_tel, tsf_etabinfos.etabinfos_fax, tsf_etabinfos.etabinfos_num_etab,
+  tsf_etabinfos.etabinfos_academie, tsf_etabinfos.etabinfos_departement, tsf_etabinfos.etabinfos_zone,
+  tsf_etabinfos.etabinfos_mail, tsf_etabinfos.etabinfos_ape, tsf_etabinfos.etabinfos_siret, tsf_etabinfos.etabinfos_fct_direction,
+  tsf_etabinfos.etabinfos_fct_gestion, tsf_etabinfos.etabinfos_fct_autre, tsf_etabinfos.etabinfos_nom_direction,
+  tsf_etabinfos.etabinfos_nom_gestion, tsf_etabinfos.etabinfos_nom_autre, tsf_etabinfos.etabinfos_code_pays,
+  tsf_etabinfos.etabinfos_note, tsf_etabinfos.etabinfos_code_2p5, tsf_etabinfos.etabinfos_couleur,
+  tsc_hoterib.hoterib_rib, tsc_hoterib.hoterib_iban, tsc_hoterib.hoterib_bic, tsc_hoterib.hoterib_titulaire, tsc_etabpayeur.etabpayeur_lib,
+ COALESCE(lundi,False) AS lundi, COALESCE(mardi,False) AS mardi, COALESCE(mercredi,False) AS mercredi, COALESCE(jeudi,False) AS jeudi, COALESCE(vendredi,False) AS vendredi, COALESCE(samedi,False) AS samedi, COALESCE(dimanche,False) AS dimanche
+ FROM tsf_hote
+  LEFT JOIN tsf_hotememo ON tsf_hote.hote_id = tsf_hotememo.hote_id
+  LEFT JOIN tsf_hoteprofil ON tsf_hote.hote_id = tsf_hoteprofil.hote_id
+  LEFT JOIN tsf_hoteinfos ON tsf_hote.hoteinfos_id = tsf_hoteinfos.hoteinfos_id
+  LEFT JOIN tsf_regime ON tsf_hote.regime_id = tsf_regime.regime_id
+  LEFT JOIN tsf_division ON tsf_hote.division_id = tsf_division.division_id
+  LEFT JOIN tsf_niveau ON tsf_division.niveau_id = tsf_niveau.niveau_id
+  LEFT JOIN tsf_etab ON tsf_hote.etab_id = tsf_etab.etab_id
+  LEFT JOIN tsf_etabinfos ON tsf_etab.etabinfos_id = tsf_etabinfos.etabinfos_id
+  LEFT JOIN tsc_hoterib ON (tsc_hoterib.hote_id = tsf_hote.hote_id AND hoterib_rib_principal)
+  LEFT JOIN tsc_etabpayeur ON tsc_hoterib.etabpayeur_id = tsc_etabpayeur.etabpayeur_id
+  LEFT JOIN (SELECT hote_id, (MAX(CASE lundi WHEN True THEN 1 ELSE 0 END) > 0) as lundi, (MAX(CASE mardi WHEN True THEN 1 ELSE 0 END) > 0) as mardi, (MAX(CASE mercredi WHEN True THEN 1 ELSE 0 END) > 0) as mercredi, (MAX(CASE jeudi WHEN True THEN 1 ELSE 0 END) > 0) as jeudi, (MAX(CASE vendredi WHEN True THEN 1 ELSE 0 END) > 0) as vendredi, (MAX(CASE samedi WHEN True THEN 1 ELSE 0 END) > 0) as samedi, (MAX(CASE dimanche WHEN True THEN 1 ELSE 0 END) > 0) as dimanche 
+             FROM hoteplagehoraireusage
+             WHERE appli_id = 1 AND usage = 3
+             GROUP BY Hote_Id ) AS TableJour ON TableJour.Hote_Id = tsf_hote.Hote_Id;
 
 -- hotelecteur (V5)
 CREATE OR REPLACE VIEW HoteLecteur AS 
