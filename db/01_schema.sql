@@ -242,7 +242,7 @@ CREATE TABLE int_etabespacenum (
   etabespacenum_bornereserv int2,
   etabespacenum_autorisepaiement bool DEFAULT false,
   etabespacenum_autorisereserv bool DEFAULT false,
-  etabespacenum_encaissdrccreanceplusancienne bool DEFAULT false,
+  etabespacenum_encaisselretracreanceplusancienne bool DEFAULT false,
   PRIMARY KEY (etabespacenum_id)
 );
 CREATE TABLE zzz_codagecarte (
@@ -2211,3 +2211,9 @@ CREATE TABLE acc_grilletype (
   grilletype_grille_sam numeric,
   grilletype_grille_dim numeric
 );
+
+-- Columns that the code's SQL reads and writes beyond the upgrades' lists.
+ALTER TABLE tsc_etabcompta ADD COLUMN etabcompta_num_or int4, ADD COLUMN etabcompta_visa_or text;
+ALTER TABLE tsf_hoteinfos ADD COLUMN hoteinfos_nb_points_fidelite int4 DEFAULT 0;
+ALTER TABLE col_idfconfig ADD COLUMN etab_id numeric, ADD COLUMN anneesco_id numeric, ADD COLUMN idfconfig_modele int2;
+ALTER TABLE col_idfregimeeleveregime ADD COLUMN etab_id numeric, ADD COLUMN anneesco_id numeric;
