@@ -2211,6 +2211,21 @@ CREATE TABLE acc_grilletype (
   grilletype_grille_sam numeric,
   grilletype_grille_dim numeric
 );
+CREATE TABLE elretra_rmfixe (
+  rmfixe_id numeric PRIMARY KEY,
+  creance_id numeric,
+  rmfixe_constat int2,
+  rmfixe_num int2
+);
+CREATE TABLE syn_partenaire (
+  partenaire_id numeric PRIMARY KEY,
+  nom varchar(50)
+);
+CREATE TABLE syn_hotecorrespondance (
+  hote_id numeric,
+  partenaire_id numeric,
+  hote_id_partenaire varchar(50)
+);
 
 -- Columns that the code's SQL reads and writes beyond the upgrades' lists.
 ALTER TABLE tsc_etabcompta ADD COLUMN etabcompta_num_or int4, ADD COLUMN etabcompta_visa_or text;
