@@ -3,7 +3,7 @@
 -- Names are unquoted, as in the code's SQL, so they fold to lower case.
 
 -- Next id of a table (ZZZ_ServeurId: one row per table name, read by BaguetteMagique and 054).
--- A table without a row gets one from the highest <name>_Id it holds.
+-- A table without a row gets one from the highest <name>_Id it holds (name: after the prefix).
 CREATE FUNCTION nextid(varchar) RETURNS numeric AS $$
 DECLARE
   id numeric;
@@ -12,7 +12,7 @@ BEGIN
     WHERE lower(serveurid_nom_table) = lower($1)
     RETURNING serveurid_prochain_id - 1 INTO id;
   IF id IS NULL THEN
-    EXECUTE 'SELECT COALESCE(MAX(' || substr($1, 5) || '_id), 0) + 1 FROM ' || $1 INTO id;
+    EXECUTE 'SELECT COALESCE(MAX(' || substr($1, strpos($1, '_') + 1) || '_id), 0) + 1 FROM ' || $1 INTO id;
     INSERT INTO zzz_serveurid (serveurid_nom_table, serveurid_prochain_id) VALUES ($1, id + 1);
   END IF;
   RETURN id;
