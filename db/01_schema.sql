@@ -1164,7 +1164,7 @@ CREATE TABLE elretra_souscreance (
   forfait_id numeric NOT NULL,
   hote_mode int2 NOT NULL,
   categorie_id char(1) NOT NULL,
-  division_lib varchar(20),
+  division_divcod varchar(20),
   regime_lib varchar(30),
   souscreance_nb_jour int2 NOT NULL,
   souscreance_constat int2,
@@ -2232,3 +2232,5 @@ ALTER TABLE tsc_etabcompta ADD COLUMN etabcompta_num_or int4, ADD COLUMN etabcom
 ALTER TABLE tsf_hoteinfos ADD COLUMN hoteinfos_nb_points_fidelite int4 DEFAULT 0;
 ALTER TABLE col_idfconfig ADD COLUMN etab_id numeric, ADD COLUMN anneesco_id numeric, ADD COLUMN idfconfig_modele int2;
 ALTER TABLE col_idfregimeeleveregime ADD COLUMN etab_id numeric, ADD COLUMN anneesco_id numeric;
+ALTER TABLE aid_aide ADD COLUMN etab_id numeric, ADD COLUMN anneesco_id numeric;
+ALTER TABLE tsf_hoteprofil ADD COLUMN disable_antitimeback bool DEFAULT false;
