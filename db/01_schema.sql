@@ -1687,15 +1687,16 @@ CREATE TABLE zzz_sepa (
   sepa_sdd_numdujour integer NOT NULL
 );
 
--- Tables that no upgrade creates nor imports: columns as the code's SQL reads and writes them.
+-- Tables that no upgrade creates nor imports: columns as the code's SQL reads and writes them
+-- (text lengths left open).
 CREATE TABLE zzz_pc (
-  pc_nom varchar(50) NOT NULL PRIMARY KEY,
+  pc_nom varchar NOT NULL PRIMARY KEY,
   pc_self bool DEFAULT false,
   pc_centrale bool DEFAULT false,
   pc_connexion timestamp,
   pc_kiosk bool DEFAULT false,
-  pc_ipaddress varchar(40),
-  pc_macaddress varchar(17),
+  pc_ipaddress varchar,
+  pc_macaddress varchar,
   pc_serveur bool DEFAULT false,
   pc_raspberry bool DEFAULT false,
   pc_box bool DEFAULT false
@@ -1711,17 +1712,17 @@ CREATE TABLE tsf_note (
 );
 CREATE TABLE tsf_eventsoft (
   eventsoft_id numeric PRIMARY KEY,
-  eventsoft_user varchar(20),
+  eventsoft_user varchar,
   eventsoft_acte int4,
-  eventsoft_detail varchar(100),
+  eventsoft_detail varchar,
   eventsoft_date_heure timestamp
 );
 CREATE TABLE tsf_eventfiche (
   eventfiche_id numeric PRIMARY KEY,
   hote_id numeric,
-  eventfiche_user varchar(20),
+  eventfiche_user varchar,
   eventfiche_acte int4,
-  eventfiche_detail varchar(100),
+  eventfiche_detail varchar,
   eventfiche_date_heure timestamp,
   eventfiche_cj int4,
   eventfiche_montant int4,
@@ -1731,77 +1732,77 @@ CREATE TABLE tsc_journalencaiss (
   journalencaiss_id numeric PRIMARY KEY,
   voyage_id numeric,
   journal_id numeric,
-  journalencaiss_etab_payeur varchar(50),
-  journalencaiss_lieu_compens varchar(50),
-  journalencaiss_num_chq varchar(20),
-  journalencaiss_tireur varchar(50),
+  journalencaiss_etab_payeur varchar,
+  journalencaiss_lieu_compens varchar,
+  journalencaiss_num_chq varchar,
+  journalencaiss_tireur varchar,
   be_id numeric,
-  journalencaiss_num_fact varchar(20),
-  journalencaiss_num_remb varchar(20),
-  journalencaiss_tag varchar(50),
+  journalencaiss_num_fact varchar,
+  journalencaiss_num_remb varchar,
+  journalencaiss_tag varchar,
   journalencaiss_paiementservice_id numeric,
   appli_id numeric,
   journalencaiss_borne smallint,
   journalencaiss_sepa_sdd_frst bool,
-  journalencaiss_sepa_rum varchar(35)
+  journalencaiss_sepa_rum varchar
 );
 CREATE TABLE tsf_oppositionraison (
   oppositionraison_id numeric PRIMARY KEY,
-  oppositionraison_libelle varchar(50)
+  oppositionraison_libelle varchar
 );
 CREATE TABLE tsc_hoterib (
   hoterib_id numeric PRIMARY KEY,
   hote_id numeric,
-  hoterib_titulaire varchar(50),
-  hoterib_rib varchar(30),
-  hoterib_etab_payeur varchar(50),
-  hoterib_lieu_compens varchar(50),
+  hoterib_titulaire varchar,
+  hoterib_rib varchar,
+  hoterib_etab_payeur varchar,
+  hoterib_lieu_compens varchar,
   etabpayeur_id numeric,
   lieucompens_id numeric,
   hoterib_code_paiement int2,
   hoterib_rib_principal bool DEFAULT false,
   hoterib_cmc7 bool DEFAULT false,
   hoterib_autoriseprelev bool DEFAULT false,
-  hoterib_iban varchar(34),
-  hoterib_bic varchar(15)
+  hoterib_iban varchar,
+  hoterib_bic varchar
 );
 CREATE TABLE tsc_etabpayeur (
   etabpayeur_id numeric PRIMARY KEY,
-  etabpayeur_lib varchar(50),
-  etabpayeur_code_banque varchar(10),
-  etabpayeur_bic varchar(15),
+  etabpayeur_lib varchar,
+  etabpayeur_code_banque varchar,
+  etabpayeur_bic varchar,
   etabpayeur_logo bytea,
-  etabpayeur_chemin varchar(255),
+  etabpayeur_chemin varchar,
   etabpayeur_select_logo bool DEFAULT false,
   etabpayeur_actif bool DEFAULT true
 );
 CREATE TABLE tsc_lieucompens (
   lieucompens_id numeric PRIMARY KEY,
-  lieucompens_lib varchar(50),
-  lieucompens_cp varchar(6),
+  lieucompens_lib varchar,
+  lieucompens_cp varchar,
   lieucompens_actif bool DEFAULT true
 );
 CREATE TABLE tsc_etabrib (
   etabrib_id numeric PRIMARY KEY,
   etab_id numeric,
-  etabrib_nom_remet varchar(50),
-  etabrib_bdf_remet varchar(10),
-  etabrib_bdf_guichet varchar(10),
-  etabrib_num_tresor varchar(30),
-  etabrib_lib_tresor varchar(50),
-  etabrib_num_nne varchar(20),
-  etabrib_ordonat varchar(50),
-  etabrib_comptable varchar(50),
-  etabrib_iban varchar(34),
-  etabrib_bic varchar(15),
-  etabrib_ics varchar(13),
+  etabrib_nom_remet varchar,
+  etabrib_bdf_remet varchar,
+  etabrib_bdf_guichet varchar,
+  etabrib_num_tresor varchar,
+  etabrib_lib_tresor varchar,
+  etabrib_num_nne varchar,
+  etabrib_ordonat varchar,
+  etabrib_comptable varchar,
+  etabrib_iban varchar,
+  etabrib_bic varchar,
+  etabrib_ics varchar,
   etabteneurcompte_id numeric,
   etabrib_typecompte int2 DEFAULT 0
 );
 CREATE TABLE tsc_moypaiement (
   moypaiement_id numeric PRIMARY KEY,
-  moypaiement_lib varchar(50),
-  moypaiement_abreviation varchar(10),
+  moypaiement_lib varchar,
+  moypaiement_abreviation varchar,
   compte_id numeric
 );
 CREATE TABLE tsc_caution (
@@ -1831,7 +1832,7 @@ CREATE TABLE cft_config (
 CREATE TABLE pro_config (
   config_id numeric PRIMARY KEY,
   etab_id numeric,
-  config_versionpronote varchar(20),
+  config_versionpronote varchar,
   config_accesstoken text,
   config_dateaccesstoken timestamp,
   config_activesynchro bool DEFAULT false,
@@ -1845,34 +1846,34 @@ CREATE TABLE gcl_pret (
   caution_id numeric,
   pret_debut date,
   pret_fin date,
-  pret_note varchar(100),
+  pret_note varchar,
   PRIMARY KEY (clef_id, hote_id)
 );
 CREATE TABLE tsf_document (
   document_id numeric PRIMARY KEY,
   hote_id numeric,
   document_type int2,
-  document_fichier varchar(255),
-  document_commentaire varchar(255)
+  document_fichier varchar,
+  document_commentaire varchar
 );
 CREATE TABLE tsc_journalcreance (
   journalcreance_id numeric PRIMARY KEY,
   journal_id numeric,
   creance_id numeric,
   journalcreance_constat int4,
-  journalcreance_tag varchar(50),
+  journalcreance_tag varchar,
   source_id numeric,
   typeavance_id numeric
 );
 CREATE TABLE elretra_categorie (
   categorie_id char(1) PRIMARY KEY,
-  categorie_lib varchar(30),
-  categorie_designation varchar(100)
+  categorie_lib varchar,
+  categorie_designation varchar
 );
 CREATE TABLE cft_famille (
   famille_id numeric PRIMARY KEY,
   famille_famille_id numeric,
-  famille_lib varchar(50),
+  famille_lib varchar,
   famille_rang int2
 );
 CREATE TABLE elretra_forfait (
@@ -1894,7 +1895,7 @@ CREATE TABLE elretra_creance (
   creance_id numeric PRIMARY KEY,
   hote_id numeric,
   periode_id numeric,
-  creance_lib varchar(50),
+  creance_lib varchar,
   creance_modif timestamp,
   creance_constat int2,
   creance_contentieux int4,
@@ -1910,27 +1911,27 @@ CREATE TABLE elretra_creance (
   hote_mode int2,
   categorie_id char(1),
   niveau_id int2,
-  division_divcod varchar(20),
-  regime_lib varchar(30),
+  division_divcod varchar,
+  regime_lib varchar,
   forfait_id numeric,
   etab_id numeric,
   compte_id numeric,
   blocagecreance_id numeric,
-  creance_coderolmre varchar(20),
+  creance_coderolmre varchar,
   creance_revenu_fiscal int4,
   creance_nb_enfants_charge int2,
   creance_infos_foyer_forcees bool DEFAULT false,
-  creance_typejustqf varchar(10),
-  creance_nom_utilisateur varchar(40) DEFAULT '',
-  creance_prenom_utilisateur varchar(40) DEFAULT '',
-  creance_statut varchar(10),
+  creance_typejustqf varchar,
+  creance_nom_utilisateur varchar DEFAULT '',
+  creance_prenom_utilisateur varchar DEFAULT '',
+  creance_statut varchar,
   bareme_id numeric
 );
 CREATE TABLE elretra_bourse (
   bourse_id numeric PRIMARY KEY,
-  bourse_code_gep varchar(10),
-  bourse_lib varchar(50),
-  bourse_lib_court varchar(20),
+  bourse_code_gep varchar,
+  bourse_lib varchar,
+  bourse_lib_court varchar,
   bourse_part int4,
   bourse_nb_parttaux int2,
   bourse_paiement_separe bool DEFAULT false,
@@ -1960,9 +1961,9 @@ CREATE TABLE elretra_constat (
   constat_id numeric PRIMARY KEY,
   periode_id numeric,
   etab_id numeric,
-  constat_lib varchar(50),
+  constat_lib varchar,
   constat_date_heure timestamp,
-  constat_ref varchar(50),
+  constat_ref varchar,
   constat_num int2,
   constat_reconstat bool DEFAULT false,
   constat_filtre text DEFAULT 'Sans Filtre',
@@ -1979,19 +1980,19 @@ CREATE TABLE elretra_constat (
 CREATE TABLE elretra_rappel (
   rappel_id numeric PRIMARY KEY,
   creance_id numeric,
-  rappel_lib varchar(50),
+  rappel_lib varchar,
   rappel_famille int2,
   rappel_mnt_rappel int4,
   rappel_constat int2,
   subvention_id numeric,
-  rappel_motif varchar(40),
+  rappel_motif varchar,
   rappel_paiement_separe bool DEFAULT false,
   rappel_avant_rp bool DEFAULT true
 );
 CREATE TABLE elretra_rmvar (
   rmvar_id numeric PRIMARY KEY,
   creance_id numeric,
-  rmvar_lib varchar(50),
+  rmvar_lib varchar,
   rmvar_taux int4,
   rmvar_constat int2,
   rmvar_num int2
@@ -2000,19 +2001,19 @@ CREATE TABLE elretra_ro (
   ro_id numeric PRIMARY KEY,
   souscreance_id numeric,
   ro_mnt_ro int4,
-  ro_motif_ro varchar(50),
+  ro_motif_ro varchar,
   ro_jour int4,
   ro_constat int2,
   ro_num int2
 );
 CREATE TABLE elretra_romotif (
   romotif_id numeric PRIMARY KEY,
-  romotif_lib varchar(50),
+  romotif_lib varchar,
   romotif_actif bool DEFAULT true
 );
 CREATE TABLE elretra_statelretra (
   statelretra_id numeric PRIMARY KEY,
-  statelretra_lib varchar(50)
+  statelretra_lib varchar
 );
 CREATE TABLE elretra_statelretraforfait (
   statelretra_id numeric,
@@ -2023,11 +2024,11 @@ CREATE TABLE cft_article (
   article_id numeric PRIMARY KEY,
   famille_id numeric,
   tva_id numeric,
-  article_nom varchar(50),
-  article_lib varchar(50),
-  article_code varchar(20),
+  article_nom varchar,
+  article_lib varchar,
+  article_code varchar,
   article_nb_points int4,
-  article_note varchar(100),
+  article_note varchar,
   article_prix_revient int4,
   article_back_color int4,
   article_fore_color int4,
@@ -2042,7 +2043,7 @@ CREATE TABLE cft_article (
 );
 CREATE TABLE cft_caisse (
   caisse_id numeric PRIMARY KEY,
-  caisse_lib varchar(50),
+  caisse_lib varchar,
   caisse_num smallint,
   caisse_ouvert bool DEFAULT false
 );
@@ -2050,7 +2051,7 @@ CREATE TABLE cft_conso (
   conso_id numeric PRIMARY KEY,
   journal_id numeric,
   article_id numeric,
-  conso_article varchar(50),
+  conso_article varchar,
   conso_mnt integer,
   conso_prix_revient integer,
   conso_nb_point int4,
@@ -2081,46 +2082,46 @@ CREATE TABLE cft_precommandearticle (
 CREATE TABLE gcl_batiment (
   batiment_id numeric PRIMARY KEY,
   etab_id numeric,
-  batiment_lib varchar(50)
+  batiment_lib varchar
 );
 CREATE TABLE gcl_porte (
   porte_id numeric PRIMARY KEY,
   batiment_id numeric,
-  porte_lib varchar(50),
-  porte_etage varchar(20),
-  porte_note varchar(100),
-  porte_serrure_nom varchar(50),
-  porte_serrure_ref varchar(50),
-  porte_serrure_dim varchar(50),
-  porte_serrure_note varchar(100)
+  porte_lib varchar,
+  porte_etage varchar,
+  porte_note varchar,
+  porte_serrure_nom varchar,
+  porte_serrure_ref varchar,
+  porte_serrure_dim varchar,
+  porte_serrure_note varchar
 );
 CREATE TABLE gcl_categorieclef (
   categorieclef_id numeric PRIMARY KEY,
-  categorieclef_lib varchar(50)
+  categorieclef_lib varchar
 );
 CREATE TABLE gcl_fournisseurclef (
   fournisseurclef_id numeric PRIMARY KEY,
-  fournisseurclef_lib varchar(50),
-  fournisseurclef_adr1 varchar(40),
-  fournisseurclef_adr2 varchar(40),
-  fournisseurclef_cp varchar(6),
-  fournisseurclef_ville varchar(30),
-  fournisseurclef_tel varchar(20),
-  fournisseurclef_fax varchar(20),
-  fournisseurclef_interloc varchar(50),
-  fournisseurclef_note varchar(100)
+  fournisseurclef_lib varchar,
+  fournisseurclef_adr1 varchar,
+  fournisseurclef_adr2 varchar,
+  fournisseurclef_cp varchar,
+  fournisseurclef_ville varchar,
+  fournisseurclef_tel varchar,
+  fournisseurclef_fax varchar,
+  fournisseurclef_interloc varchar,
+  fournisseurclef_note varchar
 );
 CREATE TABLE gcl_familleclef (
   familleclef_id numeric PRIMARY KEY,
   fournisseurclef_id numeric,
   categorieclef_id numeric,
-  familleclef_lib varchar(50),
-  familleclef_aspect varchar(50),
-  familleclef_lieu varchar(50),
-  familleclef_reference varchar(50),
+  familleclef_lib varchar,
+  familleclef_aspect varchar,
+  familleclef_lieu varchar,
+  familleclef_reference varchar,
   familleclef_quantite int4,
   familleclef_prix int4,
-  familleclef_note varchar(100)
+  familleclef_note varchar
 );
 CREATE TABLE gcl_clef (
   clef_id numeric PRIMARY KEY,
@@ -2133,10 +2134,10 @@ CREATE TABLE gcl_open (
 );
 CREATE TABLE bai_bail (
   bail_id numeric PRIMARY KEY,
-  bail_lib varchar(50),
+  bail_lib varchar,
   bail_usage int2,
   bail_capacite int4,
-  bail_numero varchar(20),
+  bail_numero varchar,
   porte_id numeric,
   bail_disktg bool DEFAULT false
 );
@@ -2148,15 +2149,15 @@ CREATE TABLE bai_hotebail (
 CREATE TABLE bai_articlefacture (
   articlefacture_id numeric PRIMARY KEY,
   tva_id numeric,
-  articlefacture_designation varchar(100),
-  articlefacture_reference varchar(50),
+  articlefacture_designation varchar,
+  articlefacture_reference varchar,
   articlefacture_mnt int4
 );
 CREATE TABLE bai_fraisretenus (
   fraisretenus_id numeric PRIMARY KEY,
   caution_id numeric,
   hote_id numeric,
-  fraisretenus_lib varchar(100),
+  fraisretenus_lib varchar,
   fraisretenus_mnt int4,
   fraisretenus_date date
 );
@@ -2164,29 +2165,29 @@ CREATE TABLE tsc_be (
   be_id numeric PRIMARY KEY,
   etab_id numeric,
   be_num int4,
-  be_titre varchar(100),
+  be_titre varchar,
   be_date date,
-  be_user varchar(20)
+  be_user varchar
 );
 CREATE TABLE tsc_or (
   or_id numeric PRIMARY KEY,
   etab_id numeric,
   or_num int4,
   or_date date,
-  or_visa varchar(50),
-  or_user varchar(20)
+  or_visa varchar,
+  or_user varchar
 );
 CREATE TABLE tsc_journalreservation (
   journalreservation_id numeric PRIMARY KEY,
   journal_id numeric,
   journalreservation_borne int2,
-  journalreservation_tag varchar(50),
+  journalreservation_tag varchar,
   journalreservation_rsv_penalite int4,
   passage_id numeric
 );
 CREATE TABLE col_talsavoconfig (
   etabconfig_id numeric PRIMARY KEY,
-  talsavoconfig_codeidentification varchar(50),
+  talsavoconfig_codeidentification varchar,
   talsavoconfig_numdocument int4 DEFAULT 0,
   talsavoconfig_reserv bool DEFAULT false,
   talsavoconfig_conso bool DEFAULT false,
@@ -2195,14 +2196,14 @@ CREATE TABLE col_talsavoconfig (
 );
 CREATE TABLE col_talsavohote (
   hote_id numeric PRIMARY KEY,
-  talsavohote_login varchar(50),
-  talsavohote_pwd varchar(50),
+  talsavohote_login varchar,
+  talsavohote_pwd varchar,
   talsavohote_reserv bool DEFAULT false,
   talsavohote_datedataenvoye timestamp
 );
 CREATE TABLE acc_grilletype (
   grilletype_id numeric PRIMARY KEY,
-  grilletype_lib varchar(50),
+  grilletype_lib varchar,
   grilletype_grille_lun numeric,
   grilletype_grille_mar numeric,
   grilletype_grille_mer numeric,
@@ -2219,12 +2220,12 @@ CREATE TABLE elretra_rmfixe (
 );
 CREATE TABLE syn_partenaire (
   partenaire_id numeric PRIMARY KEY,
-  nom varchar(50)
+  nom varchar
 );
 CREATE TABLE syn_hotecorrespondance (
   hote_id numeric,
   partenaire_id numeric,
-  hote_id_partenaire varchar(50)
+  hote_id_partenaire varchar
 );
 
 -- Columns that the code's SQL reads and writes beyond the upgrades' lists.
