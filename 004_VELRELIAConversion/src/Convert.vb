@@ -466,6 +466,26 @@ Public Class Convert
             Return System.Convert.ToBase64String(ByteHash)
         End Function
 
+        ''' <summary>
+        ''' Empreinte SHA256 d'un tableau d'octets
+        ''' </summary>
+        Public Shared Function ToSHA256(ByVal Data() As Byte) As Byte()
+            Using Sha256 As New SHA256Managed()
+                Return Sha256.ComputeHash(Data)
+            End Using
+        End Function
+
+        ''' <summary>
+        ''' Empreinte MD5 des premiers octets d'un tableau
+        ''' </summary>
+        ''' <param name="Data">Octets</param>
+        ''' <param name="Longueur">Nombre d'octets pris depuis le début</param>
+        Public Shared Function ToMD5(ByVal Data() As Byte, ByVal Longueur As Integer) As Byte()
+            Using Md5 As New MD5CryptoServiceProvider()
+                Return Md5.ComputeHash(Data, 0, Longueur)
+            End Using
+        End Function
+
         Public Shared Function ToSHA384(ByVal SourceText As String) As String
             Dim ByteSourceText() As Byte = Encoding.Unicode.GetBytes(SourceText)
             Dim Sha384 As SHA384Managed = New SHA384Managed()
@@ -671,6 +691,33 @@ Public Class Convert
 
             'Generate Mapping
             Return LitJson.JsonMapper.ToObject(Of T)(myJson)
+        End Function
+
+        ''' <summary>
+        ''' Chiffre des octets avec une clé publique RSA (clé au format XML RSAKeyValue)
+        ''' </summary>
+        ''' <param name="Data">Octets à chiffrer</param>
+        ''' <param name="ClePublique">Clé publique</param>
+        ''' <param name="TailleCle">Taille de la clé en bits</param>
+        Public Shared Function EncryptAsymRSA(ByVal Data() As Byte, ByVal ClePublique As String, ByVal TailleCle As Integer) As Byte()
+            Using Rsa As New RSACryptoServiceProvider(TailleCle)
+                Rsa.PersistKeyInCsp = False
+                Rsa.FromXmlString(ClePublique)
+                Return Rsa.Encrypt(Data, False)
+            End Using
+        End Function
+
+        ''' <summary>
+        ''' Déchiffre des octets avec une clé privée RSA (clé au format XML RSAKeyValue)
+        ''' </summary>
+        ''' <param name="Data">Octets chiffrés</param>
+        ''' <param name="ClePrivee">Clé privée</param>
+        Public Shared Function DecryptAsymRSA(ByVal Data() As Byte, ByVal ClePrivee As String) As Byte()
+            Using Rsa As New RSACryptoServiceProvider()
+                Rsa.PersistKeyInCsp = False
+                Rsa.FromXmlString(ClePrivee)
+                Return Rsa.Decrypt(Data, False)
+            End Using
         End Function
 
         Private Function GetLegalKey(ByVal Key As String) As Byte()
