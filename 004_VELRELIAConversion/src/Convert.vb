@@ -760,9 +760,10 @@ Public Class Convert
     ''' <param name="sError">Paramètre de retour contenant l'erreur</param>
     ''' <param name="sTableName">Nom de la Table</param>
     ''' <param name="sSepColonne">Séparateur des champs</param>
+    ''' <param name="bEntete">La première ligne donne le nom des colonnes (sinon : Column1, Column2, ...)</param>
     ''' <returns>DataTable ou Nothing en cas d'erreur</returns>
     ''' <remarks></remarks>
-    Public Shared Function FromCsvToDataTable(ByVal sFichierCsv As String, ByRef sError As String, Optional ByVal sTableName As String = "", Optional ByVal sSepColonne As String = ";", Optional ByVal sDelimiteurChamp As String = "", Optional ByVal encoding As Encoding = Nothing) As DataTable
+    Public Shared Function FromCsvToDataTable(ByVal sFichierCsv As String, ByRef sError As String, Optional ByVal sTableName As String = "", Optional ByVal sSepColonne As String = ";", Optional ByVal sDelimiteurChamp As String = "", Optional ByVal encoding As Encoding = Nothing, Optional ByVal bEntete As Boolean = True) As DataTable
         Dim dtTable As New DataTable
         Try
             Dim lesLignes As String() = Nothing
@@ -779,11 +780,11 @@ Public Class Convert
             'Génération des colonnes
             Dim sChamps As String() = GetListeChamps(lesLignes(0), sSepColonne, sDelimiteurChamp)
             For Each sNomColonne As String In sChamps
-                dtTable.Columns.Add(sNomColonne)
+                If bEntete Then dtTable.Columns.Add(sNomColonne) Else dtTable.Columns.Add()
             Next
 
             'Chargement des valeurs des champs
-            For lg = 1 To lesLignes.Length - 1
+            For lg = If(bEntete, 1, 0) To lesLignes.Length - 1
                 sChamps = GetListeChamps(lesLignes(lg), sSepColonne, sDelimiteurChamp)
                 Dim nDataRow As DataRow = dtTable.NewRow
                 For c = 0 To sChamps.Length - 1
