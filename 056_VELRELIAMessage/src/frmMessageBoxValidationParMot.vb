@@ -33,7 +33,7 @@ Public Class frmMessageBoxValidationParMot
         ' Accepts only an exact, case-sensitive match; on mismatch the dialog stays open for
         ' another try.
         If (txtValidation.Text.CompareTo(_sMotValidation) <> 0) Then
-            MessageBox.Show("Vous n'avez pas saisi le texte attendu.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            System.Windows.Forms.MessageBox.Show("Vous n'avez pas saisi le texte attendu.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Else
             ' Lets ShowDialog return OK to the caller.
             DialogResult = System.Windows.Forms.DialogResult.OK

@@ -156,7 +156,7 @@ Partial Public Class frmPopupTray
         End Select
 
         Select Case _DisplayMode
-            Case PopupTrayDisplayMode.Direct
+            Case PopupTrayDisplayMode.Direct, PopupTrayDisplayMode.NoClik, PopupTrayDisplayMode.Message
                 Me.Opacity = _OpacityMax / 100
             ' Progressif starts from the designer opacity of 0 and climbs by 0.01 every 10 ms.
             ' Reaching 1.0 takes 100 ticks, so at least one second.
