@@ -10,9 +10,6 @@ Public NotInheritable Class Image
 
     Public Enum FormatImage
         ImagePNG
-        ImageJPG
-        ImageBMP
-        ImageGIF
     End Enum
 
     ''' <summary>
@@ -68,7 +65,7 @@ Public NotInheritable Class Image
     ''' <summary>
     ''' Retaille le fichier image Source pour tenir dans Largeur x Hauteur (en gardant ses
     ''' proportions si demandé) et l'enregistre dans RepDestination sous NomFichier avec
-    ''' l'extension du format. Rend False si l'image n'a pu être lue ou écrite.
+    ''' l'extension .png. Rend False si l'image n'a pu être lue ou écrite.
     ''' </summary>
     Public Shared Function RetaillerImage(ByVal Source As String, ByVal RepDestination As String, ByVal NomFichier As String, ByVal Format As FormatImage, ByVal Largeur As Integer, ByVal Hauteur As Integer, Optional ByVal GarderProportions As Boolean = True) As Boolean
         Try
@@ -80,14 +77,7 @@ Public NotInheritable Class Image
                     h = CInt(Img.Height * Ratio)
                 End If
                 Using bmp As Bitmap = Resize(Img, l, h, True)
-                    Dim Ext As String, Fmt As ImageFormat
-                    Select Case Format
-                        Case FormatImage.ImageJPG : Ext = ".jpg" : Fmt = ImageFormat.Jpeg
-                        Case FormatImage.ImageBMP : Ext = ".bmp" : Fmt = ImageFormat.Bmp
-                        Case FormatImage.ImageGIF : Ext = ".gif" : Fmt = ImageFormat.Gif
-                        Case Else : Ext = ".png" : Fmt = ImageFormat.Png
-                    End Select
-                    bmp.Save(Path.Combine(RepDestination, NomFichier & Ext), Fmt)
+                    bmp.Save(Path.Combine(RepDestination, NomFichier & ".png"), ImageFormat.Png)
                 End Using
             End Using
             Return True
