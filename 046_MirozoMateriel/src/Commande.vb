@@ -185,7 +185,7 @@ Public Class Commande
         _CsfSend = codeSousFonction
     End Sub
 
-    Private Function GetDatas(ByVal cf As Char, ByVal csf As Char) As Byte()
+    Protected Friend Function GetDatas(ByVal cf As Char, ByVal csf As Char) As Byte()
         Return GetDatas(cf, csf, New Byte() {Asc("0")})
     End Function
 

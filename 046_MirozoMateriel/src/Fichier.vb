@@ -545,7 +545,7 @@ Public Class FichierInfos
                 _size = infos(1)
 
                 If infos(2).Length > 0 Then
-                    Dim date_time() As String = infos(2).Split("/", ":", " ")
+                    Dim date_time() As String = infos(2).Split("/"c, ":"c, " "c)
                     ' After the split the pieces are day, month, year, hour, minute, second.
                     _dateModif = New DateTime(date_time(2), date_time(1), date_time(0), date_time(3), date_time(4), date_time(5))
                 End If

@@ -98,25 +98,21 @@ Public Class Sortie
 
         Public Sub New(etat As EnumOnOff)
             ' Starts from all-zero fields, so anything this overload does not set is 0 or OFF.
-            Me = New InfosSortie
             Me.etat = etat
         End Sub
 
         Public Sub New(etat As EnumOnOff, tempo As Integer)
-            Me = New InfosSortie
             Me.etat = etat
             Me.tempo = tempo
         End Sub
 
         Public Sub New(tempsOn As Integer, tempsOff As Integer, nFois As Integer)
-            Me = New InfosSortie
             Me.tempoOn = tempsOn
             Me.tempoOff = tempsOff
             Me.nFois = nFois
         End Sub
 
         Public Sub New(tempsOn As Integer, tempsOff As Integer)
-            Me = New InfosSortie
             Me.tempoOn = tempsOn
             Me.tempoOff = tempsOff
         End Sub

@@ -65,23 +65,23 @@ Public Class ServeurMirozo
 #End Region
 
     Private Sub _SocketMirozo_LecteurLordalin(sender As Object, e As LecteurLordalinEventArgs) Handles _SocketMirozo.LecteurLordalin
-        If e.GetLecteurLordalin.SousFonction = Materiel.LecteurLordalin.EnumSousFonction.MAJ_CARTE Then
+        If e.GetLecteurLordalin.SousFonction = Materiel.LecteurLordalin.EnumSousFonction.MAJ_FIRMWARE Then
             Utils.WriteConsoleLog("_SocketMirozo_LecteurLordalin " & e.GetLecteurLordalin.Etape.ToString)
 
-            If e.GetLecteurLordalin.Etape = Materiel.LecteurLordalin.EnumEtape.RESET Then
+            If e.GetLecteurLordalin.Etape = Materiel.LecteurLordalin.EnumEtape.RESET_SERVEUR Then
                 'réponse au reset
                 Threading.Thread.Sleep(30)
 
                 'réponse au reset
-                _SocketMirozo.LecLordalin.Etape = Materiel.LecteurLordalin.EnumEtape.ENVOI_BOOTLOADER_ON
-                _SocketMirozo.Commandes.Add(New Materiel.LecteurLordalin(Materiel.LecteurLordalin.EnumSousFonction.MAJ_CARTE, e.GetLecteurLordalin.NumCOM, Materiel.LecteurLordalin.EnumEtape.BOOTLOADER_ON))
+                _SocketMirozo.LecLordalin.Etape = Materiel.LecteurLordalin.EnumEtape.SEND_BOOTLOADER_ON
+                _SocketMirozo.Commandes.Add(New Materiel.LecteurLordalin(Materiel.LecteurLordalin.EnumSousFonction.MAJ_FIRMWARE, e.GetLecteurLordalin.NumCOM, Materiel.LecteurLordalin.EnumEtape.SEND_BOOTLOADER_ON))
                 _SocketMirozo.SendCommandesMajLecteurLordalin()
 
-            ElseIf e.GetLecteurLordalin.Etape = Materiel.LecteurLordalin.EnumEtape.PREMIER_ENVOI_PAQUET_FIRMWARE Then
+            ElseIf e.GetLecteurLordalin.Etape = Materiel.LecteurLordalin.EnumEtape.SEND_FIRMWARE Then
                 'accusé paquet firmware recu
                 tmrTimeout.Start()
 
-            ElseIf e.GetLecteurLordalin.Etape = Materiel.LecteurLordalin.EnumEtape.FIN Then
+            ElseIf e.GetLecteurLordalin.Etape = Materiel.LecteurLordalin.EnumEtape.END_SEND_FIRMWARE Then
                 'écriture firmware terminée
                 tmrTimeout.Stop()
 
@@ -90,7 +90,7 @@ Public Class ServeurMirozo
 
                 Threading.Thread.Sleep(30)
 
-                Dim cmd As Materiel.Commande = New Materiel.LecteurLordalin(Materiel.LecteurLordalin.EnumSousFonction.LANCE_APPLICATION, e.GetLecteurLordalin.NumCOM)
+                Dim cmd As Materiel.Commande = New Materiel.LecteurLordalin(Materiel.LecteurLordalin.EnumSousFonction.REBOOT, e.GetLecteurLordalin.NumCOM)
                 _SocketMirozo.Commandes.Add(cmd)
                 _SocketMirozo.SendCommandesSortie(True, -1)
 
@@ -113,7 +113,7 @@ Public Class ServeurMirozo
             Exit Sub
         End If
 
-        _SocketMirozo.LecLordalin.Etape = Materiel.LecteurLordalin.EnumEtape.PAQUET_SUIVANT
+        _SocketMirozo.LecLordalin.Etape = Materiel.LecteurLordalin.EnumEtape.SEND_FIRMWARE
         _SocketMirozo.Commandes.Add(_SocketMirozo.LecLordalin)
         _SocketMirozo.SendCommandesMajLecteurLordalin()
     End Sub
@@ -259,25 +259,25 @@ Public Class ServeurMirozo
         Dim lecF As Materiel.LecteurLordalin = cmd.Materiel
 
         Try
-            If lecF.SousFonction = Materiel.LecteurLordalin.EnumSousFonction.MAJ_CARTE Then
+            If lecF.SousFonction = Materiel.LecteurLordalin.EnumSousFonction.MAJ_FIRMWARE Then
                 ' Requires _SocketMirozo.LecLordalin to be set; when it is Nothing the exception
                 ' is only written to the console below.
                 Utils.WriteConsoleLog("TraitementLecteurLordalin " & _SocketMirozo.LecLordalin.Etape.ToString)
 
                 Select Case lecF.Etape
-                    Case Materiel.LecteurLordalin.EnumEtape.RESET
+                    Case Materiel.LecteurLordalin.EnumEtape.RESET_SERVEUR
                         'réponse au reset
                         Utils.WriteConsoleLog("send ACK_RESET")
-                        _SocketMirozo.LecLordalin.Etape = Materiel.LecteurLordalin.EnumEtape.ENVOI_BOOTLOADER_ON
-                        _SocketMirozo.Commandes.Add(New Materiel.LecteurLordalin(Materiel.LecteurLordalin.EnumSousFonction.MAJ_CARTE, _SocketMirozo.LecLordalin.NumCOM, Materiel.LecteurLordalin.EnumEtape.BOOTLOADER_ON))
+                        _SocketMirozo.LecLordalin.Etape = Materiel.LecteurLordalin.EnumEtape.SEND_BOOTLOADER_ON
+                        _SocketMirozo.Commandes.Add(New Materiel.LecteurLordalin(Materiel.LecteurLordalin.EnumSousFonction.MAJ_FIRMWARE, _SocketMirozo.LecLordalin.NumCOM, Materiel.LecteurLordalin.EnumEtape.SEND_BOOTLOADER_ON))
                         _SocketMirozo.SendCommandesMajLecteurLordalin()
 
-                    Case Materiel.LecteurLordalin.EnumEtape.TEST_BOOTLOADER_OK
+                    Case Materiel.LecteurLordalin.EnumEtape.BOOTLOADER_ON_OK
                         'accusé paquet firmware recu
                         Utils.WriteConsoleLog("send BOOTLOADER_ON_OK")
 
-                    Case Materiel.LecteurLordalin.EnumEtape.FIN
-                        'écriture firmware terminée
+                    Case Materiel.LecteurLordalin.EnumEtape.SEND_FIRMWARE
+                        'paquet firmware reçu, envoi du suivant
                         tmrTimeout.Stop()
                         Utils.WriteConsoleLog("send PAQUET_SUIVANT")
 
@@ -287,7 +287,7 @@ Public Class ServeurMirozo
                             OnProgress(New ProgressEventArgs(_SocketMirozo.LecLordalin.LenDatasFirmware - _SocketMirozo.LecLordalin.DatasFirmware.Count, _SocketMirozo.LecLordalin.LenDatasFirmware))
                         End If
 
-                        _SocketMirozo.LecLordalin.Etape = Materiel.LecteurLordalin.EnumEtape.PAQUET_SUIVANT
+                        _SocketMirozo.LecLordalin.Etape = Materiel.LecteurLordalin.EnumEtape.SEND_FIRMWARE
                         _SocketMirozo.Commandes.Add(_SocketMirozo.LecLordalin)
                         _SocketMirozo.SendCommandesMajLecteurLordalin()
                         Exit Select
@@ -295,8 +295,8 @@ Public Class ServeurMirozo
                 End Select
 
             Else
-                ' Frames with sous-fonction AUCUNE are not reported to the application.
-                If Not lecF.SousFonction = Materiel.LecteurLordalin.EnumSousFonction.AUCUNE Then
+                ' Frames with no sous-fonction (-1, unrecognised) are not reported to the application.
+                If Not lecF.SousFonction = -1 Then
                     RaiseEvent Receive(Me, New ReceiveEventArgs(cmd, ip))
                 End If
             End If

@@ -277,9 +277,9 @@ Public Class SocketMirozo
                                             ' are held back and raised only after the connection
                                             ' is closed. Intermediate reader-update replies raise
                                             ' nothing.
-                                            If (cmd.Fonction = Commande.EnumFonction.JourLecteurLordalin AndAlso cmd.EndCommande) OrElse (cmd.Fonction = Commande.EnumFonction.Reboot) OrElse (cmd.Fonction = Commande.EnumFonction.Erase) Then
+                                            If (cmd.Fonction = Commande.EnumFonction.LECTEUR_LORDALIN AndAlso cmd.EndCommande) OrElse (cmd.Fonction = Commande.EnumFonction.Reboot) OrElse (cmd.Fonction = Commande.EnumFonction.LECTEUR_LORDALIN) Then
                                                 listLecLordalin.Add(cmd)
-                                            ElseIf cmd.Fonction <> Commande.EnumFonction.JourLecteurLordalin AndAlso cmd.Materiel IsNot Nothing Then
+                                            ElseIf cmd.Fonction <> Commande.EnumFonction.LECTEUR_LORDALIN AndAlso cmd.Materiel IsNot Nothing Then
 
                                                 OnReceive(New ReceiveEventArgs(cmd, _IpDistante))
                                             End If
@@ -356,7 +356,7 @@ Public Class SocketMirozo
                     ' Erase replies reach LecteurLordalin only when LecLordalin is set.
                     ' SendCommandesSortie and SendCommandesFichier always clear it, so after those
                     ' calls Erase replies fall back to Receive.
-                    If _LecteurLordalin IsNot Nothing AndAlso cmdLecteur.Fonction = Materiel.Commande.EnumFonction.Erase Then
+                    If _LecteurLordalin IsNot Nothing AndAlso cmdLecteur.Fonction = Materiel.Commande.EnumFonction.LECTEUR_LORDALIN Then
                         OnLecteurLordalin(New LecteurLordalinEventArgs(cmdLecteur, _IpDistante, _LecteurLordalin))
                     ElseIf cmdLecteur.Materiel IsNot Nothing Then
                         OnReceive(New ReceiveEventArgs(cmdLecteur, _IpDistante))
