@@ -185,7 +185,7 @@ Public Class ExploreSDCard
 
                     ' The tag is rebuilt with the new path and the file attribute only, so later
                     ' renames and drags use the new path.
-                    lsvSDCard.Items(e.Item).Tag = New Mirozo.Materiel.FichierInfos(dir, Mirozo.Materiel.FichierInfos.Attrib.FICHIER)
+                    lsvSDCard.Items(e.Item).Tag = New Mirozo.Materiel.FichierInfos(dir, Mirozo.Materiel.FichierInfos.Attrib.File)
                 End If
             End If
         Catch ex As Exception
@@ -205,7 +205,7 @@ Public Class ExploreSDCard
         ' Selects files only, and only when Ctrl is the sole modifier.
         If Control.ModifierKeys = Keys.Control AndAlso e.KeyCode = Keys.A Then
             For Each i As ListViewItem In lsvSDCard.Items
-                If CType(i.Tag, Mirozo.Materiel.FichierInfos).Attribut = Mirozo.Materiel.FichierInfos.Attrib.FICHIER Then i.Selected = True
+                If CType(i.Tag, Mirozo.Materiel.FichierInfos).Attribut = Mirozo.Materiel.FichierInfos.Attrib.File Then i.Selected = True
             Next
 
         ElseIf e.KeyCode = Keys.Delete Then
@@ -294,7 +294,7 @@ Public Class ExploreSDCard
             Dim selectFile As Mirozo.Materiel.FichierInfos = lsvSDCard.SelectedItems(0).Tag
             ' Records the folder name for AddItems. The path text is only extended when the host
             ' sends the next listing entry, so txtPath lags behind until then.
-            If selectFile.Attribut = Mirozo.Materiel.FichierInfos.Attrib.DOSSIER Then m_selectedDir = selectFile.Name
+            If selectFile.Attribut = Mirozo.Materiel.FichierInfos.Attrib.Directory Then m_selectedDir = selectFile.Name
             OnItemActivate(New ListViewItemSelectionChangedEventArgs(lsvSDCard.SelectedItems(0), lsvSDCard.SelectedItems(0).Index, True))
         End If
     End Sub
@@ -411,7 +411,7 @@ Public Class ExploreSDCard
             path = path.Substring(SDCARD.Length + 1)
         End If
 
-        li.Tag = New Mirozo.Materiel.FichierInfos(path, Mirozo.Materiel.FichierInfos.Attrib.DOSSIER)
+        li.Tag = New Mirozo.Materiel.FichierInfos(path, Mirozo.Materiel.FichierInfos.Attrib.Directory)
         ' ".." tells AddItems to drop the last segment of the path text.
         m_selectedDir = ".."
 
@@ -484,7 +484,7 @@ Public Class ExploreSDCard
                     End If
                 End If
 
-                If fi.Attribut = Mirozo.Materiel.FichierInfos.Attrib.DOSSIER Then
+                If fi.Attribut = Mirozo.Materiel.FichierInfos.Attrib.Directory Then
                     ' ".." is listed but never counted as a folder.
                     nbFolders += IIf(fi.Name.Equals(".."), 0, 1)
                     imgSD.Visible = True
@@ -496,7 +496,7 @@ Public Class ExploreSDCard
                                                                    New ListViewItem.ListViewSubItem(newLi, fi.DateModif.ToString())}
                 End If
 
-                If fi.Attribut = Mirozo.Materiel.FichierInfos.Attrib.FICHIER Then
+                If fi.Attribut = Mirozo.Materiel.FichierInfos.Attrib.File Then
                     newLi = New ListViewItem(fi.Name, "file")
                     subitems = New ListViewItem.ListViewSubItem() {New ListViewItem.ListViewSubItem(newLi, ExplorerControls.CShItem.GetTextSize(fi.Size)), _
                                                                    New ListViewItem.ListViewSubItem(newLi, "Fichier " & IO.Path.GetExtension(fi.Name).ToLower()), _
@@ -540,7 +540,7 @@ Public Class ExploreSDCard
         For Each i As ListViewItem In lsvSDCard.Items
             Dim fi As Mirozo.Materiel.FichierInfos = i.Tag
             ' Case-insensitive match against folders in the current listing only.
-            If fi.Attribut = Mirozo.Materiel.FichierInfos.Attrib.DOSSIER AndAlso Dir.ToUpper().Equals(fi.Name.ToUpper()) Then
+            If fi.Attribut = Mirozo.Materiel.FichierInfos.Attrib.Directory AndAlso Dir.ToUpper().Equals(fi.Name.ToUpper()) Then
                 Return True
             End If
         Next
@@ -554,7 +554,7 @@ Public Class ExploreSDCard
     ''' <remarks></remarks>
     Public Sub GoHome()
         Dim li As New ListViewItem()
-        li.Tag = New Mirozo.Materiel.FichierInfos(".", Mirozo.Materiel.FichierInfos.Attrib.DOSSIER)
+        li.Tag = New Mirozo.Materiel.FichierInfos(".", Mirozo.Materiel.FichierInfos.Attrib.Directory)
         imgSD.Visible = False
         ' The trimmed root name makes AddItems reset the path to SDCARD.
         m_selectedDir = SDCARD.Trim()
