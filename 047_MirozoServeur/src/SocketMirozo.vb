@@ -125,7 +125,7 @@ Public Class SocketMirozo
         _ResetCommand = True
     End Sub
     ''' <summary>
-    ''' Unlike the other two senders, this keeps LecLordalin, so Erase replies can reach the
+    ''' Unlike the other two senders, this keeps LecLordalin, so reader replies can reach the
     ''' LecteurLordalin event.
     ''' </summary>
     Public Function SendCommandesMajLecteurLordalin() As Boolean
@@ -273,10 +273,9 @@ Public Class SocketMirozo
                                         End If
                                         If cmd.EventReceive Then
 
-                                            ' Finished reader updates, Reboot and Erase replies
+                                            ' Reader (LECTEUR_LORDALIN) and Reboot replies
                                             ' are held back and raised only after the connection
-                                            ' is closed. Intermediate reader-update replies raise
-                                            ' nothing.
+                                            ' is closed.
                                             If (cmd.Fonction = Commande.EnumFonction.LECTEUR_LORDALIN AndAlso cmd.EndCommande) OrElse (cmd.Fonction = Commande.EnumFonction.Reboot) OrElse (cmd.Fonction = Commande.EnumFonction.LECTEUR_LORDALIN) Then
                                                 listLecLordalin.Add(cmd)
                                             ElseIf cmd.Fonction <> Commande.EnumFonction.LECTEUR_LORDALIN AndAlso cmd.Materiel IsNot Nothing Then
@@ -353,9 +352,9 @@ Public Class SocketMirozo
                 End If
                 _Commandes.Clear()
                 For Each cmdLecteur As Commande In listLecLordalin
-                    ' Erase replies reach LecteurLordalin only when LecLordalin is set.
+                    ' Reader replies reach LecteurLordalin only when LecLordalin is set.
                     ' SendCommandesSortie and SendCommandesFichier always clear it, so after those
-                    ' calls Erase replies fall back to Receive.
+                    ' calls reader replies fall back to Receive.
                     If _LecteurLordalin IsNot Nothing AndAlso cmdLecteur.Fonction = Materiel.Commande.EnumFonction.LECTEUR_LORDALIN Then
                         OnLecteurLordalin(New LecteurLordalinEventArgs(cmdLecteur, _IpDistante, _LecteurLordalin))
                     ElseIf cmdLecteur.Materiel IsNot Nothing Then
