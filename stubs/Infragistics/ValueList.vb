@@ -5,8 +5,16 @@ Namespace Infragistics.Win
     Public Class ValueListItem
         Public Property DataValue As Object
         Public Property DisplayText As String
+        Public Property Tag As Object
+        Public Property Appearance As New Appearance()
+        Public Property CheckState As CheckState
+        Public Property Enabled As Boolean = True
 
         Public Sub New()
+        End Sub
+
+        Public Sub New(ByVal dataValue As Object)
+            Me.New(dataValue, If(dataValue Is Nothing, "", dataValue.ToString()))
         End Sub
 
         Public Sub New(ByVal dataValue As Object, ByVal displayText As String)
@@ -14,23 +22,198 @@ Namespace Infragistics.Win
             Me.DisplayText = displayText
         End Sub
 
+        Public ReadOnly Property Index As Integer
+            Get
+                Return If(Liste Is Nothing, -1, Liste.IndexOf(Me))
+            End Get
+        End Property
+
+        Friend Property Liste As ValueListItemsCollection
+
         Public Overrides Function ToString() As String
             Return DisplayText
         End Function
     End Class
 
+    ''' <summary>The items of a list; its owner is told of each change.</summary>
     Public Class ValueListItemsCollection
         Inherits System.Collections.ObjectModel.Collection(Of ValueListItem)
+
+        Friend Event Changement As EventHandler
 
         Public Overloads Function Add(ByVal dataValue As Object, ByVal displayText As String) As ValueListItem
             Dim item As New ValueListItem(dataValue, displayText)
             Add(item)
             Return item
         End Function
+
+        Public Overloads Function Add(ByVal dataValue As Object) As ValueListItem
+            Dim item As New ValueListItem(dataValue)
+            Add(item)
+            Return item
+        End Function
+
+        Public Sub AddRange(ByVal items As ValueListItem())
+            For Each i As ValueListItem In items
+                Add(i)
+            Next
+        End Sub
+
+        Public ReadOnly Property All As Object()
+            Get
+                Return Me.Cast(Of Object)().ToArray()
+            End Get
+        End Property
+
+        Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As ValueListItem)
+            item.Liste = Me
+            MyBase.InsertItem(index, item)
+            RaiseEvent Changement(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub SetItem(ByVal index As Integer, ByVal item As ValueListItem)
+            item.Liste = Me
+            MyBase.SetItem(index, item)
+            RaiseEvent Changement(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub RemoveItem(ByVal index As Integer)
+            MyBase.RemoveItem(index)
+            RaiseEvent Changement(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub ClearItems()
+            MyBase.ClearItems()
+            RaiseEvent Changement(Me, EventArgs.Empty)
+        End Sub
+
+        ''' <summary>The item whose value equals the given one (numbers compared as numbers).</summary>
+        Friend Function Chercher(ByVal value As Object) As ValueListItem
+            For Each i As ValueListItem In Me
+                If Egales(i.DataValue, value) Then Return i
+            Next
+            Return Nothing
+        End Function
+
+        Friend Shared Function Egales(ByVal a As Object, ByVal b As Object) As Boolean
+            If a Is Nothing OrElse a Is DBNull.Value Then Return b Is Nothing OrElse b Is DBNull.Value
+            If b Is Nothing OrElse b Is DBNull.Value Then Return False
+            If a.Equals(b) Then Return True
+            If IsNumeric(a) AndAlso IsNumeric(b) AndAlso Not TypeOf a Is String AndAlso Not TypeOf b Is String Then Return CDec(a) = CDec(b)
+            Return String.Equals(a.ToString(), b.ToString())
+        End Function
     End Class
 
+    ''' <summary>A list that a grid column shows its values through.</summary>
+    Public Interface IValueList
+        Function TexteDe(ByVal value As Object) As String
+        Sub RemplirColonne(ByVal colonne As DataGridViewComboBoxColumn)
+    End Interface
+
     Public Class ValueList
+        Implements IValueList
+
+        Public Sub New()
+        End Sub
+
+        Public Sub New(ByVal key As String)
+            Me.Key = key
+        End Sub
+
+        Public Property Key As String
+        Public Property Tag As Object
+        Public Property SortStyle As ValueListSortStyle
+        Public Property DisplayStyle As Object
+        Public Property DropDownListMinWidth As Integer
+        Public Property MaxDropDownItems As Integer
+        Public Property Appearance As New Appearance()
+        Public Property ItemHeight As Integer
+        Public Property SelectedIndex As Integer = -1
         Public ReadOnly Property ValueListItems As New ValueListItemsCollection
+
+        Public Function FindByDataValue(ByVal dataValue As Object) As ValueListItem
+            Return ValueListItems.Chercher(dataValue)
+        End Function
+
+        Public Function FindString(ByVal text As String) As Integer
+            For i As Integer = 0 To ValueListItems.Count - 1
+                If ValueListItems(i).DisplayText IsNot Nothing AndAlso ValueListItems(i).DisplayText.StartsWith(text, StringComparison.CurrentCultureIgnoreCase) Then Return i
+            Next
+            Return -1
+        End Function
+
+        Public Function FindStringExact(ByVal text As String) As Integer
+            For i As Integer = 0 To ValueListItems.Count - 1
+                If String.Equals(ValueListItems(i).DisplayText, text, StringComparison.CurrentCultureIgnoreCase) Then Return i
+            Next
+            Return -1
+        End Function
+
+        Public Function GetText(ByVal dataValue As Object, ByRef index As Integer) As String
+            Dim i As ValueListItem = FindByDataValue(dataValue)
+            index = If(i Is Nothing, -1, i.Index)
+            Return If(i Is Nothing, Nothing, i.DisplayText)
+        End Function
+
+        Public Function TexteDe(ByVal value As Object) As String Implements IValueList.TexteDe
+            Dim i As ValueListItem = FindByDataValue(value)
+            Return If(i Is Nothing, Nothing, i.DisplayText)
+        End Function
+
+        Public Sub RemplirColonne(ByVal colonne As DataGridViewComboBoxColumn) Implements IValueList.RemplirColonne
+            colonne.DataSource = Nothing
+            colonne.Items.Clear()
+            colonne.ValueMember = "DataValue"
+            colonne.DisplayMember = "DisplayText"
+            colonne.DataSource = ValueListItems.ToList()
+        End Sub
+    End Class
+
+    Public Class ValueListsCollection
+        Inherits System.Collections.ObjectModel.Collection(Of ValueList)
+
+        Public Overloads Function Add(ByVal key As String) As ValueList
+            Dim v As New ValueList(key)
+            Add(v)
+            Return v
+        End Function
+
+        Default Public Overloads ReadOnly Property Item(ByVal key As String) As ValueList
+            Get
+                For Each v As ValueList In Me
+                    If String.Equals(v.Key, key, StringComparison.OrdinalIgnoreCase) Then Return v
+                Next
+                Return Nothing
+            End Get
+        End Property
+
+        Public Function Exists(ByVal key As String) As Boolean
+            Return Item(key) IsNot Nothing
+        End Function
+    End Class
+
+    Public Class ValueListItemEnumerator
+        Implements IEnumerator
+
+        Private ReadOnly _e As IEnumerator
+
+        Public Sub New(ByVal items As ValueListItemsCollection)
+            _e = items.GetEnumerator()
+        End Sub
+
+        Public ReadOnly Property Current As Object Implements IEnumerator.Current
+            Get
+                Return _e.Current
+            End Get
+        End Property
+
+        Public Function MoveNext() As Boolean Implements IEnumerator.MoveNext
+            Return _e.MoveNext()
+        End Function
+
+        Public Sub Reset() Implements IEnumerator.Reset
+            _e.Reset()
+        End Sub
     End Class
 
 End Namespace

@@ -1,0 +1,156 @@
+' Stand-in for the Infragistics controls (no registry serves them): the simple controls of
+' Infragistics.Win.Misc (label, button, group boxes, drop-down button) on Windows Forms controls.
+Namespace Infragistics.Win.Misc
+
+    Public Class UltraLabel
+        Inherits Label
+
+        Public Sub New()
+            AddHandler Appearance.Changed, AddressOf Appliquer
+        End Sub
+
+        Public Property Appearance As New Appearance()
+        Public Property HotTrackAppearance As New Appearance()
+        Public Property UseAppStyling As Boolean
+        Public Property UseOsThemes As DefaultableBoolean
+        Public Property BorderStyleOuter As UIElementBorderStyle
+        Public Property BorderStyleInner As UIElementBorderStyle
+        Public Property WrapText As Boolean = True
+        Public Property ImageSize As Size
+
+        Private Sub Appliquer(ByVal sender As Object, ByVal e As EventArgs)
+            Appearance.AppliquerA(Me)
+            TextAlign = Appearance.AlignementContenu()
+            If TypeOf Appearance.Image Is Image Then
+                MyBase.Image = CType(Appearance.Image, Image)
+            End If
+        End Sub
+    End Class
+
+    Public Class UltraButton
+        Inherits Button
+
+        Public Sub New()
+            AddHandler Appearance.Changed, AddressOf Appliquer
+        End Sub
+
+        Public Property Appearance As New Appearance()
+        Public Property HotTrackAppearance As New Appearance()
+        Public Property PressedAppearance As New Appearance()
+        Public Property UseAppStyling As Boolean
+        Public Property UseOsThemes As DefaultableBoolean
+        Public Property UseHotTracking As DefaultableBoolean
+        Public Property ButtonStyle As UIElementButtonStyle
+        Public Property ShowFocusRect As Boolean
+        Public Property ShowOutline As Boolean
+        Public Property ImageSize As Size
+        Public Property WrapText As Boolean
+
+        Private Sub Appliquer(ByVal sender As Object, ByVal e As EventArgs)
+            Appearance.AppliquerA(Me)
+            If TypeOf Appearance.Image Is Image Then
+                MyBase.Image = CType(Appearance.Image, Image)
+                ImageAlign = ContentAlignment.MiddleLeft
+                TextImageRelation = TextImageRelation.ImageBeforeText
+            End If
+        End Sub
+    End Class
+
+    Public Class UltraGroupBox
+        Inherits GroupBox
+
+        Public Sub New()
+            AddHandler Appearance.Changed, Sub(s, e) Appearance.AppliquerA(Me)
+        End Sub
+
+        Public Property Appearance As New Appearance()
+        Public Property HeaderAppearance As New Appearance()
+        Public Property ContentAreaAppearance As New Appearance()
+        Public Property UseAppStyling As Boolean
+        Public Property BorderStyle As GroupBoxBorderStyle
+        Public Property ViewStyle As GroupBoxViewStyle
+        Public Property HeaderPosition As GroupBoxHeaderPosition
+        Public Property HeaderBorderStyle As UIElementBorderStyle
+        Public Property SupportThemes As Boolean
+    End Class
+
+    ''' <summary>A group box whose content (its panel) folds away under its header.</summary>
+    Public Class UltraExpandableGroupBox
+        Inherits GroupBox
+
+        Private _expanded As Boolean = True
+        Private _hauteur As Integer
+
+        Public Event ExpandedStateChanged As EventHandler
+
+        Public Property Appearance As New Appearance()
+        Public Property HeaderAppearance As New Appearance()
+        Public Property UseAppStyling As Boolean
+        Public Property ViewStyle As GroupBoxViewStyle
+        Public Property BorderStyle As GroupBoxBorderStyle
+        Public Property HeaderPosition As GroupBoxHeaderPosition
+        Public Property ExpandedSize As Size
+
+        Public Property Expanded As Boolean
+            Get
+                Return _expanded
+            End Get
+            Set(ByVal value As Boolean)
+                If value = _expanded Then Return
+                _expanded = value
+                If value Then
+                    If _hauteur > 0 Then Height = _hauteur
+                Else
+                    _hauteur = Height
+                    Height = Font.Height + 8
+                End If
+                For Each c As Control In Controls
+                    c.Visible = value
+                Next
+                RaiseEvent ExpandedStateChanged(Me, EventArgs.Empty)
+            End Set
+        End Property
+
+        Protected Overrides Sub OnClick(ByVal e As EventArgs)
+            MyBase.OnClick(e)
+            Dim p As Point = PointToClient(Cursor.Position)
+            If p.Y <= Font.Height + 4 Then Expanded = Not Expanded
+        End Sub
+    End Class
+
+    Public Class UltraExpandableGroupBoxPanel
+        Inherits Panel
+    End Class
+
+    ''' <summary>A button that shows its popup (a control or a menu) below it.</summary>
+    Public Class UltraDropDownButton
+        Inherits Button
+
+        Public Event DroppingDown As System.ComponentModel.CancelEventHandler
+
+        Public Property Appearance As New Appearance()
+        Public Property UseAppStyling As Boolean
+        Public Property ButtonStyle As UIElementButtonStyle
+        Public Property Style As Object
+        Public Property PopupItem As Object
+        Public Property ShowFocusRect As Boolean
+
+        Protected Overrides Sub OnClick(ByVal e As EventArgs)
+            MyBase.OnClick(e)
+            Dim a As New System.ComponentModel.CancelEventArgs()
+            RaiseEvent DroppingDown(Me, a)
+            If a.Cancel Then Return
+            If TypeOf PopupItem Is ContextMenuStrip Then CType(PopupItem, ContextMenuStrip).Show(Me, New Point(0, Height))
+        End Sub
+    End Class
+
+    Namespace CommonControls
+        Public Class AnimationControl
+            Inherits Control
+            Public Property AnimationType As AnimationType
+            Public Property AnimationSpeed As Integer
+            Public Property AnimationEnabled As Boolean
+        End Class
+    End Namespace
+
+End Namespace

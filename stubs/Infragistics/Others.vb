@@ -1,0 +1,492 @@
+' Stand-in for the Infragistics controls (no registry serves them): tooltips, status bar, progress
+' and scroll bars, calendar, tree and printing pieces, on the nearest Windows Forms controls.
+Namespace Infragistics.Win.UltraWinToolTip
+
+    ''' <summary>Gives controls the tooltips that the designer sets, through a ToolTip.</summary>
+    Public Class UltraToolTipManager
+        Inherits System.ComponentModel.Component
+
+        Private ReadOnly _tip As New ToolTip()
+        Private ReadOnly _infos As New Dictionary(Of Control, UltraToolTipInfo)
+
+        Public Sub New()
+        End Sub
+
+        Public Sub New(ByVal container As System.ComponentModel.IContainer)
+            Me.New()
+            If container IsNot Nothing Then container.Add(Me)
+        End Sub
+
+        Public Property ContainingControl As ContainerControl
+        Public Property Appearance As New Appearance()
+        Public Property ToolTipTitleAppearance As New Appearance()
+        Public Property DisplayStyle As ToolTipDisplayStyle
+        Public Property ToolTipTextStyle As ToolTipTextStyle
+        Public Property ToolTipImage As ToolTipImage
+        Public Property Enabled As Boolean = True
+
+        Public Property InitialDelay As Integer
+            Get
+                Return _tip.InitialDelay
+            End Get
+            Set(ByVal value As Integer)
+                _tip.InitialDelay = value
+            End Set
+        End Property
+
+        Public Property AutoPopDelay As Integer
+            Get
+                Return _tip.AutoPopDelay
+            End Get
+            Set(ByVal value As Integer)
+                _tip.AutoPopDelay = value
+            End Set
+        End Property
+
+        Public Sub SetUltraToolTip(ByVal control As Control, ByVal info As UltraToolTipInfo)
+            If control Is Nothing Then Return
+            _infos(control) = info
+            _tip.SetToolTip(control, If(info Is Nothing, Nothing, info.ToolTipText))
+            If info IsNot Nothing Then info.Lier(_tip, control)
+        End Sub
+
+        Public Function GetUltraToolTip(ByVal control As Control) As UltraToolTipInfo
+            Dim info As UltraToolTipInfo = Nothing
+            If Not _infos.TryGetValue(control, info) Then
+                info = New UltraToolTipInfo()
+                SetUltraToolTip(control, info)
+            End If
+            Return info
+        End Function
+
+        Public Sub ShowToolTip(ByVal control As Control)
+            Dim info As UltraToolTipInfo = Nothing
+            If _infos.TryGetValue(control, info) AndAlso info IsNot Nothing Then _tip.Show(info.ToolTipText, control, 0, control.Height)
+        End Sub
+
+        Public Sub HideToolTip()
+            For Each c As Control In _infos.Keys
+                _tip.Hide(c)
+            Next
+        End Sub
+    End Class
+
+    Public Class UltraToolTipInfo
+        Private _text As String
+        Private _tip As ToolTip
+        Private _control As Control
+
+        Public Sub New()
+        End Sub
+
+        Public Sub New(ByVal toolTipText As String, ByVal toolTipImage As ToolTipImage, ByVal toolTipTitle As String, ByVal enabled As DefaultableBoolean)
+            _text = toolTipText
+            Me.ToolTipImage = toolTipImage
+            Me.ToolTipTitle = toolTipTitle
+            Me.Enabled = enabled
+        End Sub
+
+        Public Property ToolTipText As String
+            Get
+                Return _text
+            End Get
+            Set(ByVal value As String)
+                _text = value
+                If _tip IsNot Nothing Then _tip.SetToolTip(_control, value)
+            End Set
+        End Property
+
+        Public Property ToolTipTitle As String
+        Public Property ToolTipImage As ToolTipImage
+        Public Property Enabled As DefaultableBoolean
+        Public Property Appearance As New Appearance()
+        Public Property ToolTipTextStyle As ToolTipTextStyle
+
+        Friend Sub Lier(ByVal tip As ToolTip, ByVal control As Control)
+            _tip = tip
+            _control = control
+        End Sub
+    End Class
+
+End Namespace
+
+Namespace Infragistics.Win.UltraWinStatusBar
+
+    ''' <summary>A status bar whose panels are labels of a StatusStrip.</summary>
+    Public Class UltraStatusBar
+        Inherits StatusStrip
+
+        Public Event PanelClick As PanelEventHandler
+
+        Public Sub New()
+            Panels = New UltraStatusPanelsCollection(Me)
+        End Sub
+
+        Public ReadOnly Property Panels As UltraStatusPanelsCollection
+        Public Property Appearance As New Appearance()
+        Public Property PanelAppearance As New Appearance()
+        Public Property UseAppStyling As Boolean
+        Public Property ViewStyle As Object
+        Public Property BorderStylePanel As UIElementBorderStyle
+        Public Property BorderStyle As UIElementBorderStyle
+        Public Property WrapText As Boolean
+        Public Property ResizeStyle As Object
+
+        Friend Sub Cliquer(ByVal panel As UltraStatusPanel)
+            RaiseEvent PanelClick(Me, New PanelEventArgs(panel))
+        End Sub
+    End Class
+
+    Public Class UIElementMargins
+        Public Sub New()
+        End Sub
+        Public Sub New(ByVal left As Integer, ByVal top As Integer, ByVal right As Integer, ByVal bottom As Integer)
+        End Sub
+    End Class
+
+    Public Class UltraStatusPanelsCollection
+        Inherits System.Collections.ObjectModel.Collection(Of UltraStatusPanel)
+
+        Private ReadOnly _bar As UltraStatusBar
+
+        Friend Sub New(ByVal bar As UltraStatusBar)
+            _bar = bar
+        End Sub
+
+        Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As UltraStatusPanel)
+            MyBase.InsertItem(index, item)
+            item.Barre = _bar
+            _bar.Items.Insert(index, item.Element)
+        End Sub
+
+        Protected Overrides Sub RemoveItem(ByVal index As Integer)
+            _bar.Items.Remove(Me(index).Element)
+            MyBase.RemoveItem(index)
+        End Sub
+
+        Public Sub AddRange(ByVal panels As UltraStatusPanel())
+            For Each p As UltraStatusPanel In panels
+                Add(p)
+            Next
+        End Sub
+
+        Public Overloads Function Add(ByVal key As String) As UltraStatusPanel
+            Dim p As New UltraStatusPanel()
+            p.Key = key
+            Add(p)
+            Return p
+        End Function
+
+        Default Public Overloads ReadOnly Property Item(ByVal key As String) As UltraStatusPanel
+            Get
+                For Each p As UltraStatusPanel In Me
+                    If String.Equals(p.Key, key, StringComparison.OrdinalIgnoreCase) Then Return p
+                Next
+                Throw New ArgumentException("Key not found: " & key, "key")
+            End Get
+        End Property
+
+        Public Function Exists(ByVal key As String) As Boolean
+            Return Me.Any(Function(p) String.Equals(p.Key, key, StringComparison.OrdinalIgnoreCase))
+        End Function
+    End Class
+
+    ''' <summary>A panel: text, progress or time, shown as a label (or a progress bar) of the strip.</summary>
+    Public Class UltraStatusPanel
+        Private _style As PanelStyle = PanelStyle.Text
+        Private _label As New ToolStripStatusLabel()
+        Private _progress As ToolStripProgressBar
+        Private _sizing As PanelSizingMode
+        Private _timer As Timer
+
+        Public Sub New()
+            AddHandler _label.Click, Sub(s, e) If Barre IsNot Nothing Then Barre.Cliquer(Me)
+        End Sub
+
+        Friend Property Barre As UltraStatusBar
+
+        Friend ReadOnly Property Element As ToolStripItem
+            Get
+                If _progress IsNot Nothing Then Return _progress
+                Return _label
+            End Get
+        End Property
+
+        Public Property Key As String
+        Public Property Tag As Object
+        Public Property Appearance As New Appearance()
+        Public Property BorderStyle As UIElementBorderStyle
+        Public Property MinWidth As Integer
+        Public Property KeyStateInfo As New KeyStateInfo()
+        Public Property MarqueeInfo As New MarqueeInfo()
+        Public Property DateTimeFormat As String
+        Public Property ToolTipText As String
+        Public ReadOnly Property ProgressBarInfo As New ProgressBarInfo(Me)
+
+        Public Property Text As String
+            Get
+                Return _label.Text
+            End Get
+            Set(ByVal value As String)
+                _label.Text = value
+            End Set
+        End Property
+
+        Public Property Visible As Boolean
+            Get
+                Return Element.Available
+            End Get
+            Set(ByVal value As Boolean)
+                Element.Available = value
+            End Set
+        End Property
+
+        Public Property Width As Integer
+            Get
+                Return Element.Width
+            End Get
+            Set(ByVal value As Integer)
+                If _sizing = PanelSizingMode.Spring Then Return
+                _label.AutoSize = False
+                _label.Width = value
+                If _progress IsNot Nothing Then _progress.Width = value
+            End Set
+        End Property
+
+        Public Property SizingMode As PanelSizingMode
+            Get
+                Return _sizing
+            End Get
+            Set(ByVal value As PanelSizingMode)
+                _sizing = value
+                _label.Spring = (value = PanelSizingMode.Spring)
+            End Set
+        End Property
+
+        Public Property Style As PanelStyle
+            Get
+                Return _style
+            End Get
+            Set(ByVal value As PanelStyle)
+                _style = value
+                If (value = PanelStyle.Progress OrElse value = PanelStyle.ProgressBar) AndAlso _progress Is Nothing Then
+                    _progress = New ToolStripProgressBar()
+                    If Barre IsNot Nothing Then
+                        Dim i As Integer = Barre.Items.IndexOf(_label)
+                        Barre.Items.Remove(_label)
+                        Barre.Items.Insert(Math.Max(0, i), _progress)
+                    End If
+                End If
+                If value = PanelStyle.Time Then
+                    If _timer Is Nothing Then
+                        _timer = New Timer()
+                        _timer.Interval = 1000
+                        AddHandler _timer.Tick, Sub(s, e) Text = DateTime.Now.ToString(If(DateTimeFormat, "HH:mm"))
+                        _timer.Start()
+                    End If
+                End If
+            End Set
+        End Property
+
+        Friend ReadOnly Property Progression As ToolStripProgressBar
+            Get
+                Return _progress
+            End Get
+        End Property
+    End Class
+
+    Public Class ProgressBarInfo
+        Private ReadOnly _panel As UltraStatusPanel
+
+        Friend Sub New(ByVal panel As UltraStatusPanel)
+            _panel = panel
+        End Sub
+
+        Public Property Minimum As Integer
+            Get
+                Return If(_panel.Progression Is Nothing, 0, _panel.Progression.Minimum)
+            End Get
+            Set(ByVal value As Integer)
+                If _panel.Progression IsNot Nothing Then _panel.Progression.Minimum = value
+            End Set
+        End Property
+
+        Public Property Maximum As Integer
+            Get
+                Return If(_panel.Progression Is Nothing, 100, _panel.Progression.Maximum)
+            End Get
+            Set(ByVal value As Integer)
+                If _panel.Progression IsNot Nothing Then _panel.Progression.Maximum = value
+            End Set
+        End Property
+
+        Public Property Value As Integer
+            Get
+                Return If(_panel.Progression Is Nothing, 0, _panel.Progression.Value)
+            End Get
+            Set(ByVal value As Integer)
+                If _panel.Progression IsNot Nothing Then _panel.Progression.Value = Math.Max(Minimum, Math.Min(Maximum, value))
+            End Set
+        End Property
+
+        Public Property ShowLabel As Boolean
+        Public Property Label As String
+        Public Property Style As Object
+        Public Property FillAppearance As New Appearance()
+    End Class
+
+    Public Class KeyStateInfo
+        Public Property Key As KeyState
+    End Class
+
+    Public Class MarqueeInfo
+        Public Property Delay As Integer
+        Public Property MarqueeStyle As MarqueeStyle
+        Public Property MarqueeScrollAmount As Integer
+
+        Public Sub Start()
+        End Sub
+
+        Public Sub [Stop]()
+        End Sub
+
+        Public Sub Reset()
+        End Sub
+    End Class
+
+    Public Class PanelEventArgs
+        Inherits EventArgs
+        Public Sub New(ByVal panel As UltraStatusPanel)
+            Me.Panel = panel
+        End Sub
+        Public ReadOnly Property Panel As UltraStatusPanel
+    End Class
+
+    Public Delegate Sub PanelEventHandler(ByVal sender As Object, ByVal e As PanelEventArgs)
+
+End Namespace
+
+Namespace Infragistics.Win.UltraWinProgressBar
+
+    Public Class UltraProgressBar
+        Inherits ProgressBar
+
+        Public Property Appearance As New Appearance()
+        Public Property FillAppearance As New Appearance()
+        Public Property UseAppStyling As Boolean
+        Public Property Text As String
+    End Class
+
+End Namespace
+
+Namespace Infragistics.Win.UltraWinScrollBar
+
+    Public Class UltraScrollBar
+        Inherits VScrollBar
+
+        Public Property Appearance As New Appearance()
+        Public Property ScrollMode As ScrollMode
+        Public Property UseAppStyling As Boolean
+    End Class
+
+End Namespace
+
+Namespace Infragistics.Win.UltraWinTree
+
+    Public Class UltraTree
+        Inherits TreeView
+
+        Public Property Appearance As New Appearance()
+        Public Property UseAppStyling As Boolean
+        Public Shadows ReadOnly Property Nodes As New List(Of UltraTreeNode)
+    End Class
+
+    Public Class UltraTreeNode
+        Inherits TreeNode
+
+        Public Sub New()
+        End Sub
+
+        Public Sub New(ByVal key As String, ByVal text As String)
+            MyBase.New(text)
+            Name = key
+        End Sub
+
+        Public Property Key As String
+            Get
+                Return Name
+            End Get
+            Set(ByVal value As String)
+                Name = value
+            End Set
+        End Property
+    End Class
+
+End Namespace
+
+Namespace Infragistics.Win.UltraWinSchedule
+
+    Public Class UltraCalendarInfo
+        Inherits System.ComponentModel.Component
+    End Class
+
+    Public Class UltraCalendarLook
+        Inherits System.ComponentModel.Component
+
+        Public Sub New()
+        End Sub
+
+        Public Sub New(ByVal container As System.ComponentModel.IContainer)
+            If container IsNot Nothing Then container.Add(Me)
+        End Sub
+
+        Public Property ViewStyle As ViewStyle
+    End Class
+
+    Public Class UltraMonthViewMulti
+        Inherits MonthCalendar
+
+        Public Property CalendarLook As UltraCalendarLook
+        Public Property CalendarInfo As UltraCalendarInfo
+    End Class
+
+    Public Class UltraCalendarCombo
+        Inherits DateTimePicker
+
+        Public Property CalendarLook As UltraCalendarLook
+        Public Property CalendarInfo As UltraCalendarInfo
+        Public Property DateButtons As New List(Of CalendarCombo.DateButton)
+        Public Property NonAutoSizeHeight As Integer
+    End Class
+
+    Public Class Day
+        Public Property [Date] As DateTime
+    End Class
+
+    Namespace CalendarCombo
+        Public Class DateButton
+            Public Property Action As Object
+            Public Property Caption As String
+        End Class
+    End Namespace
+
+End Namespace
+
+Namespace Infragistics.Win.Printing
+
+    Public Class UltraPrintDocument
+        Inherits System.Drawing.Printing.PrintDocument
+    End Class
+
+    Public Class UltraPrintPreviewDialog
+        Inherits PrintPreviewDialog
+    End Class
+
+    Public Class PrintingEventArgs
+        Inherits EventArgs
+    End Class
+
+End Namespace
+
+Namespace Infragistics.Shared
+End Namespace

@@ -1,0 +1,302 @@
+' Stand-in for the Infragistics controls (no registry serves them): the combos whose list is a data
+' source (UltraCombo, UltraDropDown), shown by a ComboBox with ValueMember / DisplayMember.
+Namespace Infragistics.Win.UltraWinGrid
+
+    Public Class UltraComboBase
+        Inherits ComboBox
+        Implements IValueList
+
+        Private _dataSource As Object
+        Private _dernier As Object = New Object()
+
+        Public Event InitializeLayout As InitializeLayoutEventHandler
+        Public Event InitializeRow As InitializeRowEventHandler
+        Public Event RowSelected As RowSelectedEventHandler
+        Public Event ValueChanged As EventHandler
+        Public Event BeforeDropDown As System.ComponentModel.CancelEventHandler
+        Public Event AfterDropDown As EventHandler
+        Public Event AfterCloseUp As EventHandler
+
+        Public Sub New()
+            DisplayLayout = New UltraGridLayout(Nothing)
+            MyBase.DropDownStyle = ComboBoxStyle.DropDown
+        End Sub
+
+        Public ReadOnly Property DisplayLayout As UltraGridLayout
+        Public Property Appearance As New Appearance()
+        Public Property UseAppStyling As Boolean
+        Public Property UseOsThemes As DefaultableBoolean
+        Public Property UseFlatMode As DefaultableBoolean
+        Public Property ButtonStyle As UIElementButtonStyle
+        Public Property DisplayStyle As EmbeddableElementDisplayStyle
+        Public Property BorderStyle As UIElementBorderStyle
+        Public Property AutoEdit As Boolean
+        Public Property LimitToList As Boolean
+        Public Property NullText As String
+        Public Property SyncWithCurrencyManager As Boolean
+        Public Property CharacterCasing As CharacterCasing
+        Public Property [ReadOnly] As Boolean
+        Public Property ImageList As ImageList
+        Public ReadOnly Property ButtonsRight As New UltraWinEditors.EditorButtonsCollection()
+        Public ReadOnly Property ButtonsLeft As New UltraWinEditors.EditorButtonsCollection()
+
+        ''' <summary>DataTable, DataView or DataSet (first table) that the list shows.</summary>
+        Public Shadows Property DataSource As Object
+            Get
+                Return _dataSource
+            End Get
+            Set(ByVal value As Object)
+                _dataSource = value
+                Dim src As Object = value
+                If TypeOf src Is DataSet Then
+                    Dim ds As DataSet = CType(src, DataSet)
+                    src = If(ds.Tables.Count > 0, CObj(ds.Tables(0)), Nothing)
+                End If
+                Dim vm As String = ValueMember
+                Dim dm As String = DisplayMember
+                _enLiaison = True
+                Try
+                    MyBase.DataSource = src
+                    If src IsNot Nothing Then
+                        If Not String.IsNullOrEmpty(dm) Then MyBase.DisplayMember = dm
+                        If Not String.IsNullOrEmpty(vm) Then MyBase.ValueMember = vm
+                    End If
+                    If Not _valeurLiee Then MyBase.SelectedIndex = -1
+                Finally
+                    _enLiaison = False
+                End Try
+                Synchroniser(src)
+                _dernier = New Object()
+            End Set
+        End Property
+        Private _enLiaison As Boolean
+        Private _valeurLiee As Boolean
+
+        Public Sub SetDataBinding(ByVal dataSource As Object, ByVal dataMember As String)
+            If TypeOf dataSource Is DataSet AndAlso Not String.IsNullOrEmpty(dataMember) Then
+                Me.DataSource = CType(dataSource, DataSet).Tables(dataMember)
+            Else
+                Me.DataSource = dataSource
+            End If
+        End Sub
+
+        Public Sub DataBind()
+            DataSource = _dataSource
+        End Sub
+
+        Private Sub Synchroniser(ByVal src As Object)
+            Dim t As DataTable = If(TypeOf src Is DataTable, CType(src, DataTable), If(TypeOf src Is DataView, CType(src, DataView).Table, Nothing))
+            Dim b As UltraGridBand = DisplayLayout.Bands(0)
+            If t IsNot Nothing Then
+                For Each dc As DataColumn In t.Columns
+                    If Not b.Columns.Exists(dc.ColumnName) Then b.Columns.Add(dc.ColumnName).DataType = dc.DataType
+                Next
+            End If
+            RaiseEvent InitializeLayout(Me, New InitializeLayoutEventArgs(DisplayLayout))
+            For Each r As UltraGridRow In Rows
+                RaiseEvent InitializeRow(Me, New InitializeRowEventArgs(r, False))
+            Next
+        End Sub
+
+        Public Shadows Property ValueMember As String
+            Get
+                Return MyBase.ValueMember
+            End Get
+            Set(ByVal value As String)
+                If MyBase.DataSource Is Nothing Then
+                    _vm = value
+                Else
+                    MyBase.ValueMember = value
+                End If
+            End Set
+        End Property
+        Private _vm As String
+
+        Public Shadows Property DisplayMember As String
+            Get
+                Return MyBase.DisplayMember
+            End Get
+            Set(ByVal value As String)
+                MyBase.DisplayMember = value
+            End Set
+        End Property
+
+        ''' <summary>The value (ValueMember) of the selected row; Nothing when none.</summary>
+        Public Property Value As Object
+            Get
+                If SelectedIndex < 0 Then
+                    If MyBase.DataSource Is Nothing AndAlso Not String.IsNullOrEmpty(Text) Then Return Text
+                    Return Nothing
+                End If
+                If String.IsNullOrEmpty(MyBase.ValueMember) AndAlso Not String.IsNullOrEmpty(_vm) Then Return Row(SelectedIndex).Cells(_vm).Value
+                Return SelectedValue
+            End Get
+            Set(ByVal value As Object)
+                If value Is Nothing OrElse value Is DBNull.Value Then
+                    SelectedIndex = -1
+                    If MyBase.DataSource Is Nothing Then Text = ""
+                    Return
+                End If
+                Dim cle As String = If(String.IsNullOrEmpty(MyBase.ValueMember), _vm, MyBase.ValueMember)
+                For i As Integer = 0 To Items.Count - 1
+                    Dim v As Object = If(String.IsNullOrEmpty(cle), Items(i), Row(i).Cells(cle).Value)
+                    If ValueListItemsCollection.Egales(v, value) Then
+                        SelectedIndex = i
+                        Return
+                    End If
+                Next
+                SelectedIndex = -1
+                If MyBase.DataSource Is Nothing Then Text = value.ToString()
+            End Set
+        End Property
+
+        Public Property SelectedRow As UltraGridRow
+            Get
+                If SelectedIndex < 0 Then Return Nothing
+                Return Row(SelectedIndex)
+            End Get
+            Set(ByVal value As UltraGridRow)
+                SelectedIndex = If(value Is Nothing, -1, value.Index)
+            End Set
+        End Property
+
+        Public Property ActiveRow As UltraGridRow
+            Get
+                Return SelectedRow
+            End Get
+            Set(ByVal value As UltraGridRow)
+                SelectedRow = value
+            End Set
+        End Property
+
+        Public ReadOnly Property IsItemInList As Boolean
+            Get
+                Return SelectedIndex >= 0
+            End Get
+        End Property
+
+        Public ReadOnly Property IsDroppedDown As Boolean
+            Get
+                Return DroppedDown
+            End Get
+        End Property
+
+        Private Function Row(ByVal index As Integer) As UltraGridRow
+            Return New UltraGridRow(Me, Items(index), index)
+        End Function
+
+        Public ReadOnly Property Rows As ComboRowsCollection
+            Get
+                Dim l As New List(Of UltraGridRow)
+                For i As Integer = 0 To Items.Count - 1
+                    l.Add(Row(i))
+                Next
+                Return New ComboRowsCollection(l)
+            End Get
+        End Property
+
+        Public Sub PerformAction(ByVal action As UltraComboAction)
+            If action = UltraComboAction.Dropdown Then DroppedDown = True
+        End Sub
+
+        Public Sub ToggleDropdown()
+            DroppedDown = Not DroppedDown
+        End Sub
+
+        Public Sub UpdateData()
+        End Sub
+
+        Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
+            MyBase.OnSelectedIndexChanged(e)
+            If _enLiaison Then Return
+            Dim v As Object = Value
+            If Object.Equals(v, _dernier) Then Return
+            _dernier = v
+            RaiseEvent RowSelected(Me, New RowSelectedEventArgs(SelectedRow))
+            RaiseEvent ValueChanged(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
+            MyBase.OnTextChanged(e)
+            If _enLiaison OrElse MyBase.DataSource IsNot Nothing Then Return
+            RaiseEvent ValueChanged(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub OnDropDown(ByVal e As EventArgs)
+            RaiseEvent BeforeDropDown(Me, New System.ComponentModel.CancelEventArgs())
+            MyBase.OnDropDown(e)
+            RaiseEvent AfterDropDown(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub OnDropDownClosed(ByVal e As EventArgs)
+            MyBase.OnDropDownClosed(e)
+            RaiseEvent AfterCloseUp(Me, EventArgs.Empty)
+        End Sub
+
+        Public Function TexteDe(ByVal value As Object) As String Implements IValueList.TexteDe
+            Dim vm As String = If(String.IsNullOrEmpty(MyBase.ValueMember), _vm, MyBase.ValueMember)
+            For i As Integer = 0 To Items.Count - 1
+                Dim r As UltraGridRow = Row(i)
+                If Not String.IsNullOrEmpty(vm) AndAlso ValueListItemsCollection.Egales(r.Cells(vm).Value, value) Then
+                    Return If(String.IsNullOrEmpty(DisplayMember), CStr(r.Cells(vm).Value.ToString()), CStr(r.Cells(DisplayMember).Text))
+                End If
+            Next
+            Return Nothing
+        End Function
+
+        Public Sub RemplirColonne(ByVal colonne As DataGridViewComboBoxColumn) Implements IValueList.RemplirColonne
+            Dim src As Object = MyBase.DataSource
+            colonne.DataSource = Nothing
+            colonne.ValueMember = If(String.IsNullOrEmpty(MyBase.ValueMember), _vm, MyBase.ValueMember)
+            colonne.DisplayMember = DisplayMember
+            colonne.DataSource = src
+        End Sub
+    End Class
+
+    Public Class ComboRowsCollection
+        Inherits System.Collections.ObjectModel.ReadOnlyCollection(Of UltraGridRow)
+
+        Friend Sub New(ByVal rows As IList(Of UltraGridRow))
+            MyBase.New(rows)
+        End Sub
+
+        Public ReadOnly Property VisibleRowCount As Integer
+            Get
+                Return Count
+            End Get
+        End Property
+
+        Public ReadOnly Property Band As UltraGridBand
+            Get
+                Return If(Count > 0, Me(0).Band, Nothing)
+            End Get
+        End Property
+
+        Public Function GetRowAtVisibleIndex(ByVal visibleIndex As Integer) As UltraGridRow
+            Return If(visibleIndex >= 0 AndAlso visibleIndex < Count, Me(visibleIndex), Nothing)
+        End Function
+    End Class
+
+    Public Class UltraCombo
+        Inherits UltraComboBase
+
+        Public Shadows Property DropDownStyle As UltraComboStyle
+            Get
+                Return If(MyBase.DropDownStyle = ComboBoxStyle.DropDownList, UltraComboStyle.DropDownList, UltraComboStyle.DropDown)
+            End Get
+            Set(ByVal value As UltraComboStyle)
+                MyBase.DropDownStyle = If(value = UltraComboStyle.DropDownList, ComboBoxStyle.DropDownList, ComboBoxStyle.DropDown)
+            End Set
+        End Property
+    End Class
+
+    ''' <summary>A drop-down list that grid columns show their values through.</summary>
+    Public Class UltraDropDown
+        Inherits UltraComboBase
+
+        Public Sub New()
+            Visible = False
+        End Sub
+    End Class
+
+End Namespace

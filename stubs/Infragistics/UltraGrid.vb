@@ -1,0 +1,1005 @@
+' Stand-in for the Infragistics controls (no registry serves them): the grid UltraGrid, shown by a
+' DataGridView bound to its DataSource (DataTable, DataView, DataSet and its first table), with the
+' layout (bands, columns, headers, overrides), rows, cells, selection and events that the suite uses.
+
+Namespace Infragistics.Win.UltraWinGrid
+
+    Public Class UltraGrid
+        Inherits DataGridView
+
+        Private _dataSource As Object
+        Private _liaisonFaite As Boolean
+        Private _enInitialisation As Boolean
+        Private _derniereLigne As DataGridViewRow
+
+        Public Event InitializeLayout As InitializeLayoutEventHandler
+        Public Event InitializeRow As InitializeRowEventHandler
+        Public Event AfterRowActivate As EventHandler
+        Public Event BeforeRowActivate As RowEventHandler
+        Public Event AfterCellActivate As EventHandler
+        Public Event BeforeCellActivate As CancelableCellEventHandler
+        Public Event AfterSelectChange As AfterSelectChangeEventHandler
+        Public Event BeforeSelectChange As BeforeSelectChangeEventHandler
+        Public Event CellChange As CellEventHandler
+        Public Event AfterCellUpdate As CellEventHandler
+        Public Event BeforeCellUpdate As BeforeCellUpdateEventHandler
+        Public Event ClickCellButton As CellEventHandler
+        Public Event ClickCell As ClickCellEventHandler
+        Public Event DoubleClickRow As DoubleClickRowEventHandler
+        Public Event DoubleClickCell As DoubleClickCellEventHandler
+        Public Event BeforeRowUpdate As CancelableRowEventHandler
+        Public Event AfterRowUpdate As RowEventHandler
+        Public Event BeforeRowsDeleted As BeforeRowsDeletedEventHandler
+        Public Event AfterRowsDeleted As EventHandler
+        Public Event BeforeSortChange As BeforeSortChangeEventHandler
+        Public Event AfterSortChange As BandEventHandler
+        Public Event CellDataError As CellDataErrorEventHandler
+        Public Event [Error] As ErrorEventHandler
+        Public Event AfterExitEditMode As EventHandler
+        Public Event BeforeExitEditMode As CancelEventHandler
+        Public Event AfterEnterEditMode As EventHandler
+        Public Event BeforeEnterEditMode As CancelEventHandler
+        Public Event AfterRowInsert As RowEventHandler
+
+        Public Sub New()
+            AllowUserToAddRows = False
+            AllowUserToDeleteRows = False
+            AllowUserToResizeRows = False
+            SelectionMode = DataGridViewSelectionMode.FullRowSelect
+            EditMode = DataGridViewEditMode.EditOnKeystrokeOrF2
+            RowHeadersWidth = 24
+            BackgroundColor = SystemColors.Window
+            DisplayLayout = New UltraGridLayout(Me)
+        End Sub
+
+        Public ReadOnly Property DisplayLayout As UltraGridLayout
+
+        Public Property UpdateMode As UpdateMode
+        Public Property SyncWithCurrencyManager As Boolean = True
+        Public Property UseAppStyling As Boolean
+        Public Property UseOsThemes As DefaultableBoolean
+        Public Property UseFlatMode As DefaultableBoolean
+        Public Property ImageList As ImageList
+        Public Property CreationFilter As IUIElementCreationFilter
+        Public Property DrawFilter As Object
+
+        ''' <summary>DataTable, DataView or DataSet (its DataMember or first table) that the grid shows.</summary>
+        Public Shadows Property DataSource As Object
+            Get
+                Return _dataSource
+            End Get
+            Set(ByVal value As Object)
+                _dataSource = value
+                Lier()
+            End Set
+        End Property
+
+        Public Shadows Property DataMember As String
+            Get
+                Return MyBase.DataMember
+            End Get
+            Set(ByVal value As String)
+                MyBase.DataMember = value
+                If _dataSource IsNot Nothing Then Lier()
+            End Set
+        End Property
+
+        Public Sub SetDataBinding(ByVal dataSource As Object, ByVal dataMember As String)
+            _dataSource = dataSource
+            MyBase.DataMember = If(dataMember, "")
+            Lier()
+        End Sub
+
+        Public Sub DataBind()
+            Lier()
+        End Sub
+
+        Private Sub Lier()
+            _liaisonFaite = False
+            Dim src As Object = _dataSource
+            If TypeOf src Is DataSet AndAlso String.IsNullOrEmpty(MyBase.DataMember) Then
+                Dim ds As DataSet = CType(src, DataSet)
+                If ds.Tables.Count > 0 Then src = ds.Tables(0) Else src = Nothing
+            End If
+            AutoGenerateColumns = True
+            MyBase.DataSource = src
+            If src Is Nothing Then
+                Columns.Clear()
+                FinirLiaison()
+            End If
+        End Sub
+
+        ''' <summary>Table shown by the grid, for the bands and their columns.</summary>
+        Friend Function TableLiee() As DataTable
+            Dim src As Object = MyBase.DataSource
+            If TypeOf src Is DataTable Then Return CType(src, DataTable)
+            If TypeOf src Is DataView Then Return CType(src, DataView).Table
+            If TypeOf _dataSource Is DataSet AndAlso Not String.IsNullOrEmpty(MyBase.DataMember) Then
+                Dim ds As DataSet = CType(_dataSource, DataSet)
+                If ds.Tables.Contains(MyBase.DataMember) Then Return ds.Tables(MyBase.DataMember)
+            End If
+            Return Nothing
+        End Function
+
+        Protected Overrides Sub OnDataBindingComplete(ByVal e As DataGridViewBindingCompleteEventArgs)
+            MyBase.OnDataBindingComplete(e)
+            If Not _liaisonFaite Then
+                FinirLiaison()
+            ElseIf e.ListChangedType = ListChangedType.Reset Then
+                InitialiserLignes(True)
+            End If
+        End Sub
+
+        Private Sub FinirLiaison()
+            _liaisonFaite = True
+            _enInitialisation = True
+            Try
+                DisplayLayout.Synchroniser(TableLiee())
+                RaiseEvent InitializeLayout(Me, New InitializeLayoutEventArgs(DisplayLayout))
+                DisplayLayout.Appliquer()
+            Finally
+                _enInitialisation = False
+            End Try
+            InitialiserLignes(False)
+        End Sub
+
+        Private Sub InitialiserLignes(ByVal reinit As Boolean)
+            For Each r As DataGridViewRow In MyBase.Rows
+                If Not r.IsNewRow Then RaiseEvent InitializeRow(Me, New InitializeRowEventArgs(Ligne(r), reinit))
+            Next
+        End Sub
+
+        Protected Overrides Sub OnRowsAdded(ByVal e As DataGridViewRowsAddedEventArgs)
+            MyBase.OnRowsAdded(e)
+            If Not _liaisonFaite OrElse _enInitialisation Then Return
+            For i As Integer = e.RowIndex To e.RowIndex + e.RowCount - 1
+                If i < MyBase.Rows.Count AndAlso Not MyBase.Rows(i).IsNewRow Then RaiseEvent InitializeRow(Me, New InitializeRowEventArgs(Ligne(MyBase.Rows(i)), False))
+            Next
+        End Sub
+
+        ''' <summary>The UltraGridRow of a DataGridView row (one per row, kept in its Tag).</summary>
+        Friend Function Ligne(ByVal r As DataGridViewRow) As UltraGridRow
+            If r Is Nothing OrElse r.Index < 0 Then Return Nothing
+            Dim u As UltraGridRow = TryCast(r.Tag, UltraGridRow)
+            If u Is Nothing Then
+                u = New UltraGridRow(Me, r)
+                r.Tag = u
+            End If
+            Return u
+        End Function
+
+        Public Shadows ReadOnly Property Rows As RowsCollection
+            Get
+                Return New RowsCollection(Me)
+            End Get
+        End Property
+
+        Public ReadOnly Property Selected As SelectedRows
+            Get
+                Return New SelectedRows(Me)
+            End Get
+        End Property
+
+        Public Property ActiveRow As UltraGridRow
+            Get
+                Return Ligne(CurrentRow)
+            End Get
+            Set(ByVal value As UltraGridRow)
+                If value Is Nothing Then
+                    Try
+                        CurrentCell = Nothing
+                    Catch ex As InvalidOperationException
+                    End Try
+                Else
+                    value.Activate()
+                End If
+            End Set
+        End Property
+
+        Public Property ActiveCell As UltraGridCell
+            Get
+                If CurrentCell Is Nothing Then Return Nothing
+                Return Ligne(CurrentRow).Cells(CurrentCell.OwningColumn.Name)
+            End Get
+            Set(ByVal value As UltraGridCell)
+                If value Is Nothing Then
+                    CurrentCell = Nothing
+                Else
+                    value.Activate()
+                End If
+            End Set
+        End Property
+
+        Public ReadOnly Property IsInEditMode As Boolean
+            Get
+                Return IsCurrentCellInEditMode
+            End Get
+        End Property
+
+        Public Function PerformAction(ByVal action As UltraGridAction) As Boolean
+            Select Case action
+                Case UltraGridAction.EnterEditMode
+                    Return BeginEdit(True)
+                Case UltraGridAction.ExitEditMode
+                    Return EndEdit()
+                Case UltraGridAction.ToggleRowExpand
+                    Return True
+            End Select
+            Return False
+        End Function
+
+        Public Function PerformAction(ByVal action As UltraGridAction, ByVal shift As Boolean, ByVal ctrl As Boolean) As Boolean
+            Return PerformAction(action)
+        End Function
+
+        ''' <summary>Commits the cell being edited to the data source.</summary>
+        Public Sub UpdateData()
+            EndEdit()
+            If BindingContext IsNot Nothing AndAlso MyBase.DataSource IsNot Nothing Then
+                Dim cm As BindingManagerBase = BindingContext(MyBase.DataSource, MyBase.DataMember)
+                If cm IsNot Nothing Then cm.EndCurrentEdit()
+            End If
+        End Sub
+
+        Public Sub ResetDisplayLayout()
+        End Sub
+
+        Protected Overrides Sub OnCurrentCellChanged(ByVal e As EventArgs)
+            MyBase.OnCurrentCellChanged(e)
+            If _enInitialisation Then Return
+            If CurrentRow IsNot _derniereLigne Then
+                _derniereLigne = CurrentRow
+                If CurrentRow IsNot Nothing Then RaiseEvent AfterRowActivate(Me, EventArgs.Empty)
+            End If
+            If CurrentCell IsNot Nothing Then RaiseEvent AfterCellActivate(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub OnCellEnter(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnCellEnter(e)
+            If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Return
+            Dim a As New CancelableCellEventArgs(Cellule(e.RowIndex, e.ColumnIndex))
+            RaiseEvent BeforeCellActivate(Me, a)
+        End Sub
+
+        Protected Overrides Sub OnSelectionChanged(ByVal e As EventArgs)
+            MyBase.OnSelectionChanged(e)
+            If Not _enInitialisation Then RaiseEvent AfterSelectChange(Me, New AfterSelectChangeEventArgs(GetType(UltraGridRow)))
+        End Sub
+
+        Protected Overrides Sub OnCurrentCellDirtyStateChanged(ByVal e As EventArgs)
+            MyBase.OnCurrentCellDirtyStateChanged(e)
+            If CurrentCell Is Nothing OrElse Not IsCurrentCellDirty Then Return
+            If TypeOf CurrentCell Is DataGridViewCheckBoxCell OrElse TypeOf CurrentCell Is DataGridViewComboBoxCell Then CommitEdit(DataGridViewDataErrorContexts.Commit)
+            RaiseEvent CellChange(Me, New CellEventArgs(Cellule(CurrentCell.RowIndex, CurrentCell.ColumnIndex)))
+        End Sub
+
+        Protected Overrides Sub OnCellBeginEdit(ByVal e As DataGridViewCellCancelEventArgs)
+            Dim c As New CancelEventArgs()
+            RaiseEvent BeforeEnterEditMode(Me, c)
+            e.Cancel = c.Cancel
+            MyBase.OnCellBeginEdit(e)
+            If Not e.Cancel Then RaiseEvent AfterEnterEditMode(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub OnCellValidating(ByVal e As DataGridViewCellValidatingEventArgs)
+            MyBase.OnCellValidating(e)
+            If e.RowIndex < 0 OrElse Not IsCurrentCellDirty Then Return
+            Dim a As New BeforeCellUpdateEventArgs(Cellule(e.RowIndex, e.ColumnIndex), e.FormattedValue)
+            RaiseEvent BeforeCellUpdate(Me, a)
+            If a.Cancel Then
+                e.Cancel = True
+                CancelEdit()
+            End If
+        End Sub
+
+        Protected Overrides Sub OnCellEndEdit(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnCellEndEdit(e)
+            RaiseEvent AfterExitEditMode(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub OnCellValueChanged(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnCellValueChanged(e)
+            If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 AndAlso Not _enInitialisation Then RaiseEvent AfterCellUpdate(Me, New CellEventArgs(Cellule(e.RowIndex, e.ColumnIndex)))
+        End Sub
+
+        Protected Overrides Sub OnRowValidating(ByVal e As DataGridViewCellCancelEventArgs)
+            MyBase.OnRowValidating(e)
+            If e.RowIndex < 0 OrElse e.RowIndex >= MyBase.Rows.Count OrElse Not IsCurrentRowDirty Then Return
+            Dim a As New CancelableRowEventArgs(Ligne(MyBase.Rows(e.RowIndex)))
+            RaiseEvent BeforeRowUpdate(Me, a)
+            e.Cancel = a.Cancel
+        End Sub
+
+        Protected Overrides Sub OnRowValidated(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnRowValidated(e)
+            If e.RowIndex >= 0 AndAlso e.RowIndex < MyBase.Rows.Count Then RaiseEvent AfterRowUpdate(Me, New RowEventArgs(Ligne(MyBase.Rows(e.RowIndex))))
+        End Sub
+
+        Protected Overrides Sub OnCellContentClick(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnCellContentClick(e)
+            If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 AndAlso TypeOf Columns(e.ColumnIndex) Is DataGridViewButtonColumn Then
+                RaiseEvent ClickCellButton(Me, New CellEventArgs(Cellule(e.RowIndex, e.ColumnIndex)))
+            End If
+        End Sub
+
+        Protected Overrides Sub OnCellClick(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnCellClick(e)
+            If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then RaiseEvent ClickCell(Me, New ClickCellEventArgs(Cellule(e.RowIndex, e.ColumnIndex)))
+        End Sub
+
+        Protected Overrides Sub OnCellDoubleClick(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnCellDoubleClick(e)
+            If e.RowIndex < 0 Then Return
+            Dim r As UltraGridRow = Ligne(MyBase.Rows(e.RowIndex))
+            If e.ColumnIndex >= 0 Then
+                Dim cell As UltraGridCell = Cellule(e.RowIndex, e.ColumnIndex)
+                RaiseEvent DoubleClickCell(Me, New DoubleClickCellEventArgs(cell))
+                If cell.Column.Style = ColumnStyle.EditButton Then RaiseEvent ClickCellButton(Me, New CellEventArgs(cell))
+            End If
+            RaiseEvent DoubleClickRow(Me, New DoubleClickRowEventArgs(r))
+        End Sub
+
+        Protected Overrides Sub OnUserDeletingRow(ByVal e As DataGridViewRowCancelEventArgs)
+            MyBase.OnUserDeletingRow(e)
+            Dim a As New BeforeRowsDeletedEventArgs(New UltraGridRow() {Ligne(e.Row)})
+            RaiseEvent BeforeRowsDeleted(Me, a)
+            e.Cancel = a.Cancel
+        End Sub
+
+        Protected Overrides Sub OnUserDeletedRow(ByVal e As DataGridViewRowEventArgs)
+            MyBase.OnUserDeletedRow(e)
+            RaiseEvent AfterRowsDeleted(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub OnColumnHeaderMouseClick(ByVal e As DataGridViewCellMouseEventArgs)
+            Dim col As UltraGridColumn = DisplayLayout.Bands(0).ColonneDe(Columns(e.ColumnIndex))
+            Dim a As New BeforeSortChangeEventArgs(DisplayLayout.Bands(0))
+            RaiseEvent BeforeSortChange(Me, a)
+            If a.Cancel Then Return
+            MyBase.OnColumnHeaderMouseClick(e)
+        End Sub
+
+        Protected Overrides Sub OnSorted(ByVal e As EventArgs)
+            MyBase.OnSorted(e)
+            RaiseEvent AfterSortChange(Me, New BandEventArgs(DisplayLayout.Bands(0)))
+        End Sub
+
+        Protected Overrides Sub OnDataError(ByVal displayErrorDialogIfNoHandler As Boolean, ByVal e As DataGridViewDataErrorEventArgs)
+            e.ThrowException = False
+            If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then
+                RaiseEvent CellDataError(Me, New CellDataErrorEventArgs(Cellule(e.RowIndex, e.ColumnIndex)))
+            End If
+            RaiseEvent [Error](Me, New ErrorEventArgs(e.Exception))
+        End Sub
+
+        Friend Function Cellule(ByVal rowIndex As Integer, ByVal colIndex As Integer) As UltraGridCell
+            Return Ligne(MyBase.Rows(rowIndex)).Cells(Columns(colIndex).Name)
+        End Function
+
+        ''' <summary>Applies the override of the layout to the DataGridView.</summary>
+        Friend Sub AppliquerReglages()
+            Dim o As UltraGridOverride = DisplayLayout.Override
+            Dim o0 As UltraGridOverride = If(DisplayLayout.Bands.Count > 0, DisplayLayout.Bands(0).Override, Nothing)
+            Dim allowUpdate As DefaultableBoolean = Valeur(o0?.AllowUpdate, o.AllowUpdate)
+            Dim allowAdd As AllowAddNew = If(o0 IsNot Nothing AndAlso o0.AllowAddNew <> AllowAddNew.Default, o0.AllowAddNew, o.AllowAddNew)
+            Dim allowDelete As DefaultableBoolean = Valeur(o0?.AllowDelete, o.AllowDelete)
+            Dim clic As CellClickAction = If(o0 IsNot Nothing AndAlso o0.CellClickAction <> CellClickAction.Default, o0.CellClickAction, o.CellClickAction)
+            Dim sel As SelectType = If(o0 IsNot Nothing AndAlso o0.SelectTypeRow <> SelectType.Default, o0.SelectTypeRow, o.SelectTypeRow)
+            Dim selecteurs As DefaultableBoolean = Valeur(o0?.RowSelectors, o.RowSelectors)
+            [ReadOnly] = (allowUpdate = DefaultableBoolean.False)
+            AllowUserToAddRows = (allowAdd = AllowAddNew.Yes OrElse allowAdd = AllowAddNew.FixedAddRowOnBottom OrElse allowAdd = AllowAddNew.TemplateOnBottom)
+            AllowUserToDeleteRows = (allowDelete = DefaultableBoolean.True)
+            EditMode = If(clic = CellClickAction.RowSelect OrElse clic = CellClickAction.CellSelect, DataGridViewEditMode.EditProgrammatically, If(clic = CellClickAction.Edit OrElse clic = CellClickAction.EditAndSelectText, DataGridViewEditMode.EditOnEnter, DataGridViewEditMode.EditOnKeystrokeOrF2))
+            MultiSelect = Not (sel = SelectType.Single OrElse sel = SelectType.SingleAutoDrag OrElse sel = SelectType.None)
+            RowHeadersVisible = (selecteurs <> DefaultableBoolean.False)
+            ColumnHeadersVisible = DisplayLayout.Bands.Count = 0 OrElse DisplayLayout.Bands(0).ColHeadersVisible
+            If o.DefaultRowHeight > 0 Then RowTemplate.Height = o.DefaultRowHeight
+            DisplayLayout.Appearance.AppliquerA(Me)
+            If Not DisplayLayout.Appearance.BackColor.IsEmpty Then BackgroundColor = DisplayLayout.Appearance.BackColor
+        End Sub
+
+        Private Shared Function Valeur(ByVal bande As DefaultableBoolean?, ByVal grille As DefaultableBoolean) As DefaultableBoolean
+            If bande.HasValue AndAlso bande.Value <> DefaultableBoolean.Default Then Return bande.Value
+            Return grille
+        End Function
+    End Class
+
+    ''' <summary>A row of a grid, or of the list of a combo.</summary>
+    Public Class UltraGridRow
+        Private ReadOnly _grid As UltraGrid
+        Private ReadOnly _ligne As DataGridViewRow
+        Private ReadOnly _listObject As Object
+        Private ReadOnly _index As Integer
+        Private ReadOnly _combo As UltraComboBase
+        Private _cells As CellsCollection
+
+        Friend Sub New(ByVal grid As UltraGrid, ByVal ligne As DataGridViewRow)
+            _grid = grid
+            _ligne = ligne
+        End Sub
+
+        Friend Sub New(ByVal combo As UltraComboBase, ByVal listObject As Object, ByVal index As Integer)
+            _combo = combo
+            _listObject = listObject
+            _index = index
+        End Sub
+
+        Friend ReadOnly Property Grille As UltraGrid
+            Get
+                Return _grid
+            End Get
+        End Property
+
+        Friend ReadOnly Property LigneGrille As DataGridViewRow
+            Get
+                Return _ligne
+            End Get
+        End Property
+
+        Public ReadOnly Property Cells As CellsCollection
+            Get
+                If _cells Is Nothing Then _cells = New CellsCollection(Me)
+                Return _cells
+            End Get
+        End Property
+
+        Public ReadOnly Property Index As Integer
+            Get
+                Return If(_ligne IsNot Nothing, _ligne.Index, _index)
+            End Get
+        End Property
+
+        Public ReadOnly Property VisibleIndex As Integer
+            Get
+                If _ligne Is Nothing Then Return _index
+                Dim n As Integer = 0
+                For Each r As DataGridViewRow In _grid.Rows.Lignes
+                    If r Is _ligne Then Return n
+                    If r.Visible Then n += 1
+                Next
+                Return -1
+            End Get
+        End Property
+
+        Public ReadOnly Property ListObject As Object
+            Get
+                If _ligne IsNot Nothing Then Return _ligne.DataBoundItem
+                Return _listObject
+            End Get
+        End Property
+
+        Public ReadOnly Property Band As UltraGridBand
+            Get
+                If _grid IsNot Nothing Then Return _grid.DisplayLayout.Bands(0)
+                Return _combo.DisplayLayout.Bands(0)
+            End Get
+        End Property
+
+        Public Property Selected As Boolean
+            Get
+                If _ligne IsNot Nothing Then Return _ligne.Selected
+                Return _combo IsNot Nothing AndAlso _combo.SelectedIndex = _index
+            End Get
+            Set(ByVal value As Boolean)
+                If _ligne IsNot Nothing Then
+                    _ligne.Selected = value
+                ElseIf value AndAlso _combo IsNot Nothing Then
+                    _combo.SelectedIndex = _index
+                End If
+            End Set
+        End Property
+
+        Public Property Hidden As Boolean
+            Get
+                Return _ligne IsNot Nothing AndAlso Not _ligne.Visible
+            End Get
+            Set(ByVal value As Boolean)
+                If _ligne Is Nothing OrElse _ligne.Visible = Not value Then Return
+                Try
+                    If value AndAlso _grid.CurrentRow Is _ligne Then _grid.CurrentCell = Nothing
+                    _ligne.Visible = Not value
+                Catch ex As InvalidOperationException
+                End Try
+            End Set
+        End Property
+
+        Public ReadOnly Property IsActiveRow As Boolean
+            Get
+                If _ligne IsNot Nothing Then Return _grid.CurrentRow Is _ligne
+                Return Selected
+            End Get
+        End Property
+
+        Public ReadOnly Property IsFilteredOut As Boolean
+            Get
+                Return Hidden
+            End Get
+        End Property
+
+        Public ReadOnly Property IsGroupByRow As Boolean
+            Get
+                Return False
+            End Get
+        End Property
+
+        Public ReadOnly Property IsDataRow As Boolean
+            Get
+                Return True
+            End Get
+        End Property
+
+        Public ReadOnly Property IsAddRow As Boolean
+            Get
+                Return _ligne IsNot Nothing AndAlso _ligne.IsNewRow
+            End Get
+        End Property
+
+        Public ReadOnly Property HasChild As Boolean
+            Get
+                Return False
+            End Get
+        End Property
+
+        Public ReadOnly Property HasParent As Boolean
+            Get
+                Return False
+            End Get
+        End Property
+
+        Public ReadOnly Property ParentRow As UltraGridRow
+            Get
+                Return Nothing
+            End Get
+        End Property
+
+        Public ReadOnly Property ChildBands As ChildBandsCollection
+            Get
+                Return New ChildBandsCollection()
+            End Get
+        End Property
+
+        Public Property Expanded As Boolean
+        Public Property Tag As Object
+        Public Property Description As String
+        Public Property ToolTipText As String
+
+        Public Property Height As Integer
+            Get
+                Return If(_ligne IsNot Nothing, _ligne.Height, 0)
+            End Get
+            Set(ByVal value As Integer)
+                If _ligne IsNot Nothing AndAlso value > 0 Then _ligne.Height = value
+            End Set
+        End Property
+
+        Public Property Activation As Activation
+            Get
+                If _ligne Is Nothing Then Return Activation.AllowEdit
+                Return If(_ligne.ReadOnly, Activation.NoEdit, Activation.AllowEdit)
+            End Get
+            Set(ByVal value As Activation)
+                If _ligne IsNot Nothing Then _ligne.ReadOnly = (value <> Activation.AllowEdit)
+            End Set
+        End Property
+
+        Private _appearance As Appearance
+        Public Property Appearance As Appearance
+            Get
+                If _appearance Is Nothing Then
+                    _appearance = New Appearance()
+                    AddHandler _appearance.Changed, AddressOf AppliquerApparence
+                End If
+                Return _appearance
+            End Get
+            Set(ByVal value As Appearance)
+                _appearance = value
+                AppliquerApparence(Nothing, EventArgs.Empty)
+            End Set
+        End Property
+
+        Public Property CellAppearance As Appearance
+            Get
+                Return Appearance
+            End Get
+            Set(ByVal value As Appearance)
+                Appearance = value
+            End Set
+        End Property
+
+        Public Property RowSelectorAppearance As New Appearance()
+
+        Private Sub AppliquerApparence(ByVal sender As Object, ByVal e As EventArgs)
+            If _ligne Is Nothing OrElse _appearance Is Nothing Then Return
+            If Not _appearance.BackColor.IsEmpty Then _ligne.DefaultCellStyle.BackColor = _appearance.BackColor
+            If Not _appearance.ForeColor.IsEmpty Then _ligne.DefaultCellStyle.ForeColor = _appearance.ForeColor
+            Dim f As Font = _appearance.FontData.AppliquerA(If(_ligne.DefaultCellStyle.Font, _grid.Font))
+            If f IsNot Nothing Then _ligne.DefaultCellStyle.Font = f
+        End Sub
+
+        ''' <summary>Makes the row the active row of its grid (or the selected row of its combo).</summary>
+        Public Function Activate() As Boolean
+            If _ligne Is Nothing Then
+                Selected = True
+                Return True
+            End If
+            If _ligne.Index < 0 Then Return False
+            For Each c As DataGridViewCell In _ligne.Cells
+                If c.Visible Then
+                    Try
+                        _grid.CurrentCell = c
+                        Return True
+                    Catch ex As InvalidOperationException
+                        Return False
+                    End Try
+                End If
+            Next
+            Return False
+        End Function
+
+        ''' <summary>Deletes the row from the grid's data source.</summary>
+        Public Function Delete() As Boolean
+            Return Delete(False)
+        End Function
+
+        Public Function Delete(ByVal displayPrompt As Boolean) As Boolean
+            If _ligne Is Nothing OrElse _ligne.Index < 0 OrElse _ligne.IsNewRow Then Return False
+            _grid.Rows.Lignes.Remove(_ligne)
+            Return True
+        End Function
+
+        Public Function Update() As Boolean
+            If _grid IsNot Nothing Then _grid.UpdateData()
+            Return True
+        End Function
+
+        Public Sub CancelUpdate()
+            If _grid IsNot Nothing Then _grid.CancelEdit()
+        End Sub
+
+        Public Sub Refresh()
+            If _ligne IsNot Nothing AndAlso _ligne.Index >= 0 Then _grid.InvalidateRow(_ligne.Index)
+        End Sub
+
+        Public Sub Refresh(ByVal action As RefreshRow)
+            Refresh()
+        End Sub
+
+        Public Function GetCellValue(ByVal column As UltraGridColumn) As Object
+            Return Cells(column.Key).Value
+        End Function
+
+        Public Function GetCellValue(ByVal key As String) As Object
+            Return Cells(key).Value
+        End Function
+
+        Public Sub ExpandAll()
+        End Sub
+
+        Public Sub CollapseAll()
+        End Sub
+
+        ''' <summary>Value of a field of the row.</summary>
+        Friend Function LireValeur(ByVal key As String) As Object
+            If _ligne IsNot Nothing Then
+                Dim col As DataGridViewColumn = _grid.Columns(key)
+                If col IsNot Nothing Then Return _ligne.Cells(col.Index).Value
+                Return LireObjet(_ligne.DataBoundItem, key)
+            End If
+            Return LireObjet(_listObject, key)
+        End Function
+
+        Friend Sub EcrireValeur(ByVal key As String, ByVal value As Object)
+            If _ligne IsNot Nothing Then
+                Dim col As DataGridViewColumn = _grid.Columns(key)
+                If col IsNot Nothing Then
+                    _ligne.Cells(col.Index).Value = If(value, DBNull.Value)
+                    Return
+                End If
+                EcrireObjet(_ligne.DataBoundItem, key, value)
+                Return
+            End If
+            EcrireObjet(_listObject, key, value)
+        End Sub
+
+        Friend Function TexteValeur(ByVal key As String) As String
+            If _ligne IsNot Nothing Then
+                Dim col As DataGridViewColumn = _grid.Columns(key)
+                If col IsNot Nothing Then
+                    Dim fv As Object = _ligne.Cells(col.Index).FormattedValue
+                    Return If(fv Is Nothing, "", fv.ToString())
+                End If
+            End If
+            Dim v As Object = LireValeur(key)
+            If v Is Nothing OrElse v Is DBNull.Value Then Return ""
+            Dim ucol As UltraGridColumn = Nothing
+            If Band IsNot Nothing AndAlso Band.Columns.Exists(key) Then ucol = Band.Columns(key)
+            If ucol IsNot Nothing AndAlso ucol.ValueList IsNot Nothing Then
+                Dim t As String = ucol.ValueList.TexteDe(v)
+                If t IsNot Nothing Then Return t
+            End If
+            If ucol IsNot Nothing AndAlso Not String.IsNullOrEmpty(ucol.Format) AndAlso TypeOf v Is IFormattable Then Return CType(v, IFormattable).ToString(ucol.Format, Nothing)
+            Return v.ToString()
+        End Function
+
+        Private Shared Function LireObjet(ByVal o As Object, ByVal key As String) As Object
+            If o Is Nothing Then Return Nothing
+            If TypeOf o Is DataRowView Then
+                Dim drv As DataRowView = CType(o, DataRowView)
+                If drv.Row.Table.Columns.Contains(key) Then Return drv(key)
+                Return Nothing
+            End If
+            If TypeOf o Is DataRow Then Return CType(o, DataRow)(key)
+            Dim p As PropertyDescriptor = TypeDescriptor.GetProperties(o).Find(key, True)
+            If p Is Nothing Then Return Nothing
+            Return p.GetValue(o)
+        End Function
+
+        Private Shared Sub EcrireObjet(ByVal o As Object, ByVal key As String, ByVal value As Object)
+            If o Is Nothing Then Return
+            If TypeOf o Is DataRowView Then
+                CType(o, DataRowView)(key) = If(value, DBNull.Value)
+                Return
+            End If
+            Dim p As PropertyDescriptor = TypeDescriptor.GetProperties(o).Find(key, True)
+            If p IsNot Nothing Then p.SetValue(o, value)
+        End Sub
+    End Class
+
+    Public Enum RefreshRow
+        FireInitializeRow
+        RefreshDisplay
+        ReloadData
+    End Enum
+
+    Public Class ChildBandsCollection
+        Inherits System.Collections.ObjectModel.Collection(Of UltraGridChildBand)
+    End Class
+
+    Public Class UltraGridChildBand
+        Public Property Band As UltraGridBand
+        Public ReadOnly Property Rows As New List(Of UltraGridRow)
+    End Class
+
+    ''' <summary>The cells of a row, by column key, index or column.</summary>
+    Public Class CellsCollection
+        Implements IEnumerable
+
+        Private ReadOnly _row As UltraGridRow
+        Private ReadOnly _cells As New Dictionary(Of String, UltraGridCell)(StringComparer.OrdinalIgnoreCase)
+
+        Friend Sub New(ByVal row As UltraGridRow)
+            _row = row
+        End Sub
+
+        Default Public ReadOnly Property Item(ByVal key As String) As UltraGridCell
+            Get
+                Dim c As UltraGridCell = Nothing
+                If Not _cells.TryGetValue(key, c) Then
+                    If Not _row.Band.Columns.Exists(key) Then Throw New ArgumentException("Key not found: " & key, "key")
+                    c = New UltraGridCell(_row, _row.Band.Columns(key))
+                    _cells(key) = c
+                End If
+                Return c
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(ByVal index As Integer) As UltraGridCell
+            Get
+                Return Item(_row.Band.Columns(index).Key)
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(ByVal column As UltraGridColumn) As UltraGridCell
+            Get
+                Return Item(column.Key)
+            End Get
+        End Property
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return _row.Band.Columns.Count
+            End Get
+        End Property
+
+        Public Function Exists(ByVal key As String) As Boolean
+            Return _row.Band.Columns.Exists(key)
+        End Function
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Dim l As New List(Of UltraGridCell)
+            For Each col As UltraGridColumn In _row.Band.Columns
+                l.Add(Item(col.Key))
+            Next
+            Return l.GetEnumerator()
+        End Function
+    End Class
+
+    ''' <summary>A cell: its value in the row's data, its text, appearance and editing.</summary>
+    Public Class UltraGridCell
+        Private ReadOnly _row As UltraGridRow
+        Private ReadOnly _column As UltraGridColumn
+        Private _appearance As Appearance
+        Private _originalValue As Object
+        Private _original As Boolean
+
+        Friend Sub New(ByVal row As UltraGridRow, ByVal column As UltraGridColumn)
+            _row = row
+            _column = column
+        End Sub
+
+        Public ReadOnly Property Row As UltraGridRow
+            Get
+                Return _row
+            End Get
+        End Property
+
+        Public ReadOnly Property Column As UltraGridColumn
+            Get
+                Return _column
+            End Get
+        End Property
+
+        Public ReadOnly Property Band As UltraGridBand
+            Get
+                Return _column.Band
+            End Get
+        End Property
+
+        Private ReadOnly Property CelluleGrille As DataGridViewCell
+            Get
+                Dim l As DataGridViewRow = _row.LigneGrille
+                If l Is Nothing Then Return Nothing
+                Dim col As DataGridViewColumn = _row.Grille.Columns(_column.Key)
+                If col Is Nothing Then Return Nothing
+                Return l.Cells(col.Index)
+            End Get
+        End Property
+
+        Public Property Value As Object
+            Get
+                Dim c As DataGridViewCell = CelluleGrille
+                If c IsNot Nothing AndAlso c.IsInEditMode AndAlso c.DataGridView.EditingControl IsNot Nothing Then
+                    Return c.EditedFormattedValue
+                End If
+                Return _row.LireValeur(_column.Key)
+            End Get
+            Set(ByVal value As Object)
+                If Not _original Then
+                    _originalValue = _row.LireValeur(_column.Key)
+                    _original = True
+                End If
+                _row.EcrireValeur(_column.Key, value)
+            End Set
+        End Property
+
+        Public Sub SetValue(ByVal value As Object, ByVal storeInUndoStack As Boolean)
+            Me.Value = value
+        End Sub
+
+        Public ReadOnly Property OriginalValue As Object
+            Get
+                Return If(_original, _originalValue, _row.LireValeur(_column.Key))
+            End Get
+        End Property
+
+        Public ReadOnly Property Text As String
+            Get
+                Dim c As DataGridViewCell = CelluleGrille
+                If c IsNot Nothing AndAlso c.IsInEditMode Then
+                    Dim v As Object = c.EditedFormattedValue
+                    Return If(v Is Nothing, "", v.ToString())
+                End If
+                Return _row.TexteValeur(_column.Key)
+            End Get
+        End Property
+
+        Public ReadOnly Property DataChanged As Boolean
+            Get
+                Dim c As DataGridViewCell = CelluleGrille
+                Return c IsNot Nothing AndAlso c.IsInEditMode AndAlso c.DataGridView.IsCurrentCellDirty
+            End Get
+        End Property
+
+        Public ReadOnly Property IsInEditMode As Boolean
+            Get
+                Dim c As DataGridViewCell = CelluleGrille
+                Return c IsNot Nothing AndAlso c.IsInEditMode
+            End Get
+        End Property
+
+        Public ReadOnly Property Activated As Boolean
+            Get
+                Dim c As DataGridViewCell = CelluleGrille
+                Return c IsNot Nothing AndAlso c.DataGridView.CurrentCell Is c
+            End Get
+        End Property
+
+        Public Property Selected As Boolean
+            Get
+                Dim c As DataGridViewCell = CelluleGrille
+                Return c IsNot Nothing AndAlso c.Selected
+            End Get
+            Set(ByVal value As Boolean)
+                Dim c As DataGridViewCell = CelluleGrille
+                If c IsNot Nothing Then c.Selected = value
+            End Set
+        End Property
+
+        Public Function Activate() As Boolean
+            Dim c As DataGridViewCell = CelluleGrille
+            If c Is Nothing OrElse Not c.Visible Then Return False
+            Try
+                c.DataGridView.CurrentCell = c
+                Return True
+            Catch ex As InvalidOperationException
+                Return False
+            End Try
+        End Function
+
+        Public Sub SelectAll()
+            Dim c As DataGridViewCell = CelluleGrille
+            If c IsNot Nothing AndAlso TypeOf c.DataGridView.EditingControl Is TextBoxBase Then CType(c.DataGridView.EditingControl, TextBoxBase).SelectAll()
+        End Sub
+
+        Public Sub CancelUpdate()
+            If _original Then _row.EcrireValeur(_column.Key, _originalValue)
+        End Sub
+
+        Public Property Activation As Activation
+            Get
+                Dim c As DataGridViewCell = CelluleGrille
+                If c Is Nothing Then Return _column.CellActivation
+                Return If(c.ReadOnly, Activation.NoEdit, Activation.AllowEdit)
+            End Get
+            Set(ByVal value As Activation)
+                Dim c As DataGridViewCell = CelluleGrille
+                If c IsNot Nothing Then c.ReadOnly = (value <> Activation.AllowEdit)
+            End Set
+        End Property
+
+        Public Property Appearance As Appearance
+            Get
+                If _appearance Is Nothing Then
+                    _appearance = New Appearance()
+                    AddHandler _appearance.Changed, AddressOf AppliquerApparence
+                End If
+                Return _appearance
+            End Get
+            Set(ByVal value As Appearance)
+                _appearance = value
+                If value IsNot Nothing Then AddHandler _appearance.Changed, AddressOf AppliquerApparence
+                AppliquerApparence(Nothing, EventArgs.Empty)
+            End Set
+        End Property
+
+        Private Sub AppliquerApparence(ByVal sender As Object, ByVal e As EventArgs)
+            Dim c As DataGridViewCell = CelluleGrille
+            If c Is Nothing OrElse _appearance Is Nothing Then Return
+            If Not _appearance.BackColor.IsEmpty Then c.Style.BackColor = _appearance.BackColor
+            If Not _appearance.ForeColor.IsEmpty Then c.Style.ForeColor = _appearance.ForeColor
+            Dim f As Font = _appearance.FontData.AppliquerA(If(c.InheritedStyle.Font, c.DataGridView.Font))
+            If f IsNot Nothing Then c.Style.Font = f
+            If TypeOf _appearance.Image Is Image AndAlso TypeOf c Is DataGridViewImageCell Then c.Value = _appearance.Image
+        End Sub
+
+        Public Property ButtonAppearance As New Appearance()
+        Public Property ValueList As IValueList
+        Public Property Style As ColumnStyle
+        Public Property Editor As EmbeddableEditorBase
+        Public Property EditorControl As Control
+        Public Property EditorComponent As Object
+        Public Property Tag As Object
+
+        Public Property ToolTipText As String
+            Get
+                Dim c As DataGridViewCell = CelluleGrille
+                Return If(c Is Nothing, Nothing, c.ToolTipText)
+            End Get
+            Set(ByVal value As String)
+                Dim c As DataGridViewCell = CelluleGrille
+                If c IsNot Nothing Then c.ToolTipText = value
+            End Set
+        End Property
+    End Class
+
+End Namespace

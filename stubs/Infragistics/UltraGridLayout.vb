@@ -1,0 +1,1316 @@
+' Stand-in for the Infragistics controls (no registry serves them): the layout of a grid (bands,
+' columns, headers, overrides, sorting, filters) and the collections of rows that the suite reads.
+Namespace Infragistics.Win.UltraWinGrid
+
+    Public Class UltraGridLayout
+        Private ReadOnly _grid As UltraGrid
+
+        Friend Sub New(ByVal grid As UltraGrid)
+            _grid = grid
+            Bands = New BandsCollection(Me)
+            Override = New UltraGridOverride(Me)
+            Bands.Add(New UltraGridBand("", -1))
+        End Sub
+
+        Friend ReadOnly Property Grille As UltraGrid
+            Get
+                Return _grid
+            End Get
+        End Property
+
+        Public ReadOnly Property Grid As UltraGridBase
+            Get
+                Return Nothing
+            End Get
+        End Property
+
+        Public ReadOnly Property Bands As BandsCollection
+        Public ReadOnly Property Override As UltraGridOverride
+
+        Public ReadOnly Property BandsSerializer As BandsCollection
+            Get
+                Return Bands
+            End Get
+        End Property
+
+        Public ReadOnly Property Rows As RowsCollection
+            Get
+                Return If(_grid IsNot Nothing, _grid.Rows, Nothing)
+            End Get
+        End Property
+
+        Public Property ActiveRow As UltraGridRow
+            Get
+                Return If(_grid IsNot Nothing, _grid.ActiveRow, Nothing)
+            End Get
+            Set(ByVal value As UltraGridRow)
+                If _grid IsNot Nothing Then _grid.ActiveRow = value
+            End Set
+        End Property
+
+        Public Property AutoFitStyle As AutoFitStyle
+            Get
+                Return _autoFit
+            End Get
+            Set(ByVal value As AutoFitStyle)
+                _autoFit = value
+                If _grid IsNot Nothing Then
+                    _grid.AutoSizeColumnsMode = If(value = AutoFitStyle.ResizeAllColumns, DataGridViewAutoSizeColumnsMode.Fill, DataGridViewAutoSizeColumnsMode.None)
+                End If
+            End Set
+        End Property
+        Private _autoFit As AutoFitStyle
+
+        Public Property Appearance As New Appearance()
+        Public ReadOnly Property Appearances As New AppearancesCollection()
+        Public Property CaptionAppearance As New Appearance()
+        Public Property CaptionVisible As DefaultableBoolean
+        Public Property BorderStyle As UIElementBorderStyle
+        Public Property MaxColScrollRegions As Integer
+        Public Property MaxRowScrollRegions As Integer
+        Public Property ScrollStyle As ScrollStyle
+        Public Property ScrollBounds As ScrollBounds
+        Public Property Scrollbars As Scrollbars
+        Public Property TabNavigation As TabNavigation
+        Public Property ViewStyleBand As ViewStyleBand
+        Public Property ViewStyle As ViewStyle
+        Public Property RowConnectorStyle As RowConnectorStyle
+        Public Property RowConnectorColor As Color
+        Public Property InterBandSpacing As Integer
+        Public Property EmptyRowSettings As New EmptyRowSettings()
+        Public ReadOnly Property GroupByBox As New GroupByBox()
+        Public ReadOnly Property UIElement As New UltraGridUIElement()
+        Public ReadOnly Property ColScrollRegions As New List(Of ColScrollRegion)
+        Public ReadOnly Property RowScrollRegions As New List(Of RowScrollRegion)
+
+        Public Sub RefreshFilters()
+        End Sub
+
+        Public Sub PerformAutoResizeColumns(ByVal sizeHiddenColumns As Boolean, ByVal autoSizeType As PerformAutoSizeType)
+            If _grid IsNot Nothing Then _grid.AutoResizeColumns()
+        End Sub
+
+        ''' <summary>Gives band 0 the columns of the table (and the other bands those of its child relations).</summary>
+        Friend Sub Synchroniser(ByVal table As DataTable)
+            Dim b As UltraGridBand = Bands(0)
+            If _grid IsNot Nothing Then
+                For Each dc As DataGridViewColumn In _grid.Columns
+                    If String.IsNullOrEmpty(dc.Name) Then dc.Name = dc.DataPropertyName
+                    Dim col As UltraGridColumn = Nothing
+                    If b.Columns.Exists(dc.Name) Then
+                        col = b.Columns(dc.Name)
+                    Else
+                        col = b.Columns.Add(dc.Name)
+                    End If
+                    If table IsNot Nothing AndAlso table.Columns.Contains(dc.Name) Then col.DataType = table.Columns(dc.Name).DataType
+                    col.Attacher(dc)
+                Next
+                ' the columns of the layout that the source does not hold are unbound columns of the grid
+                For Each col As UltraGridColumn In b.Columns.ToArray()
+                    If col.ColonneGrille Is Nothing Then col.CreerColonne()
+                Next
+            End If
+            If table IsNot Nothing AndAlso table.DataSet IsNot Nothing Then
+                Dim i As Integer = 1
+                For Each rel As DataRelation In table.ChildRelations
+                    If Bands.Count <= i Then Bands.Add(New UltraGridBand(rel.RelationName, 0))
+                    For Each dcol As DataColumn In rel.ChildTable.Columns
+                        If Not Bands(i).Columns.Exists(dcol.ColumnName) Then Bands(i).Columns.Add(dcol.ColumnName).DataType = dcol.DataType
+                    Next
+                    i += 1
+                Next
+            End If
+        End Sub
+
+        Friend Sub Appliquer()
+            If _grid Is Nothing Then Return
+            For Each col As UltraGridColumn In Bands(0).Columns
+                col.Appliquer()
+            Next
+            _grid.AppliquerReglages()
+            AutoFitStyle = _autoFit
+        End Sub
+    End Class
+
+    Public Class UltraGridBase
+        Inherits Control
+    End Class
+
+    Public Class EmptyRowSettings
+        Public Property ShowEmptyRows As Boolean
+    End Class
+
+    Public Class GroupByBox
+        Public Property Appearance As New Appearance()
+        Public Property BandLabelAppearance As New Appearance()
+        Public Property PromptAppearance As New Appearance()
+        Public Property BorderStyle As UIElementBorderStyle
+        Public Property Prompt As String
+        Public Property Hidden As Boolean = True
+    End Class
+
+    Public Class UltraGridUIElement
+        Inherits UIElement
+        Public Property LastElementEntered As UIElement
+        Public Property DirtyChildElements As Boolean
+    End Class
+
+    Public Class RowUIElement
+        Inherits UIElement
+    End Class
+
+    Public Class HeaderUIElement
+        Inherits UIElement
+    End Class
+
+    Public Class ColScrollRegion
+    End Class
+
+    Public Class RowScrollRegion
+        Public Sub ScrollRowIntoView(ByVal row As UltraGridRow)
+            If row IsNot Nothing AndAlso row.LigneGrille IsNot Nothing AndAlso row.LigneGrille.Index >= 0 Then
+                Try
+                    row.Grille.FirstDisplayedScrollingRowIndex = row.LigneGrille.Index
+                Catch ex As InvalidOperationException
+                End Try
+            End If
+        End Sub
+    End Class
+
+    ''' <summary>Settings of a grid or a band; the editing and selection ones apply to the grid.</summary>
+    Public Class UltraGridOverride
+        Private ReadOnly _layout As UltraGridLayout
+        Private _allowUpdate As DefaultableBoolean
+        Private _allowAddNew As AllowAddNew
+        Private _allowDelete As DefaultableBoolean
+        Private _cellClickAction As CellClickAction
+        Private _selectTypeRow As SelectType
+        Private _rowSelectors As DefaultableBoolean
+
+        Friend Sub New(ByVal layout As UltraGridLayout)
+            _layout = layout
+        End Sub
+
+        Private Sub Changer()
+            If _layout IsNot Nothing AndAlso _layout.Grille IsNot Nothing Then _layout.Grille.AppliquerReglages()
+        End Sub
+
+        Public Property AllowUpdate As DefaultableBoolean
+            Get
+                Return _allowUpdate
+            End Get
+            Set(ByVal value As DefaultableBoolean)
+                _allowUpdate = value
+                Changer()
+            End Set
+        End Property
+
+        Public Property AllowAddNew As AllowAddNew
+            Get
+                Return _allowAddNew
+            End Get
+            Set(ByVal value As AllowAddNew)
+                _allowAddNew = value
+                Changer()
+            End Set
+        End Property
+
+        Public Property AllowDelete As DefaultableBoolean
+            Get
+                Return _allowDelete
+            End Get
+            Set(ByVal value As DefaultableBoolean)
+                _allowDelete = value
+                Changer()
+            End Set
+        End Property
+
+        Public Property CellClickAction As CellClickAction
+            Get
+                Return _cellClickAction
+            End Get
+            Set(ByVal value As CellClickAction)
+                _cellClickAction = value
+                Changer()
+            End Set
+        End Property
+
+        Public Property SelectTypeRow As SelectType
+            Get
+                Return _selectTypeRow
+            End Get
+            Set(ByVal value As SelectType)
+                _selectTypeRow = value
+                Changer()
+            End Set
+        End Property
+
+        Public Property RowSelectors As DefaultableBoolean
+            Get
+                Return _rowSelectors
+            End Get
+            Set(ByVal value As DefaultableBoolean)
+                _rowSelectors = value
+                Changer()
+            End Set
+        End Property
+
+        Public Property SelectTypeCell As SelectType
+        Public Property SelectTypeCol As SelectType
+        Public Property HeaderClickAction As HeaderClickAction
+        Public Property HeaderStyle As HeaderStyle
+        Public Property BorderStyleRow As UIElementBorderStyle
+        Public Property BorderStyleCell As UIElementBorderStyle
+        Public Property BorderStyleHeader As UIElementBorderStyle
+        Public Property CellPadding As Integer
+        Public Property CellSpacing As Integer
+        Public Property RowSelectorWidth As Integer
+        Public Property RowSpacingBefore As Integer
+        Public Property RowSpacingAfter As Integer
+        Public Property DefaultRowHeight As Integer
+        Public Property MinRowHeight As Integer
+        Public Property RowSizing As RowSizing
+        Public Property AllowColSizing As AllowColSizing
+        Public Property AllowColMoving As AllowColMoving
+        Public Property AllowColSwapping As AllowColSwapping
+        Public Property AllowRowLayoutCellSizing As RowLayoutSizing
+        Public Property AllowRowLayoutLabelSizing As RowLayoutSizing
+        Public Property AllowRowFiltering As DefaultableBoolean
+        Public Property AllowGroupBy As DefaultableBoolean
+        Public Property AllowMultiCellOperations As Object
+        Public Property FixedRowStyle As FixedRowStyle
+        Public Property ExpansionIndicator As ShowExpansionIndicator
+        Public Property ButtonStyle As UIElementButtonStyle
+        Public Property CellMultiLine As DefaultableBoolean
+        Public Property RowFilterMode As RowFilterMode
+        Public Property SupportDataErrorInfo As SupportDataErrorInfo
+        Public Property TipStyleCell As Object
+        Public Property WrapHeaderText As DefaultableBoolean
+        Public Property ActiveRowAppearance As New Appearance()
+        Public Property ActiveCellAppearance As New Appearance()
+        Public Property CardAreaAppearance As New Appearance()
+        Public Property CellAppearance As New Appearance()
+        Public Property HeaderAppearance As New Appearance()
+        Public Property RowAppearance As New Appearance()
+        Public Property RowAlternateAppearance As New Appearance()
+        Public Property RowSelectorAppearance As New Appearance()
+        Public Property SelectedRowAppearance As New Appearance()
+        Public Property SelectedCellAppearance As New Appearance()
+        Public Property TemplateAddRowAppearance As New Appearance()
+        Public Property GroupByRowAppearance As New Appearance()
+        Public Property DataErrorCellAppearance As New Appearance()
+        Public Property FixedHeaderIndicator As Object
+
+        Public Sub ResetActiveRowAppearance()
+            ActiveRowAppearance = New Appearance()
+        End Sub
+    End Class
+
+    Public Enum AllowAddNew
+        [Default]
+        No
+        Yes
+        FixedAddRowOnBottom
+        TemplateOnBottom
+    End Enum
+
+    Public Enum ViewStyle
+        [Default]
+        SingleBand
+        MultiBand
+    End Enum
+
+    Public Class BandsCollection
+        Inherits System.Collections.ObjectModel.Collection(Of UltraGridBand)
+
+        Private ReadOnly _layout As UltraGridLayout
+
+        Friend Sub New(ByVal layout As UltraGridLayout)
+            _layout = layout
+        End Sub
+
+        Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As UltraGridBand)
+            item.Layout = _layout
+            ' the designer's band takes the place of the first (empty) band
+            If index = 1 AndAlso Count = 1 AndAlso Me(0).Columns.Count = 0 AndAlso item.ParentBandIndex < 0 Then
+                SetItem(0, item)
+                Return
+            End If
+            MyBase.InsertItem(index, item)
+        End Sub
+
+        Protected Overrides Sub SetItem(ByVal index As Integer, ByVal item As UltraGridBand)
+            item.Layout = _layout
+            MyBase.SetItem(index, item)
+        End Sub
+
+        Default Public Overloads ReadOnly Property Item(ByVal key As String) As UltraGridBand
+            Get
+                For Each b As UltraGridBand In Me
+                    If String.Equals(b.Key, key, StringComparison.OrdinalIgnoreCase) Then Return b
+                Next
+                Return Nothing
+            End Get
+        End Property
+
+        Public Function Exists(ByVal key As String) As Boolean
+            Return Item(key) IsNot Nothing
+        End Function
+    End Class
+
+    Public Class UltraGridBand
+        Private _override As UltraGridOverride
+        Private _colHeadersVisible As Boolean = True
+
+        Public Sub New(ByVal key As String, ByVal parentBandIndex As Integer)
+            Me.Key = key
+            Me.ParentBandIndex = parentBandIndex
+            Columns = New ColumnsCollection(Me)
+            SortedColumns = New SortedColumnsCollection(Me)
+        End Sub
+
+        Public Property Key As String
+        Friend ReadOnly Property ParentBandIndex As Integer
+        Friend Property Layout As UltraGridLayout
+
+        Public ReadOnly Property Index As Integer
+            Get
+                Return If(Layout Is Nothing, 0, Layout.Bands.IndexOf(Me))
+            End Get
+        End Property
+
+        Public ReadOnly Property Columns As ColumnsCollection
+        Public ReadOnly Property SortedColumns As SortedColumnsCollection
+        Public ReadOnly Property ColumnFilters As New ColumnFiltersCollection()
+        Public ReadOnly Property Groups As New GroupsCollection()
+        Public ReadOnly Property Header As New BandHeader()
+        Public Property Hidden As Boolean
+        Public Property ColHeaderLines As Integer = 1
+        Public Property CardView As Boolean
+        Public Property UseRowLayout As Boolean
+        Public Property Indentation As Integer
+        Public Property RowLayoutStyle As Object
+
+        Public Property ColHeadersVisible As Boolean
+            Get
+                Return _colHeadersVisible
+            End Get
+            Set(ByVal value As Boolean)
+                _colHeadersVisible = value
+                If Index = 0 AndAlso Grille IsNot Nothing Then Grille.ColumnHeadersVisible = value
+            End Set
+        End Property
+
+        Public ReadOnly Property Override As UltraGridOverride
+            Get
+                If _override Is Nothing Then _override = New UltraGridOverride(Layout)
+                Return _override
+            End Get
+        End Property
+
+        Public ReadOnly Property HasSortedColumns As Boolean
+            Get
+                Return SortedColumns.Count > 0
+            End Get
+        End Property
+
+        Public ReadOnly Property RowSelectorWidthResolved As Integer
+            Get
+                Return If(Grille IsNot Nothing AndAlso Grille.RowHeadersVisible, Grille.RowHeadersWidth, 0)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Grille As UltraGrid
+            Get
+                Return If(Layout Is Nothing, Nothing, Layout.Grille)
+            End Get
+        End Property
+
+        ''' <summary>Adds a new row to the grid's source and makes it the active row.</summary>
+        Public Function AddNew() As UltraGridRow
+            Dim g As UltraGrid = Grille
+            If g Is Nothing Then Return Nothing
+            Dim cm As CurrencyManager = TryCast(g.BindingContext(CType(g, DataGridView).DataSource, CType(g, DataGridView).DataMember), CurrencyManager)
+            If cm Is Nothing Then Return Nothing
+            cm.AddNew()
+            cm.EndCurrentEdit()
+            Dim r As UltraGridRow = g.Ligne(g.Rows.Lignes(cm.Position))
+            If r IsNot Nothing Then r.Activate()
+            Return r
+        End Function
+
+        Public Function GetOrigin(ByVal origin As BandOrigin) As Integer
+            Return 0
+        End Function
+
+        Public Sub Reset()
+            SortedColumns.Clear()
+        End Sub
+
+        Public Sub PerformAutoResizeColumns(ByVal sizeHiddenColumns As Boolean, ByVal autoSizeType As PerformAutoSizeType)
+            If Grille IsNot Nothing Then Grille.AutoResizeColumns()
+        End Sub
+
+        Friend Function ColonneDe(ByVal dc As DataGridViewColumn) As UltraGridColumn
+            If dc IsNot Nothing AndAlso Columns.Exists(dc.Name) Then Return Columns(dc.Name)
+            Return Nothing
+        End Function
+    End Class
+
+    Public Class BandHeader
+        Public Property Caption As String
+        Public Property Height As Integer
+        Public Property Appearance As New Appearance()
+    End Class
+
+    Public Class GroupsCollection
+        Inherits System.Collections.ObjectModel.Collection(Of UltraGridGroup)
+
+        Public Overloads Function Add(ByVal key As String) As UltraGridGroup
+            Dim g As New UltraGridGroup(key)
+            Add(g)
+            Return g
+        End Function
+
+        Public Overloads Function Add(ByVal key As String, ByVal caption As String) As UltraGridGroup
+            Dim g As UltraGridGroup = Add(key)
+            g.Header.Caption = caption
+            Return g
+        End Function
+
+        Default Public Overloads ReadOnly Property Item(ByVal key As String) As UltraGridGroup
+            Get
+                For Each g As UltraGridGroup In Me
+                    If String.Equals(g.Key, key, StringComparison.OrdinalIgnoreCase) Then Return g
+                Next
+                Return Nothing
+            End Get
+        End Property
+
+        Public Function Exists(ByVal key As String) As Boolean
+            Return Item(key) IsNot Nothing
+        End Function
+    End Class
+
+    Public Class UltraGridGroup
+        Public Sub New()
+        End Sub
+
+        Public Sub New(ByVal key As String)
+            Me.Key = key
+        End Sub
+
+        Public Property Key As String
+        Public Property Hidden As Boolean
+        Public Property Width As Integer
+        Public ReadOnly Property Header As New ColumnHeader()
+        Public ReadOnly Property Columns As New List(Of UltraGridColumn)
+    End Class
+
+    Public Class ColumnsCollection
+        Implements IEnumerable
+
+        Private ReadOnly _band As UltraGridBand
+        Private ReadOnly _liste As New List(Of UltraGridColumn)
+
+        Friend Sub New(ByVal band As UltraGridBand)
+            _band = band
+        End Sub
+
+        Public ReadOnly Property Band As UltraGridBand
+            Get
+                Return _band
+            End Get
+        End Property
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return _liste.Count
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(ByVal key As String) As UltraGridColumn
+            Get
+                For Each c As UltraGridColumn In _liste
+                    If String.Equals(c.Key, key, StringComparison.OrdinalIgnoreCase) Then Return c
+                Next
+                Throw New ArgumentException("Key not found: " & key, "key")
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(ByVal index As Integer) As UltraGridColumn
+            Get
+                Return _liste(index)
+            End Get
+        End Property
+
+        Public Function Exists(ByVal key As String) As Boolean
+            For Each c As UltraGridColumn In _liste
+                If String.Equals(c.Key, key, StringComparison.OrdinalIgnoreCase) Then Return True
+            Next
+            Return False
+        End Function
+
+        Public Function IndexOf(ByVal column As UltraGridColumn) As Integer
+            Return _liste.IndexOf(column)
+        End Function
+
+        Public Function IndexOf(ByVal key As String) As Integer
+            For i As Integer = 0 To _liste.Count - 1
+                If String.Equals(_liste(i).Key, key, StringComparison.OrdinalIgnoreCase) Then Return i
+            Next
+            Return -1
+        End Function
+
+        ''' <summary>Adds a column (unbound when the source does not hold it).</summary>
+        Public Function Add(ByVal key As String) As UltraGridColumn
+            Dim c As New UltraGridColumn(key)
+            Ajouter(c)
+            Return c
+        End Function
+
+        Public Function Add(ByVal key As String, ByVal caption As String) As UltraGridColumn
+            Dim c As UltraGridColumn = Add(key)
+            c.Header.Caption = caption
+            Return c
+        End Function
+
+        Public Sub AddRange(ByVal columns As Object())
+            For Each c As Object In columns
+                If TypeOf c Is UltraGridColumn Then Ajouter(CType(c, UltraGridColumn))
+            Next
+        End Sub
+
+        Private Sub Ajouter(ByVal c As UltraGridColumn)
+            c.Band = _band
+            _liste.Add(c)
+            Dim g As UltraGrid = _band.Grille
+            If g IsNot Nothing AndAlso _band.Index = 0 AndAlso g.Columns(c.Key) Is Nothing AndAlso CType(g, DataGridView).DataSource IsNot Nothing Then c.CreerColonne()
+        End Sub
+
+        Public Sub Remove(ByVal column As UltraGridColumn)
+            _liste.Remove(column)
+            Dim g As UltraGrid = _band.Grille
+            If g IsNot Nothing AndAlso column.ColonneGrille IsNot Nothing AndAlso g.Columns.Contains(column.ColonneGrille) Then g.Columns.Remove(column.ColonneGrille)
+        End Sub
+
+        Public Sub Remove(ByVal key As String)
+            If Exists(key) Then Remove(Item(key))
+        End Sub
+
+        Public Sub RemoveAt(ByVal index As Integer)
+            Remove(_liste(index))
+        End Sub
+
+        Public Sub ClearUnbound()
+            For Each c As UltraGridColumn In _liste.ToArray()
+                If Not c.IsBound Then Remove(c)
+            Next
+        End Sub
+
+        Friend Function ToArray() As UltraGridColumn()
+            Return _liste.ToArray()
+        End Function
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return _liste.ToArray().GetEnumerator()
+        End Function
+    End Class
+
+    ''' <summary>A column of a band: its settings stand on the DataGridView column once the grid is bound.</summary>
+    Public Class UltraGridColumn
+        Private _dc As DataGridViewColumn
+        Private _hidden As Boolean
+        Private _width As Integer
+        Private _format As String
+        Private _activation As Activation
+        Private _style As ColumnStyle
+        Private _valueList As IValueList
+        Private _sortIndicator As SortIndicator
+        Private _cellAppearance As Appearance
+
+        Public Sub New(ByVal key As String)
+            Me.Key = key
+            Header = New ColumnHeader(Me)
+        End Sub
+
+        Public Sub New(ByVal key As String, ByVal index As Integer, ByVal valueList As Object, ByVal sortIndex As Integer, ByVal sortIndicator As SortIndicator, ByVal hidden As Boolean)
+            Me.New(key)
+            _sortIndicator = sortIndicator
+            _hidden = hidden
+        End Sub
+
+        Public Property Key As String
+        Public Property Band As UltraGridBand
+        Public ReadOnly Property Header As ColumnHeader
+        Public Property DataType As Type = GetType(String)
+        Public Property MaskInput As String
+        Public Property MaskDataMode As UltraWinMaskedEdit.MaskMode
+        Public Property MaskDisplayMode As UltraWinMaskedEdit.MaskMode
+        Public Property MaskClipMode As UltraWinMaskedEdit.MaskMode
+        Public Property ButtonDisplayStyle As ButtonDisplayStyle
+        Public Property CellClickAction As CellClickAction
+        Public Property CellMultiLine As DefaultableBoolean
+        Public Property CellButtonAppearance As New Appearance()
+        Public Property MinValue As Object
+        Public Property MaxValue As Object
+        Public Property DefaultCellValue As Object
+        Public Property Nullable As Nullable
+        Public Property NullText As String
+        Public Property Group As UltraGridGroup
+        Public Property Editor As EmbeddableEditorBase
+        Public Property EditorControl As Control
+        Public Property EditorComponent As Object
+        Public Property TabStop As Boolean = True
+        Public Property Tag As Object
+        Public Property AutoSizeMode As Object
+        Public Property AutoCompleteMode As AutoCompleteMode
+        Public Property [Case] As CharacterCasing
+        Public Property CellDisplayStyle As CellDisplayStyle
+        Public Property RowLayoutColumnInfo As New RowLayoutColumnInfo()
+        Public Property MergedCellEvaluator As IMergedCellEvaluator
+        Public Property MergedCellStyle As Object
+        Public Property SpinButtonDisplayStyle As SpinButtonDisplayStyle
+        Public Property PromptChar As Char = "_"c
+        Public Property LockedWidth As Boolean
+        Public Property FilterOperatorDefaultValue As Object
+
+        Public ReadOnly Property Index As Integer
+            Get
+                Return If(Band Is Nothing, -1, Band.Columns.IndexOf(Me))
+            End Get
+        End Property
+
+        Public ReadOnly Property IsBound As Boolean
+            Get
+                Return _dc IsNot Nothing AndAlso Not String.IsNullOrEmpty(_dc.DataPropertyName)
+            End Get
+        End Property
+
+        Friend ReadOnly Property ColonneGrille As DataGridViewColumn
+            Get
+                Return _dc
+            End Get
+        End Property
+
+        Public Property DefaultValue As Object
+            Get
+                Return DefaultCellValue
+            End Get
+            Set(ByVal value As Object)
+                DefaultCellValue = value
+            End Set
+        End Property
+
+        Public Property Hidden As Boolean
+            Get
+                Return _hidden
+            End Get
+            Set(ByVal value As Boolean)
+                _hidden = value
+                Appliquer()
+            End Set
+        End Property
+
+        Public Property Width As Integer
+            Get
+                If _dc IsNot Nothing Then Return _dc.Width
+                Return _width
+            End Get
+            Set(ByVal value As Integer)
+                _width = value
+                Appliquer()
+            End Set
+        End Property
+
+        Public Property MinWidth As Integer
+        Public Property MaxWidth As Integer
+
+        Public Property MaxLength As Integer
+            Get
+                Return _maxLength
+            End Get
+            Set(ByVal value As Integer)
+                _maxLength = value
+                Appliquer()
+            End Set
+        End Property
+        Private _maxLength As Integer
+
+        Public Property Format As String
+            Get
+                Return _format
+            End Get
+            Set(ByVal value As String)
+                _format = value
+                Appliquer()
+            End Set
+        End Property
+
+        Public Property FormatInfo As IFormatProvider
+
+        Public Property CellActivation As Activation
+            Get
+                Return _activation
+            End Get
+            Set(ByVal value As Activation)
+                _activation = value
+                Appliquer()
+            End Set
+        End Property
+
+        Public Property Style As ColumnStyle
+            Get
+                Return _style
+            End Get
+            Set(ByVal value As ColumnStyle)
+                _style = value
+                Appliquer()
+            End Set
+        End Property
+
+        Public Property ValueList As IValueList
+            Get
+                Return _valueList
+            End Get
+            Set(ByVal value As IValueList)
+                _valueList = value
+                Appliquer()
+            End Set
+        End Property
+
+        Public Property SortIndicator As SortIndicator
+            Get
+                Return _sortIndicator
+            End Get
+            Set(ByVal value As SortIndicator)
+                _sortIndicator = value
+                If Band IsNot Nothing AndAlso (value = SortIndicator.Ascending OrElse value = SortIndicator.Descending) Then
+                    Band.SortedColumns.Trier(Me, value = SortIndicator.Descending)
+                End If
+            End Set
+        End Property
+
+        Public Property CellAppearance As Appearance
+            Get
+                If _cellAppearance Is Nothing Then
+                    _cellAppearance = New Appearance()
+                    AddHandler _cellAppearance.Changed, Sub(s, e) Appliquer()
+                End If
+                Return _cellAppearance
+            End Get
+            Set(ByVal value As Appearance)
+                _cellAppearance = value
+                If value IsNot Nothing Then AddHandler _cellAppearance.Changed, Sub(s, e) Appliquer()
+                Appliquer()
+            End Set
+        End Property
+
+        Public Property ColumnName As String
+            Get
+                Return Key
+            End Get
+            Set(ByVal value As String)
+                Key = value
+            End Set
+        End Property
+
+        Public Property Caption As String
+            Get
+                Return Header.Caption
+            End Get
+            Set(ByVal value As String)
+                Header.Caption = value
+            End Set
+        End Property
+
+        Public Sub PerformAutoResize()
+            If _dc IsNot Nothing AndAlso _dc.DataGridView IsNot Nothing Then _dc.DataGridView.AutoResizeColumn(_dc.Index)
+        End Sub
+
+        Public Sub PerformAutoResize(ByVal autoSizeType As PerformAutoSizeType)
+            PerformAutoResize()
+        End Sub
+
+        Public Function CalculateAutoResizeWidth(ByVal autoSizeType As PerformAutoSizeType, ByVal includeHeader As Boolean) As Integer
+            If _dc Is Nothing Then Return _width
+            Return _dc.GetPreferredWidth(DataGridViewAutoSizeColumnMode.AllCells, True)
+        End Function
+
+        Friend Sub Attacher(ByVal dc As DataGridViewColumn)
+            _dc = dc
+            Appliquer()
+        End Sub
+
+        ''' <summary>Creates the grid column of a column that the source does not hold.</summary>
+        Friend Sub CreerColonne()
+            Dim g As UltraGrid = If(Band Is Nothing, Nothing, Band.Grille)
+            If g Is Nothing OrElse Band.Index <> 0 Then Return
+            Dim dc As DataGridViewColumn
+            If DataType Is GetType(Boolean) Then
+                dc = New DataGridViewCheckBoxColumn()
+            ElseIf _style = ColumnStyle.Button Then
+                dc = New DataGridViewButtonColumn()
+            Else
+                dc = New DataGridViewTextBoxColumn()
+            End If
+            dc.Name = Key
+            dc.ValueType = DataType
+            g.Columns.Add(dc)
+            Attacher(dc)
+        End Sub
+
+        ''' <summary>Puts the settings of the column on its grid column.</summary>
+        Friend Sub Appliquer()
+            If _dc Is Nothing OrElse _dc.DataGridView Is Nothing Then Return
+            Dim g As DataGridView = _dc.DataGridView
+            If (_style = ColumnStyle.Button AndAlso Not TypeOf _dc Is DataGridViewButtonColumn) OrElse
+               (_valueList IsNot Nothing AndAlso Not TypeOf _dc Is DataGridViewComboBoxColumn AndAlso _style <> ColumnStyle.Button) Then
+                Remplacer(g)
+                Return
+            End If
+            If TypeOf _dc Is DataGridViewComboBoxColumn AndAlso _valueList IsNot Nothing Then _valueList.RemplirColonne(CType(_dc, DataGridViewComboBoxColumn))
+            _dc.Visible = Not _hidden
+            If _width > 0 Then _dc.Width = _width
+            If MinWidth > 0 Then _dc.MinimumWidth = Math.Max(2, MinWidth)
+            _dc.HeaderText = If(Header.Caption, Key)
+            _dc.DefaultCellStyle.Format = _format
+            _dc.ReadOnly = (_activation = Activation.NoEdit OrElse _activation = Activation.ActivateOnly OrElse _activation = Activation.Disabled)
+            If TypeOf _dc Is DataGridViewTextBoxColumn AndAlso _maxLength > 0 Then CType(_dc, DataGridViewTextBoxColumn).MaxInputLength = _maxLength
+            If _cellAppearance IsNot Nothing Then
+                If Not _cellAppearance.BackColor.IsEmpty Then _dc.DefaultCellStyle.BackColor = _cellAppearance.BackColor
+                If Not _cellAppearance.ForeColor.IsEmpty Then _dc.DefaultCellStyle.ForeColor = _cellAppearance.ForeColor
+                Select Case _cellAppearance.TextHAlign
+                    Case HAlign.Center : _dc.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+                    Case HAlign.Right : _dc.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                    Case HAlign.Left : _dc.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                End Select
+            End If
+            If Header.VisiblePosition >= 0 AndAlso Header.VisiblePosition < g.Columns.Count Then _dc.DisplayIndex = Header.VisiblePosition
+        End Sub
+
+        ''' <summary>Changes the kind of grid column (list or button), keeping its data.</summary>
+        Private Sub Remplacer(ByVal g As DataGridView)
+            Dim ancien As DataGridViewColumn = _dc
+            Dim nouveau As DataGridViewColumn
+            If _style = ColumnStyle.Button Then
+                nouveau = New DataGridViewButtonColumn()
+            Else
+                Dim cb As New DataGridViewComboBoxColumn()
+                cb.DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing
+                cb.FlatStyle = FlatStyle.Flat
+                _valueList.RemplirColonne(cb)
+                nouveau = cb
+            End If
+            nouveau.Name = ancien.Name
+            nouveau.DataPropertyName = ancien.DataPropertyName
+            nouveau.ValueType = ancien.ValueType
+            Dim i As Integer = ancien.Index
+            g.Columns.RemoveAt(i)
+            g.Columns.Insert(i, nouveau)
+            _dc = nouveau
+            Appliquer()
+        End Sub
+    End Class
+
+    Public Class RowLayoutColumnInfo
+        Public Property OriginX As Integer
+        Public Property OriginY As Integer
+        Public Property SpanX As Integer
+        Public Property SpanY As Integer
+        Public Property PreferredCellSize As Size
+        Public Property LabelPosition As Object
+    End Class
+
+    Public Interface IMergedCellEvaluator
+        Function ShouldCellsBeMerged(ByVal row1 As UltraGridRow, ByVal row2 As UltraGridRow, ByVal column As UltraGridColumn) As Boolean
+    End Interface
+
+    Public Class HeaderBase
+        Public Property Caption As String
+        Public Property ToolTipText As String
+        Public Property Appearance As New Appearance()
+        Public Property Fixed As Boolean
+        Public Property Enabled As Boolean = True
+        Public Property VisiblePosition As Integer = -1
+    End Class
+
+    Public Class ColumnHeader
+        Inherits HeaderBase
+
+        Private ReadOnly _column As UltraGridColumn
+
+        Public Sub New()
+        End Sub
+
+        Friend Sub New(ByVal column As UltraGridColumn)
+            _column = column
+        End Sub
+
+        Public ReadOnly Property Column As UltraGridColumn
+            Get
+                Return _column
+            End Get
+        End Property
+
+        Public Shadows Property Caption As String
+            Get
+                Return MyBase.Caption
+            End Get
+            Set(ByVal value As String)
+                MyBase.Caption = value
+                If _column IsNot Nothing Then _column.Appliquer()
+            End Set
+        End Property
+
+        Public Shadows Property VisiblePosition As Integer
+            Get
+                If _column IsNot Nothing AndAlso _column.ColonneGrille IsNot Nothing Then Return _column.ColonneGrille.DisplayIndex
+                Return MyBase.VisiblePosition
+            End Get
+            Set(ByVal value As Integer)
+                MyBase.VisiblePosition = value
+                If _column IsNot Nothing Then _column.Appliquer()
+            End Set
+        End Property
+    End Class
+
+    ''' <summary>Columns that the rows of a band are sorted on; adding one sorts the grid.</summary>
+    Public Class SortedColumnsCollection
+        Implements IEnumerable
+
+        Private ReadOnly _band As UltraGridBand
+        Private ReadOnly _liste As New List(Of UltraGridColumn)
+
+        Friend Sub New(ByVal band As UltraGridBand)
+            _band = band
+        End Sub
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return _liste.Count
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(ByVal index As Integer) As UltraGridColumn
+            Get
+                Return _liste(index)
+            End Get
+        End Property
+
+        Public Function Add(ByVal column As UltraGridColumn, ByVal descending As Boolean) As Integer
+            Trier(column, descending)
+            Return _liste.IndexOf(column)
+        End Function
+
+        Public Function Add(ByVal key As String, ByVal descending As Boolean) As Integer
+            Return Add(_band.Columns(key), descending)
+        End Function
+
+        Public Function Add(ByVal column As UltraGridColumn, ByVal descending As Boolean, ByVal groupBy As Boolean) As Integer
+            Return Add(column, descending)
+        End Function
+
+        Public Function Add(ByVal key As String, ByVal descending As Boolean, ByVal groupBy As Boolean) As Integer
+            Return Add(key, descending)
+        End Function
+
+        Public Sub Clear()
+            _liste.Clear()
+        End Sub
+
+        Public Sub RefreshSort(ByVal regroupBy As Boolean)
+            If _liste.Count > 0 Then Trier(_liste(0), _liste(0).SortIndicator = SortIndicator.Descending)
+        End Sub
+
+        Friend Sub Trier(ByVal column As UltraGridColumn, ByVal descending As Boolean)
+            If Not _liste.Contains(column) Then _liste.Add(column)
+            If column.SortIndicator <> If(descending, SortIndicator.Descending, SortIndicator.Ascending) Then
+                column.SortIndicator = If(descending, SortIndicator.Descending, SortIndicator.Ascending)
+                Return
+            End If
+            Dim g As UltraGrid = _band.Grille
+            If g Is Nothing OrElse column.ColonneGrille Is Nothing OrElse column.ColonneGrille.DataGridView Is Nothing Then Return
+            If column.ColonneGrille.SortMode = DataGridViewColumnSortMode.NotSortable Then Return
+            Try
+                g.Sort(column.ColonneGrille, If(descending, ListSortDirection.Descending, ListSortDirection.Ascending))
+            Catch ex As InvalidOperationException
+            End Try
+        End Sub
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return _liste.ToArray().GetEnumerator()
+        End Function
+    End Class
+
+    Public Class ColumnFiltersCollection
+        Implements IEnumerable
+
+        Private ReadOnly _filtres As New Dictionary(Of String, ColumnFilter)(StringComparer.OrdinalIgnoreCase)
+
+        Default Public ReadOnly Property Item(ByVal key As String) As ColumnFilter
+            Get
+                Dim f As ColumnFilter = Nothing
+                If Not _filtres.TryGetValue(key, f) Then
+                    f = New ColumnFilter()
+                    _filtres(key) = f
+                End If
+                Return f
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(ByVal column As UltraGridColumn) As ColumnFilter
+            Get
+                Return Item(column.Key)
+            End Get
+        End Property
+
+        Public Sub ClearAllFilters()
+            For Each f As ColumnFilter In _filtres.Values
+                f.FilterConditions.Clear()
+            Next
+        End Sub
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return _filtres.Values.GetEnumerator()
+        End Function
+    End Class
+
+    Public Class ColumnFilter
+        Public ReadOnly Property FilterConditions As New FilterConditionsCollection()
+        Public Property LogicalOperator As FilterLogicalOperator
+
+        Public Sub ClearFilterConditions()
+            FilterConditions.Clear()
+        End Sub
+    End Class
+
+    Public Class FilterConditionsCollection
+        Inherits System.Collections.ObjectModel.Collection(Of FilterCondition)
+
+        Public Overloads Function Add(ByVal comparisionOperator As FilterComparisionOperator, ByVal compareValue As Object) As FilterCondition
+            Dim f As New FilterCondition(comparisionOperator, compareValue)
+            Add(f)
+            Return f
+        End Function
+    End Class
+
+    Public Class FilterCondition
+        Public Sub New(ByVal comparisionOperator As FilterComparisionOperator, ByVal compareValue As Object)
+            Me.ComparisionOperator = comparisionOperator
+            Me.CompareValue = compareValue
+        End Sub
+
+        Public Property ComparisionOperator As FilterComparisionOperator
+        Public Property CompareValue As Object
+    End Class
+
+    ''' <summary>The rows of a grid, in their order on screen.</summary>
+    Public Class RowsCollection
+        Implements IEnumerable
+
+        Private ReadOnly _grid As UltraGrid
+
+        Friend Sub New(ByVal grid As UltraGrid)
+            _grid = grid
+        End Sub
+
+        Friend ReadOnly Property Lignes As DataGridViewRowCollection
+            Get
+                Return CType(_grid, DataGridView).Rows
+            End Get
+        End Property
+
+        Private Function Donnees() As List(Of DataGridViewRow)
+            Dim l As New List(Of DataGridViewRow)
+            For Each r As DataGridViewRow In Lignes
+                If Not r.IsNewRow Then l.Add(r)
+            Next
+            Return l
+        End Function
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return Donnees().Count
+            End Get
+        End Property
+
+        Public ReadOnly Property VisibleRowCount As Integer
+            Get
+                Return Donnees().Where(Function(r) r.Visible).Count()
+            End Get
+        End Property
+
+        Public ReadOnly Property FilteredInRowCount As Integer
+            Get
+                Return VisibleRowCount
+            End Get
+        End Property
+
+        Public ReadOnly Property Band As UltraGridBand
+            Get
+                Return _grid.DisplayLayout.Bands(0)
+            End Get
+        End Property
+
+        Public ReadOnly Property ColumnFilters As ColumnFiltersCollection
+            Get
+                Return Band.ColumnFilters
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(ByVal index As Integer) As UltraGridRow
+            Get
+                Return _grid.Ligne(Donnees()(index))
+            End Get
+        End Property
+
+        Public ReadOnly Property All As Object()
+            Get
+                Return Donnees().Select(Function(r) CObj(_grid.Ligne(r))).ToArray()
+            End Get
+        End Property
+
+        Public Function GetRowAtVisibleIndex(ByVal visibleIndex As Integer) As UltraGridRow
+            Dim v As List(Of DataGridViewRow) = Donnees().Where(Function(r) r.Visible).ToList()
+            If visibleIndex < 0 OrElse visibleIndex >= v.Count Then Return Nothing
+            Return _grid.Ligne(v(visibleIndex))
+        End Function
+
+        Public Function IndexOf(ByVal row As UltraGridRow) As Integer
+            Return If(row Is Nothing, -1, row.Index)
+        End Function
+
+        Public Function Contains(ByVal row As UltraGridRow) As Boolean
+            Return row IsNot Nothing AndAlso row.Grille Is _grid AndAlso row.Index >= 0
+        End Function
+
+        Public Sub Refresh(ByVal action As RefreshRow)
+            _grid.Invalidate()
+        End Sub
+
+        Public Sub ExpandAll(ByVal recursive As Boolean)
+        End Sub
+
+        Public Sub CollapseAll(ByVal recursive As Boolean)
+        End Sub
+
+        Public Sub CopyTo(ByVal array As UltraGridRow(), ByVal index As Integer)
+            For Each r As DataGridViewRow In Donnees()
+                array(index) = _grid.Ligne(r)
+                index += 1
+            Next
+        End Sub
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return Donnees().Select(Function(r) _grid.Ligne(r)).ToList().GetEnumerator()
+        End Function
+    End Class
+
+    ''' <summary>What is selected in a grid.</summary>
+    Public Class SelectedRows
+        Private ReadOnly _grid As UltraGrid
+
+        Friend Sub New(ByVal grid As UltraGrid)
+            _grid = grid
+        End Sub
+
+        Public ReadOnly Property Rows As SelectedRowsCollection
+            Get
+                Return New SelectedRowsCollection(_grid)
+            End Get
+        End Property
+
+        Public ReadOnly Property Cells As New List(Of UltraGridCell)
+        Public ReadOnly Property Columns As New List(Of ColumnHeader)
+    End Class
+
+    Public Class SelectedRowsCollection
+        Implements IEnumerable
+
+        Private ReadOnly _grid As UltraGrid
+
+        Friend Sub New(ByVal grid As UltraGrid)
+            _grid = grid
+        End Sub
+
+        ''' <summary>The selected rows in their order in the grid.</summary>
+        Private Function Liste() As List(Of UltraGridRow)
+            Dim l As New List(Of UltraGridRow)
+            For Each r As DataGridViewRow In CType(_grid, DataGridView).Rows
+                If r.Selected AndAlso Not r.IsNewRow Then l.Add(_grid.Ligne(r))
+            Next
+            Return l
+        End Function
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return CType(_grid, DataGridView).SelectedRows.Count
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(ByVal index As Integer) As UltraGridRow
+            Get
+                Return Liste()(index)
+            End Get
+        End Property
+
+        Public ReadOnly Property All As Object()
+            Get
+                Return Liste().Cast(Of Object)().ToArray()
+            End Get
+        End Property
+
+        Public Sub Clear()
+            _grid.ClearSelection()
+        End Sub
+
+        Public Function Add(ByVal row As UltraGridRow) As Integer
+            row.Selected = True
+            Return Liste().IndexOf(row)
+        End Function
+
+        Public Sub AddRange(ByVal rows As UltraGridRow())
+            For Each r As UltraGridRow In rows
+                r.Selected = True
+            Next
+        End Sub
+
+        Public Sub Remove(ByVal row As UltraGridRow)
+            row.Selected = False
+        End Sub
+
+        Public Function Contains(ByVal row As UltraGridRow) As Boolean
+            Return row IsNot Nothing AndAlso row.Selected
+        End Function
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return Liste().GetEnumerator()
+        End Function
+    End Class
+
+    Public Class RowEnumerator
+        Implements IEnumerator
+
+        Private ReadOnly _e As IEnumerator
+
+        Public Sub New(ByVal rows As IEnumerable)
+            _e = rows.GetEnumerator()
+        End Sub
+
+        Public ReadOnly Property Current As Object Implements IEnumerator.Current
+            Get
+                Return _e.Current
+            End Get
+        End Property
+
+        Public Function MoveNext() As Boolean Implements IEnumerator.MoveNext
+            Return _e.MoveNext()
+        End Function
+
+        Public Sub Reset() Implements IEnumerator.Reset
+            _e.Reset()
+        End Sub
+    End Class
+
+End Namespace
