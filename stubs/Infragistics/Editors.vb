@@ -239,6 +239,24 @@ Namespace Infragistics.Win.UltraWinEditors
     Public Class UltraCheckEditor
         Inherits CheckBox
 
+
+        Public Property BackColorInternal As Color
+
+            Get
+
+                Return BackColor
+
+            End Get
+
+            Set(ByVal value As Color)
+
+                BackColor = value
+
+            End Set
+
+        End Property
+
+
         Public Property Appearance As New Appearance()
         Public Property CheckedAppearance As New Appearance()
         Public Property HotTrackingAppearance As New Appearance()

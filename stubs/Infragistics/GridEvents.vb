@@ -172,6 +172,10 @@ Namespace Infragistics.Win.UltraWinGrid
 
     Public Class CancelablePrintPreviewEventArgs
         Inherits CancelablePrintEventArgs
+
+
+        Public ReadOnly Property PrintPreviewSettings As New PrintPreviewSettings()
+
     End Class
 
     Public Class SummaryValueChangedEventArgs
@@ -211,5 +215,47 @@ Namespace Infragistics.Win.UltraWinGrid
     Public Delegate Sub BandEventHandler(ByVal sender As Object, ByVal e As BandEventArgs)
     Public Delegate Sub BeforeSortChangeEventHandler(ByVal sender As Object, ByVal e As BeforeSortChangeEventArgs)
     Public Delegate Sub RowSelectedEventHandler(ByVal sender As Object, ByVal e As RowSelectedEventArgs)
+
+End Namespace
+
+Namespace Infragistics.Win.UltraWinGrid
+
+    Public Class PrintPreviewSettings
+        Public Property DialogHeight As Integer
+        Public Property DialogWidth As Integer
+        Public Property DialogLeft As Integer
+        Public Property DialogTop As Integer
+        Public Property Zoom As Double
+    End Class
+
+    Public Enum ChildRow
+        First
+        Last
+    End Enum
+
+    Public Enum SiblingRow
+        First
+        Last
+        [Next]
+        Previous
+    End Enum
+
+    Public Enum RowPropertyCategories
+        All
+    End Enum
+
+    Public Enum MergedCellStyle
+        [Default]
+        Never
+        Always
+        OnlyWhenSorted
+    End Enum
+
+    Public Delegate Sub CancelablePrintEventHandler(ByVal sender As Object, ByVal e As CancelablePrintEventArgs)
+    Public Delegate Sub CancelablePrintPreviewEventHandler(ByVal sender As Object, ByVal e As CancelablePrintPreviewEventArgs)
+    Public Delegate Sub SummaryValueChangedEventHandler(ByVal sender As Object, ByVal e As SummaryValueChangedEventArgs)
+    Public Delegate Sub BeforeRowRegionScrollEventHandler(ByVal sender As Object, ByVal e As BeforeRowRegionScrollEventArgs)
+    Public Delegate Sub BeforeRowFilterDropDownEventHandler(ByVal sender As Object, ByVal e As BeforeRowFilterDropDownEventArgs)
+    Public Delegate Sub AfterRowFilterChangedEventHandler(ByVal sender As Object, ByVal e As AfterRowFilterChangedEventArgs)
 
 End Namespace

@@ -5,6 +5,24 @@ Namespace Infragistics.Win.Misc
     Public Class UltraLabel
         Inherits Label
 
+
+        Public Property BackColorInternal As Color
+
+            Get
+
+                Return BackColor
+
+            End Get
+
+            Set(ByVal value As Color)
+
+                BackColor = value
+
+            End Set
+
+        End Property
+
+
         Public Sub New()
             AddHandler Appearance.Changed, AddressOf Appliquer
         End Sub
@@ -29,6 +47,24 @@ Namespace Infragistics.Win.Misc
 
     Public Class UltraButton
         Inherits Button
+
+
+        Public Property BackColorInternal As Color
+
+            Get
+
+                Return BackColor
+
+            End Get
+
+            Set(ByVal value As Color)
+
+                BackColor = value
+
+            End Set
+
+        End Property
+
 
         Public Sub New()
             AddHandler Appearance.Changed, AddressOf Appliquer
@@ -59,6 +95,24 @@ Namespace Infragistics.Win.Misc
     Public Class UltraGroupBox
         Inherits GroupBox
 
+
+        Public Property BackColorInternal As Color
+
+            Get
+
+                Return BackColor
+
+            End Get
+
+            Set(ByVal value As Color)
+
+                BackColor = value
+
+            End Set
+
+        End Property
+
+
         Public Sub New()
             AddHandler Appearance.Changed, Sub(s, e) Appearance.AppliquerA(Me)
         End Sub
@@ -77,6 +131,16 @@ Namespace Infragistics.Win.Misc
     ''' <summary>A group box whose content (its panel) folds away under its header.</summary>
     Public Class UltraExpandableGroupBox
         Inherits GroupBox
+
+        Public Property BackColorInternal As Color
+            Get
+                Return BackColor
+            End Get
+            Set(ByVal value As Color)
+                BackColor = value
+            End Set
+        End Property
+
 
         Private _expanded As Boolean = True
         Private _hauteur As Integer

@@ -5,6 +5,24 @@ Namespace Infragistics.Win.UltraWinTabControl
     Public Class UltraTabControl
         Inherits TabControl
 
+
+        Public Property BackColorInternal As Color
+
+            Get
+
+                Return BackColor
+
+            End Get
+
+            Set(ByVal value As Color)
+
+                BackColor = value
+
+            End Set
+
+        End Property
+
+
         Private _enConstruction As Boolean
         Private _precedent As UltraTab
 

@@ -6,6 +6,19 @@ Namespace Infragistics.Win.UltraWinGrid
         Inherits ComboBox
         Implements IValueList
 
+
+        Public Event AfterSortChange As BandEventHandler
+
+
+        Public Function GetRow(ByVal child As ChildRow) As UltraGridRow
+
+            If Items.Count = 0 Then Return Nothing
+
+            Return Row(If(child = ChildRow.Last, Items.Count - 1, 0))
+
+        End Function
+
+
         Private _dataSource As Object
         Private _dernier As Object = New Object()
 
@@ -255,6 +268,18 @@ Namespace Infragistics.Win.UltraWinGrid
 
     Public Class ComboRowsCollection
         Inherits System.Collections.ObjectModel.ReadOnlyCollection(Of UltraGridRow)
+
+
+        Public ReadOnly Property ColumnFilters As ColumnFiltersCollection
+
+            Get
+
+                Return If(Band Is Nothing, New ColumnFiltersCollection(), Band.ColumnFilters)
+
+            End Get
+
+        End Property
+
 
         Friend Sub New(ByVal rows As IList(Of UltraGridRow))
             MyBase.New(rows)

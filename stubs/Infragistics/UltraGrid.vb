@@ -7,6 +7,208 @@ Namespace Infragistics.Win.UltraWinGrid
     Public Class UltraGrid
         Inherits DataGridView
 
+
+        Public Event InitializePrint As CancelablePrintEventHandler
+
+        Public Event InitializePrintPreview As CancelablePrintPreviewEventHandler
+
+        Public Event AfterCellListCloseUp As CellEventHandler
+
+        Public Event SummaryValueChanged As SummaryValueChangedEventHandler
+
+        Public Event MouseEnterElement As UIElementEventHandler
+
+        Public Event BeforeRowRegionScroll As BeforeRowRegionScrollEventHandler
+
+        Public Event BeforeRowFilterDropDown As BeforeRowFilterDropDownEventHandler
+
+        Public Event AfterRowFilterChanged As AfterRowFilterChangedEventHandler
+
+        Public Event BeforeRowExpanded As CancelableRowEventHandler
+
+        Public Event BeforeRowCollapsed As CancelableRowEventHandler
+
+        Public Event AfterRowCollapsed As RowEventHandler
+
+        Public Event BeforeRowDeactivate As System.ComponentModel.CancelEventHandler
+
+        Public Event AfterRowResize As RowEventHandler
+
+
+        Private _miseAJour As Integer
+
+
+        Public Sub BeginUpdate()
+
+            _miseAJour += 1
+
+            SuspendLayout()
+
+        End Sub
+
+
+        Public Sub EndUpdate()
+
+            If _miseAJour > 0 Then _miseAJour -= 1
+
+            ResumeLayout()
+
+            Invalidate()
+
+        End Sub
+
+
+        Public Function GetRow(ByVal child As ChildRow) As UltraGridRow
+
+            Dim r As RowsCollection = Rows
+
+            If r.Count = 0 Then Return Nothing
+
+            Return If(child = ChildRow.Last, r(r.Count - 1), r(0))
+
+        End Function
+
+
+        Public ReadOnly Property ActiveRowScrollRegion As New RowScrollRegion()
+
+        Public ReadOnly Property ActiveColScrollRegion As New ColScrollRegion()
+
+
+        ' <summary>Prints the rows and columns shown, through a PrintDocument.</summary>
+
+        Public Sub Print()
+
+            Print(RowPropertyCategories.All)
+
+        End Sub
+
+
+        Public Sub Print(ByVal categories As RowPropertyCategories)
+
+            Using doc As PrintDocument = Document()
+
+                Dim a As New CancelablePrintEventArgs()
+
+                a.PrintDocument = doc
+
+                a.PrintLayout = DisplayLayout
+
+                RaiseEvent InitializePrint(Me, a)
+
+                If Not a.Cancel Then doc.Print()
+
+            End Using
+
+        End Sub
+
+
+        Public Sub PrintPreview()
+
+            PrintPreview(RowPropertyCategories.All)
+
+        End Sub
+
+
+        Public Sub PrintPreview(ByVal categories As RowPropertyCategories)
+
+            Using doc As PrintDocument = Document()
+
+                Dim a As New CancelablePrintPreviewEventArgs()
+
+                a.PrintDocument = doc
+
+                a.PrintLayout = DisplayLayout
+
+                RaiseEvent InitializePrintPreview(Me, a)
+
+                If a.Cancel Then Return
+
+                Using dlg As New PrintPreviewDialog()
+
+                    dlg.Document = doc
+
+                    If a.PrintPreviewSettings.DialogHeight > 0 Then dlg.Height = a.PrintPreviewSettings.DialogHeight
+
+                    If a.PrintPreviewSettings.DialogWidth > 0 Then dlg.Width = a.PrintPreviewSettings.DialogWidth
+
+                    dlg.ShowDialog(FindForm())
+
+                End Using
+
+            End Using
+
+        End Sub
+
+
+        ' <summary>A document that prints the visible columns and rows, page after page.</summary>
+
+        Private Function Document() As PrintDocument
+
+            Dim doc As New PrintDocument()
+
+            Dim ligne As Integer = 0
+
+            AddHandler doc.BeginPrint, Sub(s, e) ligne = 0
+
+            AddHandler doc.PrintPage, Sub(s, e)
+
+                                          Dim cols As List(Of DataGridViewColumn) = Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).ToList()
+
+                                          Dim total As Integer = Math.Max(1, cols.Sum(Function(c) c.Width))
+
+                                          Dim echelle As Single = Math.Min(1.0F, CSng(e.MarginBounds.Width / total))
+
+                                          Dim h As Single = Font.GetHeight(e.Graphics) + 4
+
+                                          Dim y As Single = e.MarginBounds.Top
+
+                                          Dim x As Single = e.MarginBounds.Left
+
+                                          Using gras As New Font(Font, FontStyle.Bold)
+
+                                              For Each c As DataGridViewColumn In cols
+
+                                                  e.Graphics.DrawString(c.HeaderText, gras, Brushes.Black, New RectangleF(x, y, c.Width * echelle, h))
+
+                                                  x += c.Width * echelle
+
+                                              Next
+
+                                          End Using
+
+                                          y += h
+
+                                          Dim lignes As List(Of DataGridViewRow) = MyBase.Rows.Cast(Of DataGridViewRow)().Where(Function(r) r.Visible AndAlso Not r.IsNewRow).ToList()
+
+                                          While ligne < lignes.Count AndAlso y + h <= e.MarginBounds.Bottom
+
+                                              x = e.MarginBounds.Left
+
+                                              For Each c As DataGridViewColumn In cols
+
+                                                  Dim v As Object = lignes(ligne).Cells(c.Index).FormattedValue
+
+                                                  e.Graphics.DrawString(If(v Is Nothing, "", v.ToString()), Font, Brushes.Black, New RectangleF(x, y, c.Width * echelle, h))
+
+                                                  x += c.Width * echelle
+
+                                              Next
+
+                                              y += h
+
+                                              ligne += 1
+
+                                          End While
+
+                                          e.HasMorePages = ligne < lignes.Count
+
+                                      End Sub
+
+            Return doc
+
+        End Function
+
+
         Private _dataSource As Object
         Private _liaisonFaite As Boolean
         Private _enInitialisation As Boolean
@@ -406,6 +608,75 @@ Namespace Infragistics.Win.UltraWinGrid
 
     ''' <summary>A row of a grid, or of the list of a combo.</summary>
     Public Class UltraGridRow
+
+        Public ReadOnly Property DataChanged As Boolean
+            Get
+                If _ligne Is Nothing Then Return False
+                Dim drv As DataRowView = TryCast(_ligne.DataBoundItem, DataRowView)
+                If drv IsNot Nothing AndAlso (drv.IsEdit OrElse drv.IsNew OrElse drv.Row.RowState = DataRowState.Modified OrElse drv.Row.RowState = DataRowState.Added) Then Return True
+                Return _grid.CurrentRow Is _ligne AndAlso _grid.IsCurrentRowDirty
+            End Get
+        End Property
+
+        Public Property Activated As Boolean
+            Get
+                Return IsActiveRow
+            End Get
+            Set(ByVal value As Boolean)
+                If value Then Activate()
+            End Set
+        End Property
+
+        Public ReadOnly Property IsDeleted As Boolean
+            Get
+                Dim drv As DataRowView = TryCast(ListObject, DataRowView)
+                Return drv IsNot Nothing AndAlso (drv.Row.RowState = DataRowState.Deleted OrElse drv.Row.RowState = DataRowState.Detached)
+            End Get
+        End Property
+
+        Public Property RowSpacingAfter As Integer
+        Public Property RowSpacingBefore As Integer
+        Public Property Fixed As Boolean
+        Public Property ExpansionIndicator As ShowExpansionIndicator
+
+        Public ReadOnly Property ParentCollection As RowsCollection
+            Get
+                Return If(_grid Is Nothing, Nothing, _grid.Rows)
+            End Get
+        End Property
+
+        ' <summary>The first, last, next or previous row of the same grid (Nothing at the ends).</summary>
+        Public Function GetSibling(ByVal sibling As SiblingRow) As UltraGridRow
+            If _grid Is Nothing Then Return Nothing
+            Dim rows As RowsCollection = _grid.Rows
+            If rows.Count = 0 Then Return Nothing
+            Dim i As Integer = _ligne.Index
+            Select Case sibling
+                Case SiblingRow.First : Return rows(0)
+                Case SiblingRow.Last : Return rows(rows.Count - 1)
+                Case SiblingRow.Next : Return If(i + 1 < rows.Count, rows(i + 1), Nothing)
+                Case SiblingRow.Previous : Return If(i > 0, rows(i - 1), Nothing)
+            End Select
+            Return Nothing
+        End Function
+
+        Public Function HasPrevSibling() As Boolean
+            Return GetSibling(SiblingRow.Previous) IsNot Nothing
+        End Function
+
+        Public Function HasNextSibling() As Boolean
+            Return GetSibling(SiblingRow.Next) IsNot Nothing
+        End Function
+
+        Public Function GetUIElement() As UIElement
+            Dim e As New RowUIElement()
+            If _ligne IsNot Nothing AndAlso _ligne.Index >= 0 Then e.Rect = _grid.GetRowDisplayRectangle(_ligne.Index, False)
+            Return e
+        End Function
+
+        Public Sub RefreshSortPosition()
+        End Sub
+
         Private ReadOnly _grid As UltraGrid
         Private ReadOnly _ligne As DataGridViewRow
         Private ReadOnly _listObject As Object
@@ -816,6 +1087,46 @@ Namespace Infragistics.Win.UltraWinGrid
 
     ''' <summary>A cell: its value in the row's data, its text, appearance and editing.</summary>
     Public Class UltraGridCell
+
+        Public Property SelStart As Integer
+            Get
+                Dim t As TextBoxBase = Edition()
+                Return If(t Is Nothing, 0, t.SelectionStart)
+            End Get
+            Set(ByVal value As Integer)
+                Dim t As TextBoxBase = Edition()
+                If t IsNot Nothing Then t.SelectionStart = value
+            End Set
+        End Property
+
+        Public Property SelLength As Integer
+            Get
+                Dim t As TextBoxBase = Edition()
+                Return If(t Is Nothing, 0, t.SelectionLength)
+            End Get
+            Set(ByVal value As Integer)
+                Dim t As TextBoxBase = Edition()
+                If t IsNot Nothing Then t.SelectionLength = value
+            End Set
+        End Property
+
+        Private Function Edition() As TextBoxBase
+            Dim c As DataGridViewCell = CelluleGrille
+            If c Is Nothing OrElse Not c.IsInEditMode Then Return Nothing
+            Return TryCast(c.DataGridView.EditingControl, TextBoxBase)
+        End Function
+
+        Public Function GetText(ByVal maskMode As UltraWinMaskedEdit.MaskMode) As String
+            Return Text
+        End Function
+
+        Public Function GetUIElement() As UIElement
+            Dim e As New UIElement()
+            Dim c As DataGridViewCell = CelluleGrille
+            If c IsNot Nothing Then e.Rect = c.DataGridView.GetCellDisplayRectangle(c.ColumnIndex, c.RowIndex, False)
+            Return e
+        End Function
+
         Private ReadOnly _row As UltraGridRow
         Private ReadOnly _column As UltraGridColumn
         Private _appearance As Appearance

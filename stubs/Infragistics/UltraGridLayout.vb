@@ -161,9 +161,19 @@ Namespace Infragistics.Win.UltraWinGrid
 
     Public Class HeaderUIElement
         Inherits UIElement
+
+
+        Public Property Header As HeaderBase
+
     End Class
 
     Public Class ColScrollRegion
+
+
+        Public Property Left As Integer
+
+        Public Property Width As Integer
+
     End Class
 
     Public Class RowScrollRegion
@@ -179,6 +189,10 @@ Namespace Infragistics.Win.UltraWinGrid
 
     ''' <summary>Settings of a grid or a band; the editing and selection ones apply to the grid.</summary>
     Public Class UltraGridOverride
+
+        Public Property MergedCellStyle As MergedCellStyle
+        Public Property CellDisplayStyle As CellDisplayStyle
+
         Private ReadOnly _layout As UltraGridLayout
         Private _allowUpdate As DefaultableBoolean
         Private _allowAddNew As AllowAddNew
@@ -359,6 +373,10 @@ Namespace Infragistics.Win.UltraWinGrid
     End Class
 
     Public Class UltraGridBand
+
+
+        Public Property HeaderVisible As Boolean
+
         Private _override As UltraGridOverride
         Private _colHeadersVisible As Boolean = True
 
@@ -458,6 +476,9 @@ Namespace Infragistics.Win.UltraWinGrid
     End Class
 
     Public Class BandHeader
+
+
+
         Public Property Caption As String
         Public Property Height As Integer
         Public Property Appearance As New Appearance()
@@ -509,6 +530,18 @@ Namespace Infragistics.Win.UltraWinGrid
 
     Public Class ColumnsCollection
         Implements IEnumerable
+
+
+        Public ReadOnly Property BoundColumnsCount As Integer
+
+            Get
+
+                Return _liste.Where(Function(c) c.IsBound).Count()
+
+            End Get
+
+        End Property
+
 
         Private ReadOnly _band As UltraGridBand
         Private ReadOnly _liste As New List(Of UltraGridColumn)
@@ -619,6 +652,9 @@ Namespace Infragistics.Win.UltraWinGrid
 
     ''' <summary>A column of a band: its settings stand on the DataGridView column once the grid is bound.</summary>
     Public Class UltraGridColumn
+
+        Public Property SortComparer As IComparer
+
         Private _dc As DataGridViewColumn
         Private _hidden As Boolean
         Private _width As Integer
@@ -927,6 +963,21 @@ Namespace Infragistics.Win.UltraWinGrid
     End Interface
 
     Public Class HeaderBase
+
+
+        Public Property Height As Integer = 20
+
+
+        Public Overridable ReadOnly Property Column As UltraGridColumn
+
+            Get
+
+                Return Nothing
+
+            End Get
+
+        End Property
+
         Public Property Caption As String
         Public Property ToolTipText As String
         Public Property Appearance As New Appearance()
@@ -978,6 +1029,11 @@ Namespace Infragistics.Win.UltraWinGrid
     ''' <summary>Columns that the rows of a band are sorted on; adding one sorts the grid.</summary>
     Public Class SortedColumnsCollection
         Implements IEnumerable
+
+        Public Function Exists(ByVal key As String) As Boolean
+            Return _liste.Any(Function(c) String.Equals(c.Key, key, StringComparison.OrdinalIgnoreCase))
+        End Function
+
 
         Private ReadOnly _band As UltraGridBand
         Private ReadOnly _liste As New List(Of UltraGridColumn)
@@ -1108,6 +1164,21 @@ Namespace Infragistics.Win.UltraWinGrid
     ''' <summary>The rows of a grid, in their order on screen.</summary>
     Public Class RowsCollection
         Implements IEnumerable
+
+        ' <summary>Moves a row of the grid's table to another place (the table's rows are reordered).</summary>
+        Public Sub Move(ByVal row As UltraGridRow, ByVal index As Integer)
+            Dim drv As DataRowView = TryCast(row.ListObject, DataRowView)
+            If drv Is Nothing Then Return
+            Dim t As DataTable = drv.Row.Table
+            Dim copie As Object() = drv.Row.ItemArray
+            Dim etat As DataRowState = drv.Row.RowState
+            t.Rows.Remove(drv.Row)
+            Dim nouvelle As DataRow = t.NewRow()
+            nouvelle.ItemArray = copie
+            t.Rows.InsertAt(nouvelle, Math.Max(0, Math.Min(index, t.Rows.Count)))
+            If etat = DataRowState.Unchanged Then nouvelle.AcceptChanges()
+        End Sub
+
 
         Private ReadOnly _grid As UltraGrid
 

@@ -8,6 +8,10 @@ Namespace Infragistics.Win
     Public Class AppearanceBase
         Inherits System.ComponentModel.Component
 
+        Public Property ForegroundAlpha As Alpha
+        Public Property BorderColor3DBase As Color
+
+
         Public Event Changed As EventHandler
 
         Private _backColor As Color = Color.Empty
@@ -272,6 +276,27 @@ Namespace Infragistics.Win
 
     ''' <summary>A drawn part of a control, as the creation filters and mouse handlers see it.</summary>
     Public Class UIElement
+
+        Public Function GetDescendant(ByVal type As Type) As UIElement
+            For Each e As UIElement In ChildElements
+                If type.IsInstanceOfType(e) Then Return e
+                Dim d As UIElement = e.GetDescendant(type)
+                If d IsNot Nothing Then Return d
+            Next
+            Return Nothing
+        End Function
+
+        Public Function ElementFromPoint(ByVal point As Point) As UIElement
+            For Each e As UIElement In ChildElements
+                If e.Rect.Contains(point) Then Return If(e.ElementFromPoint(point), e)
+            Next
+            Return Nothing
+        End Function
+
+        Public Sub Dispose()
+            ChildElements.Clear()
+        End Sub
+
         Public Property Rect As Rectangle
         Public Property Parent As UIElement
         Public ReadOnly Property ChildElements As New List(Of UIElement)
@@ -306,6 +331,23 @@ Namespace Infragistics.Win
 
     Public Class CheckBoxUIElement
         Inherits UIElement
+
+
+        Public Property CheckSize As Size
+
+        Public Property Appearance As New Appearance()
+
+        Public Event ElementClick As UIElementEventHandler
+
+
+        Public Sub PerformClick()
+
+            CheckState = If(CheckState = CheckState.Checked, CheckState.Unchecked, CheckState.Checked)
+
+            RaiseEvent ElementClick(Me, New UIElementEventArgs(Me))
+
+        End Sub
+
         Public Property CheckState As CheckState
     End Class
 
@@ -316,6 +358,8 @@ Namespace Infragistics.Win
         End Sub
         Public ReadOnly Property Element As UIElement
     End Class
+
+    Public Delegate Sub UIElementEventHandler(ByVal sender As Object, ByVal e As UIElementEventArgs)
 
     Public Interface IUIElementCreationFilter
         Sub AfterCreateChildElements(ByVal parent As UIElement)
@@ -333,6 +377,10 @@ Namespace Infragistics.Win
 
     Public Class CheckEditor
         Inherits EmbeddableEditorBase
+
+
+        Public Property CheckAlign As ContentAlignment
+
     End Class
 
     Public Class DateTimeEditor
@@ -341,6 +389,10 @@ Namespace Infragistics.Win
 
     Public Class ColorPickerEditor
         Inherits EmbeddableEditorBase
+
+
+        Public Property AllowEmpty As Boolean
+
     End Class
 
     Public Class EmbeddableImageRenderer
