@@ -9,6 +9,17 @@ Namespace Infragistics.Win.UltraWinEditors
     Public Class UltraTextEditor
         Inherits TextBox
 
+
+        Public Event AfterEditorButtonCloseUp As EditorButtonEventHandler
+
+
+        Public Sub ResetAppearance()
+
+            Appearance = New Appearance()
+
+        End Sub
+
+
         Public Event EditorButtonClick As EditorButtonEventHandler
         Public Event ValueChanged As EventHandler
 
@@ -51,6 +62,25 @@ Namespace Infragistics.Win.UltraWinEditors
     ''' <summary>Numeric editors: a NumericUpDown whose Value may be Nothing.</summary>
     Public Class UltraNumericEditorBase
         Inherits NumericUpDown
+
+        Public Event BeforeEnterEditMode As System.ComponentModel.CancelEventHandler
+        Public Event AfterEnterEditMode As EventHandler
+        Public Event EditorButtonClick As EditorButtonEventHandler
+        Public Property MaskDisplayMode As UltraWinMaskedEdit.MaskMode
+        Public Property UseFlatMode As DefaultableBoolean
+        Public Property TabNavigation As UltraWinMaskedEdit.MaskedEditTabNavigation
+
+        Public Sub SelectAll()
+            [Select](0, Text.Length)
+        End Sub
+
+        Protected Overrides Sub OnEnter(ByVal e As EventArgs)
+            Dim a As New System.ComponentModel.CancelEventArgs()
+            RaiseEvent BeforeEnterEditMode(Me, a)
+            MyBase.OnEnter(e)
+            If Not a.Cancel Then RaiseEvent AfterEnterEditMode(Me, EventArgs.Empty)
+        End Sub
+
 
         Public Shadows Event ValueChanged As EventHandler
         Private _vide As Boolean
@@ -150,6 +180,12 @@ Namespace Infragistics.Win.UltraWinEditors
     Public Class UltraDateTimeEditor
         Inherits DateTimePicker
 
+
+        Public Sub SelectAll()
+
+        End Sub
+
+
         Public Shadows Event ValueChanged As EventHandler
         Private _vide As Boolean
 
@@ -240,6 +276,19 @@ Namespace Infragistics.Win.UltraWinEditors
         Inherits CheckBox
 
 
+        Public Event CheckedValueChanged As EventHandler
+
+
+        Protected Overrides Sub OnCheckStateChanged(ByVal e As EventArgs)
+
+            MyBase.OnCheckStateChanged(e)
+
+            RaiseEvent CheckedValueChanged(Me, e)
+
+        End Sub
+
+
+
         Public Property BackColorInternal As Color
 
             Get
@@ -295,6 +344,9 @@ Namespace Infragistics.Win.UltraWinEditors
     ''' <summary>A set of options, one radio button per item, whose Value is the checked item's value.</summary>
     Public Class UltraOptionSet
         Inherits Panel
+
+        Public Property UseFlatMode As DefaultableBoolean
+
 
         Private _checkedIndex As Integer = -1
         Private _enConstruction As Boolean
@@ -404,6 +456,28 @@ Namespace Infragistics.Win.UltraWinEditors
     ''' <summary>A list of value / text items in a ComboBox.</summary>
     Public Class UltraComboEditor
         Inherits ComboBox
+
+        Public Event BeforeDropDown As System.ComponentModel.CancelEventHandler
+        Public Event AfterCloseUp As EventHandler
+        Public Property MaxMRUItems As Integer
+        Public Property AutoComplete As Boolean
+        Public Property MRUList As Object()
+
+        Public Sub Clear()
+            Items.Clear()
+            Text = ""
+        End Sub
+
+        Protected Overrides Sub OnDropDown(ByVal e As EventArgs)
+            RaiseEvent BeforeDropDown(Me, New System.ComponentModel.CancelEventArgs())
+            MyBase.OnDropDown(e)
+        End Sub
+
+        Protected Overrides Sub OnDropDownClosed(ByVal e As EventArgs)
+            MyBase.OnDropDownClosed(e)
+            RaiseEvent AfterCloseUp(Me, e)
+        End Sub
+
 
         Private _enConstruction As Boolean
         Private _dataSource As Object
@@ -621,6 +695,12 @@ Namespace Infragistics.Win.UltraWinEditors
     End Class
 
     Public Class EditorButtonBase
+
+
+        Public Property AccessibleName As String
+
+        Public Property AccessibleDescription As String
+
         Public Property Key As String
         Public Property Tag As Object
         Public Property Visible As Boolean = True
@@ -645,6 +725,30 @@ Namespace Infragistics.Win.UltraWinEditors
 
     Public Class DropDownEditorButton
         Inherits EditorButton
+
+
+        Public Event AfterCloseUp As EventHandler
+
+
+        Public Sub DropDown()
+
+            If Control Is Nothing Then Return
+
+            Dim h As New ToolStripDropDown()
+
+            h.Items.Add(New ToolStripControlHost(Control))
+
+            AddHandler h.Closed, Sub(s, e) RaiseEvent AfterCloseUp(Me, EventArgs.Empty)
+
+            h.Show(Cursor.Position)
+
+        End Sub
+
+
+        Public Sub CloseUp()
+
+        End Sub
+
 
         Public Sub New()
         End Sub
@@ -717,6 +821,15 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
     ''' <summary>A masked editor: a MaskedTextBox whose Value is read as its EditAs type.</summary>
     Public Class UltraMaskedEdit
         Inherits MaskedTextBox
+
+        Public Event EditorButtonClick As UltraWinEditors.EditorButtonEventHandler
+        Public Property SpinButtonDisplayStyle As SpinButtonDisplayStyle
+        Public ReadOnly Property ButtonsRight As New UltraWinEditors.EditorButtonsCollection()
+
+        Public Sub ResetAppearance()
+            Appearance = New Appearance()
+        End Sub
+
 
         Public Event ValueChanged As EventHandler
         Public Event MaskValidationError As MaskValidationErrorEventHandler
@@ -824,6 +937,10 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
 
     Public Class MaskValidationErrorEventArgs
         Inherits EventArgs
+
+
+        Public Property Revert As Boolean
+
         Public Sub New(ByVal invalidText As String)
             Me.InvalidText = invalidText
         End Sub

@@ -301,6 +301,7 @@ Namespace Infragistics.Win.UltraWinGrid
         ExtendLastColumn
         None
         ResizeAllColumns
+            [Default]
     End Enum
 
     Public Enum BandOrigin
@@ -510,6 +511,8 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
         Time
         TypedValue
         UnsignedShort
+            [Decimal]
+        [DateTime]
     End Enum
 
     Public Enum MaskMode
@@ -595,6 +598,22 @@ Namespace Infragistics.Win.UltraWinTabControl
         TabDragging
         TabDraggingImmediate
         TabRemoving
+            [SelectNextVisibleTab]
+        [SelectPreviousVisibleTab]
+        [SelectNextTab]
+        [SelectPreviousTab]
+        [NextTab]
+        [PreviousTab]
+        [TabClose]
+        [TabClickSelect]
+        [TabClickDrag]
+        [ScrollLeft]
+        [ScrollRight]
+        [MoveLeft]
+        [MoveRight]
+        [LeftRightKey]
+        [CtrlTab]
+        [ActiveTabDrag]
     End Enum
 
     Public Enum UltraTabControlStyle
@@ -631,6 +650,7 @@ Namespace Infragistics.Win.UltraWinTabs
 
     Public Enum TabScrollButtons
         None
+            [Default]
     End Enum
 
 End Namespace

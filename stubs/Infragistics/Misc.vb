@@ -6,6 +6,10 @@ Namespace Infragistics.Win.Misc
         Inherits Label
 
 
+        Public Property ImageTransparentColor As Color
+
+
+
         Public Property BackColorInternal As Color
 
             Get
@@ -47,6 +51,10 @@ Namespace Infragistics.Win.Misc
 
     Public Class UltraButton
         Inherits Button
+
+
+        Public Property AcceptsFocus As Boolean = True
+
 
 
         Public Property BackColorInternal As Color
@@ -132,6 +140,10 @@ Namespace Infragistics.Win.Misc
     Public Class UltraExpandableGroupBox
         Inherits GroupBox
 
+        Public Property ContentAreaAppearance As New Appearance()
+        Public Property UseHotTracking As DefaultableBoolean
+
+
         Public Property BackColorInternal As Color
             Get
                 Return BackColor
@@ -190,6 +202,11 @@ Namespace Infragistics.Win.Misc
     Public Class UltraDropDownButton
         Inherits Button
 
+        Public Property UseOsThemes As DefaultableBoolean
+        Public Property PressedAppearance As New Appearance()
+        Public Property HotTrackAppearance As New Appearance()
+
+
         Public Event DroppingDown As System.ComponentModel.CancelEventHandler
 
         Public Property Appearance As New Appearance()
@@ -211,6 +228,23 @@ Namespace Infragistics.Win.Misc
     Namespace CommonControls
         Public Class AnimationControl
             Inherits Control
+
+            Public Property FileName As String
+            Public Property AnimationSource As Object
+            Public Property BorderStyle As UIElementBorderStyle
+            Public Property AutoPlay As Boolean
+
+            Public Sub Play()
+                AnimationEnabled = True
+            End Sub
+
+            Public Sub [Stop]()
+                AnimationEnabled = False
+            End Sub
+
+            Public Sub Seek(ByVal frame As Integer)
+            End Sub
+
             Public Property AnimationType As AnimationType
             Public Property AnimationSpeed As Integer
             Public Property AnimationEnabled As Boolean

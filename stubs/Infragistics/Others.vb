@@ -6,6 +6,9 @@ Namespace Infragistics.Win.UltraWinToolTip
     Public Class UltraToolTipManager
         Inherits System.ComponentModel.Component
 
+        Public Property ToolTipTitle As String
+
+
         Private ReadOnly _tip As New ToolTip()
         Private ReadOnly _infos As New Dictionary(Of Control, UltraToolTipInfo)
 
@@ -72,6 +75,10 @@ Namespace Infragistics.Win.UltraWinToolTip
     End Class
 
     Public Class UltraToolTipInfo
+
+
+        Public Property ToolTipTextFormatted As String
+
         Private _text As String
         Private _tip As ToolTip
         Private _control As Control
@@ -115,6 +122,12 @@ Namespace Infragistics.Win.UltraWinStatusBar
     ''' <summary>A status bar whose panels are labels of a StatusStrip.</summary>
     Public Class UltraStatusBar
         Inherits StatusStrip
+
+        Public Event ButtonClick As PanelEventHandler
+        Public Property InterPanelSpacing As Integer
+        Public Property UseOsThemes As DefaultableBoolean
+        Public Property SizeGripVisible As DefaultableBoolean
+
 
         Public Event PanelClick As PanelEventHandler
 
@@ -193,6 +206,9 @@ Namespace Infragistics.Win.UltraWinStatusBar
 
     ''' <summary>A panel: text, progress or time, shown as a label (or a progress bar) of the strip.</summary>
     Public Class UltraStatusPanel
+
+        Public Property WrapText As DefaultableBoolean
+
         Private _style As PanelStyle = PanelStyle.Text
         Private _label As New ToolStripStatusLabel()
         Private _progress As ToolStripProgressBar
@@ -296,6 +312,10 @@ Namespace Infragistics.Win.UltraWinStatusBar
     End Class
 
     Public Class ProgressBarInfo
+
+
+        Public Property Appearance As New Appearance()
+
         Private ReadOnly _panel As UltraStatusPanel
 
         Friend Sub New(ByVal panel As UltraStatusPanel)
@@ -340,6 +360,12 @@ Namespace Infragistics.Win.UltraWinStatusBar
     End Class
 
     Public Class MarqueeInfo
+
+
+        Public Property MarqueeDirection As Object
+
+        Public ReadOnly Property IsActive As Boolean
+
         Public Property Delay As Integer
         Public Property MarqueeStyle As MarqueeStyle
         Public Property MarqueeScrollAmount As Integer
@@ -371,6 +397,29 @@ Namespace Infragistics.Win.UltraWinProgressBar
     Public Class UltraProgressBar
         Inherits ProgressBar
 
+
+        Public Event ValueChanged As EventHandler
+
+
+        Public Shadows Property Value As Integer
+
+            Get
+
+                Return MyBase.Value
+
+            End Get
+
+            Set(ByVal value As Integer)
+
+                MyBase.Value = Math.Max(Minimum, Math.Min(Maximum, value))
+
+                RaiseEvent ValueChanged(Me, EventArgs.Empty)
+
+            End Set
+
+        End Property
+
+
         Public Property Appearance As New Appearance()
         Public Property FillAppearance As New Appearance()
         Public Property UseAppStyling As Boolean
@@ -383,6 +432,12 @@ Namespace Infragistics.Win.UltraWinScrollBar
 
     Public Class UltraScrollBar
         Inherits VScrollBar
+
+
+        Public Property ScrollBarInfo As New ScrollBarInfo()
+
+        Public Property NonAutoSize As Size
+
 
         Public Property Appearance As New Appearance()
         Public Property ScrollMode As ScrollMode
@@ -403,6 +458,10 @@ Namespace Infragistics.Win.UltraWinTree
 
     Public Class UltraTreeNode
         Inherits TreeNode
+
+
+        Public Property Override As New Object()
+
 
         Public Sub New()
         End Sub
@@ -426,8 +485,98 @@ End Namespace
 
 Namespace Infragistics.Win.UltraWinSchedule
 
+    ''' <summary>Dates of a calendar: its range, holidays (shown bold) and the selected days.</summary>
     Public Class UltraCalendarInfo
         Inherits System.ComponentModel.Component
+
+        Public Event Changement As EventHandler
+
+        Public Sub New()
+            AddHandler Holidays.Changement, Sub(s, e) RaiseEvent Changement(Me, EventArgs.Empty)
+        End Sub
+
+        Public Sub New(ByVal container As System.ComponentModel.IContainer)
+            Me.New()
+            If container IsNot Nothing Then container.Add(Me)
+        End Sub
+
+        Public Property MinDate As DateTime = New DateTime(1900, 1, 1)
+        Public Property MaxDate As DateTime = New DateTime(2100, 12, 31)
+        Public ReadOnly Property Holidays As New HolidaysCollection()
+        Public ReadOnly Property SelectedDateRanges As New List(Of DateRange)
+
+        Public Sub ResetMinDate()
+            MinDate = New DateTime(1900, 1, 1)
+        End Sub
+
+        Public Function GetMonth(ByVal [date] As DateTime) As Month
+            Return New Month([date])
+        End Function
+    End Class
+
+    Public Class Month
+        Friend Sub New(ByVal [date] As DateTime)
+            FirstDayOfMonth = New DateTime([date].Year, [date].Month, 1)
+        End Sub
+
+        Public ReadOnly Property FirstDayOfMonth As DateTime
+    End Class
+
+    Public Class Day
+        Public Sub New(ByVal [date] As DateTime)
+            Me.Date = [date].Date
+        End Sub
+
+        Public ReadOnly Property [Date] As DateTime
+    End Class
+
+    Public Class DateRange
+        Public Sub New(ByVal debut As DateTime, ByVal fin As DateTime)
+            Dim d As DateTime = debut.Date
+            While d <= fin.Date
+                Days.Add(New Day(d))
+                d = d.AddDays(1)
+            End While
+        End Sub
+
+        Public ReadOnly Property Days As New List(Of Day)
+    End Class
+
+    Public Class Holiday
+        Public Sub New(ByVal [date] As DateTime, ByVal description As String)
+            Day = New Day([date])
+            Me.Description = description
+        End Sub
+
+        Public ReadOnly Property Day As Day
+        Public Property Description As String
+    End Class
+
+    Public Class HolidaysCollection
+        Inherits System.Collections.ObjectModel.Collection(Of Holiday)
+
+        Friend Event Changement As EventHandler
+
+        Public Overloads Function Add(ByVal [date] As DateTime, ByVal description As String) As Holiday
+            Dim h As New Holiday([date], description)
+            Add(h)
+            Return h
+        End Function
+
+        Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As Holiday)
+            MyBase.InsertItem(index, item)
+            RaiseEvent Changement(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub RemoveItem(ByVal index As Integer)
+            MyBase.RemoveItem(index)
+            RaiseEvent Changement(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub ClearItems()
+            MyBase.ClearItems()
+            RaiseEvent Changement(Me, EventArgs.Empty)
+        End Sub
     End Class
 
     Public Class UltraCalendarLook
@@ -441,13 +590,74 @@ Namespace Infragistics.Win.UltraWinSchedule
         End Sub
 
         Public Property ViewStyle As ViewStyle
+        Public Property DayAppearance As New Appearance()
+        Public Property DayWithActivityAppearance As New Appearance()
+        Public Property DayHeaderAppearance As New Appearance()
+        Public Property DayOfWeekHeaderAppearance As New Appearance()
+        Public Property MonthAppearance As New Appearance()
+        Public Property MonthHeaderAppearance As New Appearance()
+        Public Property WeekAppearance As New Appearance()
+        Public Property SelectedDayAppearance As New Appearance()
+        Public Property SelectedAppointmentAppearance As New Appearance()
     End Class
 
+    ''' <summary>Months side by side: a MonthCalendar that shows the holidays in bold and keeps the selection.</summary>
     Public Class UltraMonthViewMulti
         Inherits MonthCalendar
 
+        Private _info As UltraCalendarInfo
+
+        Public Event ScrollChange As EventHandler
+
         Public Property CalendarLook As UltraCalendarLook
+        Public Property Appearance As New Appearance()
+        Public Property ScrollButtonAppearance As New Appearance()
+        Public Property BorderStyle As UIElementBorderStyle
+        Public Property BorderStyleDay As UIElementBorderStyle
+        Public Property BorderStyleMonthHeader As UIElementBorderStyle
+        Public Property ButtonStyle As UIElementButtonStyle
+        Public Property AlphaBlendMode As AlphaBlendMode
+        Public Property UseFlatMode As DefaultableBoolean
+        Public Property AllowMonthPopup As Boolean
+        Public Property WeekNumbersVisible As Boolean
+        Public Property TrailingDaysVisible As Boolean
+        Public Property MonthPadding As Size
+
+        Public Property MonthDimensions As Size
+            Get
+                Return CalendarDimensions
+            End Get
+            Set(ByVal value As Size)
+                If value.Width > 0 AndAlso value.Height > 0 Then CalendarDimensions = value
+            End Set
+        End Property
+
+        Public Property FirstMonth As Month
+            Get
+                Return New Month(SelectionStart)
+            End Get
+            Set(ByVal value As Month)
+                If value IsNot Nothing Then SetDate(value.FirstDayOfMonth)
+            End Set
+        End Property
+
         Public Property CalendarInfo As UltraCalendarInfo
+            Get
+                If _info Is Nothing Then CalendarInfo = New UltraCalendarInfo()
+                Return _info
+            End Get
+            Set(ByVal value As UltraCalendarInfo)
+                _info = value
+                If value IsNot Nothing Then AddHandler value.Changement, Sub(s, e) BoldedDates = value.Holidays.Select(Function(h) h.Day.Date).ToArray()
+            End Set
+        End Property
+
+        Protected Overrides Sub OnDateChanged(ByVal drevent As DateRangeEventArgs)
+            MyBase.OnDateChanged(drevent)
+            CalendarInfo.SelectedDateRanges.Clear()
+            CalendarInfo.SelectedDateRanges.Add(New DateRange(drevent.Start, drevent.End))
+            RaiseEvent ScrollChange(Me, EventArgs.Empty)
+        End Sub
     End Class
 
     Public Class UltraCalendarCombo
@@ -457,10 +667,12 @@ Namespace Infragistics.Win.UltraWinSchedule
         Public Property CalendarInfo As UltraCalendarInfo
         Public Property DateButtons As New List(Of CalendarCombo.DateButton)
         Public Property NonAutoSizeHeight As Integer
-    End Class
-
-    Public Class Day
-        Public Property [Date] As DateTime
+        Public Property Appearance As New Appearance()
+        Public Property BorderStyle As UIElementBorderStyle
+        Public Property BorderStyleCalendar As UIElementBorderStyle
+        Public Property SpinButtonsVisible As Boolean
+        Public Property NullDateLabel As String
+        Public Property AllowNull As Boolean
     End Class
 
     Namespace CalendarCombo
@@ -480,10 +692,20 @@ Namespace Infragistics.Win.Printing
 
     Public Class UltraPrintPreviewDialog
         Inherits PrintPreviewDialog
+
+
+        Public Event Printing As PrintingEventHandler
+
+        Public Property PreviewSettings As New Object()
+
     End Class
 
     Public Class PrintingEventArgs
         Inherits EventArgs
+
+
+        Public Property Cancel As Boolean
+
     End Class
 
 End Namespace

@@ -6,6 +6,33 @@ Namespace Infragistics.Win.UltraWinTabControl
         Inherits TabControl
 
 
+        Public Property UseHotTracking As DefaultableBoolean
+
+        Public Property TabSize As Size
+
+        Public Property ImageTransparentColor As Color
+
+        Public Property ShowPartialTabs As DefaultableBoolean
+
+        Public ReadOnly Property Appearances As New AppearancesCollection()
+
+
+        Public Property FirstDisplayedTab As UltraTab
+
+            Get
+
+                Return Tabs.FirstOrDefault(Function(t) t.Visible)
+
+            End Get
+
+            Set(ByVal value As UltraTab)
+
+            End Set
+
+        End Property
+
+
+
         Public Property BackColorInternal As Color
 
             Get
@@ -192,6 +219,9 @@ Namespace Infragistics.Win.UltraWinTabControl
 
     ''' <summary>A tab: its key, caption and page; hiding it takes its page away.</summary>
     Public Class UltraTab
+
+        Public Property AllowMoving As DefaultableBoolean
+
         Private _text As String
         Private _visible As Boolean = True
         Private _enabled As Boolean = True
@@ -420,6 +450,18 @@ Namespace Infragistics.Win.UltraWinTabControl
 
     Public Class PerformingActionEventArgs
         Inherits System.ComponentModel.CancelEventArgs
+
+
+        Public ReadOnly Property Action As UltraTabControlAction
+
+            Get
+
+                Return UltraTabControlAction
+
+            End Get
+
+        End Property
+
         Public Sub New(ByVal action As UltraTabControlAction)
             Me.UltraTabControlAction = action
         End Sub

@@ -6,6 +6,10 @@ Namespace Infragistics.Win.UltraWinToolbars
     Public Class UltraToolbarsManager
         Inherits System.ComponentModel.Component
 
+
+        Public Property UseLargeImagesOnToolbar As Boolean
+
+
         Private _container As Control
         Private ReadOnly _strips As New List(Of ToolStrip)
         Private _construit As Boolean
@@ -163,6 +167,14 @@ Namespace Infragistics.Win.UltraWinToolbars
     End Class
 
     Public Class MenuSettings
+
+
+        Public Property SideStripWidth As Integer
+
+        Public Property SideStripText As String
+
+        Public Property SideStripImagePadding As Integer
+
         Public Property Appearance As New Appearance()
         Public Property ToolAppearance As New Appearance()
         Public Property SideStripAppearance As New Appearance()
@@ -170,6 +182,16 @@ Namespace Infragistics.Win.UltraWinToolbars
     End Class
 
     Public Class ToolbarSettings
+
+
+        Public Property ToolSpacing As Integer
+
+        Public Property PaddingBottom As Integer
+
+        Public Property FillEntireRow As DefaultableBoolean
+
+        Public Property CaptionPlacement As TextPlacement
+
         Public Property Appearance As New Appearance()
         Public Property ToolAppearance As New Appearance()
         Public Property DockedAppearance As New Appearance()
@@ -185,6 +207,18 @@ Namespace Infragistics.Win.UltraWinToolbars
     End Class
 
     Public Class UltraToolbar
+
+
+        Public ReadOnly Property NonInheritedTools As ToolsCollection
+
+            Get
+
+                Return Tools
+
+            End Get
+
+        End Property
+
         Public Sub New(ByVal key As String)
             Me.Key = key
             Tools = New ToolsCollection()
@@ -253,6 +287,7 @@ Namespace Infragistics.Win.UltraWinToolbars
 
     ''' <summary>What the instances of a tool share: caption, visibility, image; kept on their menu items.</summary>
     Public Class SharedProps
+        Inherits ToolPropsBase
         Private ReadOnly _items As New List(Of ToolStripItem)
         Private _caption As String
         Private _visible As Boolean = True
@@ -319,9 +354,6 @@ Namespace Infragistics.Win.UltraWinToolbars
         Public Property Spring As Boolean
         Public Property Width As Integer
         Public Property CustomizerCaption As String
-        Public ReadOnly Property AppearancesSmall As New AppearancesHolder()
-        Public ReadOnly Property AppearancesLarge As New AppearancesHolder()
-
         Friend Sub Lier(ByVal item As ToolStripItem)
             _items.Add(item)
             Appliquer()
@@ -345,6 +377,12 @@ Namespace Infragistics.Win.UltraWinToolbars
     End Class
 
     Public Class AppearancesHolder
+
+
+        Public Property AppearanceOnMenu As New Appearance()
+
+        Public Property AppearanceOnToolbar As New Appearance()
+
         Public Property Appearance As New Appearance()
     End Class
 
@@ -383,6 +421,22 @@ Namespace Infragistics.Win.UltraWinToolbars
 
     Public Class MdiWindowListTool
         Inherits ToolBase
+
+
+        Public Property MoreItemsText As String
+
+        Public Property DisplayTileVerticalCommand As DefaultableBoolean
+
+        Public Property DisplayTileHorizontalCommand As DefaultableBoolean
+
+        Public Property DisplayMinimizeCommand As DefaultableBoolean
+
+        Public Property DisplayCloseWindowsCommand As DefaultableBoolean
+
+        Public Property DisplayCascadeCommand As DefaultableBoolean
+
+        Public Property DisplayArrangeIconsCommand As DefaultableBoolean
+
         Public Sub New(ByVal key As String)
             MyBase.New(key)
         End Sub
@@ -392,6 +446,13 @@ Namespace Infragistics.Win.UltraWinToolbars
     ''' <summary>A menu of tools: a drop-down in a menu bar, or a context menu.</summary>
     Public Class PopupMenuTool
         Inherits ToolBase
+
+        Public ReadOnly Property Owner As UltraToolbarsManager
+            Get
+                Return Manager
+            End Get
+        End Property
+
 
         Public Sub New(ByVal key As String)
             MyBase.New(key)

@@ -246,6 +246,28 @@ Namespace Infragistics.Win.UltraWinGrid
             RaiseEvent AfterCloseUp(Me, EventArgs.Empty)
         End Sub
 
+        Public ReadOnly Property Key As String Implements IValueList.Key
+            Get
+                Return Name
+            End Get
+        End Property
+
+        Public ReadOnly Property ItemCount As Integer Implements IValueList.ItemCount
+            Get
+                Return Items.Count
+            End Get
+        End Property
+
+        Public Function GetValue(ByVal index As Integer) As Object Implements IValueList.GetValue
+            Dim vm As String = If(String.IsNullOrEmpty(MyBase.ValueMember), _vm, MyBase.ValueMember)
+            Return Row(index).Cells(vm).Value
+        End Function
+
+        Public Function GetText(ByVal dataValue As Object, ByRef index As Integer) As String Implements IValueList.GetText
+            index = -1
+            Return TexteDe(dataValue)
+        End Function
+
         Public Function TexteDe(ByVal value As Object) As String Implements IValueList.TexteDe
             Dim vm As String = If(String.IsNullOrEmpty(MyBase.ValueMember), _vm, MyBase.ValueMember)
             For i As Integer = 0 To Items.Count - 1

@@ -525,7 +525,15 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Property Hidden As Boolean
         Public Property Width As Integer
         Public ReadOnly Property Header As New ColumnHeader()
-        Public ReadOnly Property Columns As New List(Of UltraGridColumn)
+        Public ReadOnly Property Columns As New GroupColumnsCollection()
+    End Class
+
+    Public Class GroupColumnsCollection
+        Inherits System.Collections.ObjectModel.Collection(Of UltraGridColumn)
+
+        Public Shadows Function GetEnumerator() As GroupColumnEnumerator
+            Return New GroupColumnEnumerator(Me.ToList())
+        End Function
     End Class
 
     Public Class ColumnsCollection
@@ -645,8 +653,12 @@ Namespace Infragistics.Win.UltraWinGrid
             Return _liste.ToArray()
         End Function
 
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _liste.ToArray().GetEnumerator()
+        Public Function GetEnumerator() As ColumnEnumerator
+            Return New ColumnEnumerator(_liste.ToArray())
+        End Function
+
+        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return GetEnumerator()
         End Function
     End Class
 
@@ -1163,7 +1175,7 @@ Namespace Infragistics.Win.UltraWinGrid
 
     ''' <summary>The rows of a grid, in their order on screen.</summary>
     Public Class RowsCollection
-        Implements IEnumerable
+        Inherits GridRowsCollection
 
         ' <summary>Moves a row of the grid's table to another place (the table's rows are reordered).</summary>
         Public Sub Move(ByVal row As UltraGridRow, ByVal index As Integer)
@@ -1273,8 +1285,12 @@ Namespace Infragistics.Win.UltraWinGrid
             Next
         End Sub
 
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Donnees().Select(Function(r) _grid.Ligne(r)).ToList().GetEnumerator()
+        Public Function GetEnumerator() As RowEnumerator
+            Return New RowEnumerator(Donnees().Select(Function(r) _grid.Ligne(r)).ToList())
+        End Function
+
+        Protected Overrides Function Enumerer() As IEnumerator
+            Return GetEnumerator()
         End Function
     End Class
 
@@ -1369,7 +1385,13 @@ Namespace Infragistics.Win.UltraWinGrid
             _e = rows.GetEnumerator()
         End Sub
 
-        Public ReadOnly Property Current As Object Implements IEnumerator.Current
+        Public ReadOnly Property Current As UltraGridRow
+            Get
+                Return CType(_e.Current, UltraGridRow)
+            End Get
+        End Property
+
+        Private ReadOnly Property Current1 As Object Implements IEnumerator.Current
             Get
                 Return _e.Current
             End Get

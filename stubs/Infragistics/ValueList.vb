@@ -106,6 +106,10 @@ Namespace Infragistics.Win
 
     ''' <summary>A list that a grid column shows its values through.</summary>
     Public Interface IValueList
+        ReadOnly Property Key As String
+        ReadOnly Property ItemCount As Integer
+        Function GetText(ByVal dataValue As Object, ByRef index As Integer) As String
+        Function GetValue(ByVal index As Integer) As Object
         Function TexteDe(ByVal value As Object) As String
         Sub RemplirColonne(ByVal colonne As DataGridViewComboBoxColumn)
     End Interface
@@ -120,7 +124,7 @@ Namespace Infragistics.Win
             Me.Key = key
         End Sub
 
-        Public Property Key As String
+        Public Property Key As String Implements IValueList.Key
         Public Property Tag As Object
         Public Property SortStyle As ValueListSortStyle
         Public Property DisplayStyle As Object
@@ -149,7 +153,29 @@ Namespace Infragistics.Win
             Return -1
         End Function
 
-        Public Function GetText(ByVal dataValue As Object, ByRef index As Integer) As String
+        Public ReadOnly Property ItemCount As Integer Implements IValueList.ItemCount
+            Get
+                Return ValueListItems.Count
+            End Get
+        End Property
+
+        Public Function GetValue(ByVal index As Integer) As Object Implements IValueList.GetValue
+            Return ValueListItems(index).DataValue
+        End Function
+
+        Public Function Clone() As ValueList
+            Dim v As New ValueList(Key)
+            For Each i As ValueListItem In ValueListItems
+                v.ValueListItems.Add(i.DataValue, i.DisplayText)
+            Next
+            Return v
+        End Function
+
+        Public Sub ResetValueListItems()
+            ValueListItems.Clear()
+        End Sub
+
+        Public Function GetText(ByVal dataValue As Object, ByRef index As Integer) As String Implements IValueList.GetText
             Dim i As ValueListItem = FindByDataValue(dataValue)
             index = If(i Is Nothing, -1, i.Index)
             Return If(i Is Nothing, Nothing, i.DisplayText)
