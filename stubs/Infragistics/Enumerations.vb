@@ -24,10 +24,6 @@ Namespace Infragistics.UltraChart.Shared.Styles
         DiagonalRight
     End Enum
 
-    Public Enum LabelStyle
-        [Default]
-    End Enum
-
     Public Enum LegendLocation
         Bottom
     End Enum

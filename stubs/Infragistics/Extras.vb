@@ -59,6 +59,36 @@ Namespace Infragistics.Win.UltraWinGrid
         End Sub
     End Class
 
+    Public Class BandEnumerator
+        Implements IEnumerator
+
+        Private ReadOnly _e As IEnumerator
+
+        Friend Sub New(ByVal bands As IEnumerable)
+            _e = bands.GetEnumerator()
+        End Sub
+
+        Public ReadOnly Property Current As UltraGridBand
+            Get
+                Return CType(_e.Current, UltraGridBand)
+            End Get
+        End Property
+
+        Private ReadOnly Property Current1 As Object Implements IEnumerator.Current
+            Get
+                Return _e.Current
+            End Get
+        End Property
+
+        Public Function MoveNext() As Boolean Implements IEnumerator.MoveNext
+            Return _e.MoveNext()
+        End Function
+
+        Public Sub Reset() Implements IEnumerator.Reset
+            _e.Reset()
+        End Sub
+    End Class
+
     Public Class GroupColumnEnumerator
         Inherits ColumnEnumerator
 
@@ -143,6 +173,14 @@ End Namespace
 Namespace Infragistics.Win.UltraWinScrollBar
 
     Public Class ScrollBarInfo
+
+
+        Public Property SetFocusOnClick As Boolean
+
+        Public Property Orientation As Orientation
+
+        Public Property Enabled As Boolean = True
+
         Public Property SmallChange As Integer = 1
         Public Property LargeChange As Integer = 10
         Public Property Minimum As Integer

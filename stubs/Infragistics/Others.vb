@@ -520,6 +520,7 @@ Namespace Infragistics.Win.UltraWinSchedule
         End Sub
 
         Public ReadOnly Property FirstDayOfMonth As DateTime
+        Public Property CalendarInfo As UltraCalendarInfo
     End Class
 
     Public Class Day
@@ -634,7 +635,9 @@ Namespace Infragistics.Win.UltraWinSchedule
 
         Public Property FirstMonth As Month
             Get
-                Return New Month(SelectionStart)
+                Dim m As New Month(SelectionStart)
+                m.CalendarInfo = CalendarInfo
+                Return m
             End Get
             Set(ByVal value As Month)
                 If value IsNot Nothing Then SetDate(value.FirstDayOfMonth)
@@ -700,6 +703,16 @@ Namespace Infragistics.Win.Printing
 
     End Class
 
+    ''' <summary>Margins of a page: the files that import Infragistics.Win name the framework's
+    ''' System.Drawing.Printing.Margins as Printing.Margins, which this namespace would hide.</summary>
+    Public Class Margins
+        Inherits System.Drawing.Printing.Margins
+
+        Public Sub New(ByVal left As Integer, ByVal right As Integer, ByVal top As Integer, ByVal bottom As Integer)
+            MyBase.New(left, right, top, bottom)
+        End Sub
+    End Class
+
     Public Class PrintingEventArgs
         Inherits EventArgs
 
@@ -711,4 +724,11 @@ Namespace Infragistics.Win.Printing
 End Namespace
 
 Namespace Infragistics.Shared
+
+    ''' <summary>An object of a collection known by its key.</summary>
+    Public Class KeyedSubObjectBase
+        Public Property Key As String
+        Public Property Tag As Object
+    End Class
+
 End Namespace

@@ -1024,6 +1024,18 @@ Namespace Infragistics.Win.UltraWinGrid
 
     Public Class ChildBandsCollection
         Inherits System.Collections.ObjectModel.Collection(Of UltraGridChildBand)
+
+
+        Public ReadOnly Property HasChildRows As Boolean
+
+            Get
+
+                Return Me.Any(Function(b) b.Rows.Count > 0)
+
+            End Get
+
+        End Property
+
     End Class
 
     Public Class UltraGridChildBand

@@ -159,6 +159,10 @@ Namespace Infragistics.Win.UltraWinGrid
         Inherits UIElement
     End Class
 
+    Public Class CellUIElement
+        Inherits UIElement
+    End Class
+
     Public Class HeaderUIElement
         Inherits UIElement
 
@@ -337,6 +341,14 @@ Namespace Infragistics.Win.UltraWinGrid
     Public Class BandsCollection
         Inherits System.Collections.ObjectModel.Collection(Of UltraGridBand)
 
+
+        Public Shadows Function GetEnumerator() As BandEnumerator
+
+            Return New BandEnumerator(Me.ToList())
+
+        End Function
+
+
         Private ReadOnly _layout As UltraGridLayout
 
         Friend Sub New(ByVal layout As UltraGridLayout)
@@ -389,7 +401,7 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public Property Key As String
         Friend ReadOnly Property ParentBandIndex As Integer
-        Friend Property Layout As UltraGridLayout
+        Public Property Layout As UltraGridLayout
 
         Public ReadOnly Property Index As Integer
             Get

@@ -104,6 +104,11 @@ Namespace Infragistics.Win
         End Function
     End Class
 
+    Public Enum ValueListDisplayStyle
+        [Default]
+        DisplayText
+    End Enum
+
     ''' <summary>A list that a grid column shows its values through.</summary>
     Public Interface IValueList
         ReadOnly Property Key As String
@@ -127,7 +132,7 @@ Namespace Infragistics.Win
         Public Property Key As String Implements IValueList.Key
         Public Property Tag As Object
         Public Property SortStyle As ValueListSortStyle
-        Public Property DisplayStyle As Object
+        Public Property DisplayStyle As ValueListDisplayStyle
         Public Property DropDownListMinWidth As Integer
         Public Property MaxDropDownItems As Integer
         Public Property Appearance As New Appearance()
