@@ -284,6 +284,7 @@ Namespace Infragistics.Win.UltraWinChart
         Public Property X As New AxisItem()
         Public Property Y As New AxisItem()
         Public Property X2 As New AxisItem()
+        Public Property Y2 As New AxisItem()
         Public Property Z2 As New AxisItem()
         Public Property Z As New AxisItem()
         Public Property PE As Infragistics.UltraChart.Resources.Appearance.PaintElement

@@ -59,8 +59,8 @@ Namespace Infragistics.Win.UltraWinEditors
         End Sub
     End Class
 
-    ''' <summary>Numeric editors: a NumericUpDown whose Value may be Nothing.</summary>
-    Public Class UltraNumericEditorBase
+    ''' <summary>Base of the numeric editors: a NumericUpDown whose Value may be Nothing.</summary>
+    Public Class UltraWinEditorMaskedControlBase
         Inherits NumericUpDown
 
         Public Event BeforeEnterEditMode As System.ComponentModel.CancelEventHandler
@@ -162,11 +162,11 @@ Namespace Infragistics.Win.UltraWinEditors
     End Class
 
     Public Class UltraNumericEditor
-        Inherits UltraNumericEditorBase
+        Inherits UltraWinEditorMaskedControlBase
     End Class
 
     Public Class UltraCurrencyEditor
-        Inherits UltraNumericEditorBase
+        Inherits UltraWinEditorMaskedControlBase
 
         Public Sub New()
             DecimalPlaces = 2
@@ -690,19 +690,13 @@ Namespace Infragistics.Win.UltraWinEditors
         End Sub
     End Class
 
-    Public Class UltraWinEditorMaskedControlBase
-        Inherits UltraWinMaskedEdit.UltraMaskedEdit
-    End Class
-
     Public Class EditorButtonBase
-
+        Inherits Infragistics.Shared.KeyedSubObjectBase
 
         Public Property AccessibleName As String
 
         Public Property AccessibleDescription As String
 
-        Public Property Key As String
-        Public Property Tag As Object
         Public Property Visible As Boolean = True
         Public Property Enabled As Boolean = True
         Public Property Appearance As New Appearance()
@@ -809,7 +803,7 @@ Namespace Infragistics.Win.UltraWinEditors
 
     Namespace UltraWinCalc
         Public Class UltraCalculatorDropDown
-            Inherits UltraNumericEditorBase
+            Inherits UltraWinEditorMaskedControlBase
             Public Property CalculatorDropDownStyle As CalculatorDropDownStyle
         End Class
     End Namespace

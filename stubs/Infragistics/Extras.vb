@@ -194,20 +194,22 @@ Namespace Infragistics.Win.Printing
 
     Public Delegate Sub PrintingEventHandler(ByVal sender As Object, ByVal e As PrintingEventArgs)
 
-    Namespace Resources
-        ''' <summary>Texts of the print preview that the program gives in its language.</summary>
-        Public NotInheritable Class Customizer
-            Private Shared ReadOnly _textes As New Dictionary(Of String, String)
+    Public NotInheritable Class Resources
+        Public Shared ReadOnly Property Customizer As New ResourceCustomizer()
+    End Class
 
-            Public Shared Sub SetCustomizedString(ByVal name As String, ByVal value As String)
-                _textes(name) = value
-            End Sub
+    ''' <summary>Texts of the print preview that the program gives in its language.</summary>
+    Public Class ResourceCustomizer
+        Private ReadOnly _textes As New Dictionary(Of String, String)
 
-            Public Shared Function GetCustomizedString(ByVal name As String) As String
-                Dim v As String = Nothing
-                Return If(_textes.TryGetValue(name, v), v, Nothing)
-            End Function
-        End Class
-    End Namespace
+        Public Sub SetCustomizedString(ByVal name As String, ByVal value As String)
+            _textes(name) = value
+        End Sub
+
+        Public Function GetCustomizedString(ByVal name As String) As String
+            Dim v As String = Nothing
+            Return If(_textes.TryGetValue(name, v), v, Nothing)
+        End Function
+    End Class
 
 End Namespace

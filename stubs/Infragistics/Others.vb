@@ -154,7 +154,14 @@ Namespace Infragistics.Win.UltraWinStatusBar
         Public Sub New()
         End Sub
         Public Sub New(ByVal left As Integer, ByVal top As Integer, ByVal right As Integer, ByVal bottom As Integer)
+            Marges = New Padding(left, top, right, bottom)
         End Sub
+
+        Private Property Marges As Padding
+
+        Public Shared Widening Operator CType(ByVal m As UIElementMargins) As Padding
+            Return m.Marges
+        End Operator
     End Class
 
     Public Class UltraStatusPanelsCollection

@@ -65,6 +65,7 @@ Namespace Infragistics.Win.UltraWinTabControl
         Public ReadOnly Property Tabs As UltraTabsCollection
         Public Property SharedControlsPage As UltraTabSharedControlsPage
         Public ReadOnly Property SharedControls As New List(Of Control)
+        Public Shadows Property Appearance As New Appearance()
         Public Property ActiveTabAppearance As New Appearance()
         Public Property SelectedTabAppearance As New Appearance()
         Public Property ClientAreaAppearance As New Appearance()
@@ -413,12 +414,11 @@ Namespace Infragistics.Win.UltraWinTabControl
     End Class
 
     Public Class SelectedTabChangedEventArgs
-        Inherits EventArgs
+        Inherits TabEventArgs
         Public Sub New(ByVal tab As UltraTab, ByVal previousSelectedTab As UltraTab)
-            Me.Tab = tab
+            MyBase.New(tab)
             Me.PreviousSelectedTab = previousSelectedTab
         End Sub
-        Public ReadOnly Property Tab As UltraTab
         Public ReadOnly Property PreviousSelectedTab As UltraTab
     End Class
 

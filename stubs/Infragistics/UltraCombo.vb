@@ -198,13 +198,13 @@ Namespace Infragistics.Win.UltraWinGrid
             Return New UltraGridRow(Me, Items(index), index)
         End Function
 
-        Public ReadOnly Property Rows As ComboRowsCollection
+        Public ReadOnly Property Rows As RowsCollection
             Get
                 Dim l As New List(Of UltraGridRow)
                 For i As Integer = 0 To Items.Count - 1
                     l.Add(Row(i))
                 Next
-                Return New ComboRowsCollection(l)
+                Return New RowsCollection(l, DisplayLayout.Bands(0))
             End Get
         End Property
 
@@ -286,42 +286,6 @@ Namespace Infragistics.Win.UltraWinGrid
             colonne.DisplayMember = DisplayMember
             colonne.DataSource = src
         End Sub
-    End Class
-
-    Public Class ComboRowsCollection
-        Inherits System.Collections.ObjectModel.ReadOnlyCollection(Of UltraGridRow)
-
-
-        Public ReadOnly Property ColumnFilters As ColumnFiltersCollection
-
-            Get
-
-                Return If(Band Is Nothing, New ColumnFiltersCollection(), Band.ColumnFilters)
-
-            End Get
-
-        End Property
-
-
-        Friend Sub New(ByVal rows As IList(Of UltraGridRow))
-            MyBase.New(rows)
-        End Sub
-
-        Public ReadOnly Property VisibleRowCount As Integer
-            Get
-                Return Count
-            End Get
-        End Property
-
-        Public ReadOnly Property Band As UltraGridBand
-            Get
-                Return If(Count > 0, Me(0).Band, Nothing)
-            End Get
-        End Property
-
-        Public Function GetRowAtVisibleIndex(ByVal visibleIndex As Integer) As UltraGridRow
-            Return If(visibleIndex >= 0 AndAlso visibleIndex < Count, Me(visibleIndex), Nothing)
-        End Function
     End Class
 
     Public Class UltraCombo

@@ -1040,7 +1040,12 @@ Namespace Infragistics.Win.UltraWinGrid
 
     Public Class UltraGridChildBand
         Public Property Band As UltraGridBand
-        Public ReadOnly Property Rows As New List(Of UltraGridRow)
+
+        Public ReadOnly Property Rows As RowsCollection
+            Get
+                Return New RowsCollection(New List(Of UltraGridRow)(), Band)
+            End Get
+        End Property
     End Class
 
     ''' <summary>The cells of a row, by column key, index or column.</summary>

@@ -1185,11 +1185,113 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Property CompareValue As Object
     End Class
 
-    ''' <summary>The rows of a grid, in their order on screen.</summary>
+    ''' <summary>The rows of a grid in their order on screen (or the rows of a combo's list).</summary>
     Public Class RowsCollection
         Inherits GridRowsCollection
 
-        ' <summary>Moves a row of the grid's table to another place (the table's rows are reordered).</summary>
+        Private ReadOnly _grid As UltraGrid
+        Private ReadOnly _rows As IList(Of UltraGridRow)
+        Private ReadOnly _band As UltraGridBand
+
+        Friend Sub New(ByVal grid As UltraGrid)
+            _grid = grid
+        End Sub
+
+        Friend Sub New(ByVal rows As IList(Of UltraGridRow), ByVal band As UltraGridBand)
+            _rows = rows
+            _band = band
+        End Sub
+
+        Friend ReadOnly Property Lignes As DataGridViewRowCollection
+            Get
+                Return CType(_grid, DataGridView).Rows
+            End Get
+        End Property
+
+        Private Function Liste() As List(Of UltraGridRow)
+            If _grid Is Nothing Then Return _rows.ToList()
+            Dim l As New List(Of UltraGridRow)
+            For Each r As DataGridViewRow In Lignes
+                If Not r.IsNewRow Then l.Add(_grid.Ligne(r))
+            Next
+            Return l
+        End Function
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return Liste().Count
+            End Get
+        End Property
+
+        Public ReadOnly Property VisibleRowCount As Integer
+            Get
+                Return Liste().Where(Function(r) Not r.Hidden).Count()
+            End Get
+        End Property
+
+        Public ReadOnly Property FilteredInRowCount As Integer
+            Get
+                Return VisibleRowCount
+            End Get
+        End Property
+
+        Public ReadOnly Property Band As UltraGridBand
+            Get
+                If _grid IsNot Nothing Then Return _grid.DisplayLayout.Bands(0)
+                Return _band
+            End Get
+        End Property
+
+        Public ReadOnly Property ColumnFilters As ColumnFiltersCollection
+            Get
+                Return If(Band Is Nothing, New ColumnFiltersCollection(), Band.ColumnFilters)
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(ByVal index As Integer) As UltraGridRow
+            Get
+                Return Liste()(index)
+            End Get
+        End Property
+
+        Public ReadOnly Property All As Object()
+            Get
+                Return Liste().Cast(Of Object)().ToArray()
+            End Get
+        End Property
+
+        Public Function GetRowAtVisibleIndex(ByVal visibleIndex As Integer) As UltraGridRow
+            Dim v As List(Of UltraGridRow) = Liste().Where(Function(r) Not r.Hidden).ToList()
+            If visibleIndex < 0 OrElse visibleIndex >= v.Count Then Return Nothing
+            Return v(visibleIndex)
+        End Function
+
+        Public Function IndexOf(ByVal row As UltraGridRow) As Integer
+            Return Liste().IndexOf(row)
+        End Function
+
+        Public Function Contains(ByVal row As UltraGridRow) As Boolean
+            Return Liste().Contains(row)
+        End Function
+
+        Public Sub Refresh(ByVal action As RefreshRow)
+            If _grid IsNot Nothing Then _grid.Invalidate()
+        End Sub
+
+        Public Sub ExpandAll(ByVal recursive As Boolean)
+        End Sub
+
+        Public Sub CollapseAll(ByVal recursive As Boolean)
+        End Sub
+
+        Public Sub CopyTo(ByVal array As UltraGridRow(), ByVal index As Integer)
+            For Each r As UltraGridRow In Liste()
+                array(index) = r
+                index += 1
+            Next
+        End Sub
+
+        ''' <summary>Moves a row of the grid's table to another place (the table's rows are reordered).</summary>
         Public Sub Move(ByVal row As UltraGridRow, ByVal index As Integer)
             Dim drv As DataRowView = TryCast(row.ListObject, DataRowView)
             If drv Is Nothing Then Return
@@ -1203,102 +1305,8 @@ Namespace Infragistics.Win.UltraWinGrid
             If etat = DataRowState.Unchanged Then nouvelle.AcceptChanges()
         End Sub
 
-
-        Private ReadOnly _grid As UltraGrid
-
-        Friend Sub New(ByVal grid As UltraGrid)
-            _grid = grid
-        End Sub
-
-        Friend ReadOnly Property Lignes As DataGridViewRowCollection
-            Get
-                Return CType(_grid, DataGridView).Rows
-            End Get
-        End Property
-
-        Private Function Donnees() As List(Of DataGridViewRow)
-            Dim l As New List(Of DataGridViewRow)
-            For Each r As DataGridViewRow In Lignes
-                If Not r.IsNewRow Then l.Add(r)
-            Next
-            Return l
-        End Function
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Donnees().Count
-            End Get
-        End Property
-
-        Public ReadOnly Property VisibleRowCount As Integer
-            Get
-                Return Donnees().Where(Function(r) r.Visible).Count()
-            End Get
-        End Property
-
-        Public ReadOnly Property FilteredInRowCount As Integer
-            Get
-                Return VisibleRowCount
-            End Get
-        End Property
-
-        Public ReadOnly Property Band As UltraGridBand
-            Get
-                Return _grid.DisplayLayout.Bands(0)
-            End Get
-        End Property
-
-        Public ReadOnly Property ColumnFilters As ColumnFiltersCollection
-            Get
-                Return Band.ColumnFilters
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal index As Integer) As UltraGridRow
-            Get
-                Return _grid.Ligne(Donnees()(index))
-            End Get
-        End Property
-
-        Public ReadOnly Property All As Object()
-            Get
-                Return Donnees().Select(Function(r) CObj(_grid.Ligne(r))).ToArray()
-            End Get
-        End Property
-
-        Public Function GetRowAtVisibleIndex(ByVal visibleIndex As Integer) As UltraGridRow
-            Dim v As List(Of DataGridViewRow) = Donnees().Where(Function(r) r.Visible).ToList()
-            If visibleIndex < 0 OrElse visibleIndex >= v.Count Then Return Nothing
-            Return _grid.Ligne(v(visibleIndex))
-        End Function
-
-        Public Function IndexOf(ByVal row As UltraGridRow) As Integer
-            Return If(row Is Nothing, -1, row.Index)
-        End Function
-
-        Public Function Contains(ByVal row As UltraGridRow) As Boolean
-            Return row IsNot Nothing AndAlso row.Grille Is _grid AndAlso row.Index >= 0
-        End Function
-
-        Public Sub Refresh(ByVal action As RefreshRow)
-            _grid.Invalidate()
-        End Sub
-
-        Public Sub ExpandAll(ByVal recursive As Boolean)
-        End Sub
-
-        Public Sub CollapseAll(ByVal recursive As Boolean)
-        End Sub
-
-        Public Sub CopyTo(ByVal array As UltraGridRow(), ByVal index As Integer)
-            For Each r As DataGridViewRow In Donnees()
-                array(index) = _grid.Ligne(r)
-                index += 1
-            Next
-        End Sub
-
         Public Function GetEnumerator() As RowEnumerator
-            Return New RowEnumerator(Donnees().Select(Function(r) _grid.Ligne(r)).ToList())
+            Return New RowEnumerator(Liste())
         End Function
 
         Protected Overrides Function Enumerer() As IEnumerator

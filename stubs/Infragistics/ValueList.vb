@@ -53,6 +53,16 @@ Namespace Infragistics.Win
             Return item
         End Function
 
+        Public Overloads Function Insert(ByVal index As Integer, ByVal dataValue As Object, ByVal displayText As String) As ValueListItem
+            Dim item As New ValueListItem(dataValue, displayText)
+            Insert(index, item)
+            Return item
+        End Function
+
+        Public Overloads Sub Remove(ByVal index As Integer)
+            RemoveAt(index)
+        End Sub
+
         Public Sub AddRange(ByVal items As ValueListItem())
             For Each i As ValueListItem In items
                 Add(i)
