@@ -832,8 +832,8 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
         Public Property UseAppStyling As Boolean
         Public Property UseOsThemes As DefaultableBoolean
         Public Property DisplayStyle As EmbeddableElementDisplayStyle
-        Public Property EditAs As EditAsType
-        Public Property DataMode As MaskMode
+        Public Property EditAs As EditAsType = EditAsType.String
+        Public Property DataMode As MaskMode = MaskMode.IncludeLiterals
         Public Property DisplayMode As MaskMode
         Public Property ClipMode As MaskMode
         Public Property TabNavigation As MaskedEditTabNavigation
@@ -880,7 +880,7 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
         ''' <summary>The text (per DataMode) read as the EditAs type; Nothing when empty.</summary>
         Public Property Value As Object
             Get
-                Dim t As String = If(DataMode = MaskMode.Raw AndAlso MaskFull OrElse DataMode = MaskMode.Raw, TexteBrut(), Text)
+                Dim t As String = If(DataMode = MaskMode.Raw, TexteBrut(), Text)
                 If String.IsNullOrEmpty(t) OrElse t.Trim() = "" Then
                     Return If(EditAs = EditAsType.String OrElse EditAs = EditAsType.Text, CObj(""), Nothing)
                 End If
@@ -891,7 +891,7 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
                         Case EditAsType.Single : Return CSng(t.Replace(" ", ""))
                         Case EditAsType.Time : Return CDate(t)
                     End Select
-                Catch ex As InvalidCastException
+                Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is FormatException OrElse TypeOf ex Is OverflowException
                     Return Nothing
                 End Try
                 Return t

@@ -254,6 +254,7 @@ End Namespace
 Namespace Infragistics.Win.UltraWinEditors
 
     Public Enum NumericType
+        [Integer]
         [Double]
     End Enum
 

@@ -588,6 +588,11 @@ Namespace Infragistics.Win.UltraWinGrid
             Dim clic As CellClickAction = If(o0 IsNot Nothing AndAlso o0.CellClickAction <> CellClickAction.Default, o0.CellClickAction, o.CellClickAction)
             Dim sel As SelectType = If(o0 IsNot Nothing AndAlso o0.SelectTypeRow <> SelectType.Default, o0.SelectTypeRow, o.SelectTypeRow)
             Dim selecteurs As DefaultableBoolean = Valeur(o0?.RowSelectors, o.RowSelectors)
+            Dim entete As HeaderClickAction = If(o0 IsNot Nothing AndAlso o0.HeaderClickAction <> HeaderClickAction.Default, o0.HeaderClickAction, o.HeaderClickAction)
+            Dim tri As DataGridViewColumnSortMode = If(entete = HeaderClickAction.SortMulti OrElse entete = HeaderClickAction.SortSingle, DataGridViewColumnSortMode.Automatic, DataGridViewColumnSortMode.NotSortable)
+            For Each c As DataGridViewColumn In Columns
+                c.SortMode = tri
+            Next
             [ReadOnly] = (allowUpdate = DefaultableBoolean.False)
             AllowUserToAddRows = (allowAdd = AllowAddNew.Yes OrElse allowAdd = AllowAddNew.FixedAddRowOnBottom OrElse allowAdd = AllowAddNew.TemplateOnBottom)
             AllowUserToDeleteRows = (allowDelete = DefaultableBoolean.True)

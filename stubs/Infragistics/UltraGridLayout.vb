@@ -94,7 +94,7 @@ Namespace Infragistics.Win.UltraWinGrid
         Friend Sub Synchroniser(ByVal table As DataTable)
             Dim b As UltraGridBand = Bands(0)
             If _grid IsNot Nothing Then
-                For Each dc As DataGridViewColumn In _grid.Columns
+                For Each dc As DataGridViewColumn In _grid.Columns.Cast(Of DataGridViewColumn)().ToList()
                     If String.IsNullOrEmpty(dc.Name) Then dc.Name = dc.DataPropertyName
                     Dim col As UltraGridColumn = Nothing
                     If b.Columns.Exists(dc.Name) Then
@@ -276,6 +276,15 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Property SelectTypeCell As SelectType
         Public Property SelectTypeCol As SelectType
         Public Property HeaderClickAction As HeaderClickAction
+            Get
+                Return _headerClickAction
+            End Get
+            Set(ByVal value As HeaderClickAction)
+                _headerClickAction = value
+                Changer()
+            End Set
+        End Property
+        Private _headerClickAction As HeaderClickAction
         Public Property HeaderStyle As HeaderStyle
         Public Property BorderStyleRow As UIElementBorderStyle
         Public Property BorderStyleCell As UIElementBorderStyle
@@ -1111,7 +1120,6 @@ Namespace Infragistics.Win.UltraWinGrid
             End If
             Dim g As UltraGrid = _band.Grille
             If g Is Nothing OrElse column.ColonneGrille Is Nothing OrElse column.ColonneGrille.DataGridView Is Nothing Then Return
-            If column.ColonneGrille.SortMode = DataGridViewColumnSortMode.NotSortable Then Return
             Try
                 g.Sort(column.ColonneGrille, If(descending, ListSortDirection.Descending, ListSortDirection.Ascending))
             Catch ex As InvalidOperationException
