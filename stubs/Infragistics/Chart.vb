@@ -34,8 +34,6 @@ Namespace Infragistics.Win.UltraWinChart
         Public ReadOnly Property SplineChart As New SplineChartAppearance()
         Public ReadOnly Property TitleTop As New TitleAppearance()
         Public ReadOnly Property TitleRight As New TitleAppearance()
-        Public ReadOnly Property TitleLeft As New TitleAppearance()
-        Public ReadOnly Property TitleBottom As New TitleAppearance()
         Public ReadOnly Property Tooltips As New TooltipsAppearance()
 
         Public Property DataSource As Object
@@ -187,7 +185,7 @@ Namespace Infragistics.Win.UltraWinChart
 
         Private Sub DessinerColonnes(ByVal g As Graphics, ByVal r As RectangleF, ByVal categories As List(Of String), ByVal series As List(Of String), ByVal valeurs As List(Of Double()), ByVal lignes As Boolean)
             Dim max As Double = Math.Max(1, valeurs.SelectMany(Function(v) v).DefaultIfEmpty(0).Max())
-            If Axis.Y.RangeMax > 0 AndAlso Axis.Y.RangeType = Infragistics.UltraChart.Shared.Styles.AxisRangeType.Custom Then max = Axis.Y.RangeMax
+            If Axis.Y.RangeMax > 0 Then max = Axis.Y.RangeMax
             Dim f As Font = If(Axis.X.Labels.Font, Font)
             Dim basX As Single = f.Height + 4
             Dim gauche As Single = g.MeasureString(max.ToString("0"), f).Width + 6
@@ -295,13 +293,10 @@ Namespace Infragistics.Win.UltraWinChart
         Public Property Visible As Boolean = True
         Public Property Extent As Integer
         Public Property LineThickness As Integer
-        Public Property LineColor As Color
         Public Property TickmarkStyle As Infragistics.UltraChart.Shared.Styles.AxisTickStyle
         Public Property TickmarkInterval As Double
         Public Property NumericAxisType As Infragistics.UltraChart.Shared.Styles.NumericAxisType
-        Public Property RangeType As Infragistics.UltraChart.Shared.Styles.AxisRangeType
         Public Property RangeMax As Double
-        Public Property RangeMin As Double
         Public ReadOnly Property Labels As New AxisLabelAppearance()
         Public ReadOnly Property ScrollScale As New ScrollScaleAppearance()
         Public ReadOnly Property MajorGridLines As New GridlinesAppearance()
@@ -452,7 +447,6 @@ Namespace Infragistics.UltraChart.Resources.Appearance
         Public Property FillStopColor As Color
         Public Property FillGradientStyle As Infragistics.UltraChart.Shared.Styles.GradientStyle
         Public Property Stroke As Color
-        Public Property StrokeWidth As Integer
     End Class
 
     Public Class NumericDataPoint
@@ -544,18 +538,12 @@ Namespace Infragistics.UltraChart.Shared.Styles
         Linear
     End Enum
 
-    Public Enum AxisRangeType
-        Automatic
-        Custom
-    End Enum
-
 End Namespace
 
 Namespace Infragistics.UltraChart.Shared.Events
 
     Public Class ChartDrawItemEventArgs
         Inherits EventArgs
-        Public Property Primitive As Object
     End Class
 
     Public Delegate Sub ChartDrawItemEventHandler(ByVal sender As Object, ByVal e As ChartDrawItemEventArgs)

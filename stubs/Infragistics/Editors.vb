@@ -2,10 +2,6 @@
 ' Infragistics.Win.UltraWinEditors on the nearest Windows Forms controls, with their Value and Text.
 Namespace Infragistics.Win.UltraWinEditors
 
-    ''' <summary>Style properties shared by the editors.</summary>
-    Public Interface IEditorStyle
-    End Interface
-
     Public Class UltraTextEditor
         Inherits TextBox
 
@@ -25,11 +21,9 @@ Namespace Infragistics.Win.UltraWinEditors
 
         Public Sub New()
             ButtonsRight = New EditorButtonsCollection()
-            ButtonsLeft = New EditorButtonsCollection()
         End Sub
 
         Public Property Appearance As New Appearance()
-        Public Property ButtonAppearance As New Appearance()
         Public Property UseAppStyling As Boolean
         Public Property UseOsThemes As DefaultableBoolean
         Public Property UseFlatMode As DefaultableBoolean
@@ -37,7 +31,6 @@ Namespace Infragistics.Win.UltraWinEditors
         Public Property NullText As String
         Public Property AlwaysInEditMode As Boolean
         Public ReadOnly Property ButtonsRight As EditorButtonsCollection
-        Public ReadOnly Property ButtonsLeft As EditorButtonsCollection
 
         Public Property Value As Object
             Get
@@ -91,12 +84,10 @@ Namespace Infragistics.Win.UltraWinEditors
         End Sub
 
         Public Property Appearance As New Appearance()
-        Public Property ButtonAppearance As New Appearance()
         Public Property UseAppStyling As Boolean
         Public Property UseOsThemes As DefaultableBoolean
         Public Property DisplayStyle As EmbeddableElementDisplayStyle
         Public Property SpinButtonDisplayStyle As ButtonDisplayStyle
-        Public Property SpinIncrement As Object
         Public Property PromptChar As Char
         Public Property MaskInput As String
         Public Property Nullable As Boolean
@@ -104,7 +95,6 @@ Namespace Infragistics.Win.UltraWinEditors
         Public Property FormatString As String
         Public Property NumericType As NumericType
         Public ReadOnly Property ButtonsRight As New EditorButtonsCollection()
-        Public ReadOnly Property ButtonsLeft As New EditorButtonsCollection()
 
         Public Property MinValue As Object
             Get
@@ -190,11 +180,9 @@ Namespace Infragistics.Win.UltraWinEditors
         Private _vide As Boolean
 
         Public Property Appearance As New Appearance()
-        Public Property ButtonAppearance As New Appearance()
         Public Property UseAppStyling As Boolean
         Public Property UseOsThemes As DefaultableBoolean
         Public Property DisplayStyle As EmbeddableElementDisplayStyle
-        Public Property DropDownButtonDisplayStyle As ButtonDisplayStyle
         Public Property SpinButtonDisplayStyle As ButtonDisplayStyle
         Public Property MaskInput As String
         Public Property PromptChar As Char
@@ -307,11 +295,8 @@ Namespace Infragistics.Win.UltraWinEditors
 
 
         Public Property Appearance As New Appearance()
-        Public Property CheckedAppearance As New Appearance()
-        Public Property HotTrackingAppearance As New Appearance()
         Public Property UseAppStyling As Boolean
         Public Property UseOsThemes As DefaultableBoolean
-        Public Property GlyphInfo As Object
         Public Property Style As EditCheckStyle
         Public Property ButtonStyle As UIElementButtonStyle
 
@@ -360,18 +345,14 @@ Namespace Infragistics.Win.UltraWinEditors
         Public ReadOnly Property Items As New ValueListItemsCollection()
         Public Property Appearance As New Appearance()
         Public Property ItemAppearance As New Appearance()
-        Public Property CheckedAppearance As New Appearance()
         Public Property UseAppStyling As Boolean
         Public Property UseOsThemes As DefaultableBoolean
         Public Property ItemOrigin As Point
         Public Property ItemSpacingVertical As Integer
         Public Property ItemSpacingHorizontal As Integer
-        Public Property GlyphInfo As Object
         Public Property TextIndentation As Integer
         Public Property ButtonStyle As UIElementButtonStyle
-        Public Property VerticalAlignment As VAlign
         Public Property HorizontalAlignment As HAlign
-        Public Property MultiColumn As Boolean
         Public Property Style As Object
 
         Public Property CheckedIndex As Integer
@@ -435,12 +416,7 @@ Namespace Infragistics.Win.UltraWinEditors
                 rb.Tag = i
                 AddHandler rb.CheckedChanged, AddressOf Option_CheckedChanged
                 Controls.Add(rb)
-                If MultiColumn AndAlso y + 2 * (rb.PreferredSize.Height + ItemSpacingVertical) > Height Then
-                    y = ItemOrigin.Y
-                    x += 120
-                Else
-                    y += rb.PreferredSize.Height + ItemSpacingVertical
-                End If
+                y += rb.PreferredSize.Height + ItemSpacingVertical
             Next
             ResumeLayout()
             _enConstruction = False
@@ -483,7 +459,6 @@ Namespace Infragistics.Win.UltraWinEditors
         Private _dataSource As Object
 
         Public Event ValueChanged As EventHandler
-        Public Event SelectionChanged As EventHandler
         Public Event EditorButtonClick As EditorButtonEventHandler
 
         Public Sub New()
@@ -492,23 +467,18 @@ Namespace Infragistics.Win.UltraWinEditors
 
         Public Shadows ReadOnly Property Items As New ValueListItemsCollection()
         Public Property Appearance As New Appearance()
-        Public Property ButtonAppearance As New Appearance()
         Public Property ItemAppearance As New Appearance()
         Public Property UseAppStyling As Boolean
         Public Property UseOsThemes As DefaultableBoolean
         Public Property DisplayStyle As EmbeddableElementDisplayStyle
-        Public Property DropDownButtonDisplayStyle As ButtonDisplayStyle
         Public Property BorderStyle As UIElementBorderStyle
         Public Property ButtonStyle As UIElementButtonStyle
         Public Property SortStyle As ValueListSortStyle
         Public Property NullText As String
-        Public Property LimitToList As Boolean
         Public Property AutoSize As Boolean
         Public Property HasMRUList As Boolean
         Public Property [ReadOnly] As Boolean
-        Public Property CheckedListSettings As Object
         Public ReadOnly Property ButtonsRight As New EditorButtonsCollection()
-        Public ReadOnly Property ButtonsLeft As New EditorButtonsCollection()
         Public Property ValueList As ValueList
 
         Public Shadows Property DropDownStyle As DropDownStyle
@@ -614,26 +584,9 @@ Namespace Infragistics.Win.UltraWinEditors
             End Set
         End Property
 
-        Public ReadOnly Property IsItemInList As Boolean
-            Get
-                Return SelectedIndex >= 0
-            End Get
-        End Property
-
-        Public ReadOnly Property IsDroppedDown As Boolean
-            Get
-                Return DroppedDown
-            End Get
-        End Property
-
-        Public Sub ToggleDropdown()
-            DroppedDown = Not DroppedDown
-        End Sub
-
         Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
             MyBase.OnSelectedIndexChanged(e)
             If _enConstruction Then Return
-            RaiseEvent SelectionChanged(Me, e)
             RaiseEvent ValueChanged(Me, e)
         End Sub
 
@@ -653,7 +606,6 @@ Namespace Infragistics.Win.UltraWinEditors
         Public Property UseAppStyling As Boolean
         Public Property ScaleImage As ScaleImage
         Public Property ImageTransparentColor As Color
-        Public Property DefaultImage As Object
         Public Property AutoSize As Boolean
 
         Public Shadows Property Image As Object
@@ -738,10 +690,6 @@ Namespace Infragistics.Win.UltraWinEditors
 
         End Sub
 
-
-        Public Sub CloseUp()
-
-        End Sub
 
 
         Public Sub New()
@@ -835,7 +783,6 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
         Public Property EditAs As EditAsType = EditAsType.String
         Public Property DataMode As MaskMode = MaskMode.IncludeLiterals
         Public Property DisplayMode As MaskMode
-        Public Property ClipMode As MaskMode
         Public Property TabNavigation As MaskedEditTabNavigation
         Public Property Nullable As Boolean = True
         Public Property NullText As String
@@ -915,17 +862,13 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
             Return t
         End Function
 
-        Public Function IsValid() As Boolean
-            Return String.IsNullOrEmpty(Mask) OrElse MaskCompleted
-        End Function
-
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             MyBase.OnTextChanged(e)
             RaiseEvent ValueChanged(Me, e)
         End Sub
 
         Private Sub Refus(ByVal sender As Object, ByVal e As MaskInputRejectedEventArgs) Handles Me.MaskInputRejected
-            RaiseEvent MaskValidationError(Me, New MaskValidationErrorEventArgs(Text))
+            RaiseEvent MaskValidationError(Me, New MaskValidationErrorEventArgs())
         End Sub
     End Class
 
@@ -935,11 +878,8 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
 
         Public Property Revert As Boolean
 
-        Public Sub New(ByVal invalidText As String)
-            Me.InvalidText = invalidText
+        Public Sub New()
         End Sub
-        Public ReadOnly Property InvalidText As String
-        Public Property RetainFocus As Boolean
         Public Property Beep As Boolean
     End Class
 

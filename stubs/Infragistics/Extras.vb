@@ -182,7 +182,6 @@ Namespace Infragistics.Win.UltraWinScrollBar
         Public Property Enabled As Boolean = True
 
         Public Property SmallChange As Integer = 1
-        Public Property LargeChange As Integer = 10
         Public Property Minimum As Integer
         Public Property Maximum As Integer = 100
         Public Property Value As Integer
@@ -206,10 +205,6 @@ Namespace Infragistics.Win.Printing
             _textes(name) = value
         End Sub
 
-        Public Function GetCustomizedString(ByVal name As String) As String
-            Dim v As String = Nothing
-            Return If(_textes.TryGetValue(name, v), v, Nothing)
-        End Function
     End Class
 
 End Namespace

@@ -36,35 +36,12 @@ Namespace Infragistics.Win.UltraWinGrid
         Public ReadOnly Property Row As UltraGridRow
     End Class
 
-    Public Class DoubleClickRowEventArgs
-        Inherits EventArgs
-        Public Sub New(ByVal row As UltraGridRow)
-            Me.Row = row
-        End Sub
-        Public ReadOnly Property Row As UltraGridRow
-        Public ReadOnly Property RowArea As Object
-    End Class
-
     Public Class CellEventArgs
         Inherits EventArgs
         Public Sub New(ByVal cell As UltraGridCell)
             Me.Cell = cell
         End Sub
         Public ReadOnly Property Cell As UltraGridCell
-    End Class
-
-    Public Class ClickCellEventArgs
-        Inherits CellEventArgs
-        Public Sub New(ByVal cell As UltraGridCell)
-            MyBase.New(cell)
-        End Sub
-    End Class
-
-    Public Class DoubleClickCellEventArgs
-        Inherits CellEventArgs
-        Public Sub New(ByVal cell As UltraGridCell)
-            MyBase.New(cell)
-        End Sub
     End Class
 
     Public Class CancelableCellEventArgs
@@ -99,13 +76,10 @@ Namespace Infragistics.Win.UltraWinGrid
     Public Class ErrorEventArgs
         Inherits EventArgs
         Public Sub New(ByVal ex As Exception)
-            ErrorText = If(ex Is Nothing, "", ex.Message)
             Exception = ex
         End Sub
-        Public Property ErrorText As String
         Public ReadOnly Property Exception As Exception
         Public Property Cancel As Boolean
-        Public ReadOnly Property DataErrorInfo As Object
     End Class
 
     Public Class AfterSelectChangeEventArgs
@@ -123,15 +97,6 @@ Namespace Infragistics.Win.UltraWinGrid
         End Sub
         Public ReadOnly Property Type As Type
         Public ReadOnly Property NewSelections As Object
-    End Class
-
-    Public Class BeforeRowsDeletedEventArgs
-        Inherits System.ComponentModel.CancelEventArgs
-        Public Sub New(ByVal rows As UltraGridRow())
-            Me.Rows = rows
-        End Sub
-        Public ReadOnly Property Rows As UltraGridRow()
-        Public Property DisplayPromptMsg As Boolean = True
     End Class
 
     Public Class BandEventArgs
@@ -165,7 +130,6 @@ Namespace Infragistics.Win.UltraWinGrid
 
     Public Class CancelablePrintEventArgs
         Inherits System.ComponentModel.CancelEventArgs
-        Public Property PrintLayout As UltraGridLayout
         Public Property PrintDocument As System.Drawing.Printing.PrintDocument
         Public Property DefaultLogicalPageLayoutInfo As Object
     End Class
@@ -201,17 +165,13 @@ Namespace Infragistics.Win.UltraWinGrid
     Public Delegate Sub InitializeRowEventHandler(ByVal sender As Object, ByVal e As InitializeRowEventArgs)
     Public Delegate Sub RowEventHandler(ByVal sender As Object, ByVal e As RowEventArgs)
     Public Delegate Sub CancelableRowEventHandler(ByVal sender As Object, ByVal e As CancelableRowEventArgs)
-    Public Delegate Sub DoubleClickRowEventHandler(ByVal sender As Object, ByVal e As DoubleClickRowEventArgs)
     Public Delegate Sub CellEventHandler(ByVal sender As Object, ByVal e As CellEventArgs)
-    Public Delegate Sub ClickCellEventHandler(ByVal sender As Object, ByVal e As ClickCellEventArgs)
-    Public Delegate Sub DoubleClickCellEventHandler(ByVal sender As Object, ByVal e As DoubleClickCellEventArgs)
     Public Delegate Sub CancelableCellEventHandler(ByVal sender As Object, ByVal e As CancelableCellEventArgs)
     Public Delegate Sub BeforeCellUpdateEventHandler(ByVal sender As Object, ByVal e As BeforeCellUpdateEventArgs)
     Public Delegate Sub CellDataErrorEventHandler(ByVal sender As Object, ByVal e As CellDataErrorEventArgs)
     Public Delegate Sub ErrorEventHandler(ByVal sender As Object, ByVal e As ErrorEventArgs)
     Public Delegate Sub AfterSelectChangeEventHandler(ByVal sender As Object, ByVal e As AfterSelectChangeEventArgs)
     Public Delegate Sub BeforeSelectChangeEventHandler(ByVal sender As Object, ByVal e As BeforeSelectChangeEventArgs)
-    Public Delegate Sub BeforeRowsDeletedEventHandler(ByVal sender As Object, ByVal e As BeforeRowsDeletedEventArgs)
     Public Delegate Sub BandEventHandler(ByVal sender As Object, ByVal e As BandEventArgs)
     Public Delegate Sub BeforeSortChangeEventHandler(ByVal sender As Object, ByVal e As BeforeSortChangeEventArgs)
     Public Delegate Sub RowSelectedEventHandler(ByVal sender As Object, ByVal e As RowSelectedEventArgs)

@@ -132,7 +132,6 @@ Namespace Infragistics.Win.Misc
         Public Property BorderStyle As GroupBoxBorderStyle
         Public Property ViewStyle As GroupBoxViewStyle
         Public Property HeaderPosition As GroupBoxHeaderPosition
-        Public Property HeaderBorderStyle As UIElementBorderStyle
         Public Property SupportThemes As Boolean
     End Class
 
@@ -207,7 +206,6 @@ Namespace Infragistics.Win.Misc
         Public Property HotTrackAppearance As New Appearance()
 
 
-        Public Event DroppingDown As System.ComponentModel.CancelEventHandler
 
         Public Property Appearance As New Appearance()
         Public Property UseAppStyling As Boolean
@@ -218,10 +216,7 @@ Namespace Infragistics.Win.Misc
 
         Protected Overrides Sub OnClick(ByVal e As EventArgs)
             MyBase.OnClick(e)
-            Dim a As New System.ComponentModel.CancelEventArgs()
-            RaiseEvent DroppingDown(Me, a)
-            If a.Cancel Then Return
-            If TypeOf PopupItem Is ContextMenuStrip Then CType(PopupItem, ContextMenuStrip).Show(Me, New Point(0, Height))
+            If TypeOf PopupItem Is UltraWinToolbars.PopupMenuTool Then CType(PopupItem, UltraWinToolbars.PopupMenuTool).Montrer(Me, PointToScreen(New Point(0, Height)))
         End Sub
     End Class
 
@@ -234,20 +229,38 @@ Namespace Infragistics.Win.Misc
             Public Property BorderStyle As UIElementBorderStyle
             Public Property AutoPlay As Boolean
 
+            Private WithEvents _minuterie As New Timer() With {.Interval = 80}
+            Private _angle As Integer
+
+            ''' <summary>Turns an arc while the animation plays.</summary>
             Public Sub Play()
-                AnimationEnabled = True
+                _minuterie.Start()
             End Sub
 
             Public Sub [Stop]()
-                AnimationEnabled = False
+                _minuterie.Stop()
+                Invalidate()
+            End Sub
+
+            Private Sub Tourner(ByVal sender As Object, ByVal e As EventArgs) Handles _minuterie.Tick
+                _angle = (_angle + 30) Mod 360
+                Invalidate()
+            End Sub
+
+            Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+                MyBase.OnPaint(e)
+                If Not _minuterie.Enabled Then Return
+                Dim d As Integer = Math.Min(Width, Height) - 4
+                If d <= 0 Then Return
+                Using p As New Pen(ForeColor, 3)
+                    e.Graphics.DrawArc(p, (Width - d) \ 2, (Height - d) \ 2, d, d, _angle, 270)
+                End Using
             End Sub
 
             Public Sub Seek(ByVal frame As Integer)
             End Sub
 
             Public Property AnimationType As AnimationType
-            Public Property AnimationSpeed As Integer
-            Public Property AnimationEnabled As Boolean
         End Class
     End Namespace
 

@@ -67,11 +67,6 @@ Namespace Infragistics.Win.UltraWinToolTip
             If _infos.TryGetValue(control, info) AndAlso info IsNot Nothing Then _tip.Show(info.ToolTipText, control, 0, control.Height)
         End Sub
 
-        Public Sub HideToolTip()
-            For Each c As Control In _infos.Keys
-                _tip.Hide(c)
-            Next
-        End Sub
     End Class
 
     Public Class UltraToolTipInfo
@@ -129,7 +124,6 @@ Namespace Infragistics.Win.UltraWinStatusBar
         Public Property SizeGripVisible As DefaultableBoolean
 
 
-        Public Event PanelClick As PanelEventHandler
 
         Public Sub New()
             Panels = New UltraStatusPanelsCollection(Me)
@@ -137,16 +131,13 @@ Namespace Infragistics.Win.UltraWinStatusBar
 
         Public ReadOnly Property Panels As UltraStatusPanelsCollection
         Public Property Appearance As New Appearance()
-        Public Property PanelAppearance As New Appearance()
         Public Property UseAppStyling As Boolean
         Public Property ViewStyle As Object
-        Public Property BorderStylePanel As UIElementBorderStyle
         Public Property BorderStyle As UIElementBorderStyle
         Public Property WrapText As Boolean
-        Public Property ResizeStyle As Object
 
         Friend Sub Cliquer(ByVal panel As UltraStatusPanel)
-            RaiseEvent PanelClick(Me, New PanelEventArgs(panel))
+            RaiseEvent ButtonClick(Me, New PanelEventArgs(panel))
         End Sub
     End Class
 
@@ -356,7 +347,6 @@ Namespace Infragistics.Win.UltraWinStatusBar
             End Set
         End Property
 
-        Public Property ShowLabel As Boolean
         Public Property Label As String
         Public Property Style As Object
         Public Property FillAppearance As New Appearance()

@@ -54,7 +54,6 @@ Namespace Infragistics.Win.UltraWinTabControl
         Private _precedent As UltraTab
 
         Public Event SelectedTabChanged As SelectedTabChangedEventHandler
-        Public Event SelectedTabChanging As SelectedTabChangingEventHandler
         Public Event ActiveTabChanged As ActiveTabChangedEventHandler
         Public Event PerformingAction As PerformingActionEventHandler
 
@@ -79,16 +78,11 @@ Namespace Infragistics.Win.UltraWinTabControl
         Public Property TabOrientation As UltraWinTabs.TabOrientation
         Public Property ScrollButtons As UltraWinTabs.TabScrollButtons
         Public Property TabsPerRow As Integer
-        Public Property TabPadding As Size
         Public Property MinTabWidth As Integer
         Public Property ShowTabListButton As DefaultableBoolean
-        Public Property ShowButtonSeparators As Boolean
-        Public Property InterRowSpacing As DefaultableInteger
         Public Property InterTabSpacing As DefaultableInteger
         Public Property ImageList As ImageList
         Public Property ImageSize As Size
-        Public Property ScrollArrowStyle As Object
-        Public Property CloseButtonLocation As Object
         Public Property TabButtonStyle As UIElementButtonStyle
         Public Property ActiveTab As UltraTab
             Get
@@ -181,9 +175,6 @@ Namespace Infragistics.Win.UltraWinTabControl
                 e.Cancel = True
                 Return
             End If
-            Dim a As New SelectedTabChangingEventArgs(p.Tab)
-            RaiseEvent SelectedTabChanging(Me, a)
-            e.Cancel = a.Cancel
         End Sub
 
         Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
@@ -244,10 +235,8 @@ Namespace Infragistics.Win.UltraWinTabControl
         Public Property ToolTipText As String
         Public Property Appearance As New Appearance()
         Public Property ActiveAppearance As New Appearance()
-        Public Property SelectedAppearance As New Appearance()
         Public Property ClientAreaAppearance As New Appearance()
         Public Property FixedWidth As Integer
-        Public Property AllowClosing As DefaultableBoolean
         Friend Property TabControl As UltraTabControl
 
         Public Property TabPage As UltraTabPageControl
@@ -330,8 +319,6 @@ Namespace Infragistics.Win.UltraWinTabControl
             If _tabPage IsNot Nothing Then _tabPage.Refresh()
         End Sub
 
-        Public Sub EnsureTabInView()
-        End Sub
     End Class
 
     Public Class UltraTabsCollection
@@ -422,14 +409,6 @@ Namespace Infragistics.Win.UltraWinTabControl
         Public ReadOnly Property PreviousSelectedTab As UltraTab
     End Class
 
-    Public Class SelectedTabChangingEventArgs
-        Inherits System.ComponentModel.CancelEventArgs
-        Public Sub New(ByVal tab As UltraTab)
-            Me.Tab = tab
-        End Sub
-        Public ReadOnly Property Tab As UltraTab
-    End Class
-
     Public Class ActiveTabChangedEventArgs
         Inherits EventArgs
         Public Sub New(ByVal tab As UltraTab, ByVal previousActiveTab As UltraTab)
@@ -469,7 +448,6 @@ Namespace Infragistics.Win.UltraWinTabControl
     End Class
 
     Public Delegate Sub SelectedTabChangedEventHandler(ByVal sender As Object, ByVal e As SelectedTabChangedEventArgs)
-    Public Delegate Sub SelectedTabChangingEventHandler(ByVal sender As Object, ByVal e As SelectedTabChangingEventArgs)
     Public Delegate Sub ActiveTabChangedEventHandler(ByVal sender As Object, ByVal e As ActiveTabChangedEventArgs)
     Public Delegate Sub PerformingActionEventHandler(ByVal sender As Object, ByVal e As PerformingActionEventArgs)
 

@@ -30,26 +30,16 @@ Namespace Infragistics.Win.UltraWinToolbars
         Public ReadOnly Property Tools As RootToolsCollection
         Public ReadOnly Property Toolbars As UltraToolbarsCollection
         Public Property Appearance As New Appearance()
-        Public Property MenuSettings As New MenuSettings()
         Public Property ToolbarSettings As New ToolbarSettings()
         Public Property DesignerFlags As Integer
         Public Property ShowFullMenusDelay As Integer
         Public Property Style As ToolbarStyle
         Public Property UseAppStyling As Boolean
         Public Property UseOsThemes As DefaultableBoolean
-        Public Property ImageListSmall As ImageList
-        Public Property ImageListLarge As ImageList
-        Public Property ImageSizeSmall As Size
-        Public Property ImageSizeLarge As Size
         Public Property LockToolbars As Boolean
         Public Property RuntimeCustomizationOptions As RuntimeCustomizationOptions
-        Public Property ShowQuickCustomizeButton As Boolean
-        Public Property ShowMenuShadows As DefaultableBoolean
-        Public Property MdiMergeable As Boolean
         Public Property AlwaysShowMenusExpanded As DefaultableBoolean
         Public Property ShowShortcutsInToolTips As Boolean
-        Public Property Office2007UICompatibility As Boolean
-        Public Property MenuAnimationStyle As Object
         Public Property ToolTipDisplayStyle As Object
 
         Public Property Enabled As Boolean
@@ -150,20 +140,6 @@ Namespace Infragistics.Win.UltraWinToolbars
         Friend Sub OnToolClick(ByVal t As ToolBase)
             RaiseEvent ToolClick(Me, New ToolClickEventArgs(t, Nothing))
         End Sub
-
-        ''' <summary>Shows a popup menu tool as a context menu.</summary>
-        Public Sub ShowPopup(ByVal key As String)
-            Dim pm As PopupMenuTool = TryCast(Tools.Racine(key), PopupMenuTool)
-            If pm IsNot Nothing Then pm.Montrer(Nothing, Cursor.Position)
-        End Sub
-
-        Public Sub SetContextMenuUltra(ByVal control As Control, ByVal key As String)
-            AddHandler control.MouseUp, Sub(s, e)
-                                            If e.Button <> MouseButtons.Right Then Return
-                                            Dim pm As PopupMenuTool = TryCast(Tools.Racine(key), PopupMenuTool)
-                                            If pm IsNot Nothing Then pm.Montrer(control, control.PointToScreen(e.Location))
-                                        End Sub
-        End Sub
     End Class
 
     Public Class MenuSettings
@@ -194,7 +170,6 @@ Namespace Infragistics.Win.UltraWinToolbars
 
         Public Property Appearance As New Appearance()
         Public Property ToolAppearance As New Appearance()
-        Public Property DockedAppearance As New Appearance()
         Public Property ToolDisplayStyle As ToolDisplayStyle
         Public Property AllowHiding As DefaultableBoolean
         Public Property AllowCustomize As DefaultableBoolean
@@ -203,7 +178,6 @@ Namespace Infragistics.Win.UltraWinToolbars
         Public Property AllowDockRight As DefaultableBoolean
         Public Property AllowDockTop As DefaultableBoolean
         Public Property AllowFloating As DefaultableBoolean
-        Public Property ShowToolTips As DefaultableBoolean
     End Class
 
     Public Class UltraToolbar
@@ -232,7 +206,6 @@ Namespace Infragistics.Win.UltraWinToolbars
         Public Property DockedPosition As DockedPosition
         Public Property FloatingLocation As Point
         Public Property FloatingSize As Size
-        Public Property ShowInToolbarList As Boolean = True
         Public Property Settings As New ToolbarSettings()
         Public Property Tag As Object
         Public ReadOnly Property Tools As ToolsCollection
@@ -353,7 +326,6 @@ Namespace Infragistics.Win.UltraWinToolbars
         Public Property DisplayStyle As ToolDisplayStyle
         Public Property Spring As Boolean
         Public Property Width As Integer
-        Public Property CustomizerCaption As String
         Friend Sub Lier(ByVal item As ToolStripItem)
             _items.Add(item)
             Appliquer()
@@ -440,7 +412,6 @@ Namespace Infragistics.Win.UltraWinToolbars
         Public Sub New(ByVal key As String)
             MyBase.New(key)
         End Sub
-        Public Property DisplayedCommands As MdiWindowListCommandDisplayStyle
     End Class
 
     ''' <summary>A menu of tools: a drop-down in a menu bar, or a context menu.</summary>
@@ -474,13 +445,6 @@ Namespace Infragistics.Win.UltraWinToolbars
             menu.Show(ecran)
         End Sub
 
-        Public Sub ShowPopup()
-            Montrer(Nothing, Cursor.Position)
-        End Sub
-
-        Public Sub ShowPopup(ByVal owner As Control)
-            Montrer(owner, Cursor.Position)
-        End Sub
     End Class
 
     Public Class ToolsCollection
@@ -545,17 +509,14 @@ Namespace Infragistics.Win.UltraWinToolbars
 
         Public Property ToolbarsManager As UltraToolbarsManager
         Public Property DockedPosition As DockedPosition
-        Public Property InitialResizeAreaExtent As Integer
     End Class
 
     Public Class ToolClickEventArgs
         Inherits EventArgs
         Public Sub New(ByVal tool As ToolBase, ByVal listToolItem As Object)
             Me.Tool = tool
-            Me.ListToolItem = listToolItem
         End Sub
         Public ReadOnly Property Tool As ToolBase
-        Public ReadOnly Property ListToolItem As Object
         Public Property SourceControl As Control
     End Class
 

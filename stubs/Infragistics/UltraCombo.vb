@@ -27,7 +27,6 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Event RowSelected As RowSelectedEventHandler
         Public Event ValueChanged As EventHandler
         Public Event BeforeDropDown As System.ComponentModel.CancelEventHandler
-        Public Event AfterDropDown As EventHandler
         Public Event AfterCloseUp As EventHandler
 
         Public Sub New()
@@ -44,14 +43,11 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Property DisplayStyle As EmbeddableElementDisplayStyle
         Public Property BorderStyle As UIElementBorderStyle
         Public Property AutoEdit As Boolean
-        Public Property LimitToList As Boolean
         Public Property NullText As String
-        Public Property SyncWithCurrencyManager As Boolean
         Public Property CharacterCasing As CharacterCasing
         Public Property [ReadOnly] As Boolean
         Public Property ImageList As ImageList
         Public ReadOnly Property ButtonsRight As New UltraWinEditors.EditorButtonsCollection()
-        Public ReadOnly Property ButtonsLeft As New UltraWinEditors.EditorButtonsCollection()
 
         ''' <summary>DataTable, DataView or DataSet (first table) that the list shows.</summary>
         Public Shadows Property DataSource As Object
@@ -182,18 +178,6 @@ Namespace Infragistics.Win.UltraWinGrid
             End Set
         End Property
 
-        Public ReadOnly Property IsItemInList As Boolean
-            Get
-                Return SelectedIndex >= 0
-            End Get
-        End Property
-
-        Public ReadOnly Property IsDroppedDown As Boolean
-            Get
-                Return DroppedDown
-            End Get
-        End Property
-
         Private Function Row(ByVal index As Integer) As UltraGridRow
             Return New UltraGridRow(Me, Items(index), index)
         End Function
@@ -210,10 +194,6 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public Sub PerformAction(ByVal action As UltraComboAction)
             If action = UltraComboAction.Dropdown Then DroppedDown = True
-        End Sub
-
-        Public Sub ToggleDropdown()
-            DroppedDown = Not DroppedDown
         End Sub
 
         Public Sub UpdateData()
@@ -238,7 +218,6 @@ Namespace Infragistics.Win.UltraWinGrid
         Protected Overrides Sub OnDropDown(ByVal e As EventArgs)
             RaiseEvent BeforeDropDown(Me, New System.ComponentModel.CancelEventArgs())
             MyBase.OnDropDown(e)
-            RaiseEvent AfterDropDown(Me, EventArgs.Empty)
         End Sub
 
         Protected Overrides Sub OnDropDownClosed(ByVal e As EventArgs)

@@ -91,8 +91,7 @@ Namespace Infragistics.Win.UltraWinGrid
 
                 a.PrintDocument = doc
 
-                a.PrintLayout = DisplayLayout
-
+        
                 RaiseEvent InitializePrint(Me, a)
 
                 If Not a.Cancel Then doc.Print()
@@ -117,8 +116,7 @@ Namespace Infragistics.Win.UltraWinGrid
 
                 a.PrintDocument = doc
 
-                a.PrintLayout = DisplayLayout
-
+        
                 RaiseEvent InitializePrintPreview(Me, a)
 
                 If a.Cancel Then Return
@@ -218,7 +216,6 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Event InitializeRow As InitializeRowEventHandler
         Public Event AfterRowActivate As EventHandler
         Public Event BeforeRowActivate As RowEventHandler
-        Public Event AfterCellActivate As EventHandler
         Public Event BeforeCellActivate As CancelableCellEventHandler
         Public Event AfterSelectChange As AfterSelectChangeEventHandler
         Public Event BeforeSelectChange As BeforeSelectChangeEventHandler
@@ -226,19 +223,10 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Event AfterCellUpdate As CellEventHandler
         Public Event BeforeCellUpdate As BeforeCellUpdateEventHandler
         Public Event ClickCellButton As CellEventHandler
-        Public Event ClickCell As ClickCellEventHandler
-        Public Event DoubleClickRow As DoubleClickRowEventHandler
-        Public Event DoubleClickCell As DoubleClickCellEventHandler
-        Public Event BeforeRowUpdate As CancelableRowEventHandler
-        Public Event AfterRowUpdate As RowEventHandler
-        Public Event BeforeRowsDeleted As BeforeRowsDeletedEventHandler
-        Public Event AfterRowsDeleted As EventHandler
         Public Event BeforeSortChange As BeforeSortChangeEventHandler
         Public Event AfterSortChange As BandEventHandler
         Public Event CellDataError As CellDataErrorEventHandler
         Public Event [Error] As ErrorEventHandler
-        Public Event AfterExitEditMode As EventHandler
-        Public Event BeforeExitEditMode As CancelEventHandler
         Public Event AfterEnterEditMode As EventHandler
         Public Event BeforeEnterEditMode As CancelEventHandler
         Public Event AfterRowInsert As RowEventHandler
@@ -257,13 +245,11 @@ Namespace Infragistics.Win.UltraWinGrid
         Public ReadOnly Property DisplayLayout As UltraGridLayout
 
         Public Property UpdateMode As UpdateMode
-        Public Property SyncWithCurrencyManager As Boolean = True
         Public Property UseAppStyling As Boolean
         Public Property UseOsThemes As DefaultableBoolean
         Public Property UseFlatMode As DefaultableBoolean
         Public Property ImageList As ImageList
         Public Property CreationFilter As IUIElementCreationFilter
-        Public Property DrawFilter As Object
 
         ''' <summary>DataTable, DataView or DataSet (its DataMember or first table) that the grid shows.</summary>
         Public Shadows Property DataSource As Object
@@ -273,16 +259,6 @@ Namespace Infragistics.Win.UltraWinGrid
             Set(ByVal value As Object)
                 _dataSource = value
                 Lier()
-            End Set
-        End Property
-
-        Public Shadows Property DataMember As String
-            Get
-                Return MyBase.DataMember
-            End Get
-            Set(ByVal value As String)
-                MyBase.DataMember = value
-                If _dataSource IsNot Nothing Then Lier()
             End Set
         End Property
 
@@ -443,9 +419,6 @@ Namespace Infragistics.Win.UltraWinGrid
             End If
         End Sub
 
-        Public Sub ResetDisplayLayout()
-        End Sub
-
         Protected Overrides Sub OnCurrentCellChanged(ByVal e As EventArgs)
             MyBase.OnCurrentCellChanged(e)
             If _enInitialisation Then Return
@@ -453,7 +426,6 @@ Namespace Infragistics.Win.UltraWinGrid
                 _derniereLigne = CurrentRow
                 If CurrentRow IsNot Nothing Then RaiseEvent AfterRowActivate(Me, EventArgs.Empty)
             End If
-            If CurrentCell IsNot Nothing Then RaiseEvent AfterCellActivate(Me, EventArgs.Empty)
         End Sub
 
         Protected Overrides Sub OnCellEnter(ByVal e As DataGridViewCellEventArgs)
@@ -494,27 +466,9 @@ Namespace Infragistics.Win.UltraWinGrid
             End If
         End Sub
 
-        Protected Overrides Sub OnCellEndEdit(ByVal e As DataGridViewCellEventArgs)
-            MyBase.OnCellEndEdit(e)
-            RaiseEvent AfterExitEditMode(Me, EventArgs.Empty)
-        End Sub
-
         Protected Overrides Sub OnCellValueChanged(ByVal e As DataGridViewCellEventArgs)
             MyBase.OnCellValueChanged(e)
             If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 AndAlso Not _enInitialisation Then RaiseEvent AfterCellUpdate(Me, New CellEventArgs(Cellule(e.RowIndex, e.ColumnIndex)))
-        End Sub
-
-        Protected Overrides Sub OnRowValidating(ByVal e As DataGridViewCellCancelEventArgs)
-            MyBase.OnRowValidating(e)
-            If e.RowIndex < 0 OrElse e.RowIndex >= MyBase.Rows.Count OrElse Not IsCurrentRowDirty Then Return
-            Dim a As New CancelableRowEventArgs(Ligne(MyBase.Rows(e.RowIndex)))
-            RaiseEvent BeforeRowUpdate(Me, a)
-            e.Cancel = a.Cancel
-        End Sub
-
-        Protected Overrides Sub OnRowValidated(ByVal e As DataGridViewCellEventArgs)
-            MyBase.OnRowValidated(e)
-            If e.RowIndex >= 0 AndAlso e.RowIndex < MyBase.Rows.Count Then RaiseEvent AfterRowUpdate(Me, New RowEventArgs(Ligne(MyBase.Rows(e.RowIndex))))
         End Sub
 
         Protected Overrides Sub OnCellContentClick(ByVal e As DataGridViewCellEventArgs)
@@ -524,33 +478,11 @@ Namespace Infragistics.Win.UltraWinGrid
             End If
         End Sub
 
-        Protected Overrides Sub OnCellClick(ByVal e As DataGridViewCellEventArgs)
-            MyBase.OnCellClick(e)
-            If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then RaiseEvent ClickCell(Me, New ClickCellEventArgs(Cellule(e.RowIndex, e.ColumnIndex)))
-        End Sub
-
         Protected Overrides Sub OnCellDoubleClick(ByVal e As DataGridViewCellEventArgs)
             MyBase.OnCellDoubleClick(e)
-            If e.RowIndex < 0 Then Return
-            Dim r As UltraGridRow = Ligne(MyBase.Rows(e.RowIndex))
-            If e.ColumnIndex >= 0 Then
-                Dim cell As UltraGridCell = Cellule(e.RowIndex, e.ColumnIndex)
-                RaiseEvent DoubleClickCell(Me, New DoubleClickCellEventArgs(cell))
-                If cell.Column.Style = ColumnStyle.EditButton Then RaiseEvent ClickCellButton(Me, New CellEventArgs(cell))
-            End If
-            RaiseEvent DoubleClickRow(Me, New DoubleClickRowEventArgs(r))
-        End Sub
-
-        Protected Overrides Sub OnUserDeletingRow(ByVal e As DataGridViewRowCancelEventArgs)
-            MyBase.OnUserDeletingRow(e)
-            Dim a As New BeforeRowsDeletedEventArgs(New UltraGridRow() {Ligne(e.Row)})
-            RaiseEvent BeforeRowsDeleted(Me, a)
-            e.Cancel = a.Cancel
-        End Sub
-
-        Protected Overrides Sub OnUserDeletedRow(ByVal e As DataGridViewRowEventArgs)
-            MyBase.OnUserDeletedRow(e)
-            RaiseEvent AfterRowsDeleted(Me, EventArgs.Empty)
+            If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Return
+            Dim cell As UltraGridCell = Cellule(e.RowIndex, e.ColumnIndex)
+            If cell.Column.Style = ColumnStyle.EditButton Then RaiseEvent ClickCellButton(Me, New CellEventArgs(cell))
         End Sub
 
         Protected Overrides Sub OnColumnHeaderMouseClick(ByVal e As DataGridViewCellMouseEventArgs)
@@ -583,7 +515,6 @@ Namespace Infragistics.Win.UltraWinGrid
             Dim o As UltraGridOverride = DisplayLayout.Override
             Dim o0 As UltraGridOverride = If(DisplayLayout.Bands.Count > 0, DisplayLayout.Bands(0).Override, Nothing)
             Dim allowUpdate As DefaultableBoolean = Valeur(o0?.AllowUpdate, o.AllowUpdate)
-            Dim allowAdd As AllowAddNew = If(o0 IsNot Nothing AndAlso o0.AllowAddNew <> AllowAddNew.Default, o0.AllowAddNew, o.AllowAddNew)
             Dim allowDelete As DefaultableBoolean = Valeur(o0?.AllowDelete, o.AllowDelete)
             Dim clic As CellClickAction = If(o0 IsNot Nothing AndAlso o0.CellClickAction <> CellClickAction.Default, o0.CellClickAction, o.CellClickAction)
             Dim sel As SelectType = If(o0 IsNot Nothing AndAlso o0.SelectTypeRow <> SelectType.Default, o0.SelectTypeRow, o.SelectTypeRow)
@@ -594,7 +525,6 @@ Namespace Infragistics.Win.UltraWinGrid
                 c.SortMode = tri
             Next
             [ReadOnly] = (allowUpdate = DefaultableBoolean.False)
-            AllowUserToAddRows = (allowAdd = AllowAddNew.Yes OrElse allowAdd = AllowAddNew.FixedAddRowOnBottom OrElse allowAdd = AllowAddNew.TemplateOnBottom)
             AllowUserToDeleteRows = (allowDelete = DefaultableBoolean.True)
             EditMode = If(clic = CellClickAction.RowSelect OrElse clic = CellClickAction.CellSelect, DataGridViewEditMode.EditProgrammatically, If(clic = CellClickAction.Edit OrElse clic = CellClickAction.EditAndSelectText, DataGridViewEditMode.EditOnEnter, DataGridViewEditMode.EditOnKeystrokeOrF2))
             MultiSelect = Not (sel = SelectType.Single OrElse sel = SelectType.SingleAutoDrag OrElse sel = SelectType.None)
@@ -669,10 +599,6 @@ Namespace Infragistics.Win.UltraWinGrid
             Return GetSibling(SiblingRow.Previous) IsNot Nothing
         End Function
 
-        Public Function HasNextSibling() As Boolean
-            Return GetSibling(SiblingRow.Next) IsNot Nothing
-        End Function
-
         Public Function GetUIElement() As UIElement
             Dim e As New RowUIElement()
             If _ligne IsNot Nothing AndAlso _ligne.Index >= 0 Then e.Rect = _grid.GetRowDisplayRectangle(_ligne.Index, False)
@@ -737,7 +663,7 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
         End Property
 
-        Public ReadOnly Property ListObject As Object
+        Friend ReadOnly Property ListObject As Object
             Get
                 If _ligne IsNot Nothing Then Return _ligne.DataBoundItem
                 Return _listObject
@@ -779,7 +705,7 @@ Namespace Infragistics.Win.UltraWinGrid
             End Set
         End Property
 
-        Public ReadOnly Property IsActiveRow As Boolean
+        Friend ReadOnly Property IsActiveRow As Boolean
             Get
                 If _ligne IsNot Nothing Then Return _grid.CurrentRow Is _ligne
                 Return Selected
@@ -789,18 +715,6 @@ Namespace Infragistics.Win.UltraWinGrid
         Public ReadOnly Property IsFilteredOut As Boolean
             Get
                 Return Hidden
-            End Get
-        End Property
-
-        Public ReadOnly Property IsGroupByRow As Boolean
-            Get
-                Return False
-            End Get
-        End Property
-
-        Public ReadOnly Property IsDataRow As Boolean
-            Get
-                Return True
             End Get
         End Property
 
@@ -936,18 +850,6 @@ Namespace Infragistics.Win.UltraWinGrid
             If _ligne IsNot Nothing AndAlso _ligne.Index >= 0 Then _grid.InvalidateRow(_ligne.Index)
         End Sub
 
-        Public Sub Refresh(ByVal action As RefreshRow)
-            Refresh()
-        End Sub
-
-        Public Function GetCellValue(ByVal column As UltraGridColumn) As Object
-            Return Cells(column.Key).Value
-        End Function
-
-        Public Function GetCellValue(ByVal key As String) As Object
-            Return Cells(key).Value
-        End Function
-
         Public Sub ExpandAll()
         End Sub
 
@@ -1020,12 +922,6 @@ Namespace Infragistics.Win.UltraWinGrid
             If p IsNot Nothing Then p.SetValue(o, value)
         End Sub
     End Class
-
-    Public Enum RefreshRow
-        FireInitializeRow
-        RefreshDisplay
-        ReloadData
-    End Enum
 
     Public Class ChildBandsCollection
         Inherits System.Collections.ObjectModel.Collection(Of UltraGridChildBand)
@@ -1315,12 +1211,10 @@ Namespace Infragistics.Win.UltraWinGrid
             If TypeOf _appearance.Image Is Image AndAlso TypeOf c Is DataGridViewImageCell Then c.Value = _appearance.Image
         End Sub
 
-        Public Property ButtonAppearance As New Appearance()
         Public Property ValueList As IValueList
         Public Property Style As ColumnStyle
         Public Property Editor As EmbeddableEditorBase
         Public Property EditorControl As Control
-        Public Property EditorComponent As Object
         Public Property Tag As Object
 
         Public Property ToolTipText As String

@@ -18,12 +18,6 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
         End Property
 
-        Public ReadOnly Property Grid As UltraGridBase
-            Get
-                Return Nothing
-            End Get
-        End Property
-
         Public ReadOnly Property Bands As BandsCollection
         Public ReadOnly Property Override As UltraGridOverride
 
@@ -77,17 +71,10 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Property RowConnectorStyle As RowConnectorStyle
         Public Property RowConnectorColor As Color
         Public Property InterBandSpacing As Integer
-        Public Property EmptyRowSettings As New EmptyRowSettings()
         Public ReadOnly Property GroupByBox As New GroupByBox()
         Public ReadOnly Property UIElement As New UltraGridUIElement()
-        Public ReadOnly Property ColScrollRegions As New List(Of ColScrollRegion)
-        Public ReadOnly Property RowScrollRegions As New List(Of RowScrollRegion)
 
         Public Sub RefreshFilters()
-        End Sub
-
-        Public Sub PerformAutoResizeColumns(ByVal sizeHiddenColumns As Boolean, ByVal autoSizeType As PerformAutoSizeType)
-            If _grid IsNot Nothing Then _grid.AutoResizeColumns()
         End Sub
 
         ''' <summary>Gives band 0 the columns of the table (and the other bands those of its child relations).</summary>
@@ -130,14 +117,6 @@ Namespace Infragistics.Win.UltraWinGrid
             _grid.AppliquerReglages()
             AutoFitStyle = _autoFit
         End Sub
-    End Class
-
-    Public Class UltraGridBase
-        Inherits Control
-    End Class
-
-    Public Class EmptyRowSettings
-        Public Property ShowEmptyRows As Boolean
     End Class
 
     Public Class GroupByBox
@@ -199,7 +178,6 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Private ReadOnly _layout As UltraGridLayout
         Private _allowUpdate As DefaultableBoolean
-        Private _allowAddNew As AllowAddNew
         Private _allowDelete As DefaultableBoolean
         Private _cellClickAction As CellClickAction
         Private _selectTypeRow As SelectType
@@ -219,16 +197,6 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
             Set(ByVal value As DefaultableBoolean)
                 _allowUpdate = value
-                Changer()
-            End Set
-        End Property
-
-        Public Property AllowAddNew As AllowAddNew
-            Get
-                Return _allowAddNew
-            End Get
-            Set(ByVal value As AllowAddNew)
-                _allowAddNew = value
                 Changer()
             End Set
         End Property
@@ -288,9 +256,7 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Property HeaderStyle As HeaderStyle
         Public Property BorderStyleRow As UIElementBorderStyle
         Public Property BorderStyleCell As UIElementBorderStyle
-        Public Property BorderStyleHeader As UIElementBorderStyle
         Public Property CellPadding As Integer
-        Public Property CellSpacing As Integer
         Public Property RowSelectorWidth As Integer
         Public Property RowSpacingBefore As Integer
         Public Property RowSpacingAfter As Integer
@@ -301,18 +267,12 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Property AllowColMoving As AllowColMoving
         Public Property AllowColSwapping As AllowColSwapping
         Public Property AllowRowLayoutCellSizing As RowLayoutSizing
-        Public Property AllowRowLayoutLabelSizing As RowLayoutSizing
-        Public Property AllowRowFiltering As DefaultableBoolean
-        Public Property AllowGroupBy As DefaultableBoolean
-        Public Property AllowMultiCellOperations As Object
         Public Property FixedRowStyle As FixedRowStyle
         Public Property ExpansionIndicator As ShowExpansionIndicator
         Public Property ButtonStyle As UIElementButtonStyle
         Public Property CellMultiLine As DefaultableBoolean
         Public Property RowFilterMode As RowFilterMode
         Public Property SupportDataErrorInfo As SupportDataErrorInfo
-        Public Property TipStyleCell As Object
-        Public Property WrapHeaderText As DefaultableBoolean
         Public Property ActiveRowAppearance As New Appearance()
         Public Property ActiveCellAppearance As New Appearance()
         Public Property CardAreaAppearance As New Appearance()
@@ -322,24 +282,14 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Property RowAlternateAppearance As New Appearance()
         Public Property RowSelectorAppearance As New Appearance()
         Public Property SelectedRowAppearance As New Appearance()
-        Public Property SelectedCellAppearance As New Appearance()
         Public Property TemplateAddRowAppearance As New Appearance()
         Public Property GroupByRowAppearance As New Appearance()
         Public Property DataErrorCellAppearance As New Appearance()
-        Public Property FixedHeaderIndicator As Object
 
         Public Sub ResetActiveRowAppearance()
             ActiveRowAppearance = New Appearance()
         End Sub
     End Class
-
-    Public Enum AllowAddNew
-        [Default]
-        No
-        Yes
-        FixedAddRowOnBottom
-        TemplateOnBottom
-    End Enum
 
     Public Enum ViewStyle
         [Default]
@@ -425,10 +375,7 @@ Namespace Infragistics.Win.UltraWinGrid
         Public ReadOnly Property Header As New BandHeader()
         Public Property Hidden As Boolean
         Public Property ColHeaderLines As Integer = 1
-        Public Property CardView As Boolean
         Public Property UseRowLayout As Boolean
-        Public Property Indentation As Integer
-        Public Property RowLayoutStyle As Object
 
         Public Property ColHeadersVisible As Boolean
             Get
@@ -484,10 +431,6 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public Sub Reset()
             SortedColumns.Clear()
-        End Sub
-
-        Public Sub PerformAutoResizeColumns(ByVal sizeHiddenColumns As Boolean, ByVal autoSizeType As PerformAutoSizeType)
-            If Grille IsNot Nothing Then Grille.AutoResizeColumns()
         End Sub
 
         Friend Function ColonneDe(ByVal dc As DataGridViewColumn) As UltraGridColumn
@@ -716,7 +659,6 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Property MaskInput As String
         Public Property MaskDataMode As UltraWinMaskedEdit.MaskMode
         Public Property MaskDisplayMode As UltraWinMaskedEdit.MaskMode
-        Public Property MaskClipMode As UltraWinMaskedEdit.MaskMode
         Public Property ButtonDisplayStyle As ButtonDisplayStyle
         Public Property CellClickAction As CellClickAction
         Public Property CellMultiLine As DefaultableBoolean
@@ -729,7 +671,6 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Property Group As UltraGridGroup
         Public Property Editor As EmbeddableEditorBase
         Public Property EditorControl As Control
-        Public Property EditorComponent As Object
         Public Property TabStop As Boolean = True
         Public Property Tag As Object
         Public Property AutoSizeMode As Object
@@ -741,8 +682,6 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Property MergedCellStyle As Object
         Public Property SpinButtonDisplayStyle As SpinButtonDisplayStyle
         Public Property PromptChar As Char = "_"c
-        Public Property LockedWidth As Boolean
-        Public Property FilterOperatorDefaultValue As Object
 
         Public ReadOnly Property Index As Integer
             Get
@@ -816,7 +755,6 @@ Namespace Infragistics.Win.UltraWinGrid
             End Set
         End Property
 
-        Public Property FormatInfo As IFormatProvider
 
         Public Property CellActivation As Activation
             Get
@@ -988,7 +926,6 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Property SpanX As Integer
         Public Property SpanY As Integer
         Public Property PreferredCellSize As Size
-        Public Property LabelPosition As Object
     End Class
 
     Public Interface IMergedCellEvaluator
@@ -1108,10 +1045,6 @@ Namespace Infragistics.Win.UltraWinGrid
             _liste.Clear()
         End Sub
 
-        Public Sub RefreshSort(ByVal regroupBy As Boolean)
-            If _liste.Count > 0 Then Trier(_liste(0), _liste(0).SortIndicator = SortIndicator.Descending)
-        End Sub
-
         Friend Sub Trier(ByVal column As UltraGridColumn, ByVal descending As Boolean)
             If Not _liste.Contains(column) Then _liste.Add(column)
             If column.SortIndicator <> If(descending, SortIndicator.Descending, SortIndicator.Ascending) Then
@@ -1168,9 +1101,6 @@ Namespace Infragistics.Win.UltraWinGrid
         Public ReadOnly Property FilterConditions As New FilterConditionsCollection()
         Public Property LogicalOperator As FilterLogicalOperator
 
-        Public Sub ClearFilterConditions()
-            FilterConditions.Clear()
-        End Sub
     End Class
 
     Public Class FilterConditionsCollection
@@ -1281,10 +1211,6 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Function Contains(ByVal row As UltraGridRow) As Boolean
             Return Liste().Contains(row)
         End Function
-
-        Public Sub Refresh(ByVal action As RefreshRow)
-            If _grid IsNot Nothing Then _grid.Invalidate()
-        End Sub
 
         Public Sub ExpandAll(ByVal recursive As Boolean)
         End Sub

@@ -143,7 +143,6 @@ Namespace Infragistics.Win
         Public Property Tag As Object
         Public Property SortStyle As ValueListSortStyle
         Public Property DisplayStyle As ValueListDisplayStyle
-        Public Property DropDownListMinWidth As Integer
         Public Property MaxDropDownItems As Integer
         Public Property Appearance As New Appearance()
         Public Property ItemHeight As Integer
@@ -208,29 +207,6 @@ Namespace Infragistics.Win
             colonne.DisplayMember = "DisplayText"
             colonne.DataSource = ValueListItems.ToList()
         End Sub
-    End Class
-
-    Public Class ValueListsCollection
-        Inherits System.Collections.ObjectModel.Collection(Of ValueList)
-
-        Public Overloads Function Add(ByVal key As String) As ValueList
-            Dim v As New ValueList(key)
-            Add(v)
-            Return v
-        End Function
-
-        Default Public Overloads ReadOnly Property Item(ByVal key As String) As ValueList
-            Get
-                For Each v As ValueList In Me
-                    If String.Equals(v.Key, key, StringComparison.OrdinalIgnoreCase) Then Return v
-                Next
-                Return Nothing
-            End Get
-        End Property
-
-        Public Function Exists(ByVal key As String) As Boolean
-            Return Item(key) IsNot Nothing
-        End Function
     End Class
 
     Public Class ValueListItemEnumerator

@@ -91,7 +91,6 @@ Namespace Infragistics.Win
         Public Property BackGradientAlignment As GradientAlignment
         Public Property BackColorAlpha As Alpha
         Public Property ThemedElementAlpha As Alpha
-        Public Property ImageAlpha As Alpha
         Public Property AlphaLevel As Short
         Public Property ImageHAlign As HAlign
         Public Property ImageVAlign As VAlign
@@ -250,12 +249,6 @@ Namespace Infragistics.Win
         Public ReadOnly Property Value As Integer
             Get
                 Return _value
-            End Get
-        End Property
-
-        Public ReadOnly Property IsDefault As Boolean
-            Get
-                Return Not _isSet
             End Get
         End Property
 
