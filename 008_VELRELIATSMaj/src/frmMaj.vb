@@ -249,11 +249,15 @@ Public Class frmMaj
         Dim PrcsList As Process() = Process.GetProcesses()
         Dim pr As Process
         For Each pr In PrcsList
-            If pr.ProcessName.ToUpper.Equals(sProcessName.ToUpper) Then
-                pr.Kill()
-                pr.WaitForExit()
-                Exit Sub
-            End If
+            ' Hors Windows, le nom d'un processus terminé depuis la prise de la liste n'est plus lisible : il est passé.
+            Try
+                If pr.ProcessName.ToUpper.Equals(sProcessName.ToUpper) Then
+                    pr.Kill()
+                    pr.WaitForExit()
+                    Exit Sub
+                End If
+            Catch ex As InvalidOperationException
+            End Try
         Next
     End Sub
 

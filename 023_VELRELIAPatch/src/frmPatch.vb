@@ -93,7 +93,7 @@ Public Class frmPatch
 
                 ' Verif de la présence des fichiers d'install
                 ' - Le fichier Patch.Zip 
-                sFichierZip = Application.StartupPath & "\patch.zip"
+                sFichierZip = Application.StartupPath & "\Patch.zip"
                 If Not File.Exists(sFichierZip) Then
                     Throw New Exception("Le paquet d'installation de ce patch est absent." & vbCrLf & "(Fichier 'Patch.zip' introuvable)")
                 End If
@@ -619,11 +619,15 @@ Public Class frmPatch
     Private Sub ArreteProcess(ByVal sProcessName As String)
         Dim oProcess As Process
         For Each oProcess In System.Diagnostics.Process.GetProcesses()
-            If oProcess.ProcessName.ToUpper.Equals(sProcessName.ToUpper) Then
-                Call oProcess.Kill()
-                Call oProcess.WaitForExit()
-                Return
-            End If
+            ' Hors Windows, le nom d'un processus terminé depuis la prise de la liste n'est plus lisible : il est passé.
+            Try
+                If oProcess.ProcessName.ToUpper.Equals(sProcessName.ToUpper) Then
+                    Call oProcess.Kill()
+                    Call oProcess.WaitForExit()
+                    Return
+                End If
+            Catch ex As InvalidOperationException
+            End Try
         Next
     End Sub
 
