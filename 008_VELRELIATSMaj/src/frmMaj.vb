@@ -169,7 +169,7 @@ Public Class frmMaj
                 End If
 
                 Dim sc As ServiceController
-                For Each sc In ServiceController.GetServices
+                For Each sc In GetServices()
                     If sc.ServiceName = "LorbeVo" Then
                         If sc.Status = ServiceControllerStatus.Stopped Then sc.Start()
                         Dim TempsMin As New TimeSpan(0, 0, 60)
@@ -249,7 +249,7 @@ Public Class frmMaj
         Dim PrcsList As Process() = Process.GetProcesses()
         Dim pr As Process
         For Each pr In PrcsList
-            ' Hors Windows, le nom d'un processus terminé depuis la prise de la liste n'est plus lisible : il est passé.
+            ' Outside Windows, a process that ended after the list was taken has no readable name: it is skipped.
             Try
                 If pr.ProcessName.ToUpper.Equals(sProcessName.ToUpper) Then
                     pr.Kill()
@@ -477,6 +477,19 @@ Public Class frmMaj
     End Sub
 
     ''' <summary>
+    ''' Services of this PC. Outside Windows, Mono has no service manager and throws
+    ''' NotImplementedException: no service is listed, so the install goes on as on a PC without
+    ''' the LorbeVo service.
+    ''' </summary>
+    Private Shared Function GetServices() As ServiceController()
+        Try
+            Return ServiceController.GetServices()
+        Catch ex As NotImplementedException
+            Return New ServiceController() {}
+        End Try
+    End Function
+
+    ''' <summary>
     ''' The order matters: programs and the service are stopped first so their files are not held
     ''' open. Then the files are copied with a backup, and the service is restarted. The version
     ''' file is written last, and only when the copy succeeded.
@@ -502,7 +515,7 @@ Public Class frmMaj
 
             Dim sc As ServiceController
             AfficherTexte("Arrêt du service LorbeVo ...", True, True)
-            For Each sc In ServiceController.GetServices
+            For Each sc In GetServices()
                 If sc.ServiceName = "LorbeVo" Then
                     ' Stop is only requested, not awaited. The 1 s pause is all the service gets
                     ' before copying starts, and a file still held lands in the retry dialog.
@@ -531,7 +544,7 @@ Public Class frmMaj
             Thread.Sleep(1000)
 
             AfficherTexte("Relancement du service LorbeVo ...", True, True)
-            For Each sc In ServiceController.GetServices
+            For Each sc In GetServices()
                 If sc.ServiceName = "LorbeVo" Then sc.Start()
             Next
             AfficherTexte(" Ok", False, True)

@@ -99,7 +99,7 @@ Public Class frmPatch
                 End If
 
                 ' On stoppe LorbeVo
-                For Each sc In ServiceController.GetServices
+                For Each sc In GetServices()
                     ' Service name compared case-insensitively. WaitForStatus throws after 60 s,
                     ' and that exception also ends the install.
                     If sc.ServiceName.ToLower = "LorbeVo".ToLower Then
@@ -149,7 +149,7 @@ Public Class frmPatch
 
                 ' On redemarre LorbeVo
                 Dim oService As ServiceController
-                For Each oService In ServiceController.GetServices
+                For Each oService In GetServices()
                     If oService.ServiceName.ToLower = "LorbeVo".ToLower Then
                         ' Définir un timeout de 1 minute
                         timeout = New TimeSpan(0, 0, 60)
@@ -616,10 +616,23 @@ Public Class frmPatch
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Services of this PC. Outside Windows, Mono has no service manager and throws
+    ''' NotImplementedException: no service is listed, so the install goes on as on a PC without
+    ''' the LorbeVo service.
+    ''' </summary>
+    Private Shared Function GetServices() As ServiceController()
+        Try
+            Return ServiceController.GetServices()
+        Catch ex As NotImplementedException
+            Return New ServiceController() {}
+        End Try
+    End Function
+
     Private Sub ArreteProcess(ByVal sProcessName As String)
         Dim oProcess As Process
         For Each oProcess In System.Diagnostics.Process.GetProcesses()
-            ' Hors Windows, le nom d'un processus terminé depuis la prise de la liste n'est plus lisible : il est passé.
+            ' Outside Windows, a process that ended after the list was taken has no readable name: it is skipped.
             Try
                 If oProcess.ProcessName.ToUpper.Equals(sProcessName.ToUpper) Then
                     Call oProcess.Kill()
