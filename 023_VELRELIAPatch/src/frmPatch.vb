@@ -295,7 +295,9 @@ Public Class frmPatch
         Dim stream As New ZipInputStream(New System.IO.FileStream(zipFilename, FileMode.Open, FileAccess.Read))
 
         ' Init du ProgressBar
-        InitProgressBar(stream.Length)
+        ' The bar runs over the zip file, whose read position is stream.Position (stream.Length is only
+        ' the size of the current entry, and there is none yet).
+        InitProgressBar(New FileInfo(zipFilename).Length)
 
         entry = stream.GetNextEntry()
         Directory.CreateDirectory(ExtractDir)
@@ -652,12 +654,14 @@ Public Class frmPatch
     Public Delegate Sub SetValueProgressBarCallback(ByVal iValue As Int32)
     Public Delegate Sub SetFichierProgressBarCallback(ByVal sFichier As String)
 
+    ' Each call is marshalled through the control whose InvokeRequired it tests: under Mono, the form
+    ' itself does not report InvokeRequired while its Load runs, where HYPER mode does the install.
     ' Définition du maximum de la progressBar
     Public Sub InitProgressBar(ByVal iMaximum As Int32)
         ' On doit utiliser l'Invoke si le thread en cours ne possede pas la barre de progression
         If cmdProgress.InvokeRequired Then
             Dim x As New InitProgressBarCallback(AddressOf InitProgressBar)
-            Me.Invoke(x, New Object() {iMaximum})
+            cmdProgress.Invoke(x, New Object() {iMaximum})
         Else
             Me.cmdProgress.Maximum = iMaximum
         End If
@@ -668,7 +672,7 @@ Public Class frmPatch
         ' On doit utiliser l'Invoke si le thread en cours ne possede pas la barre de progression
         If cmdProgress.InvokeRequired Then
             Dim x As New SetValueProgressBarCallback(AddressOf SetValueProgressBar)
-            Me.Invoke(x, New Object() {iValue})
+            cmdProgress.Invoke(x, New Object() {iValue})
         Else
             Me.cmdProgress.Value = iValue
             Me.cmdProgress.Refresh()
@@ -680,7 +684,7 @@ Public Class frmPatch
         ' On doit utiliser l'Invoke si le thread en cours ne possede pas la barre de progression
         If txtFichier.InvokeRequired Then
             Dim x As New SetFichierProgressBarCallback(AddressOf SetFichierProgressBar)
-            Me.Invoke(x, New Object() {sFichier})
+            txtFichier.Invoke(x, New Object() {sFichier})
         Else
             Me.txtFichier.Text = "..\" & sFichier
             Me.txtFichier.Refresh()
