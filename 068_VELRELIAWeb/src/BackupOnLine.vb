@@ -166,7 +166,7 @@ Public Class BackupOnLine : Implements IDisposable
 
 
     Private Sub ExecuterSynchronisation()
-        Dim KeyfilePath As String = IO.Path.GetTempFileName()
+        Dim KeyfilePath As String = System.IO.Path.GetTempFileName()
 
         Try
 

@@ -70,8 +70,8 @@ Public Class CollectiviteValraZo
 
                         AnonymiserDossiersEleves(dsDossier)
 
-                        sFichierDossiers = IO.Path.Combine(Variables.AppDir, "Temp\ValraZo")
-                        sFichierDossiers = IO.Path.Combine(sFichierDossiers, sNomFichierDossiers)
+                        sFichierDossiers = System.IO.Path.Combine(Variables.AppDir, "Temp\ValraZo")
+                        sFichierDossiers = System.IO.Path.Combine(sFichierDossiers, sNomFichierDossiers)
 
                         If Not Conversion.Convert.FromDataTableToCsv(dsDossier.Tables(0), sFichierDossiers, sError, True, "|", "", Nothing) Then
                             Throw New Exception(sError)
@@ -83,8 +83,8 @@ Public Class CollectiviteValraZo
                         sLog += "(Aucun repas pris à exporter. Seuls les dossiers d'inscription sont à exporter)"
                     Else
 
-                        sFichierRepasPris = IO.Path.Combine(Variables.AppDir, "Temp\ValraZo")
-                        sFichierRepasPris = IO.Path.Combine(sFichierRepasPris, sNomFichierRepasPris)
+                        sFichierRepasPris = System.IO.Path.Combine(Variables.AppDir, "Temp\ValraZo")
+                        sFichierRepasPris = System.IO.Path.Combine(sFichierRepasPris, sNomFichierRepasPris)
 
                         If Not Conversion.Convert.FromDataTableToCsv(dsRepasPris.Tables(0), sFichierRepasPris, sError, True, "|", "", Nothing) Then
                             Throw New Exception(sError)
@@ -111,12 +111,12 @@ Public Class CollectiviteValraZo
 
                                 Dim sDestination As String = theDialog.SelectedPath
 
-                                If sFichierDossiers.Length > 0 AndAlso IO.File.Exists(sFichierDossiers) Then
-                                    IO.File.Copy(sFichierDossiers, IO.Path.Combine(sDestination, IO.Path.GetFileName(sFichierDossiers)), True)
+                                If sFichierDossiers.Length > 0 AndAlso System.IO.File.Exists(sFichierDossiers) Then
+                                    System.IO.File.Copy(sFichierDossiers, System.IO.Path.Combine(sDestination, System.IO.Path.GetFileName(sFichierDossiers)), True)
                                 End If
 
-                                If sFichierRepasPris.Length > 0 AndAlso IO.File.Exists(sFichierRepasPris) Then
-                                    IO.File.Copy(sFichierRepasPris, IO.Path.Combine(sDestination, IO.Path.GetFileName(sFichierRepasPris)), True)
+                                If sFichierRepasPris.Length > 0 AndAlso System.IO.File.Exists(sFichierRepasPris) Then
+                                    System.IO.File.Copy(sFichierRepasPris, System.IO.Path.Combine(sDestination, System.IO.Path.GetFileName(sFichierRepasPris)), True)
                                 End If
 
                                 MessageBox.Show("Fichiers générés avec succès." & vbCrLf &
@@ -348,9 +348,9 @@ Public Class CollectiviteValraZo
             Dim sDest As String
             Dim sUrlFtp As String
 
-            If sFichierDossiers.Length > 0 AndAlso IO.File.Exists(sFichierDossiers) Then
-                sDest = sUrl & "/" & GetConfigRepDossiers() & "/" & IO.Path.GetFileName(sFichierDossiers)
-                sUrlFtp = "ftp://ftp.editeur.example/DOWNLOADS_NE_JAMAIS_SUPPRIMER/RENMEMEX-IDF/dossiers/" & IO.Path.GetFileName(sFichierDossiers)
+            If sFichierDossiers.Length > 0 AndAlso System.IO.File.Exists(sFichierDossiers) Then
+                sDest = sUrl & "/" & GetConfigRepDossiers() & "/" & System.IO.Path.GetFileName(sFichierDossiers)
+                sUrlFtp = "ftp://ftp.editeur.example/DOWNLOADS_NE_JAMAIS_SUPPRIMER/RENMEMEX-IDF/dossiers/" & System.IO.Path.GetFileName(sFichierDossiers)
                 If Not SFTP.EnvoyerFichier(sFichierDossiers, sDest, sError, sLogin, sPwd, 22) Then
                     Throw New Exception(sError)
                 End If
@@ -360,9 +360,9 @@ Public Class CollectiviteValraZo
                 End Try
             End If
 
-            If sFichierRepasPris.Length > 0 AndAlso IO.File.Exists(sFichierRepasPris) Then
-                sDest = sUrl & "/" & GetConfigRepRepasPris() & "/" & IO.Path.GetFileName(sFichierRepasPris)
-                sUrlFtp = "ftp://ftp.editeur.example/DOWNLOADS_NE_JAMAIS_SUPPRIMER/RENMEMEX-IDF/repas/" & IO.Path.GetFileName(sFichierRepasPris)
+            If sFichierRepasPris.Length > 0 AndAlso System.IO.File.Exists(sFichierRepasPris) Then
+                sDest = sUrl & "/" & GetConfigRepRepasPris() & "/" & System.IO.Path.GetFileName(sFichierRepasPris)
+                sUrlFtp = "ftp://ftp.editeur.example/DOWNLOADS_NE_JAMAIS_SUPPRIMER/RENMEMEX-IDF/repas/" & System.IO.Path.GetFileName(sFichierRepasPris)
                 If Not SFTP.EnvoyerFichier(sFichierRepasPris, sDest, sError, sLogin, sPwd, 22) Then
                     Throw New Exception(sError)
                 End If
@@ -395,7 +395,7 @@ Public Class CollectiviteValraZo
             Dim sDir As String
             Dim sFichier As String
 
-            sDir = IO.Path.Combine(Variables.AppDir, "Temp\ValraZo")
+            sDir = System.IO.Path.Combine(Variables.AppDir, "Temp\ValraZo")
 
             Dim sFichierDistant As String = ""
 
@@ -408,14 +408,14 @@ Public Class CollectiviteValraZo
                     sFichierDistant = FICHIER_TRANCHE_TARIF
             End Select
 
-            sFichier = IO.Path.Combine(sDir, sFichierDistant)
+            sFichier = System.IO.Path.Combine(sDir, sFichierDistant)
 
-            If Not IO.Directory.Exists(sDir) Then
-                IO.Directory.CreateDirectory(sDir)
+            If Not System.IO.Directory.Exists(sDir) Then
+                System.IO.Directory.CreateDirectory(sDir)
             End If
 
-            If IO.File.Exists(sFichier) Then
-                IO.File.Delete(sFichier)
+            If System.IO.File.Exists(sFichier) Then
+                System.IO.File.Delete(sFichier)
             End If
 
 
@@ -430,7 +430,7 @@ Public Class CollectiviteValraZo
                         "Détail:" & vbCrLf & monFTP.GetDerniereErreur)
             End Select
 
-            If Not IO.File.Exists(sFichier) Then
+            If Not System.IO.File.Exists(sFichier) Then
                 Throw New Exception("Fichier non téléchargé")
             End If
 
