@@ -39,5 +39,39 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        'Port TCP sur lequel le service écoute (celui des clients ClientWinSock)
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("12002")> _
+        Public ReadOnly Property PortServiceWinSock() As Integer
+            Get
+                Return CType(Me("PortServiceWinSock"), Integer)
+            End Get
+        End Property
+
+        'Répertoire d'installation de LorbeVo sur ce PC (vide : le répertoire au-dessus de BIN)
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("")> _
+        Public ReadOnly Property RepertoireVELRELIA() As String
+            Get
+                Return CType(Me("RepertoireVELRELIA"), String)
+            End Get
+        End Property
+
+        'Nom du service du serveur de base de données de ce PC
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("postgresql")> _
+        Public ReadOnly Property NomServiceBDD() As String
+            Get
+                Return CType(Me("NomServiceBDD"), String)
+            End Get
+        End Property
     End Class
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
+    Friend Module MySettingsProperty
+        <Global.System.ComponentModel.Design.HelpKeywordAttribute("My.Settings")> _
+        Friend ReadOnly Property Settings() As Global.VELRELIA.ServiceWinSock.My.MySettings
+            Get
+                Return Global.VELRELIA.ServiceWinSock.My.MySettings.Default
+            End Get
+        End Property
+    End Module
 End Namespace
