@@ -29,7 +29,9 @@ namespace VELRELIA.Protocole
         SupprimerHistoriqueEncaissement = 19,
         ModifierHistoriquePassage = 20,
         StartSynchroEspaceNum = 21,
-        SynchroPronote = 22
+        SynchroPronote = 22,
+        // Ordre au programme Centrale (Global.Centrale, port 12001)
+        OrdrePourLeCentrale = 23
     }
 
     /// <summary>
