@@ -10,15 +10,17 @@ namespace VELRELIA.Protocole
     /// fichier (TransfertFile = ToSendFile et FileName donné) et que la trame reçue en est un, le
     /// fichier est écrit dans FileName et ReceiveFile passe à true ; sinon le texte reçu est dans
     /// sb. Une erreur va dans ErrorMessage. syncThread est signalé à la fin dans tous les cas.
+    /// La lecture se fait sur le thread du rappel de réception, qui attend ensuite syncThread :
+    /// chaque thread a donc le sien.
     /// </summary>
     public static class Reception
     {
+        [ThreadStatic]
         public static ManualResetEvent syncThread;
 
         public static void ReadCallback(IAsyncResult _ar)
         {
             StateObject So = (StateObject)_ar.AsyncState;
-            if (So.syncThread == null) So.syncThread = syncThread;
             try {
                 int iRecept = So.workSocket.EndReceive(_ar);
                 while (iRecept > 0) {
@@ -30,7 +32,7 @@ namespace VELRELIA.Protocole
             catch (Exception ex) {
                 So.ErrorMessage = ex.Message;
             }
-            if (So.syncThread != null) So.syncThread.Set();
+            if (syncThread != null) syncThread.Set();
         }
 
         private static void Terminer(StateObject So)

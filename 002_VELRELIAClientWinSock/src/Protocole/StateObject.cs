@@ -1,7 +1,6 @@
 using System.IO;
 using System.Net.Sockets;
 using System.Text;
-using System.Threading;
 
 namespace VELRELIA.Protocole
 {
@@ -23,7 +22,5 @@ namespace VELRELIA.Protocole
         public string FileName = null;
         public bool ReceiveFile = false;
         public string ErrorMessage = "";
-        // L'attente de l'appelant, signalée quand la réception est finie
-        public ManualResetEvent syncThread = null;
     }
 }
