@@ -68,6 +68,11 @@ Public Class WinSockTests
         Assert.True(remote.DownloadFile(fi.FullName, copie), remote.ErrorMessage)
         Assert.Equal(contenu, IO.File.ReadAllBytes(copie))
         IO.File.Delete(copie)
+
+        ' Un fichier absent du PC distant : False et la raison, rien n'est écrit ici
+        Assert.False(remote.DownloadFile(IO.Path.Combine(editions, "13.xml"), copie))
+        Assert.Contains("13.xml", remote.ErrorMessage)
+        Assert.False(IO.File.Exists(copie))
     End Sub
 
     <Fact>
