@@ -11,8 +11,8 @@ Public Class WinSockServiceFixture
     Public ReadOnly Repertoire As String
 
     Public Sub New()
-        Repertoire = IO.Path.Combine(IO.Path.GetTempPath(), "LorbeVo_" & Guid.NewGuid().ToString("N"))
-        IO.Directory.CreateDirectory(IO.Path.Combine(Repertoire, "BIN"))
+        Repertoire = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "LorbeVo_" & Guid.NewGuid().ToString("N"))
+        System.IO.Directory.CreateDirectory(System.IO.Path.Combine(Repertoire, "BIN"))
         Service = New VELRELIA.ServiceWinSock.ServiceWinSock
         Service.RepertoireVELRELIA = Repertoire
         Service.Demarrer()
@@ -21,7 +21,7 @@ Public Class WinSockServiceFixture
     Public Sub Dispose() Implements IDisposable.Dispose
         Service.Arreter()
         Try
-            IO.Directory.Delete(Repertoire, True)
+            System.IO.Directory.Delete(Repertoire, True)
         Catch
         End Try
     End Sub
@@ -44,17 +44,17 @@ Public Class WinSockTests
 
         Assert.True(remote.SendPopup(texte, False), remote.ErrorMessage)
 
-        Dim log As String = IO.File.ReadAllText(IO.Path.Combine(Fixture.Repertoire, "LOG", "LogClientWinSock.txt"))
+        Dim log As String = System.IO.File.ReadAllText(System.IO.Path.Combine(Fixture.Repertoire, "LOG", "LogClientWinSock.txt"))
         Assert.Contains("Message affiché : " & texte, log)
     End Sub
 
     <Fact>
     Public Sub RepertoireDistantListeEtFichierTelecharge()
-        Dim editions As String = IO.Path.Combine(Fixture.Repertoire, "Editions")
-        IO.Directory.CreateDirectory(editions)
-        Dim fichier As String = IO.Path.Combine(editions, "12.xml")
-        Dim contenu As Byte() = Text.Encoding.UTF8.GetBytes("<Edition titre=""Journal des passages"" />" & Chr(3) & Chr(31))
-        IO.File.WriteAllBytes(fichier, contenu)
+        Dim editions As String = System.IO.Path.Combine(Fixture.Repertoire, "Editions")
+        System.IO.Directory.CreateDirectory(editions)
+        Dim fichier As String = System.IO.Path.Combine(editions, "12.xml")
+        Dim contenu As Byte() = System.Text.Encoding.UTF8.GetBytes("<Edition titre=""Journal des passages"" />" & Chr(3) & Chr(31))
+        System.IO.File.WriteAllBytes(fichier, contenu)
         Dim remote As New VELRELIA.ClientWinSock.Remote("localhost")
 
         Dim sousRepertoires = New VELRELIA.ClientWinSock.DirectoryInfo(Fixture.Repertoire, remote).GetDirectories()
@@ -64,22 +64,22 @@ Public Class WinSockTests
         Assert.Equal("12.xml", fi.Name)
         Assert.Equal(contenu.Length, fi.Size)
 
-        Dim copie As String = IO.Path.GetTempFileName()
+        Dim copie As String = System.IO.Path.GetTempFileName()
         Assert.True(remote.DownloadFile(fi.FullName, copie), remote.ErrorMessage)
-        Assert.Equal(contenu, IO.File.ReadAllBytes(copie))
-        IO.File.Delete(copie)
+        Assert.Equal(contenu, System.IO.File.ReadAllBytes(copie))
+        System.IO.File.Delete(copie)
 
         ' Un fichier absent du PC distant : False et la raison, rien n'est écrit ici
-        Assert.False(remote.DownloadFile(IO.Path.Combine(editions, "13.xml"), copie))
+        Assert.False(remote.DownloadFile(System.IO.Path.Combine(editions, "13.xml"), copie))
         Assert.Contains("13.xml", remote.ErrorMessage)
-        Assert.False(IO.File.Exists(copie))
+        Assert.False(System.IO.File.Exists(copie))
     End Sub
 
     <Fact>
     Public Sub VersionInstalleeDuPcLue()
         Dim programme As String = GetType(Assert).Assembly.Location
-        IO.File.Copy(programme, IO.Path.Combine(Fixture.Repertoire, "BIN", "TS.exe"), True)
-        IO.File.WriteAllLines(IO.Path.Combine(Fixture.Repertoire, "BIN", "VersionTS.txt"), New String() {"Date de dernière mise à jour", "2612011200"})
+        System.IO.File.Copy(programme, System.IO.Path.Combine(Fixture.Repertoire, "BIN", "TS.exe"), True)
+        System.IO.File.WriteAllLines(System.IO.Path.Combine(Fixture.Repertoire, "BIN", "VersionTS.txt"), New String() {"Date de dernière mise à jour", "2612011200"})
         Dim remote As New VELRELIA.ClientWinSock.Remote("localhost")
         Dim version As String = String.Empty
         Dim numUpdate As Long = 0
@@ -87,7 +87,7 @@ Public Class WinSockTests
         Assert.True(remote.VersionTS(version), remote.ErrorMessage)
         Assert.True(remote.NumUpdateTS(numUpdate), remote.ErrorMessage)
 
-        Assert.Equal(Diagnostics.FileVersionInfo.GetVersionInfo(programme).FileVersion, version)
+        Assert.Equal(System.Diagnostics.FileVersionInfo.GetVersionInfo(programme).FileVersion, version)
         Assert.Equal(2612011200L, numUpdate)
     End Sub
 
