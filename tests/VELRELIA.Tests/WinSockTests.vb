@@ -107,3 +107,31 @@ Public Class WinSockSansServiceTests
     End Sub
 
 End Class
+
+Public Class ListenerWinSockTests
+
+    <Fact>
+    Public Sub OrdreDuCentraleArriveAuListener()
+        ' Global.Centrale envoie ses ordres ainsi, au port 12001 du PC de la Centrale
+        Dim listener As New VELRELIA.ListenerWinSock.Listener(12001)
+        Dim recu As String = Nothing
+        Dim arrive As New Threading.ManualResetEvent(False)
+        AddHandler listener.MessageArrive, Sub(sender, e)
+                                               recu = e.Message
+                                               arrive.Set()
+                                           End Sub
+        listener.Start()
+        Try
+            Dim client As New VELRELIA.ClientWinSock.AsynchronousClient("localhost", 12001)
+            Dim reponse As String = ""
+
+            Assert.True(client.Send(VELRELIA.Protocole.Action.OrdrePourLeCentrale, "5", reponse), reponse)
+
+            Assert.True(arrive.WaitOne(5000))
+            Assert.Equal("5", recu)
+        Finally
+            listener.StopListen()
+        End Try
+    End Sub
+
+End Class
