@@ -138,7 +138,13 @@ Public Class ServiceWinSock
             Dim message As String = Protocole.Trame.GetMessage(trame, action)
             Dim destinataire As String = Protocole.Trame.GetDestinataire(trame)
             If Not Protocole.Trame.IsTrameValid(trame) Then Throw New Exception("Trame invalide")
-            EcritLog(action.ToString() & " : " & message.Replace(Protocole.Constantes.Separateurs.ELEMENT, " "c))
+            ' Les demandes de l'espace numérique portent un identifiant et un mot de passe : pas dans le journal
+            Select Case action
+                Case Protocole.Action.SupprimerHistoriquePassage, Protocole.Action.SupprimerHistoriqueEncaissement, Protocole.Action.ModifierHistoriquePassage
+                    EcritLog(action.ToString())
+                Case Else
+                    EcritLog(action.ToString() & " : " & message.Replace(Protocole.Constantes.Separateurs.ELEMENT, " "c))
+            End Select
 
             Dim reponse As String = ""
             Select Case action
