@@ -10,10 +10,10 @@ Imports System.Threading
 Public Class frmAvancement
     Inherits PopupTS
 
-    Private Const ATTENTE As String = "      "
-    Private Const EN_COURS As String = "  >>  "
-    Private Const REUSSIE As String = "  OK  "
-    Private Const ECHEC As String = "  X   "
+    Private Const ETAPE_ATTENTE As String = "      "
+    Private Const ETAPE_EN_COURS As String = "  >>  "
+    Private Const ETAPE_REUSSIE As String = "  OK  "
+    Private Const ETAPE_ECHEC As String = "  X   "
 
     Private _Etapes As New List(Of String)
     Private _EtapeEnCours As Integer = 0
@@ -119,20 +119,6 @@ Public Class frmAvancement
         End Set
     End Property
 
-    ''' <summary>Libellés des étapes, dans l'ordre.</summary>
-    Public ReadOnly Property Etapes() As List(Of String)
-        Get
-            Return _Etapes
-        End Get
-    End Property
-
-    ''' <summary>Indice de l'étape en cours (Etapes.Count quand toutes sont validées).</summary>
-    Public ReadOnly Property EtapeEnCours() As Integer
-        Get
-            Return _EtapeEnCours
-        End Get
-    End Property
-
 #End Region
 
 #Region " Méthodes "
@@ -152,7 +138,7 @@ Public Class frmAvancement
     Public Sub ValiderEtape(Optional ByVal Reussie As Boolean = True, Optional ByVal EtapeSuivante As Boolean = True)
         Sur(Sub()
                 If _EtapeEnCours >= _Etapes.Count Then Exit Sub
-                lstEtapes.Items(_EtapeEnCours) = IIf(Reussie, REUSSIE, ECHEC) & _Etapes(_EtapeEnCours)
+                lstEtapes.Items(_EtapeEnCours) = IIf(Reussie, ETAPE_REUSSIE, ETAPE_ECHEC) & _Etapes(_EtapeEnCours)
                 If EtapeSuivante Then
                     _EtapeEnCours += 1
                     If _EtapeEnCours < _Etapes.Count Then AfficherEtape(_EtapeEnCours)
@@ -161,7 +147,7 @@ Public Class frmAvancement
     End Sub
 
     Private Sub AfficherEtape(ByVal i As Integer)
-        lstEtapes.Items(i) = IIf(i = _EtapeEnCours, EN_COURS, ATTENTE) & _Etapes(i)
+        lstEtapes.Items(i) = IIf(i = _EtapeEnCours, ETAPE_EN_COURS, ETAPE_ATTENTE) & _Etapes(i)
     End Sub
 
     ''' <summary>Montre ou masque la barre de progression de l'étape en cours.</summary>

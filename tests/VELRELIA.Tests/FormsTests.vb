@@ -145,4 +145,60 @@ Public Class FormsTests
         End Using
     End Sub
 
+    ' Comme CreatePatchThread (072) : le thread reçoit la fenêtre, valide ses étapes, suit la
+    ' progression d'une copie, puis montre le message de fin.
+    Private Shared Sub CreationThread(ByVal objAvancement As Object)
+        Dim f As frmAvancement = CType(objAvancement, frmAvancement)
+        f.ValiderEtape(True, True)
+        f.AfficherProgress(True)
+        f.Progress(Nothing, New VELRELIA.IO.ProgressEventArgs(50, "Copie"))
+        f.AfficherProgress(False)
+        f.ValiderEtape(False, False)
+        f.AfficherMessageFin("Création du package réalisée")
+    End Sub
+
+    <Fact>
+    Public Sub AvancementValideLesEtapesDuThread()
+        Using f As New frmAvancement
+            f.Titre = "Créer une installation"
+            f.AjouterEtape("Choix du chemin")
+            f.AjouterEtape("Création du package")
+            f.AjouterEtape("Copie")
+            f.ThreadAvancement = New Thread(AddressOf CreationThread)
+            Dim Fermer As Button = f.Controls.OfType(Of Button).First(Function(b) b.Text = "Fermer")
+            ' La fenêtre se ferme par l'utilisateur, une fois le traitement fini.
+            Dim t As New System.Windows.Forms.Timer With {.Interval = 50}
+            AddHandler t.Tick, Sub()
+                                   If Fermer.Enabled Then t.Stop() : Fermer.PerformClick()
+                               End Sub
+            t.Start()
+            f.ShowDialog()
+            Dim Etapes As ListBox = f.Controls.OfType(Of ListBox).First()
+            Assert.StartsWith("  OK  ", CStr(Etapes.Items(0)))
+            Assert.StartsWith("  X   ", CStr(Etapes.Items(1)))
+            Assert.StartsWith("      ", CStr(Etapes.Items(2)))
+            Assert.True(f.Controls.OfType(Of Label).Any(Function(l) l.Text = "Création du package réalisée"))
+        End Using
+    End Sub
+
+    ' Comme frmReserv (077) : le rapport est affiché depuis le thread du traitement.
+    <Fact>
+    Public Sub RapportAfficheDepuisLeTraitement()
+        Using fMain As New Form
+            Dim frm As frmModule = OuvrirDansMain(fMain)
+            Dim rapport As frmRapport = Nothing
+            frm.StartTraitement(Sub()
+                                    rapport = New frmRapport
+                                    rapport.Succes = False
+                                    rapport.AfficheRapport("2 réservations ajoutées")
+                                    frm.StopTraitement()
+                                End Sub, Nothing)
+            Application.DoEvents()
+            Assert.True(rapport.Visible)
+            Assert.Equal("Traitement terminé avec des erreurs", rapport.Titre)
+            Assert.Contains("2 réservations ajoutées", rapport.Controls.OfType(Of RichTextBox).First().Text)
+            rapport.Close()
+        End Using
+    End Sub
+
 End Class
