@@ -15,6 +15,8 @@ Public Class PopupTS
     Private picImage As PictureBox
     Private lblTitrePopup As Label
     Private _BandeauPlace As Boolean = False
+    ' Composants des boîtes dérivées qui n'ont pas les leurs.
+    Protected components As System.ComponentModel.IContainer
 
     Public Sub New()
         pnlBandeau = New Panel
@@ -42,6 +44,11 @@ Public Class PopupTS
         Me.ShowInTaskbar = False
         Me.StartPosition = FormStartPosition.CenterParent
         Me.ResumeLayout(False)
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then components.Dispose()
+        MyBase.Dispose(disposing)
     End Sub
 
 #Region " Propriétés "
