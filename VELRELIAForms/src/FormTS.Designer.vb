@@ -55,9 +55,6 @@ Partial Class FormTS
         '
         'pnlForm
         '
-        Me.pnlForm.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
-                    Or System.Windows.Forms.AnchorStyles.Left) _
-                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.pnlForm.BackColor = System.Drawing.SystemColors.Control
         Me.pnlForm.Location = New System.Drawing.Point(4, 25)
         Me.pnlForm.Name = "pnlForm"

@@ -188,6 +188,13 @@ Public Class FormTS
         End Try
     End Sub
 
+    ' pnlForm occupe la fenêtre sous la barre de titre, avec une marge de 4 points : les
+    ' fenêtres dérivées le dimensionnent ainsi, et il suit la taille donnée par AfficherForm.
+    Protected Overrides Sub OnLayout(ByVal levent As LayoutEventArgs)
+        MyBase.OnLayout(levent)
+        pnlForm.SetBounds(4, pnlTitreTS.Height, Math.Max(0, Me.ClientSize.Width - 8), Math.Max(0, Me.ClientSize.Height - pnlTitreTS.Height - 4))
+    End Sub
+
     Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
         MyBase.OnTextChanged(e)
         lblTitreTS.Text = Me.Text

@@ -18,12 +18,20 @@ Public Class FormsTests
         Public NbFermes As Integer = 0
         Public Etapes As Integer = 0
 
+        ' Comme les fichiers du concepteur des fenêtres de module.
         Public Sub New()
+            Me.pnlForm.SuspendLayout()
+            Me.SuspendLayout()
             tabModule.TabPages.Add("Historique", "Historique")
             tabModule.TabPages.Add("Edition", "Edition")
             tabModule.Dock = DockStyle.Fill
             Me.pnlForm.Controls.Add(tabModule)
+            Me.pnlForm.Size = New Size(912, 561)
+            Me.ClientSize = New Size(920, 590)
+            Me.MaximumSize = New Size(920, 590)
             Me.Text = "Module"
+            Me.pnlForm.ResumeLayout(False)
+            Me.ResumeLayout(False)
         End Sub
 
         Public Overrides Sub ChargeFeuille()
@@ -79,9 +87,14 @@ Public Class FormsTests
     Private Shared Function OuvrirDansMain(ByVal fMain As Form) As frmModule
         fMain.IsMdiContainer = True
         fMain.Show()
+        ' Comme AfficherForm (072) : taille minimale, fille MDI, ChargeFeuille, puis taille maximale.
         Dim frm As New frmModule
+        frm.Size = New Size(1, 1)
         frm.MdiParent = fMain
         frm.ChargeFeuille()
+        frm.WindowState = FormWindowState.Normal
+        frm.Location = New Point(0, 0)
+        frm.Size = frm.MaximumSize
         Application.DoEvents()
         Return frm
     End Function
@@ -93,6 +106,7 @@ Public Class FormsTests
             Assert.True(frm.Visible)
             Assert.Equal(True, frm.tabModule.TabPages("Historique").Tag)
             Assert.Same(frm.pnlForm, frm.tabModule.Parent)
+            Assert.Equal(New Size(912, 561), frm.pnlForm.Size)
 
             AnnulerDes(150)
             Dim barre As New ProgressBar With {.Visible = True}
