@@ -15,6 +15,7 @@ Public Class BackupOnLine : Implements IDisposable
     Private _Biometrie As Boolean = "true"
     Private _Code2p5 As String = "0000"
     Private _Message As String
+    Private _ShowMessageBackupOnLine As Boolean
 
 
     Public Sub New(ByVal Code2p5Client As String, ByVal AfficheMessage As Boolean, ByVal bBiometrie As Boolean)
@@ -224,6 +225,17 @@ Public Class BackupOnLine : Implements IDisposable
         Finally
             If File.Exists(KeyfilePath) Then File.Delete(KeyfilePath)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Ajoute le message au journal LogBackupOnLine.txt (lu par ConsultLog) et, si bAfficher et
+    ''' ShowMessage, l'affiche avec l'icône donnée.
+    ''' </summary>
+    Private Sub LogBackupOnLine(ByVal sMessage As String, ByVal bAfficher As Boolean, ByVal icone As MessageBoxIcon)
+        VELRELIA.IO.FileRW.AddToLogFile(VELRELIA.Global.Variables.AppDir & "\LogBackupOnLine.txt", sMessage)
+        If bAfficher AndAlso _ShowMessageBackupOnLine Then
+            MessageBox.Show(sMessage, Application.ProductName, MessageBoxButtons.OK, icone)
+        End If
     End Sub
 
     Private Function ConvertPathDosToPathCygwin(ByVal sCheminDos As String) As String

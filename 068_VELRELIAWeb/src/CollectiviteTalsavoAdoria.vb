@@ -641,4 +641,11 @@ Public Class CollectiviteTalsavoAdoria
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Ajoute le message, daté, au journal LogTalsavoAdoria.txt du dossier de l'application.
+    ''' </summary>
+    Private Shared Sub LogTalsavoAdoria(ByVal sMessage As String)
+        VELRELIA.IO.FileRW.AddToLogFile(AppDir & "\LogTalsavoAdoria.txt", sMessage)
+    End Sub
+
 End Class
