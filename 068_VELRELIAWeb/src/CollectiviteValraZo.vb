@@ -184,7 +184,7 @@ Public Class CollectiviteValraZo
 
     Public Function RecupererTableTrancheTarif(ByRef sError As String) As Boolean
 
-        Return RecupererTableTranscodage(TABLE_TRANSCODAGE.TRANCHE_TARIFS, sError)
+        Return RecupererTableTranscodage(TABLE_TRANSCODAGE.TRANCHE_TARIF, sError)
 
     End Function
 
@@ -198,7 +198,7 @@ Public Class CollectiviteValraZo
                 sChpPk = "COL_IdfRegimeEleve"
             Case TABLE_TRANSCODAGE.TYPE_JUST_QF
                 sChpPk = "COL_IdfTypeJustQf"
-            Case TABLE_TRANSCODAGE.TRANCHE_TARIFS
+            Case TABLE_TRANSCODAGE.TRANCHE_TARIF
                 sChpPk = "COL_IdfTrancheTarif"
         End Select
 
@@ -224,7 +224,7 @@ Public Class CollectiviteValraZo
             Dim iCrb As Integer = 0
             Dim iCrn As Integer = 0
 
-            If table = TABLE_TRANSCODAGE.TRANCHE_TARIFS Then
+            If table = TABLE_TRANSCODAGE.TRANCHE_TARIF Then
                 If IsNumeric(drNew("vqf")) AndAlso CDbl(drNew("vqf")) > 9999999 Then
                     drNew("vqf") = "9999999"
                 End If
@@ -241,7 +241,7 @@ Public Class CollectiviteValraZo
 
             For Each drOld As DataRow In ds.Tables("Old").Rows
 
-                If table = TABLE_TRANSCODAGE.TRANCHE_TARIFS Then
+                If table = TABLE_TRANSCODAGE.TRANCHE_TARIF Then
 
                     If drOld("Code").ToString().ToUpper().CompareTo(sCode.ToUpper()) = 0 AndAlso drOld("Annee") = iAnnee Then
 
@@ -302,7 +302,7 @@ Public Class CollectiviteValraZo
 
             If Not bInserer Then
 
-                If table = TABLE_TRANSCODAGE.TRANCHE_TARIFS Then
+                If table = TABLE_TRANSCODAGE.TRANCHE_TARIF Then
 
                     Dim sSQL = " INSERT INTO " & sChpPk & " (Code, Libelle, Annee, Vqf, Tft, Tff, Trt, Trf, Cse, Crb, Crn) VALUES ("
                     sSQL += Conversion.Convert.ToTxtBDD(sCode) & ", "
@@ -338,6 +338,41 @@ Public Class CollectiviteValraZo
         Next
 
     End Sub
+
+    ''' <summary>
+    ''' Retire des dossiers à transmettre les noms et prénoms de l'élève et de son responsable ;
+    ''' l'élève reste désigné par son établissement, son identifiant national et sa classe.
+    ''' </summary>
+    Private Shared Sub AnonymiserDossiersEleves(ByVal dsDossier As DataSet)
+        For Each oDataRow As DataRow In dsDossier.Tables("DOS_ELEVE").Rows
+            For Each sColonne As String In New String() {"NOM_ELEVE", "PRENOM_ELEVE", "NOM_UTILISATEUR", "PRENOM_UTILISATEUR"}
+                oDataRow(sColonne) = ""
+            Next
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Répertoire distant des dossiers élèves sur le serveur de la Région (COL_IdfConfig, saisi dans TSCollectivite).
+    ''' </summary>
+    Private Shared Function GetConfigRepDossiers() As String
+        Return GetConfigRep("IdfConfig_Rep_Dossiers")
+    End Function
+
+    ''' <summary>
+    ''' Répertoire distant des repas pris sur le serveur de la Région (COL_IdfConfig).
+    ''' </summary>
+    Private Shared Function GetConfigRepRepasPris() As String
+        Return GetConfigRep("IdfConfig_Rep_RepasPris")
+    End Function
+
+    Private Shared Function GetConfigRep(ByVal sColonne As String) As String
+        Dim ds As New DataSet
+        If Not Variables.BDD.ExecuteSelect("SELECT " & sColonne & " FROM COL_IdfConfig", "IdfConfig", ds, False) Then
+            Throw New Exception(Variables.BDD.ErrorMessage)
+        End If
+        If ds.Tables("IdfConfig").Rows.Count = 0 Then Return ""
+        Return ds.Tables("IdfConfig").Rows(0)(0).ToString()
+    End Function
 
     Private Function EnvoyerFichiers(ByVal sFichierDossiers As String, ByVal sFichierRepasPris As String, ByRef sError As String) As Boolean
 
@@ -404,7 +439,7 @@ Public Class CollectiviteValraZo
                     sFichierDistant = FICHIER_REGIME_ELEVE
                 Case TABLE_TRANSCODAGE.TYPE_JUST_QF
                     sFichierDistant = FICHIER_TYPE_JUST_QF
-                Case TABLE_TRANSCODAGE.TRANCHE_TARIFS
+                Case TABLE_TRANSCODAGE.TRANCHE_TARIF
                     sFichierDistant = FICHIER_TRANCHE_TARIF
             End Select
 
