@@ -103,6 +103,7 @@ Public Class OmtLvs
     End Property
 
     ' Affichage des messages 
+    Private _ShowMessageOmtLvs As Boolean
     Public Property ShowMessage() As String
         Get
             Return _ShowMessageOmtLvs
@@ -542,6 +543,17 @@ Public Class OmtLvs
                 Return ""
         End Select
     End Function
+
+    ''' <summary>
+    ''' Ajoute le message au journal LogOmtLvs.txt du dossier de l'application et, si bAfficher et
+    ''' ShowMessage, l'affiche avec l'icône donnée.
+    ''' </summary>
+    Private Sub LogOmtLvs(ByVal sMessage As String, ByVal bAfficher As Boolean, ByVal icone As MessageBoxIcon)
+        VELRELIA.IO.FileRW.AddToLogFile(AppDir & "\LogOmtLvs.txt", sMessage)
+        If bAfficher AndAlso _ShowMessageOmtLvs Then
+            MessageBox.Show(sMessage, Application.ProductName, MessageBoxButtons.OK, icone)
+        End If
+    End Sub
 
     Private Function IsSaisieValide(ByRef sMsgDetail As String) As Boolean
         If _Login.Length = 0 Then
