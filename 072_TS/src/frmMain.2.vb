@@ -243,8 +243,7 @@ Partial Public Class frmMain
                     fHoteEditGlobal = AfficherForm(fHoteEditGlobal, GetType(VELRELIA.TSGlobal.frmHoteEdit))
                 End If
             Case "mnuEditEcran"
-                Dim Print As New Affichage
-                Print.PrintScreen(Me)
+                Affichage.PrintScreen(Me)
             Case "mnuEditIndividuel"
                 If Autorisation.AccesMenu(Droit.mnuFichierEleve, e.Tool) Then
                     Try

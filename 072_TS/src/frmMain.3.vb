@@ -14,8 +14,6 @@ Partial Public Class frmMain
 
 #Region "Variables"
 
-    Public Property ProgressBar As TS_StatusProgressBar
-
 #End Region
 
 #Region "Préparation réception repas sur Centrale"

@@ -40,7 +40,8 @@ Namespace My
         Private Sub MyApplication_UnhandledException(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs) Handles Me.UnhandledException
             'v4.45-760 :
             'Change de système de gestion d'erreur
-            ErreurInconnue(sender, e)
+            e.ExitApplication = False
+            ErreurInconnue(sender, New System.Threading.ThreadExceptionEventArgs(e.Exception))
         End Sub
     End Class
 

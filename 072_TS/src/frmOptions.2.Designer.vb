@@ -1,4 +1,0 @@
-Partial Class frmOptions
-    Inherits VELRELIA.Forms.PopupTS
-
-End Class
