@@ -729,6 +729,7 @@ Partial Public Class frmMain
                             End Using
                             ' The worker thread is created here but not started here. It is handed
                             ' to fStopTraitement before that window is shown modally.
+                            fStopTraitement = New VELRELIA.Forms.frmStopTraitement
                             fStopTraitement.ThreadAppele = New System.Threading.Thread(AddressOf Biometrie_SauvegarderLecteurEnrolement)
                             fStopTraitement.ShowDialog()
                         Catch err As UnauthorizedAccessException

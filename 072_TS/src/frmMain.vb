@@ -34,7 +34,7 @@ Partial Public Class frmMain
   Private WithEvents CIP As CommunicationInterProcessus
 
 
-  Private Sub frmMain_Closed(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub frmMain_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
 
     FermeForm()
     modMain.FermeAppli()
@@ -42,7 +42,7 @@ Partial Public Class frmMain
 
   End Sub
 
-  Private Sub frmMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+  Private Sub frmMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
     If ConfigTS.Value("bConfirmQuitter") Then
       'voir si frm doit se quitter
       If MessageBox.Show(rmMessage.GetString(String.Concat(Me.Name, ".MsgBoxQuitter")), Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
@@ -58,6 +58,47 @@ Partial Public Class frmMain
       modMain.FermeAppli()
     End If
 
+  End Sub
+
+  Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Variables.fMain = Me
+    rmMessage = New System.Resources.ResourceManager("VELRELIA.Ressources.Message_TS", GetType(VELRELIA.Ressources.Ressources).Assembly)
+    _ProgressBar = New TS_StatusProgressBar(StatusBar.Panels("Progress"))
+    _dlgFile = New FileDialogExt
+    CIP = New CommunicationInterProcessus
+
+    'Démarrage : config, base, utilisateur, droits et données
+    If Not modMain.Demarrage() Then Exit Sub
+
+    VersionChanged()
+    Me.Text = Utils.TitleVersion("TS", ConfigTS.Value("sIpServerBDD", "127.0.0.1"), ConfigTS.Value("sPortServerBDD", "5432"))
+    'Taille et état de la fenêtre sauvés par FermeForm ("Hauteur;Largeur")
+    If ConfigTS.Value("bSaveTaille", False) Then
+      Dim sTaille() As String = CStr(ConfigTS.Value("sTailleFenetre", Height & ";" & Width)).Split(";"c)
+      Me.Size = New Size(CInt(sTaille(1)), CInt(sTaille(0)))
+      Me.WindowState = CInt(ConfigTS.Value("sStatusFenetre", CInt(WindowState)))
+    End If
+    InitMenu()
+    If IsPcServeurRequis() Then
+      MessageBox.Show("Aucun PC n'est déclaré comme serveur LorbeVo alors que les modules utilisés en demandent un.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+    End If
+
+    'Contrôle de la date du PC, au lancement puis à chaque changement de l'heure système
+    dtLastUse = CDate(ConfigTS.Value("dtLastUse", Date.Today.ToString("dd/MM/yy")))
+    TimeChanged(Me, EventArgs.Empty)
+    AddHandler Microsoft.Win32.SystemEvents.TimeChanged, AddressOf TimeChanged
+
+    'Les fenêtres s'ouvrent une fois la fenêtre principale affichée
+    LoadFormsDelegate = New MethodInvoker(AddressOf LoadForms)
+    BeginInvoke(LoadFormsDelegate)
+    Timer.Start()
+  End Sub
+
+  Private Sub frmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    'Taille donnée aux fenêtres filles par AfficherForm : la zone MDI
+    For Each ctl As Control In Controls
+      If TypeOf ctl Is MdiClient Then SizeMax = ctl.ClientSize
+    Next
   End Sub
 
   Private Sub LoadForms()

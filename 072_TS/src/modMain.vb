@@ -35,7 +35,7 @@ Module modMain
     Public ColorCom As Color = Color.FromArgb(192, 255, 192)
     Public ColorStg As Color = Color.Khaki
 
-    Public Sub Demarrage()
+    Public Function Demarrage() As Boolean
 
         ' The configuration is checked, the options dialog is offered once, and the check is
         ' retried. If it still fails the application closes, so the service start below never runs
@@ -45,7 +45,7 @@ Module modMain
 
             If Not InitGlobalConfigTS() Then
                 FermeAppli()
-                Exit Sub
+                Return False
             End If
         End If
 
@@ -60,7 +60,7 @@ Module modMain
                     Windows.Forms.MessageBox.Show("Lancement de LorbeVo impossible :" + vbCrLf + vbCrLf + "TS et EVROTEC ne pointent pas sur la même base de données." + vbCrLf + "Ou EVROTEC ne pointe pas sur la base de données locale !", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
 
                     FermeAppli()
-                    Exit Sub
+                    Return False
                 End If
             End If
         End If
@@ -70,7 +70,7 @@ Module modMain
 
             If Not InitGlobalConfigTS() Then
                 FermeAppli()
-                Exit Sub
+                Return False
             End If
         End If
 
@@ -88,7 +88,7 @@ Module modMain
                 End If
 
                 FermeAppli()
-                Exit Sub
+                Return False
             End If
         End If
 
@@ -103,7 +103,7 @@ Module modMain
             User_Id = GetUser(ConfigTS)
             If User_Id = 0 Then
                 FermeAppli()
-                Exit Sub
+                Return False
             End If
         End If
         ' Rights are loaded only once the user is known, and before the global data that may
@@ -112,7 +112,7 @@ Module modMain
 
         If Not InitGlobalData("TS", True) Then
             FermeAppli()
-            Exit Sub
+            Return False
         End If
 
         ' The first-launch configuration dialog shows only while the parameter reads exactly
@@ -139,8 +139,8 @@ Module modMain
         Else
             frmVerif = Nothing
         End If
-
-    End Sub
+        Return True
+    End Function
 
     Private Sub AfficherConfig()
         If ConfigTS Is Nothing Then ConfigTS = New XMLConfig(ConfigDir & "\TS.CFG")
