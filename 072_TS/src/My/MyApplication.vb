@@ -22,6 +22,8 @@ Namespace My
                         'code extrait du LoadMainForm d'INCA
                         Environnement.SetFocusAppli(Apps(0).ProcessName)
                         FermeAppli()
+                        e.Cancel = True
+                        Exit Sub
                     End If
                 End If
             End If
