@@ -514,6 +514,11 @@ Module modMain
     End Sub
 
     Public Sub FermeAppli()
+        ' Une seule fermeture : Application.Exit redéclenche la fermeture de frmMain (sous Mono sans
+        ' garde), dont le gestionnaire rappelle FermeAppli.
+        Static bFermeture As Boolean
+        If bFermeture Then Exit Sub
+        bFermeture = True
         Try
             ' Errors while closing child forms are ignored so that Application.Exit is always
             ' reached.
