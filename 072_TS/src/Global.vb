@@ -2,6 +2,31 @@
 Imports System.Resources
 #End Region
 
+#Region " Enumérations "
+''' <summary>
+''' Fenêtre ouverte au lancement (iFenetreStart de TS.CFG, lue par FenetreDemarrage).
+''' </summary>
+Public Enum FenetreStart
+    Aucune = 0
+    Eleves
+    Commensaux
+    Stagiaires
+End Enum
+
+''' <summary>
+''' Onglet proposé au lancement (iOngletStart de TS.CFG).
+''' </summary>
+Public Enum OngletStart
+    Collectivites = 0
+    Reservation
+    Retard
+    Annexes
+    Bail
+    Comptabilite
+    Maintenance
+End Enum
+#End Region
+
 #Region " Classe ListFenetreStart "
 ''' <summary>
 ''' Holds one Item per FenetreStart value, in the order Enum.GetValues returns them, which is
