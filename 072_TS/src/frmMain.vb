@@ -83,15 +83,16 @@ Partial Public Class frmMain
       MessageBox.Show("Aucun PC n'est déclaré comme serveur LorbeVo alors que les modules utilisés en demandent un.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
     End If
 
-    'Contrôle de la date du PC, au lancement puis à chaque changement de l'heure système
-    dtLastUse = CDate(ConfigTS.Value("dtLastUse", Date.Today.ToString("dd/MM/yy")))
-    TimeChanged(Me, EventArgs.Empty)
-    AddHandler Microsoft.Win32.SystemEvents.TimeChanged, AddressOf TimeChanged
-
     'Les fenêtres s'ouvrent une fois la fenêtre principale affichée
     LoadFormsDelegate = New MethodInvoker(AddressOf LoadForms)
     BeginInvoke(LoadFormsDelegate)
     Timer.Start()
+
+    'Contrôle de la date du PC, au lancement (en dernier : il peut fermer l'application) puis à
+    'chaque changement de l'heure système
+    AddHandler Microsoft.Win32.SystemEvents.TimeChanged, AddressOf TimeChanged
+    dtLastUse = CDate(ConfigTS.Value("dtLastUse", Date.Today.ToString("dd/MM/yy")))
+    TimeChanged(Me, EventArgs.Empty)
   End Sub
 
   Private Sub frmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
