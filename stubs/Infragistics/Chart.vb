@@ -6,6 +6,14 @@ Namespace Infragistics.Win.UltraWinChart
     Public Class UltraChart
         Inherits Control
 
+        Implements System.ComponentModel.ISupportInitialize
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
+
         Private _dataSource As Object
         Private ReadOnly _tip As New ToolTip()
         Private ReadOnly _zones As New List(Of KeyValuePair(Of RectangleF, Hashtable))
@@ -74,6 +82,14 @@ Namespace Infragistics.Win.UltraWinChart
 
         Public Sub PrintChart()
             Using doc As PrintDocument = PrintDocument
+                doc.Print()
+            End Using
+        End Sub
+
+        Public Sub PrintChart(ByVal printerSettings As PrinterSettings, ByVal pageSettings As PageSettings)
+            Using doc As PrintDocument = PrintDocument
+                doc.PrinterSettings = printerSettings
+                doc.DefaultPageSettings = pageSettings
                 doc.Print()
             End Using
         End Sub
@@ -341,7 +357,6 @@ Namespace Infragistics.Win.UltraWinChart
 
     Public Class AnnotationsAppearance
         Public ReadOnly Property Annotations As New List(Of Object)
-
         Public Sub Add(ByVal annotation As Object)
             Annotations.Add(annotation)
         End Sub
@@ -547,5 +562,4 @@ Namespace Infragistics.UltraChart.Shared.Events
     End Class
 
     Public Delegate Sub ChartDrawItemEventHandler(ByVal sender As Object, ByVal e As ChartDrawItemEventArgs)
-
 End Namespace

@@ -5,16 +5,19 @@ Namespace Infragistics.Win.UltraWinEditors
     Public Class UltraTextEditor
         Inherits TextBox
 
+        Implements System.ComponentModel.ISupportInitialize
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
 
         Public Event AfterEditorButtonCloseUp As EditorButtonEventHandler
 
-
         Public Sub ResetAppearance()
-
             Appearance = New Appearance()
-
         End Sub
-
 
         Public Event EditorButtonClick As EditorButtonEventHandler
         Public Event ValueChanged As EventHandler
@@ -73,7 +76,6 @@ Namespace Infragistics.Win.UltraWinEditors
             MyBase.OnEnter(e)
             If Not a.Cancel Then RaiseEvent AfterEnterEditMode(Me, EventArgs.Empty)
         End Sub
-
 
         Public Shadows Event ValueChanged As EventHandler
         Private _vide As Boolean
@@ -170,11 +172,16 @@ Namespace Infragistics.Win.UltraWinEditors
     Public Class UltraDateTimeEditor
         Inherits DateTimePicker
 
+        Implements System.ComponentModel.ISupportInitialize
 
-        Public Sub SelectAll()
-
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
         End Sub
 
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
+
+        Public Sub SelectAll()
+        End Sub
 
         Public Shadows Event ValueChanged As EventHandler
         Private _vide As Boolean
@@ -263,36 +270,21 @@ Namespace Infragistics.Win.UltraWinEditors
     Public Class UltraCheckEditor
         Inherits CheckBox
 
-
         Public Event CheckedValueChanged As EventHandler
 
-
         Protected Overrides Sub OnCheckStateChanged(ByVal e As EventArgs)
-
             MyBase.OnCheckStateChanged(e)
-
             RaiseEvent CheckedValueChanged(Me, e)
-
         End Sub
 
-
-
         Public Property BackColorInternal As Color
-
             Get
-
                 Return BackColor
-
             End Get
-
             Set(ByVal value As Color)
-
                 BackColor = value
-
             End Set
-
         End Property
-
 
         Public Property Appearance As New Appearance()
         Public Property UseAppStyling As Boolean
@@ -329,9 +321,15 @@ Namespace Infragistics.Win.UltraWinEditors
     ''' <summary>A set of options, one radio button per item, whose Value is the checked item's value.</summary>
     Public Class UltraOptionSet
         Inherits Panel
+        Implements System.ComponentModel.ISupportInitialize
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
 
         Public Property UseFlatMode As DefaultableBoolean
-
 
         Private _checkedIndex As Integer = -1
         Private _enConstruction As Boolean
@@ -432,6 +430,13 @@ Namespace Infragistics.Win.UltraWinEditors
     ''' <summary>A list of value / text items in a ComboBox.</summary>
     Public Class UltraComboEditor
         Inherits ComboBox
+        Implements System.ComponentModel.ISupportInitialize
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
 
         Public Event BeforeDropDown As System.ComponentModel.CancelEventHandler
         Public Event AfterCloseUp As EventHandler
@@ -453,7 +458,6 @@ Namespace Infragistics.Win.UltraWinEditors
             MyBase.OnDropDownClosed(e)
             RaiseEvent AfterCloseUp(Me, e)
         End Sub
-
 
         Private _enConstruction As Boolean
         Private _dataSource As Object
@@ -672,25 +676,15 @@ Namespace Infragistics.Win.UltraWinEditors
     Public Class DropDownEditorButton
         Inherits EditorButton
 
-
         Public Event AfterCloseUp As EventHandler
 
-
         Public Sub DropDown()
-
             If Control Is Nothing Then Return
-
             Dim h As New ToolStripDropDown()
-
             h.Items.Add(New ToolStripControlHost(Control))
-
             AddHandler h.Closed, Sub(s, e) RaiseEvent AfterCloseUp(Me, EventArgs.Empty)
-
             h.Show(Cursor.Position)
-
         End Sub
-
-
 
         Public Sub New()
         End Sub
@@ -732,7 +726,6 @@ Namespace Infragistics.Win.UltraWinEditors
     End Class
 
     Public Delegate Sub EditorButtonEventHandler(ByVal sender As Object, ByVal e As EditorButtonEventArgs)
-
     Public Class DefaultEditorOwnerSettings
         Public Property DataType As Type
         Public Property MaskInput As String
@@ -763,6 +756,13 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
     ''' <summary>A masked editor: a MaskedTextBox whose Value is read as its EditAs type.</summary>
     Public Class UltraMaskedEdit
         Inherits MaskedTextBox
+        Implements System.ComponentModel.ISupportInitialize
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
 
         Public Event EditorButtonClick As UltraWinEditors.EditorButtonEventHandler
         Public Property SpinButtonDisplayStyle As SpinButtonDisplayStyle
@@ -771,7 +771,6 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
         Public Sub ResetAppearance()
             Appearance = New Appearance()
         End Sub
-
 
         Public Event ValueChanged As EventHandler
         Public Event MaskValidationError As MaskValidationErrorEventHandler
@@ -875,7 +874,6 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
     Public Class MaskValidationErrorEventArgs
         Inherits EventArgs
 
-
         Public Property Revert As Boolean
 
         Public Sub New()
@@ -884,5 +882,4 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
     End Class
 
     Public Delegate Sub MaskValidationErrorEventHandler(ByVal sender As Object, ByVal e As MaskValidationErrorEventArgs)
-
 End Namespace

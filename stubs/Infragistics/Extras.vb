@@ -6,10 +6,9 @@ Namespace Infragistics.Win
         Inherits EmbeddableEditorBase
 
         Public Sub New(ByVal owner As UltraWinEditors.DefaultEditorOwner)
-            Me.Owner = owner
+            MyBase.New(owner)
         End Sub
 
-        Public ReadOnly Property Owner As UltraWinEditors.DefaultEditorOwner
         Public Property AllowEmpty As Boolean = True
         Public Property AlwaysInEditMode As Boolean
     End Class
@@ -23,7 +22,6 @@ Namespace Infragistics.Win.UltraWinGrid
         Implements IEnumerable
 
         Protected MustOverride Function Enumerer() As IEnumerator
-
         Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
             Return Enumerer()
         End Function
@@ -174,7 +172,6 @@ Namespace Infragistics.Win.UltraWinScrollBar
 
     Public Class ScrollBarInfo
 
-
         Public Property SetFocusOnClick As Boolean
 
         Public Property Orientation As Orientation
@@ -192,7 +189,6 @@ End Namespace
 Namespace Infragistics.Win.Printing
 
     Public Delegate Sub PrintingEventHandler(ByVal sender As Object, ByVal e As PrintingEventArgs)
-
     Public NotInheritable Class Resources
         Public Shared ReadOnly Property Customizer As New ResourceCustomizer()
     End Class

@@ -92,11 +92,12 @@ Namespace Infragistics.Win.UltraWinGrid
 
     Public Class BeforeSelectChangeEventArgs
         Inherits System.ComponentModel.CancelEventArgs
-        Public Sub New(ByVal type As Type)
+        Public Sub New(ByVal type As Type, ByVal newSelections As Selected)
             Me.Type = type
+            Me.NewSelections = newSelections
         End Sub
         Public ReadOnly Property Type As Type
-        Public ReadOnly Property NewSelections As Object
+        Public ReadOnly Property NewSelections As Selected
     End Class
 
     Public Class BandEventArgs
@@ -109,15 +110,12 @@ Namespace Infragistics.Win.UltraWinGrid
 
     Public Class BeforeSortChangeEventArgs
         Inherits System.ComponentModel.CancelEventArgs
-        Public Sub New(ByVal band As UltraGridBand)
+        Public Sub New(ByVal band As UltraGridBand, ByVal sortedColumns As SortedColumnsCollection)
             Me.Band = band
+            Me.SortedColumns = sortedColumns
         End Sub
         Public ReadOnly Property Band As UltraGridBand
         Public ReadOnly Property SortedColumns As SortedColumnsCollection
-            Get
-                Return Band.SortedColumns
-            End Get
-        End Property
     End Class
 
     Public Class RowSelectedEventArgs
@@ -131,12 +129,11 @@ Namespace Infragistics.Win.UltraWinGrid
     Public Class CancelablePrintEventArgs
         Inherits System.ComponentModel.CancelEventArgs
         Public Property PrintDocument As System.Drawing.Printing.PrintDocument
-        Public Property DefaultLogicalPageLayoutInfo As Object
+        Public ReadOnly Property DefaultLogicalPageLayoutInfo As New LogicalPageLayoutInfo()
     End Class
 
     Public Class CancelablePrintPreviewEventArgs
         Inherits CancelablePrintEventArgs
-
 
         Public ReadOnly Property PrintPreviewSettings As New PrintPreviewSettings()
 
@@ -175,10 +172,21 @@ Namespace Infragistics.Win.UltraWinGrid
     Public Delegate Sub BandEventHandler(ByVal sender As Object, ByVal e As BandEventArgs)
     Public Delegate Sub BeforeSortChangeEventHandler(ByVal sender As Object, ByVal e As BeforeSortChangeEventArgs)
     Public Delegate Sub RowSelectedEventHandler(ByVal sender As Object, ByVal e As RowSelectedEventArgs)
-
 End Namespace
 
 Namespace Infragistics.Win.UltraWinGrid
+
+    ''' <summary>Header and footer of the printed pages of a grid.</summary>
+    Public Class LogicalPageLayoutInfo
+        Public Property PageHeader As String
+        Public Property PageHeaderHeight As Integer
+        Public Property PageHeaderAppearance As New Appearance()
+        Public Property PageHeaderBorderStyle As UIElementBorderStyle
+        Public Property PageFooter As String
+        Public Property PageFooterAppearance As New Appearance()
+        Public Property PageFooterBorderStyle As UIElementBorderStyle
+        Public Property FitWidthToPages As Integer
+    End Class
 
     Public Class PrintPreviewSettings
         Public Property DialogHeight As Integer
@@ -217,5 +225,4 @@ Namespace Infragistics.Win.UltraWinGrid
     Public Delegate Sub BeforeRowRegionScrollEventHandler(ByVal sender As Object, ByVal e As BeforeRowRegionScrollEventArgs)
     Public Delegate Sub BeforeRowFilterDropDownEventHandler(ByVal sender As Object, ByVal e As BeforeRowFilterDropDownEventArgs)
     Public Delegate Sub AfterRowFilterChangedEventHandler(ByVal sender As Object, ByVal e As AfterRowFilterChangedEventArgs)
-
 End Namespace

@@ -5,27 +5,16 @@ Namespace Infragistics.Win.Misc
     Public Class UltraLabel
         Inherits Label
 
-
         Public Property ImageTransparentColor As Color
 
-
-
         Public Property BackColorInternal As Color
-
             Get
-
                 Return BackColor
-
             End Get
-
             Set(ByVal value As Color)
-
                 BackColor = value
-
             End Set
-
         End Property
-
 
         Public Sub New()
             AddHandler Appearance.Changed, AddressOf Appliquer
@@ -52,27 +41,16 @@ Namespace Infragistics.Win.Misc
     Public Class UltraButton
         Inherits Button
 
-
         Public Property AcceptsFocus As Boolean = True
 
-
-
         Public Property BackColorInternal As Color
-
             Get
-
                 Return BackColor
-
             End Get
-
             Set(ByVal value As Color)
-
                 BackColor = value
-
             End Set
-
         End Property
-
 
         Public Sub New()
             AddHandler Appearance.Changed, AddressOf Appliquer
@@ -103,23 +81,22 @@ Namespace Infragistics.Win.Misc
     Public Class UltraGroupBox
         Inherits GroupBox
 
+        Implements System.ComponentModel.ISupportInitialize
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
 
         Public Property BackColorInternal As Color
-
             Get
-
                 Return BackColor
-
             End Get
-
             Set(ByVal value As Color)
-
                 BackColor = value
-
             End Set
-
         End Property
-
 
         Public Sub New()
             AddHandler Appearance.Changed, Sub(s, e) Appearance.AppliquerA(Me)
@@ -138,10 +115,16 @@ Namespace Infragistics.Win.Misc
     ''' <summary>A group box whose content (its panel) folds away under its header.</summary>
     Public Class UltraExpandableGroupBox
         Inherits GroupBox
+        Implements System.ComponentModel.ISupportInitialize
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
 
         Public Property ContentAreaAppearance As New Appearance()
         Public Property UseHotTracking As DefaultableBoolean
-
 
         Public Property BackColorInternal As Color
             Get
@@ -151,7 +134,6 @@ Namespace Infragistics.Win.Misc
                 BackColor = value
             End Set
         End Property
-
 
         Private _expanded As Boolean = True
         Private _hauteur As Integer
@@ -204,8 +186,6 @@ Namespace Infragistics.Win.Misc
         Public Property UseOsThemes As DefaultableBoolean
         Public Property PressedAppearance As New Appearance()
         Public Property HotTrackAppearance As New Appearance()
-
-
 
         Public Property Appearance As New Appearance()
         Public Property UseAppStyling As Boolean

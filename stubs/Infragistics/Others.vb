@@ -8,7 +8,6 @@ Namespace Infragistics.Win.UltraWinToolTip
 
         Public Property ToolTipTitle As String
 
-
         Private ReadOnly _tip As New ToolTip()
         Private ReadOnly _infos As New Dictionary(Of Control, UltraToolTipInfo)
 
@@ -63,14 +62,24 @@ Namespace Infragistics.Win.UltraWinToolTip
         End Function
 
         Public Sub ShowToolTip(ByVal control As Control)
+            ShowToolTip(control, control.PointToScreen(New Point(0, control.Height)))
+        End Sub
+
+        ''' <summary>Shows the control's tooltip at a point of the screen.</summary>
+        Public Sub ShowToolTip(ByVal control As Control, ByVal ecran As Point)
             Dim info As UltraToolTipInfo = Nothing
-            If _infos.TryGetValue(control, info) AndAlso info IsNot Nothing Then _tip.Show(info.ToolTipText, control, 0, control.Height)
+            If Not _infos.TryGetValue(control, info) OrElse info Is Nothing Then Return
+            Dim p As Point = control.PointToClient(ecran)
+            _tip.Show(info.ToolTipText, control, p.X, p.Y, AutoPopDelay)
+        End Sub
+
+        Public Sub ShowToolTip(ByVal control As Control, ByVal autoHide As Boolean, ByVal ecran As Point)
+            ShowToolTip(control, ecran)
         End Sub
 
     End Class
 
     Public Class UltraToolTipInfo
-
 
         Public Property ToolTipTextFormatted As String
 
@@ -122,8 +131,6 @@ Namespace Infragistics.Win.UltraWinStatusBar
         Public Property InterPanelSpacing As Integer
         Public Property UseOsThemes As DefaultableBoolean
         Public Property SizeGripVisible As DefaultableBoolean
-
-
 
         Public Sub New()
             Panels = New UltraStatusPanelsCollection(Me)
@@ -311,7 +318,6 @@ Namespace Infragistics.Win.UltraWinStatusBar
 
     Public Class ProgressBarInfo
 
-
         Public Property Appearance As New Appearance()
 
         Private ReadOnly _panel As UltraStatusPanel
@@ -358,7 +364,6 @@ Namespace Infragistics.Win.UltraWinStatusBar
 
     Public Class MarqueeInfo
 
-
         Public Property MarqueeDirection As Object
 
         Public ReadOnly Property IsActive As Boolean
@@ -386,7 +391,6 @@ Namespace Infragistics.Win.UltraWinStatusBar
     End Class
 
     Public Delegate Sub PanelEventHandler(ByVal sender As Object, ByVal e As PanelEventArgs)
-
 End Namespace
 
 Namespace Infragistics.Win.UltraWinProgressBar
@@ -394,28 +398,17 @@ Namespace Infragistics.Win.UltraWinProgressBar
     Public Class UltraProgressBar
         Inherits ProgressBar
 
-
         Public Event ValueChanged As EventHandler
 
-
         Public Shadows Property Value As Integer
-
             Get
-
                 Return MyBase.Value
-
             End Get
-
             Set(ByVal value As Integer)
-
                 MyBase.Value = Math.Max(Minimum, Math.Min(Maximum, value))
-
                 RaiseEvent ValueChanged(Me, EventArgs.Empty)
-
             End Set
-
         End Property
-
 
         Public Property Appearance As New Appearance()
         Public Property FillAppearance As New Appearance()
@@ -430,11 +423,9 @@ Namespace Infragistics.Win.UltraWinScrollBar
     Public Class UltraScrollBar
         Inherits VScrollBar
 
-
         Public Property ScrollBarInfo As New ScrollBarInfo()
 
         Public Property NonAutoSize As Size
-
 
         Public Property Appearance As New Appearance()
         Public Property ScrollMode As ScrollMode
@@ -448,17 +439,22 @@ Namespace Infragistics.Win.UltraWinTree
     Public Class UltraTree
         Inherits TreeView
 
+        Implements System.ComponentModel.ISupportInitialize
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
+
         Public Property Appearance As New Appearance()
         Public Property UseAppStyling As Boolean
-        Public Shadows ReadOnly Property Nodes As New List(Of UltraTreeNode)
     End Class
 
     Public Class UltraTreeNode
         Inherits TreeNode
 
-
-        Public Property Override As New Object()
-
+        Public ReadOnly Property Override As New NodeOverride()
 
         Public Sub New()
         End Sub
@@ -476,6 +472,15 @@ Namespace Infragistics.Win.UltraWinTree
                 Name = value
             End Set
         End Property
+    End Class
+
+End Namespace
+
+Namespace Infragistics.Win.UltraWinTree
+
+    Public Class NodeOverride
+        Public Property NodeAppearance As New Appearance()
+        Public Property ExpandedNodeAppearance As New Appearance()
     End Class
 
 End Namespace
@@ -501,7 +506,6 @@ Namespace Infragistics.Win.UltraWinSchedule
         Public Property MaxDate As DateTime = New DateTime(2100, 12, 31)
         Public ReadOnly Property Holidays As New HolidaysCollection()
         Public ReadOnly Property SelectedDateRanges As New List(Of DateRange)
-
         Public Sub ResetMinDate()
             MinDate = New DateTime(1900, 1, 1)
         End Sub
@@ -602,10 +606,17 @@ Namespace Infragistics.Win.UltraWinSchedule
     ''' <summary>Months side by side: a MonthCalendar that shows the holidays in bold and keeps the selection.</summary>
     Public Class UltraMonthViewMulti
         Inherits MonthCalendar
+        Implements System.ComponentModel.ISupportInitialize
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
 
         Private _info As UltraCalendarInfo
 
-        Public Event ScrollChange As EventHandler
+        Public Property ScrollChange As Integer
 
         Public Property CalendarLook As UltraCalendarLook
         Public Property Appearance As New Appearance()
@@ -656,12 +667,19 @@ Namespace Infragistics.Win.UltraWinSchedule
             MyBase.OnDateChanged(drevent)
             CalendarInfo.SelectedDateRanges.Clear()
             CalendarInfo.SelectedDateRanges.Add(New DateRange(drevent.Start, drevent.End))
-            RaiseEvent ScrollChange(Me, EventArgs.Empty)
         End Sub
     End Class
 
     Public Class UltraCalendarCombo
         Inherits DateTimePicker
+
+        Implements System.ComponentModel.ISupportInitialize
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
 
         Public Property CalendarLook As UltraCalendarLook
         Public Property CalendarInfo As UltraCalendarInfo
@@ -688,15 +706,22 @@ Namespace Infragistics.Win.Printing
 
     Public Class UltraPrintDocument
         Inherits System.Drawing.Printing.PrintDocument
+
+        Public Sub New(ByVal container As System.ComponentModel.IContainer)
+            If container IsNot Nothing Then container.Add(Me)
+        End Sub
     End Class
 
     Public Class UltraPrintPreviewDialog
         Inherits PrintPreviewDialog
 
+        Public Sub New(ByVal container As System.ComponentModel.IContainer)
+            If container IsNot Nothing Then container.Add(Me)
+        End Sub
 
         Public Event Printing As PrintingEventHandler
 
-        Public Property PreviewSettings As New Object()
+        Public ReadOnly Property PreviewSettings As New PreviewSettings()
 
     End Class
 
@@ -710,9 +735,12 @@ Namespace Infragistics.Win.Printing
         End Sub
     End Class
 
+    Public Class PreviewSettings
+        Public Property ScrollMode As UltraWinScrollBar.ScrollMode
+    End Class
+
     Public Class PrintingEventArgs
         Inherits EventArgs
-
 
         Public Property Cancel As Boolean
 

@@ -5,6 +5,13 @@ Namespace Infragistics.Win.UltraWinTabControl
     Public Class UltraTabControl
         Inherits TabControl
 
+        Implements System.ComponentModel.ISupportInitialize
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
 
         Public Property UseHotTracking As DefaultableBoolean
 
@@ -16,39 +23,22 @@ Namespace Infragistics.Win.UltraWinTabControl
 
         Public ReadOnly Property Appearances As New AppearancesCollection()
 
-
         Public Property FirstDisplayedTab As UltraTab
-
             Get
-
                 Return Tabs.FirstOrDefault(Function(t) t.Visible)
-
             End Get
-
             Set(ByVal value As UltraTab)
-
             End Set
-
         End Property
-
-
 
         Public Property BackColorInternal As Color
-
             Get
-
                 Return BackColor
-
             End Get
-
             Set(ByVal value As Color)
-
                 BackColor = value
-
             End Set
-
         End Property
-
 
         Private _enConstruction As Boolean
         Private _precedent As UltraTab
@@ -225,6 +215,9 @@ Namespace Infragistics.Win.UltraWinTabControl
             Me.Key = key
         End Sub
 
+        Public Sub New(ByVal createdByDesigner As Boolean)
+        End Sub
+
         Public Sub New(ByVal key As String, ByVal text As String)
             Me.Key = key
             _text = text
@@ -353,6 +346,10 @@ Namespace Infragistics.Win.UltraWinTabControl
             Next
         End Sub
 
+        Public Overloads Function Add() As UltraTab
+            Return Add("", "")
+        End Function
+
         Public Overloads Function Add(ByVal key As String) As UltraTab
             Return Add(key, key)
         End Function
@@ -430,15 +427,10 @@ Namespace Infragistics.Win.UltraWinTabControl
     Public Class PerformingActionEventArgs
         Inherits System.ComponentModel.CancelEventArgs
 
-
         Public ReadOnly Property Action As UltraTabControlAction
-
             Get
-
                 Return UltraTabControlAction
-
             End Get
-
         End Property
 
         Public Sub New(ByVal action As UltraTabControlAction)
@@ -450,5 +442,4 @@ Namespace Infragistics.Win.UltraWinTabControl
     Public Delegate Sub SelectedTabChangedEventHandler(ByVal sender As Object, ByVal e As SelectedTabChangedEventArgs)
     Public Delegate Sub ActiveTabChangedEventHandler(ByVal sender As Object, ByVal e As ActiveTabChangedEventArgs)
     Public Delegate Sub PerformingActionEventHandler(ByVal sender As Object, ByVal e As PerformingActionEventArgs)
-
 End Namespace

@@ -6,9 +6,15 @@ Namespace Infragistics.Win.UltraWinToolbars
     Public Class UltraToolbarsManager
         Inherits System.ComponentModel.Component
 
+        Implements System.ComponentModel.ISupportInitialize
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
 
         Public Property UseLargeImagesOnToolbar As Boolean
-
 
         Private _container As Control
         Private ReadOnly _strips As New List(Of ToolStrip)
@@ -144,7 +150,6 @@ Namespace Infragistics.Win.UltraWinToolbars
 
     Public Class MenuSettings
 
-
         Public Property SideStripWidth As Integer
 
         Public Property SideStripText As String
@@ -158,7 +163,6 @@ Namespace Infragistics.Win.UltraWinToolbars
     End Class
 
     Public Class ToolbarSettings
-
 
         Public Property ToolSpacing As Integer
 
@@ -182,15 +186,10 @@ Namespace Infragistics.Win.UltraWinToolbars
 
     Public Class UltraToolbar
 
-
         Public ReadOnly Property NonInheritedTools As ToolsCollection
-
             Get
-
                 Return Tools
-
             End Get
-
         End Property
 
         Public Sub New(ByVal key As String)
@@ -350,7 +349,6 @@ Namespace Infragistics.Win.UltraWinToolbars
 
     Public Class AppearancesHolder
 
-
         Public Property AppearanceOnMenu As New Appearance()
 
         Public Property AppearanceOnToolbar As New Appearance()
@@ -394,7 +392,6 @@ Namespace Infragistics.Win.UltraWinToolbars
     Public Class MdiWindowListTool
         Inherits ToolBase
 
-
         Public Property MoreItemsText As String
 
         Public Property DisplayTileVerticalCommand As DefaultableBoolean
@@ -423,7 +420,6 @@ Namespace Infragistics.Win.UltraWinToolbars
                 Return Manager
             End Get
         End Property
-
 
         Public Sub New(ByVal key As String)
             MyBase.New(key)
@@ -531,5 +527,4 @@ Namespace Infragistics.Win.UltraWinToolbars
 
     Public Delegate Sub ToolClickEventHandler(ByVal sender As Object, ByVal e As ToolClickEventArgs)
     Public Delegate Sub BeforeToolDropdownEventHandler(ByVal sender As Object, ByVal e As BeforeToolDropdownEventArgs)
-
 End Namespace

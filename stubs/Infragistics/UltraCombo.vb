@@ -4,20 +4,21 @@ Namespace Infragistics.Win.UltraWinGrid
 
     Public Class UltraComboBase
         Inherits ComboBox
-        Implements IValueList
 
+        Implements IValueList, System.ComponentModel.ISupportInitialize
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
 
         Public Event AfterSortChange As BandEventHandler
 
-
         Public Function GetRow(ByVal child As ChildRow) As UltraGridRow
-
             If Items.Count = 0 Then Return Nothing
-
             Return Row(If(child = ChildRow.Last, Items.Count - 1, 0))
-
         End Function
-
 
         Private _dataSource As Object
         Private _dernier As Object = New Object()
@@ -240,6 +241,11 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Function GetValue(ByVal index As Integer) As Object Implements IValueList.GetValue
             Dim vm As String = If(String.IsNullOrEmpty(MyBase.ValueMember), _vm, MyBase.ValueMember)
             Return Row(index).Cells(vm).Value
+        End Function
+
+        Public Function GetValue(ByVal text As String, ByRef index As Integer) As Object Implements IValueList.GetValue
+            index = FindStringExact(text)
+            Return If(index < 0, Nothing, GetValue(index))
         End Function
 
         Public Function GetText(ByVal dataValue As Object, ByRef index As Integer) As String Implements IValueList.GetText

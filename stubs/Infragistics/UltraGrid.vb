@@ -7,7 +7,6 @@ Namespace Infragistics.Win.UltraWinGrid
     Public Class UltraGrid
         Inherits DataGridView
 
-
         Public Event InitializePrint As CancelablePrintEventHandler
 
         Public Event InitializePrintPreview As CancelablePrintPreviewEventHandler
@@ -34,178 +33,118 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public Event AfterRowResize As RowEventHandler
 
-
         Private _miseAJour As Integer
 
-
         Public Sub BeginUpdate()
-
             _miseAJour += 1
-
             SuspendLayout()
-
         End Sub
-
 
         Public Sub EndUpdate()
-
             If _miseAJour > 0 Then _miseAJour -= 1
-
             ResumeLayout()
-
             Invalidate()
-
         End Sub
 
-
         Public Function GetRow(ByVal child As ChildRow) As UltraGridRow
-
             Dim r As RowsCollection = Rows
-
             If r.Count = 0 Then Return Nothing
-
             Return If(child = ChildRow.Last, r(r.Count - 1), r(0))
-
         End Function
-
 
         Public ReadOnly Property ActiveRowScrollRegion As New RowScrollRegion()
 
         Public ReadOnly Property ActiveColScrollRegion As New ColScrollRegion()
 
-
-        ' <summary>Prints the rows and columns shown, through a PrintDocument.</summary>
+        ''' <summary>Prints the rows and columns shown, through a PrintDocument.</summary>
 
         Public Sub Print()
-
             Print(RowPropertyCategories.All)
-
         End Sub
-
 
         Public Sub Print(ByVal categories As RowPropertyCategories)
-
-            Using doc As PrintDocument = Document()
-
-                Dim a As New CancelablePrintEventArgs()
-
+            Dim a As New CancelablePrintEventArgs()
+            Using doc As PrintDocument = Document(a.DefaultLogicalPageLayoutInfo)
                 a.PrintDocument = doc
-
-        
                 RaiseEvent InitializePrint(Me, a)
-
                 If Not a.Cancel Then doc.Print()
-
             End Using
-
         End Sub
-
 
         Public Sub PrintPreview()
-
             PrintPreview(RowPropertyCategories.All)
-
         End Sub
-
 
         Public Sub PrintPreview(ByVal categories As RowPropertyCategories)
-
-            Using doc As PrintDocument = Document()
-
-                Dim a As New CancelablePrintPreviewEventArgs()
-
+            Dim a As New CancelablePrintPreviewEventArgs()
+            Using doc As PrintDocument = Document(a.DefaultLogicalPageLayoutInfo)
                 a.PrintDocument = doc
-
-        
                 RaiseEvent InitializePrintPreview(Me, a)
-
                 If a.Cancel Then Return
-
                 Using dlg As New PrintPreviewDialog()
-
                     dlg.Document = doc
-
                     If a.PrintPreviewSettings.DialogHeight > 0 Then dlg.Height = a.PrintPreviewSettings.DialogHeight
-
                     If a.PrintPreviewSettings.DialogWidth > 0 Then dlg.Width = a.PrintPreviewSettings.DialogWidth
-
+                    If a.PrintPreviewSettings.DialogTop > 0 OrElse a.PrintPreviewSettings.DialogLeft > 0 Then
+                        dlg.StartPosition = FormStartPosition.Manual
+                        dlg.Location = New Point(a.PrintPreviewSettings.DialogLeft, a.PrintPreviewSettings.DialogTop)
+                    End If
                     dlg.ShowDialog(FindForm())
-
                 End Using
-
             End Using
-
         End Sub
 
-
-        ' <summary>A document that prints the visible columns and rows, page after page.</summary>
-
-        Private Function Document() As PrintDocument
-
+        ''' <summary>A document that prints the page header, the visible columns and rows page after page,
+        ''' and the page footer (where &lt;#&gt; stands for the page number).</summary>
+        Private Function Document(ByVal pages As LogicalPageLayoutInfo) As PrintDocument
             Dim doc As New PrintDocument()
-
             Dim ligne As Integer = 0
-
-            AddHandler doc.BeginPrint, Sub(s, e) ligne = 0
-
+            Dim page As Integer = 0
+            AddHandler doc.BeginPrint, Sub(s, e)
+                                           ligne = 0
+                                           page = 0
+                                       End Sub
             AddHandler doc.PrintPage, Sub(s, e)
-
+                                          page += 1
                                           Dim cols As List(Of DataGridViewColumn) = Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).ToList()
-
                                           Dim total As Integer = Math.Max(1, cols.Sum(Function(c) c.Width))
-
                                           Dim echelle As Single = Math.Min(1.0F, CSng(e.MarginBounds.Width / total))
-
                                           Dim h As Single = Font.GetHeight(e.Graphics) + 4
-
                                           Dim y As Single = e.MarginBounds.Top
-
                                           Dim x As Single = e.MarginBounds.Left
-
+                                          Dim bas As Single = e.MarginBounds.Bottom
                                           Using gras As New Font(Font, FontStyle.Bold)
-
+                                              If Not String.IsNullOrEmpty(pages.PageHeader) Then
+                                                  Dim hauteur As Single = Math.Max(h, pages.PageHeaderHeight)
+                                                  e.Graphics.DrawString(pages.PageHeader, gras, Brushes.Black, New RectangleF(x, y, e.MarginBounds.Width, hauteur))
+                                                  y += hauteur
+                                              End If
+                                              If Not String.IsNullOrEmpty(pages.PageFooter) Then
+                                                  bas -= h
+                                                  Dim pied As String = pages.PageFooter.Replace("<#>", page.ToString())
+                                                  e.Graphics.DrawString(pied, Font, Brushes.Black, New RectangleF(x, bas, e.MarginBounds.Width, h), New StringFormat() With {.Alignment = StringAlignment.Center})
+                                              End If
                                               For Each c As DataGridViewColumn In cols
-
                                                   e.Graphics.DrawString(c.HeaderText, gras, Brushes.Black, New RectangleF(x, y, c.Width * echelle, h))
-
                                                   x += c.Width * echelle
-
                                               Next
-
                                           End Using
-
                                           y += h
-
                                           Dim lignes As List(Of DataGridViewRow) = MyBase.Rows.Cast(Of DataGridViewRow)().Where(Function(r) r.Visible AndAlso Not r.IsNewRow).ToList()
-
-                                          While ligne < lignes.Count AndAlso y + h <= e.MarginBounds.Bottom
-
+                                          While ligne < lignes.Count AndAlso y + h <= bas
                                               x = e.MarginBounds.Left
-
                                               For Each c As DataGridViewColumn In cols
-
                                                   Dim v As Object = lignes(ligne).Cells(c.Index).FormattedValue
-
                                                   e.Graphics.DrawString(If(v Is Nothing, "", v.ToString()), Font, Brushes.Black, New RectangleF(x, y, c.Width * echelle, h))
-
                                                   x += c.Width * echelle
-
                                               Next
-
                                               y += h
-
                                               ligne += 1
-
                                           End While
-
                                           e.HasMorePages = ligne < lignes.Count
-
                                       End Sub
-
             Return doc
-
         End Function
-
 
         Private _dataSource As Object
         Private _liaisonFaite As Boolean
@@ -352,9 +291,9 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
         End Property
 
-        Public ReadOnly Property Selected As SelectedRows
+        Public ReadOnly Property Selected As Selected
             Get
-                Return New SelectedRows(Me)
+                Return New Selected(Me)
             End Get
         End Property
 
@@ -487,10 +426,22 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Protected Overrides Sub OnColumnHeaderMouseClick(ByVal e As DataGridViewCellMouseEventArgs)
             Dim col As UltraGridColumn = DisplayLayout.Bands(0).ColonneDe(Columns(e.ColumnIndex))
-            Dim a As New BeforeSortChangeEventArgs(DisplayLayout.Bands(0))
-            RaiseEvent BeforeSortChange(Me, a)
-            If a.Cancel Then Return
+            If col IsNot Nothing AndAlso Columns(e.ColumnIndex).SortMode <> DataGridViewColumnSortMode.NotSortable Then
+                Dim a As New BeforeSortChangeEventArgs(DisplayLayout.Bands(0), New SortedColumnsCollection(DisplayLayout.Bands(0), col))
+                RaiseEvent BeforeSortChange(Me, a)
+                If a.Cancel Then Return
+            End If
             MyBase.OnColumnHeaderMouseClick(e)
+        End Sub
+
+        ''' <summary>Tells of the row that a click is about to select; a cancel keeps the selection.</summary>
+        Protected Overrides Sub OnCellMouseDown(ByVal e As DataGridViewCellMouseEventArgs)
+            If e.RowIndex >= 0 AndAlso e.RowIndex < MyBase.Rows.Count AndAlso e.Button = MouseButtons.Left Then
+                Dim a As New BeforeSelectChangeEventArgs(GetType(UltraGridRow), New Selected(Me, New List(Of UltraGridRow) From {Ligne(MyBase.Rows(e.RowIndex))}))
+                RaiseEvent BeforeSelectChange(Me, a)
+                If a.Cancel Then Return
+            End If
+            MyBase.OnCellMouseDown(e)
         End Sub
 
         Protected Overrides Sub OnSorted(ByVal e As EventArgs)
@@ -580,7 +531,7 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
         End Property
 
-        ' <summary>The first, last, next or previous row of the same grid (Nothing at the ends).</summary>
+        ''' <summary>The first, last, next or previous row of the same grid (Nothing at the ends).</summary>
         Public Function GetSibling(ByVal sibling As SiblingRow) As UltraGridRow
             If _grid Is Nothing Then Return Nothing
             Dim rows As RowsCollection = _grid.Rows
@@ -597,6 +548,10 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public Function HasPrevSibling() As Boolean
             Return GetSibling(SiblingRow.Previous) IsNot Nothing
+        End Function
+
+        Public Function GetUIElement(ByVal region As RowScrollRegion) As UIElement
+            Return GetUIElement()
         End Function
 
         Public Function GetUIElement() As UIElement
@@ -926,15 +881,10 @@ Namespace Infragistics.Win.UltraWinGrid
     Public Class ChildBandsCollection
         Inherits System.Collections.ObjectModel.Collection(Of UltraGridChildBand)
 
-
         Public ReadOnly Property HasChildRows As Boolean
-
             Get
-
                 Return Me.Any(Function(b) b.Rows.Count > 0)
-
             End Get
-
         End Property
 
     End Class

@@ -131,7 +131,6 @@ Namespace Infragistics.Win.UltraWinGrid
     Public Class UltraGridUIElement
         Inherits UIElement
         Public Property LastElementEntered As UIElement
-        Public Property DirtyChildElements As Boolean
     End Class
 
     Public Class RowUIElement
@@ -145,13 +144,11 @@ Namespace Infragistics.Win.UltraWinGrid
     Public Class HeaderUIElement
         Inherits UIElement
 
-
         Public Property Header As HeaderBase
 
     End Class
 
     Public Class ColScrollRegion
-
 
         Public Property Left As Integer
 
@@ -300,13 +297,9 @@ Namespace Infragistics.Win.UltraWinGrid
     Public Class BandsCollection
         Inherits System.Collections.ObjectModel.Collection(Of UltraGridBand)
 
-
         Public Shadows Function GetEnumerator() As BandEnumerator
-
             Return New BandEnumerator(Me.ToList())
-
         End Function
-
 
         Private ReadOnly _layout As UltraGridLayout
 
@@ -344,7 +337,6 @@ Namespace Infragistics.Win.UltraWinGrid
     End Class
 
     Public Class UltraGridBand
-
 
         Public Property HeaderVisible As Boolean
 
@@ -441,8 +433,6 @@ Namespace Infragistics.Win.UltraWinGrid
 
     Public Class BandHeader
 
-
-
         Public Property Caption As String
         Public Property Height As Integer
         Public Property Appearance As New Appearance()
@@ -503,17 +493,11 @@ Namespace Infragistics.Win.UltraWinGrid
     Public Class ColumnsCollection
         Implements IEnumerable
 
-
         Public ReadOnly Property BoundColumnsCount As Integer
-
             Get
-
                 Return _liste.Where(Function(c) c.IsBound).Count()
-
             End Get
-
         End Property
-
 
         Private ReadOnly _band As UltraGridBand
         Private ReadOnly _liste As New List(Of UltraGridColumn)
@@ -565,6 +549,14 @@ Namespace Infragistics.Win.UltraWinGrid
                 If String.Equals(_liste(i).Key, key, StringComparison.OrdinalIgnoreCase) Then Return i
             Next
             Return -1
+        End Function
+
+        Public Function Add() As UltraGridColumn
+            Dim n As Integer = _liste.Count
+            While Exists("Column " & n)
+                n += 1
+            End While
+            Return Add("Column " & n)
         End Function
 
         ''' <summary>Adds a column (unbound when the source does not hold it).</summary>
@@ -755,7 +747,6 @@ Namespace Infragistics.Win.UltraWinGrid
             End Set
         End Property
 
-
         Public Property CellActivation As Activation
             Get
                 Return _activation
@@ -836,6 +827,10 @@ Namespace Infragistics.Win.UltraWinGrid
         End Sub
 
         Public Sub PerformAutoResize(ByVal autoSizeType As PerformAutoSizeType)
+            PerformAutoResize()
+        End Sub
+
+        Public Sub PerformAutoResize(ByVal autoSizeType As PerformAutoSizeType, ByVal includeHeader As Boolean)
             PerformAutoResize()
         End Sub
 
@@ -934,18 +929,12 @@ Namespace Infragistics.Win.UltraWinGrid
 
     Public Class HeaderBase
 
-
         Public Property Height As Integer = 20
 
-
         Public Overridable ReadOnly Property Column As UltraGridColumn
-
             Get
-
                 Return Nothing
-
             End Get
-
         End Property
 
         Public Property Caption As String
@@ -1004,12 +993,17 @@ Namespace Infragistics.Win.UltraWinGrid
             Return _liste.Any(Function(c) String.Equals(c.Key, key, StringComparison.OrdinalIgnoreCase))
         End Function
 
-
         Private ReadOnly _band As UltraGridBand
         Private ReadOnly _liste As New List(Of UltraGridColumn)
 
         Friend Sub New(ByVal band As UltraGridBand)
             _band = band
+        End Sub
+
+        ''' <summary>The columns of a sort to come (the header that a click is about to sort on).</summary>
+        Friend Sub New(ByVal band As UltraGridBand, ByVal column As UltraGridColumn)
+            _band = band
+            _liste.Add(column)
         End Sub
 
         Public ReadOnly Property Count As Integer
@@ -1249,16 +1243,23 @@ Namespace Infragistics.Win.UltraWinGrid
     End Class
 
     ''' <summary>What is selected in a grid.</summary>
-    Public Class SelectedRows
+    Public Class Selected
         Private ReadOnly _grid As UltraGrid
+        Private ReadOnly _lignes As List(Of UltraGridRow)
 
         Friend Sub New(ByVal grid As UltraGrid)
             _grid = grid
         End Sub
 
+        ''' <summary>A selection to come (the rows that a click is about to select).</summary>
+        Friend Sub New(ByVal grid As UltraGrid, ByVal lignes As List(Of UltraGridRow))
+            _grid = grid
+            _lignes = lignes
+        End Sub
+
         Public ReadOnly Property Rows As SelectedRowsCollection
             Get
-                Return New SelectedRowsCollection(_grid)
+                Return New SelectedRowsCollection(_grid, _lignes)
             End Get
         End Property
 
@@ -1270,13 +1271,16 @@ Namespace Infragistics.Win.UltraWinGrid
         Implements IEnumerable
 
         Private ReadOnly _grid As UltraGrid
+        Private ReadOnly _lignes As List(Of UltraGridRow)
 
-        Friend Sub New(ByVal grid As UltraGrid)
+        Friend Sub New(ByVal grid As UltraGrid, ByVal lignes As List(Of UltraGridRow))
             _grid = grid
+            _lignes = lignes
         End Sub
 
         ''' <summary>The selected rows in their order in the grid.</summary>
         Private Function Liste() As List(Of UltraGridRow)
+            If _lignes IsNot Nothing Then Return _lignes
             Dim l As New List(Of UltraGridRow)
             For Each r As DataGridViewRow In CType(_grid, DataGridView).Rows
                 If r.Selected AndAlso Not r.IsNewRow Then l.Add(_grid.Ligne(r))
@@ -1286,6 +1290,7 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public ReadOnly Property Count As Integer
             Get
+                If _lignes IsNot Nothing Then Return _lignes.Count
                 Return CType(_grid, DataGridView).SelectedRows.Count
             End Get
         End Property

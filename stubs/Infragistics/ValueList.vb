@@ -125,6 +125,7 @@ Namespace Infragistics.Win
         ReadOnly Property ItemCount As Integer
         Function GetText(ByVal dataValue As Object, ByRef index As Integer) As String
         Function GetValue(ByVal index As Integer) As Object
+        Function GetValue(ByVal text As String, ByRef index As Integer) As Object
         Function TexteDe(ByVal value As Object) As String
         Sub RemplirColonne(ByVal colonne As DataGridViewComboBoxColumn)
     End Interface
@@ -175,6 +176,12 @@ Namespace Infragistics.Win
 
         Public Function GetValue(ByVal index As Integer) As Object Implements IValueList.GetValue
             Return ValueListItems(index).DataValue
+        End Function
+
+        ''' <summary>The value of the item whose text is given (Nothing, index -1 when none).</summary>
+        Public Function GetValue(ByVal text As String, ByRef index As Integer) As Object Implements IValueList.GetValue
+            index = FindStringExact(text)
+            Return If(index < 0, Nothing, ValueListItems(index).DataValue)
         End Function
 
         Public Function Clone() As ValueList

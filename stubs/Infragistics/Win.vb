@@ -1,7 +1,6 @@
 ' Stand-in for the Infragistics controls (no registry serves them): the shared pieces of
 ' Infragistics.Win (appearances, fonts, defaultable values, elements, embeddable editors).
 
-
 Namespace Infragistics.Win
 
     ''' <summary>Style of a control or an element: colours, font, alignment, image.</summary>
@@ -10,7 +9,6 @@ Namespace Infragistics.Win
 
         Public Property ForegroundAlpha As Alpha
         Public Property BorderColor3DBase As Color
-
 
         Public Event Changed As EventHandler
 
@@ -290,6 +288,10 @@ Namespace Infragistics.Win
             ChildElements.Clear()
         End Sub
 
+        Public Sub DirtyChildElements(Optional ByVal recursive As Boolean = False)
+            If Control IsNot Nothing Then Control.Invalidate()
+        End Sub
+
         Public Property Rect As Rectangle
         Public Property Parent As UIElement
         Public ReadOnly Property ChildElements As New List(Of UIElement)
@@ -325,6 +327,9 @@ Namespace Infragistics.Win
     Public Class CheckBoxUIElement
         Inherits UIElement
 
+        Public Sub New(ByVal parent As UIElement)
+            Me.Parent = parent
+        End Sub
 
         Public Property CheckSize As Size
 
@@ -332,13 +337,9 @@ Namespace Infragistics.Win
 
         Public Event ElementClick As UIElementEventHandler
 
-
         Public Sub PerformClick()
-
             CheckState = If(CheckState = CheckState.Checked, CheckState.Unchecked, CheckState.Checked)
-
             RaiseEvent ElementClick(Me, New UIElementEventArgs(Me))
-
         End Sub
 
         Public Property CheckState As CheckState
@@ -353,7 +354,6 @@ Namespace Infragistics.Win
     End Class
 
     Public Delegate Sub UIElementEventHandler(ByVal sender As Object, ByVal e As UIElementEventArgs)
-
     Public Interface IUIElementCreationFilter
         Sub AfterCreateChildElements(ByVal parent As UIElement)
         Function BeforeCreateChildElements(ByVal parent As UIElement) As Boolean
@@ -361,16 +361,31 @@ Namespace Infragistics.Win
 
     ''' <summary>Editors that the grid columns and the editor controls embed.</summary>
     Public Class EmbeddableEditorBase
+        Public Sub New()
+        End Sub
+
+        Public Sub New(ByVal owner As UltraWinEditors.DefaultEditorOwner)
+            Me.Owner = owner
+        End Sub
+
+        Public ReadOnly Property Owner As UltraWinEditors.DefaultEditorOwner
         Public Property Value As Object
     End Class
 
     Public Class EditorWithText
         Inherits EmbeddableEditorBase
+
+        Public Sub New(ByVal owner As UltraWinEditors.DefaultEditorOwner)
+            MyBase.New(owner)
+        End Sub
     End Class
 
     Public Class CheckEditor
         Inherits EmbeddableEditorBase
 
+        Public Sub New(ByVal owner As UltraWinEditors.DefaultEditorOwner)
+            MyBase.New(owner)
+        End Sub
 
         Public Property CheckAlign As ContentAlignment
 
@@ -378,11 +393,18 @@ Namespace Infragistics.Win
 
     Public Class DateTimeEditor
         Inherits EmbeddableEditorBase
+
+        Public Sub New(ByVal owner As UltraWinEditors.DefaultEditorOwner)
+            MyBase.New(owner)
+        End Sub
     End Class
 
     Public Class ColorPickerEditor
         Inherits EmbeddableEditorBase
 
+        Public Sub New(ByVal owner As UltraWinEditors.DefaultEditorOwner)
+            MyBase.New(owner)
+        End Sub
 
         Public Property AllowEmpty As Boolean
 
