@@ -5,7 +5,6 @@ Namespace Infragistics.Win.UltraWinChart
 
     Public Class UltraChart
         Inherits Control
-
         Implements System.ComponentModel.ISupportInitialize
 
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit

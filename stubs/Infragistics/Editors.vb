@@ -4,13 +4,16 @@ Namespace Infragistics.Win.UltraWinEditors
 
     Public Class UltraTextEditor
         Inherits TextBox
-
         Implements System.ComponentModel.ISupportInitialize
 
+        Private _init As Boolean
+
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+            _init = True
         End Sub
 
         Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            _init = False
         End Sub
 
         Public Event AfterEditorButtonCloseUp As EditorButtonEventHandler
@@ -24,9 +27,28 @@ Namespace Infragistics.Win.UltraWinEditors
 
         Public Sub New()
             ButtonsRight = New EditorButtonsCollection()
+            Appearance = New Appearance()
         End Sub
 
-        Public Property Appearance As New Appearance()
+        Public Property Appearance As Appearance
+            Get
+                Return _appearance
+            End Get
+            Set(ByVal value As Appearance)
+                If _appearance IsNot Nothing Then RemoveHandler _appearance.Changed, AddressOf Appliquer
+                _appearance = If(value, New Appearance())
+                AddHandler _appearance.Changed, AddressOf Appliquer
+                Appliquer(Me, EventArgs.Empty)
+            End Set
+        End Property
+        Private _appearance As Appearance
+
+        ''' <summary>Colours, font and alignment of the appearance on the text box.</summary>
+        Private Sub Appliquer(ByVal sender As Object, ByVal e As EventArgs)
+            _appearance.AppliquerA(Me)
+            TextAlign = If(_appearance.TextHAlign = HAlign.Right, HorizontalAlignment.Right, If(_appearance.TextHAlign = HAlign.Center, HorizontalAlignment.Center, HorizontalAlignment.Left))
+        End Sub
+
         Public Property UseAppStyling As Boolean
         Public Property UseOsThemes As DefaultableBoolean
         Public Property UseFlatMode As DefaultableBoolean
@@ -46,7 +68,7 @@ Namespace Infragistics.Win.UltraWinEditors
 
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             MyBase.OnTextChanged(e)
-            RaiseEvent ValueChanged(Me, EventArgs.Empty)
+            If Not _init Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
         End Sub
 
         Protected Overrides Sub OnDoubleClick(ByVal e As EventArgs)
@@ -58,6 +80,19 @@ Namespace Infragistics.Win.UltraWinEditors
     ''' <summary>Base of the numeric editors: a NumericUpDown whose Value may be Nothing.</summary>
     Public Class UltraWinEditorMaskedControlBase
         Inherits NumericUpDown
+        Implements System.ComponentModel.ISupportInitialize
+
+        Private _init As Boolean
+
+        Public Shadows Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+            _init = True
+            MyBase.BeginInit()
+        End Sub
+
+        Public Shadows Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            MyBase.EndInit()
+            _init = False
+        End Sub
 
         Public Event BeforeEnterEditMode As System.ComponentModel.CancelEventHandler
         Public Event AfterEnterEditMode As EventHandler
@@ -125,7 +160,7 @@ Namespace Infragistics.Win.UltraWinEditors
                 If value Is Nothing OrElse value Is DBNull.Value OrElse (TypeOf value Is String AndAlso CStr(value) = "") Then
                     _vide = True
                     MyBase.Text = ""
-                    RaiseEvent ValueChanged(Me, EventArgs.Empty)
+                    If Not _init Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
                     Return
                 End If
                 _vide = False
@@ -134,7 +169,7 @@ Namespace Infragistics.Win.UltraWinEditors
                 If d > Maximum Then d = Maximum
                 If MyBase.Value = d Then
                     MyBase.Text = d.ToString()
-                    RaiseEvent ValueChanged(Me, EventArgs.Empty)
+                    If Not _init Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
                 Else
                     MyBase.Value = d
                 End If
@@ -149,7 +184,7 @@ Namespace Infragistics.Win.UltraWinEditors
         Protected Overrides Sub OnValueChanged(ByVal e As EventArgs)
             _vide = False
             MyBase.OnValueChanged(e)
-            RaiseEvent ValueChanged(Me, e)
+            If Not _init Then RaiseEvent ValueChanged(Me, e)
         End Sub
     End Class
 
@@ -171,13 +206,16 @@ Namespace Infragistics.Win.UltraWinEditors
 
     Public Class UltraDateTimeEditor
         Inherits DateTimePicker
-
         Implements System.ComponentModel.ISupportInitialize
 
+        Private _init As Boolean
+
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+            _init = True
         End Sub
 
         Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            _init = False
         End Sub
 
         Public Sub SelectAll()
@@ -236,7 +274,7 @@ Namespace Infragistics.Win.UltraWinEditors
             Set(ByVal value As Object)
                 If value Is Nothing OrElse value Is DBNull.Value OrElse (TypeOf value Is String AndAlso CStr(value) = "") Then
                     _vide = True
-                    RaiseEvent ValueChanged(Me, EventArgs.Empty)
+                    If Not _init Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
                     Return
                 End If
                 _vide = False
@@ -244,7 +282,7 @@ Namespace Infragistics.Win.UltraWinEditors
                 If d < MyBase.MinDate Then d = MyBase.MinDate
                 If d > MyBase.MaxDate Then d = MyBase.MaxDate
                 If MyBase.Value = d Then
-                    RaiseEvent ValueChanged(Me, EventArgs.Empty)
+                    If Not _init Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
                 Else
                     MyBase.Value = d
                 End If
@@ -263,7 +301,7 @@ Namespace Infragistics.Win.UltraWinEditors
         Protected Overrides Sub OnValueChanged(ByVal e As EventArgs)
             _vide = False
             MyBase.OnValueChanged(e)
-            RaiseEvent ValueChanged(Me, e)
+            If Not _init Then RaiseEvent ValueChanged(Me, e)
         End Sub
     End Class
 
@@ -323,10 +361,14 @@ Namespace Infragistics.Win.UltraWinEditors
         Inherits Panel
         Implements System.ComponentModel.ISupportInitialize
 
+        Private _init As Boolean
+
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+            _init = True
         End Sub
 
         Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            _init = False
         End Sub
 
         Public Property UseFlatMode As DefaultableBoolean
@@ -363,7 +405,7 @@ Namespace Infragistics.Win.UltraWinEditors
                 For i As Integer = 0 To Controls.Count - 1
                     CType(Controls(i), RadioButton).Checked = (i = value)
                 Next
-                RaiseEvent ValueChanged(Me, EventArgs.Empty)
+                If Not _init Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
             End Set
         End Property
 
@@ -432,10 +474,14 @@ Namespace Infragistics.Win.UltraWinEditors
         Inherits ComboBox
         Implements System.ComponentModel.ISupportInitialize
 
+        Private _init As Boolean
+
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+            _init = True
         End Sub
 
         Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            _init = False
         End Sub
 
         Public Event BeforeDropDown As System.ComponentModel.CancelEventHandler
@@ -591,13 +637,13 @@ Namespace Infragistics.Win.UltraWinEditors
         Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
             MyBase.OnSelectedIndexChanged(e)
             If _enConstruction Then Return
-            RaiseEvent ValueChanged(Me, e)
+            If Not _init Then RaiseEvent ValueChanged(Me, e)
         End Sub
 
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             MyBase.OnTextChanged(e)
             If _enConstruction OrElse SelectedIndex >= 0 OrElse MyBase.DropDownStyle = ComboBoxStyle.DropDownList Then Return
-            RaiseEvent ValueChanged(Me, e)
+            If Not _init Then RaiseEvent ValueChanged(Me, e)
         End Sub
     End Class
 
@@ -758,10 +804,14 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
         Inherits MaskedTextBox
         Implements System.ComponentModel.ISupportInitialize
 
+        Private _init As Boolean
+
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+            _init = True
         End Sub
 
         Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            _init = False
         End Sub
 
         Public Event EditorButtonClick As UltraWinEditors.EditorButtonEventHandler
@@ -863,7 +913,7 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
 
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             MyBase.OnTextChanged(e)
-            RaiseEvent ValueChanged(Me, e)
+            If Not _init Then RaiseEvent ValueChanged(Me, e)
         End Sub
 
         Private Sub Refus(ByVal sender As Object, ByVal e As MaskInputRejectedEventArgs) Handles Me.MaskInputRejected

@@ -17,10 +17,21 @@ Namespace Infragistics.Win.Misc
         End Property
 
         Public Sub New()
-            AddHandler Appearance.Changed, AddressOf Appliquer
+            Appearance = New Appearance()
         End Sub
 
-        Public Property Appearance As New Appearance()
+        Public Property Appearance As Appearance
+            Get
+                Return _appearance
+            End Get
+            Set(ByVal value As Appearance)
+                If _appearance IsNot Nothing Then RemoveHandler _appearance.Changed, AddressOf Appliquer
+                _appearance = If(value, New Appearance())
+                AddHandler _appearance.Changed, AddressOf Appliquer
+                Appliquer(Me, EventArgs.Empty)
+            End Set
+        End Property
+        Private _appearance As Appearance
         Public Property HotTrackAppearance As New Appearance()
         Public Property UseAppStyling As Boolean
         Public Property UseOsThemes As DefaultableBoolean
@@ -53,10 +64,21 @@ Namespace Infragistics.Win.Misc
         End Property
 
         Public Sub New()
-            AddHandler Appearance.Changed, AddressOf Appliquer
+            Appearance = New Appearance()
         End Sub
 
-        Public Property Appearance As New Appearance()
+        Public Property Appearance As Appearance
+            Get
+                Return _appearance
+            End Get
+            Set(ByVal value As Appearance)
+                If _appearance IsNot Nothing Then RemoveHandler _appearance.Changed, AddressOf Appliquer
+                _appearance = If(value, New Appearance())
+                AddHandler _appearance.Changed, AddressOf Appliquer
+                Appliquer(Me, EventArgs.Empty)
+            End Set
+        End Property
+        Private _appearance As Appearance
         Public Property HotTrackAppearance As New Appearance()
         Public Property PressedAppearance As New Appearance()
         Public Property UseAppStyling As Boolean
@@ -80,7 +102,6 @@ Namespace Infragistics.Win.Misc
 
     Public Class UltraGroupBox
         Inherits GroupBox
-
         Implements System.ComponentModel.ISupportInitialize
 
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
@@ -99,10 +120,26 @@ Namespace Infragistics.Win.Misc
         End Property
 
         Public Sub New()
-            AddHandler Appearance.Changed, Sub(s, e) Appearance.AppliquerA(Me)
+            Appearance = New Appearance()
         End Sub
 
-        Public Property Appearance As New Appearance()
+        Public Property Appearance As Appearance
+            Get
+                Return _appearance
+            End Get
+            Set(ByVal value As Appearance)
+                If _appearance IsNot Nothing Then RemoveHandler _appearance.Changed, AddressOf Appliquer
+                _appearance = If(value, New Appearance())
+                AddHandler _appearance.Changed, AddressOf Appliquer
+                Appliquer(Me, EventArgs.Empty)
+            End Set
+        End Property
+        Private _appearance As Appearance
+
+        Private Sub Appliquer(ByVal sender As Object, ByVal e As EventArgs)
+            _appearance.AppliquerA(Me)
+        End Sub
+
         Public Property HeaderAppearance As New Appearance()
         Public Property ContentAreaAppearance As New Appearance()
         Public Property UseAppStyling As Boolean
@@ -117,10 +154,14 @@ Namespace Infragistics.Win.Misc
         Inherits GroupBox
         Implements System.ComponentModel.ISupportInitialize
 
+        Private _init As Boolean
+
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+            _init = True
         End Sub
 
         Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            _init = False
         End Sub
 
         Public Property ContentAreaAppearance As New Appearance()
@@ -164,7 +205,7 @@ Namespace Infragistics.Win.Misc
                 For Each c As Control In Controls
                     c.Visible = value
                 Next
-                RaiseEvent ExpandedStateChanged(Me, EventArgs.Empty)
+                If Not _init Then RaiseEvent ExpandedStateChanged(Me, EventArgs.Empty)
             End Set
         End Property
 

@@ -438,7 +438,6 @@ Namespace Infragistics.Win.UltraWinTree
 
     Public Class UltraTree
         Inherits TreeView
-
         Implements System.ComponentModel.ISupportInitialize
 
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
@@ -672,7 +671,6 @@ Namespace Infragistics.Win.UltraWinSchedule
 
     Public Class UltraCalendarCombo
         Inherits DateTimePicker
-
         Implements System.ComponentModel.ISupportInitialize
 
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit

@@ -4,13 +4,17 @@ Namespace Infragistics.Win.UltraWinTabControl
 
     Public Class UltraTabControl
         Inherits TabControl
-
         Implements System.ComponentModel.ISupportInitialize
 
+        Private _init As Boolean
+
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+            _init = True
         End Sub
 
         Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            _init = False
+            _precedent = SelectedTab
         End Sub
 
         Public Property UseHotTracking As DefaultableBoolean
@@ -177,8 +181,8 @@ Namespace Infragistics.Win.UltraWinTabControl
             If t Is _precedent Then Return
             Dim p As UltraTab = _precedent
             _precedent = t
-            RaiseEvent SelectedTabChanged(Me, New SelectedTabChangedEventArgs(t, p))
-            RaiseEvent ActiveTabChanged(Me, New ActiveTabChangedEventArgs(t, p))
+            If Not _init Then RaiseEvent SelectedTabChanged(Me, New SelectedTabChangedEventArgs(t, p))
+            If Not _init Then RaiseEvent ActiveTabChanged(Me, New ActiveTabChangedEventArgs(t, p))
         End Sub
 
         Public Function PerformAction(ByVal action As UltraTabControlAction) As Boolean

@@ -5,7 +5,6 @@ Namespace Infragistics.Win.UltraWinToolbars
 
     Public Class UltraToolbarsManager
         Inherits System.ComponentModel.Component
-
         Implements System.ComponentModel.ISupportInitialize
 
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit

@@ -4,13 +4,17 @@ Namespace Infragistics.Win.UltraWinGrid
 
     Public Class UltraComboBase
         Inherits ComboBox
-
         Implements IValueList, System.ComponentModel.ISupportInitialize
 
+        Private _init As Boolean
+
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+            _init = True
         End Sub
 
         Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            _init = False
+            _dernier = Value
         End Sub
 
         Public Event AfterSortChange As BandEventHandler
@@ -206,14 +210,14 @@ Namespace Infragistics.Win.UltraWinGrid
             Dim v As Object = Value
             If Object.Equals(v, _dernier) Then Return
             _dernier = v
-            RaiseEvent RowSelected(Me, New RowSelectedEventArgs(SelectedRow))
-            RaiseEvent ValueChanged(Me, EventArgs.Empty)
+            If Not _init Then RaiseEvent RowSelected(Me, New RowSelectedEventArgs(SelectedRow))
+            If Not _init Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
         End Sub
 
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             MyBase.OnTextChanged(e)
             If _enLiaison OrElse MyBase.DataSource IsNot Nothing Then Return
-            RaiseEvent ValueChanged(Me, EventArgs.Empty)
+            If Not _init Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
         End Sub
 
         Protected Overrides Sub OnDropDown(ByVal e As EventArgs)
