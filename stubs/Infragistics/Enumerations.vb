@@ -273,8 +273,8 @@ End Namespace
 Namespace Infragistics.Win.UltraWinGrid
 
     Public Enum Activation
+        [AllowEdit]
         ActivateOnly
-        AllowEdit
         Disabled
         NoEdit
     End Enum
@@ -295,10 +295,10 @@ Namespace Infragistics.Win.UltraWinGrid
     End Enum
 
     Public Enum AutoFitStyle
+        [Default]
         ExtendLastColumn
         None
         ResizeAllColumns
-            [Default]
     End Enum
 
     Public Enum BandOrigin
@@ -317,8 +317,8 @@ Namespace Infragistics.Win.UltraWinGrid
     End Enum
 
     Public Enum CellClickAction
-        CellSelect
         [Default]
+        CellSelect
         Edit
         EditAndSelectText
         RowSelect
@@ -330,6 +330,7 @@ Namespace Infragistics.Win.UltraWinGrid
     End Enum
 
     Public Enum ColumnStyle
+        [Default]
         [Button]
         Color
         Currency
@@ -447,10 +448,10 @@ Namespace Infragistics.Win.UltraWinGrid
     End Enum
 
     Public Enum SortIndicator
+        [None]
         Ascending
         Descending
         Disabled
-        None
     End Enum
 
     Public Enum SupportDataErrorInfo

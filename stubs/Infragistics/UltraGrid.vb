@@ -449,6 +449,19 @@ Namespace Infragistics.Win.UltraWinGrid
             RaiseEvent AfterSortChange(Me, New BandEventArgs(DisplayLayout.Bands(0)))
         End Sub
 
+        ''' <summary>Shows the text of a column's list for the values of its cells.</summary>
+        Protected Overrides Sub OnCellFormatting(ByVal e As DataGridViewCellFormattingEventArgs)
+            MyBase.OnCellFormatting(e)
+            If e.ColumnIndex < 0 OrElse e.RowIndex < 0 Then Return
+            Dim col As UltraGridColumn = DisplayLayout.Bands(0).ColonneDe(Columns(e.ColumnIndex))
+            If col Is Nothing OrElse col.ValueList Is Nothing Then Return
+            Dim t As String = col.ValueList.TexteDe(e.Value)
+            If t IsNot Nothing Then
+                e.Value = t
+                e.FormattingApplied = True
+            End If
+        End Sub
+
         Protected Overrides Sub OnDataError(ByVal displayErrorDialogIfNoHandler As Boolean, ByVal e As DataGridViewDataErrorEventArgs)
             e.ThrowException = False
             If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then

@@ -901,6 +901,7 @@ Namespace Infragistics.Win.UltraWinGrid
                 Dim cb As New DataGridViewComboBoxColumn()
                 cb.DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing
                 cb.FlatStyle = FlatStyle.Flat
+                cb.ValueType = ancien.ValueType
                 _valueList.RemplirColonne(cb)
                 nouveau = cb
             End If

@@ -207,12 +207,29 @@ Namespace Infragistics.Win
             Return If(i Is Nothing, Nothing, i.DisplayText)
         End Function
 
+        ''' <summary>Gives a list column the items, their values of the column's type so that the cells find them.</summary>
         Public Sub RemplirColonne(ByVal colonne As DataGridViewComboBoxColumn) Implements IValueList.RemplirColonne
+            Dim type As Type = colonne.ValueType
+            If type Is Nothing OrElse type Is GetType(Object) Then type = GetType(Object)
+            Dim t As New DataTable()
+            t.Columns.Add("DataValue", type)
+            t.Columns.Add("DisplayText", GetType(String))
+            For Each i As ValueListItem In ValueListItems
+                Dim v As Object = If(i.DataValue, DBNull.Value)
+                If type IsNot GetType(Object) AndAlso v IsNot DBNull.Value Then
+                    Try
+                        v = Convert.ChangeType(v, type)
+                    Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is FormatException OrElse TypeOf ex Is OverflowException
+                        Continue For
+                    End Try
+                End If
+                t.Rows.Add(v, i.DisplayText)
+            Next
             colonne.DataSource = Nothing
             colonne.Items.Clear()
             colonne.ValueMember = "DataValue"
             colonne.DisplayMember = "DisplayText"
-            colonne.DataSource = ValueListItems.ToList()
+            colonne.DataSource = t
         End Sub
     End Class
 
