@@ -52,6 +52,11 @@ Namespace Infragistics.Win.UltraWinToolTip
             If info IsNot Nothing Then info.Lier(_tip, control)
         End Sub
 
+        ''' <summary>The ToolTip that holds the texts, for the callers that take a ToolTip (Affichage.AfficherToolTip).</summary>
+        Public Shared Widening Operator CType(ByVal manager As UltraToolTipManager) As ToolTip
+            Return If(manager Is Nothing, Nothing, manager._tip)
+        End Operator
+
         Public Function GetUltraToolTip(ByVal control As Control) As UltraToolTipInfo
             Dim info As UltraToolTipInfo = Nothing
             If Not _infos.TryGetValue(control, info) Then
