@@ -219,6 +219,9 @@ Namespace Infragistics.Win.UltraWinGrid
                 If ds.Tables.Count > 0 Then src = ds.Tables(0) Else src = Nothing
             End If
             AutoGenerateColumns = True
+            ' the columns of the former source go; the layout's columns are put again on the new ones
+            MyBase.DataSource = Nothing
+            Columns.Clear()
             MyBase.DataSource = src
             If src Is Nothing Then
                 Columns.Clear()

@@ -81,6 +81,13 @@ Namespace Infragistics.Win.UltraWinGrid
         Friend Sub Synchroniser(ByVal table As DataTable)
             Dim b As UltraGridBand = Bands(0)
             If _grid IsNot Nothing Then
+                ' columns of a former source are no longer on the grid
+                For Each col As UltraGridColumn In b.Columns.ToArray()
+                    If col.ColonneGrille Is Nothing OrElse Not _grid.Columns.Contains(col.ColonneGrille) Then
+                        col.Attacher(Nothing)
+                        If Not col.AjouteeParCode AndAlso Not col.DeConception Then b.Columns.Remove(col)
+                    End If
+                Next
                 For Each dc As DataGridViewColumn In _grid.Columns.Cast(Of DataGridViewColumn)().ToList()
                     If String.IsNullOrEmpty(dc.Name) Then dc.Name = dc.DataPropertyName
                     Dim col As UltraGridColumn = Nothing
@@ -88,13 +95,14 @@ Namespace Infragistics.Win.UltraWinGrid
                         col = b.Columns(dc.Name)
                     Else
                         col = b.Columns.Add(dc.Name)
+                        col.AjouteeParCode = False
                     End If
                     If table IsNot Nothing AndAlso table.Columns.Contains(dc.Name) Then col.DataType = table.Columns(dc.Name).DataType
                     col.Attacher(dc)
                 Next
-                ' the columns of the layout that the source does not hold are unbound columns of the grid
+                ' the columns that the code added and the source does not hold are unbound columns of the grid
                 For Each col As UltraGridColumn In b.Columns.ToArray()
-                    If col.ColonneGrille Is Nothing Then col.CreerColonne()
+                    If col.ColonneGrille Is Nothing AndAlso col.AjouteeParCode Then col.CreerColonne()
                 Next
             End If
             If table IsNot Nothing AndAlso table.DataSet IsNot Nothing Then
@@ -562,6 +570,7 @@ Namespace Infragistics.Win.UltraWinGrid
         ''' <summary>Adds a column (unbound when the source does not hold it).</summary>
         Public Function Add(ByVal key As String) As UltraGridColumn
             Dim c As New UltraGridColumn(key)
+            c.AjouteeParCode = True
             Ajouter(c)
             Return c
         End Function
@@ -574,7 +583,10 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public Sub AddRange(ByVal columns As Object())
             For Each c As Object In columns
-                If TypeOf c Is UltraGridColumn Then Ajouter(CType(c, UltraGridColumn))
+                If TypeOf c Is UltraGridColumn Then
+                    CType(c, UltraGridColumn).DeConception = True
+                    Ajouter(CType(c, UltraGridColumn))
+                End If
             Next
         End Sub
 
@@ -686,6 +698,9 @@ Namespace Infragistics.Win.UltraWinGrid
                 Return _dc IsNot Nothing AndAlso Not String.IsNullOrEmpty(_dc.DataPropertyName)
             End Get
         End Property
+
+        Friend Property AjouteeParCode As Boolean
+        Friend Property DeConception As Boolean
 
         Friend ReadOnly Property ColonneGrille As DataGridViewColumn
             Get
