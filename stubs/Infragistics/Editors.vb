@@ -126,7 +126,25 @@ Namespace Infragistics.Win.UltraWinEditors
         Public Property DisplayStyle As EmbeddableElementDisplayStyle
         Public Property SpinButtonDisplayStyle As ButtonDisplayStyle
         Public Property PromptChar As Char
+        ''' <summary>The mask (n for a digit, {currency:4.2}); its decimals are those of the editor.</summary>
         Public Property MaskInput As String
+            Get
+                Return _maskInput
+            End Get
+            Set(ByVal value As String)
+                _maskInput = value
+                If String.IsNullOrEmpty(value) Then Return
+                Dim m As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(value, "\{\w+:\d+\.(\d+)\}")
+                If m.Success Then
+                    DecimalPlaces = CInt(m.Groups(1).Value)
+                ElseIf value.Contains(".") Then
+                    DecimalPlaces = value.Substring(value.LastIndexOf("."c) + 1).Count(Function(c) c = "n"c OrElse c = "#"c)
+                Else
+                    DecimalPlaces = 0
+                End If
+            End Set
+        End Property
+        Private _maskInput As String
         Public Property Nullable As Boolean
         Public Property NullText As String
         Public Property FormatString As String
@@ -229,7 +247,24 @@ Namespace Infragistics.Win.UltraWinEditors
         Public Property UseOsThemes As DefaultableBoolean
         Public Property DisplayStyle As EmbeddableElementDisplayStyle
         Public Property SpinButtonDisplayStyle As ButtonDisplayStyle
+        ''' <summary>The mask (dd/mm/yy hh:mm), shown as the picker's custom format.</summary>
         Public Property MaskInput As String
+            Get
+                Return _maskInput
+            End Get
+            Set(ByVal value As String)
+                _maskInput = value
+                If String.IsNullOrEmpty(value) OrElse value.StartsWith("{") Then Return
+                Dim parties As String() = value.Split(" "c)
+                parties(0) = parties(0).Replace("mm", "MM")
+                For i As Integer = 1 To parties.Length - 1
+                    parties(i) = parties(i).Replace("hh", "HH")
+                Next
+                CustomFormat = String.Join(" ", parties)
+                Format = DateTimePickerFormat.Custom
+            End Set
+        End Property
+        Private _maskInput As String
         Public Property PromptChar As Char
         Public Property Nullable As Boolean = True
         Public Property NullText As String

@@ -66,7 +66,7 @@ Namespace Infragistics.Win.UltraWinGrid
                     Dim ds As DataSet = CType(src, DataSet)
                     src = If(ds.Tables.Count > 0, CObj(ds.Tables(0)), Nothing)
                 End If
-                Dim vm As String = ValueMember
+                Dim vm As String = If(String.IsNullOrEmpty(MyBase.ValueMember), _vm, MyBase.ValueMember)
                 Dim dm As String = DisplayMember
                 _enLiaison = True
                 Try
