@@ -305,16 +305,21 @@ Namespace Infragistics.Win.UltraWinGrid
         RowCellArea
     End Enum
 
-    Public Enum ButtonDisplayStyle
-        Always
-        Never
-        OnCellActivate
-        OnCellActivation
-        OnFocus
-        OnMouseEnter
-        OnMouseEnterElseWhenRowActive
-        OnRowActivate
-    End Enum
+    ' The grid's ButtonDisplayStyle stands in a module: a file that imports both Infragistics.Win and
+    ' Infragistics.Win.UltraWinGrid then finds Infragistics.Win.ButtonDisplayStyle for the plain name, whose
+    ' values are the same, instead of two types of one name.
+    Public Module ButtonDisplayStyleGrille
+        Public Enum ButtonDisplayStyle
+            Always
+            Never
+            OnCellActivate
+            OnCellActivation
+            OnFocus
+            OnMouseEnter
+            OnMouseEnterElseWhenRowActive
+            OnRowActivate
+        End Enum
+    End Module
 
     Public Enum CellClickAction
         [Default]
