@@ -35,6 +35,8 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Event AfterCloseUp As EventHandler
 
         Public Sub New()
+            ' its own position in the list, which does not move the other controls bound to the same table
+            BindingContext = New BindingContext()
             DisplayLayout = New UltraGridLayout(Nothing)
             MyBase.DropDownStyle = ComboBoxStyle.DropDown
         End Sub
@@ -120,7 +122,11 @@ Namespace Infragistics.Win.UltraWinGrid
                 If MyBase.DataSource Is Nothing Then
                     _vm = value
                 Else
+                    Dim avant As Integer = SelectedIndex
+                    _enLiaison = True
                     MyBase.ValueMember = value
+                    If avant < 0 Then MyBase.SelectedIndex = -1
+                    _enLiaison = False
                 End If
             End Set
         End Property
@@ -131,7 +137,11 @@ Namespace Infragistics.Win.UltraWinGrid
                 Return MyBase.DisplayMember
             End Get
             Set(ByVal value As String)
+                Dim avant As Integer = SelectedIndex
+                _enLiaison = True
                 MyBase.DisplayMember = value
+                If avant < 0 AndAlso MyBase.DataSource IsNot Nothing Then MyBase.SelectedIndex = -1
+                _enLiaison = False
             End Set
         End Property
 

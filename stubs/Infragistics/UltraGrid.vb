@@ -356,8 +356,11 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Sub UpdateData()
             EndEdit()
             If BindingContext IsNot Nothing AndAlso MyBase.DataSource IsNot Nothing Then
-                Dim cm As BindingManagerBase = BindingContext(MyBase.DataSource, MyBase.DataMember)
-                If cm IsNot Nothing Then cm.EndCurrentEdit()
+                Dim cm As CurrencyManager = TryCast(BindingContext(MyBase.DataSource, MyBase.DataMember), CurrencyManager)
+                If cm Is Nothing Then Return
+                cm.EndCurrentEdit()
+                ' the grid shows again the rows of its list when a committed new row left it one row too many
+                If MyBase.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow) <> cm.Count Then cm.Refresh()
             End If
         End Sub
 
@@ -368,6 +371,60 @@ Namespace Infragistics.Win.UltraWinGrid
                 _derniereLigne = CurrentRow
                 If CurrentRow IsNot Nothing Then RaiseEvent AfterRowActivate(Me, EventArgs.Empty)
             End If
+        End Sub
+
+        Protected Overrides Sub OnRowEnter(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnRowEnter(e)
+            If Not _enInitialisation AndAlso e.RowIndex >= 0 AndAlso e.RowIndex < MyBase.Rows.Count Then RaiseEvent BeforeRowActivate(Me, New RowEventArgs(Ligne(MyBase.Rows(e.RowIndex))))
+        End Sub
+
+        ''' <summary>A cancel keeps the row that is left active.</summary>
+        Protected Overrides Sub OnRowValidating(ByVal e As DataGridViewCellCancelEventArgs)
+            MyBase.OnRowValidating(e)
+            If _enInitialisation OrElse e.Cancel Then Return
+            Dim a As New System.ComponentModel.CancelEventArgs()
+            RaiseEvent BeforeRowDeactivate(Me, a)
+            e.Cancel = a.Cancel
+        End Sub
+
+        Protected Overrides Sub OnUserAddedRow(ByVal e As DataGridViewRowEventArgs)
+            MyBase.OnUserAddedRow(e)
+            Dim i As Integer = e.Row.Index - 1
+            If i >= 0 Then RaiseEvent AfterRowInsert(Me, New RowEventArgs(Ligne(MyBase.Rows(i))))
+        End Sub
+
+        Friend Sub SignalerInsertion(ByVal row As UltraGridRow)
+            RaiseEvent AfterRowInsert(Me, New RowEventArgs(row))
+        End Sub
+
+        Protected Overrides Sub OnRowHeightChanged(ByVal e As DataGridViewRowEventArgs)
+            MyBase.OnRowHeightChanged(e)
+            If e.Row.Index >= 0 Then RaiseEvent AfterRowResize(Me, New RowEventArgs(Ligne(e.Row)))
+        End Sub
+
+        Protected Overrides Sub OnCellMouseEnter(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnCellMouseEnter(e)
+            If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Return
+            Dim el As New CellUIElement()
+            el.Control = Me
+            el.Rect = GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, False)
+            el.Contexte = Cellule(e.RowIndex, e.ColumnIndex)
+            RaiseEvent MouseEnterElement(Me, New UIElementEventArgs(el))
+        End Sub
+
+        ''' <summary>The list of a cell closing up (a list column being edited).</summary>
+        Protected Overrides Sub OnEditingControlShowing(ByVal e As DataGridViewEditingControlShowingEventArgs)
+            MyBase.OnEditingControlShowing(e)
+            Dim cb As ComboBox = TryCast(e.Control, ComboBox)
+            If cb Is Nothing Then Return
+            RemoveHandler cb.DropDownClosed, AddressOf ListeFermee
+            AddHandler cb.DropDownClosed, AddressOf ListeFermee
+        End Sub
+
+        Private Sub ListeFermee(ByVal sender As Object, ByVal e As EventArgs)
+            If CurrentCell Is Nothing Then Return
+            CommitEdit(DataGridViewDataErrorContexts.Commit)
+            RaiseEvent AfterCellListCloseUp(Me, New CellEventArgs(Cellule(CurrentCell.RowIndex, CurrentCell.ColumnIndex)))
         End Sub
 
         Protected Overrides Sub OnCellEnter(ByVal e As DataGridViewCellEventArgs)

@@ -419,9 +419,11 @@ Namespace Infragistics.Win.UltraWinGrid
             Dim cm As CurrencyManager = TryCast(g.BindingContext(CType(g, DataGridView).DataSource, CType(g, DataGridView).DataMember), CurrencyManager)
             If cm Is Nothing Then Return Nothing
             cm.AddNew()
-            cm.EndCurrentEdit()
             Dim r As UltraGridRow = g.Ligne(g.Rows.Lignes(cm.Position))
-            If r IsNot Nothing Then r.Activate()
+            If r IsNot Nothing Then
+                r.Activate()
+                g.SignalerInsertion(r)
+            End If
             Return r
         End Function
 
