@@ -7,10 +7,16 @@ Namespace Infragistics.Win.UltraWinToolbars
         Inherits System.ComponentModel.Component
         Implements System.ComponentModel.ISupportInitialize
 
+        Private _init As Boolean
+
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+            _init = True
         End Sub
 
+        ''' <summary>The designer has added the tools: a container already shown gets its bars now.</summary>
         Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            _init = False
+            If _container IsNot Nothing AndAlso _container.IsHandleCreated Then Construire()
         End Sub
 
         Public Property UseLargeImagesOnToolbar As Boolean
@@ -69,7 +75,7 @@ Namespace Infragistics.Win.UltraWinToolbars
                 _container = value
                 If value Is Nothing Then Return
                 If value.IsHandleCreated Then
-                    Construire()
+                    If Not _init Then Construire()
                 Else
                     AddHandler value.HandleCreated, Sub(s, e) Construire()
                 End If
