@@ -38,6 +38,7 @@ Namespace Infragistics.Win.UltraWinGrid
             ' its own position in the list, which does not move the other controls bound to the same table
             BindingContext = New BindingContext()
             DisplayLayout = New UltraGridLayout(Nothing)
+            DisplayLayout.Combo = Me
             MyBase.DropDownStyle = ComboBoxStyle.DropDown
         End Sub
 
@@ -68,6 +69,15 @@ Namespace Infragistics.Win.UltraWinGrid
                     Dim ds As DataSet = CType(src, DataSet)
                     src = If(ds.Tables.Count > 0, CObj(ds.Tables(0)), Nothing)
                 End If
+                ' a view of its own, which the filters of the list narrow without touching the table's view
+                _vue = Nothing
+                If TypeOf src Is DataTable Then _vue = New DataView(CType(src, DataTable))
+                If TypeOf src Is DataView Then
+                    Dim v As DataView = CType(src, DataView)
+                    _vue = New DataView(v.Table, v.RowFilter, v.Sort, v.RowStateFilter)
+                End If
+                _filtreSource = If(_vue Is Nothing, Nothing, _vue.RowFilter)
+                If _vue IsNot Nothing Then src = _vue
                 Dim vm As String = If(String.IsNullOrEmpty(MyBase.ValueMember), _vm, MyBase.ValueMember)
                 Dim dm As String = DisplayMember
                 _enLiaison = True
@@ -87,6 +97,25 @@ Namespace Infragistics.Win.UltraWinGrid
         End Property
         Private _enLiaison As Boolean
         Private _valeurLiee As Boolean
+        Private _vue As DataView
+        Private _filtreSource As String
+
+        ''' <summary>Keeps in the list the rows that meet the column filters.</summary>
+        Friend Sub AppliquerFiltres()
+            If _vue Is Nothing Then Return
+            Dim expr As String = DisplayLayout.Bands(0).ColumnFilters.Expression(_vue.Table)
+            Dim parties As New List(Of String)
+            If Not String.IsNullOrEmpty(_filtreSource) Then parties.Add("(" & _filtreSource & ")")
+            If Not String.IsNullOrEmpty(expr) Then parties.Add(expr)
+            Dim v As Object = Value
+            _enLiaison = True
+            Try
+                _vue.RowFilter = String.Join(" AND ", parties)
+            Finally
+                _enLiaison = False
+            End Try
+            Value = v
+        End Sub
 
         Public Sub SetDataBinding(ByVal dataSource As Object, ByVal dataMember As String)
             If TypeOf dataSource Is DataSet AndAlso Not String.IsNullOrEmpty(dataMember) Then

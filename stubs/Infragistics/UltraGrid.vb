@@ -213,6 +213,7 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Private Sub Lier()
             _liaisonFaite = False
+            _filtrees.Clear()
             Dim src As Object = _dataSource
             If TypeOf src Is DataSet AndAlso String.IsNullOrEmpty(MyBase.DataMember) Then
                 Dim ds As DataSet = CType(src, DataSet)
@@ -266,6 +267,24 @@ Namespace Infragistics.Win.UltraWinGrid
         Private Sub InitialiserLignes(ByVal reinit As Boolean)
             For Each r As DataGridViewRow In MyBase.Rows
                 If Not r.IsNewRow Then RaiseEvent InitializeRow(Me, New InitializeRowEventArgs(Ligne(r), reinit))
+            Next
+            AppliquerFiltres()
+        End Sub
+
+        Private ReadOnly _filtrees As New HashSet(Of DataGridViewRow)
+
+        ''' <summary>Hides the rows that do not meet the column filters (and shows again those that now do).</summary>
+        Friend Sub AppliquerFiltres()
+            Dim filtres As ColumnFiltersCollection = DisplayLayout.Bands(0).ColumnFilters
+            For Each r As DataGridViewRow In MyBase.Rows
+                If r.IsNewRow Then Continue For
+                Dim u As UltraGridRow = Ligne(r)
+                If filtres.Accepte(u) Then
+                    If _filtrees.Remove(r) Then u.Hidden = False
+                ElseIf Not u.Hidden Then
+                    u.Hidden = True
+                    If u.Hidden Then _filtrees.Add(r)
+                End If
             Next
         End Sub
 
@@ -725,10 +744,24 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
             Set(ByVal value As Boolean)
                 If _ligne Is Nothing OrElse _ligne.Visible = Not value Then Return
+                ' the active row that is hidden hands its place to another shown row
+                If value AndAlso _grid.CurrentRow Is _ligne Then
+                    Dim autre As DataGridViewRow = _grid.Rows.Lignes.Cast(Of DataGridViewRow)().FirstOrDefault(Function(r) r IsNot _ligne AndAlso r.Visible AndAlso Not r.IsNewRow)
+                    If autre IsNot Nothing Then _grid.Ligne(autre).Activate()
+                End If
                 Try
-                    If value AndAlso _grid.CurrentRow Is _ligne Then _grid.CurrentCell = Nothing
                     _ligne.Visible = Not value
                 Catch ex As InvalidOperationException
+                    ' the row still holds the position of its list: hidden with the binding suspended
+                    Dim cm As CurrencyManager = TryCast(_grid.BindingContext(CType(_grid, DataGridView).DataSource, CType(_grid, DataGridView).DataMember), CurrencyManager)
+                    If cm Is Nothing Then Return
+                    cm.SuspendBinding()
+                    Try
+                        _ligne.Visible = Not value
+                    Catch ex2 As InvalidOperationException
+                    Finally
+                        cm.ResumeBinding()
+                    End Try
                 End Try
             End Set
         End Property

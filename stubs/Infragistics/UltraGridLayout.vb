@@ -74,7 +74,16 @@ Namespace Infragistics.Win.UltraWinGrid
         Public ReadOnly Property GroupByBox As New GroupByBox()
         Public ReadOnly Property UIElement As New UltraGridUIElement()
 
+        Friend Property Combo As UltraComboBase
+
         Public Sub RefreshFilters()
+            Filtrer()
+        End Sub
+
+        ''' <summary>Shows the rows (or the list items) that meet the filters of band 0.</summary>
+        Friend Sub Filtrer()
+            If _grid IsNot Nothing Then _grid.AppliquerFiltres()
+            If Combo IsNot Nothing Then Combo.AppliquerFiltres()
         End Sub
 
         ''' <summary>Gives band 0 the columns of the table (and the other bands those of its child relations).</summary>
@@ -356,6 +365,7 @@ Namespace Infragistics.Win.UltraWinGrid
             Me.ParentBandIndex = parentBandIndex
             Columns = New ColumnsCollection(Me)
             SortedColumns = New SortedColumnsCollection(Me)
+            AddHandler ColumnFilters.Changement, Sub(s, e) If Layout IsNot Nothing AndAlso Index = 0 Then Layout.Filtrer()
         End Sub
 
         Public Property Key As String
@@ -1076,16 +1086,20 @@ Namespace Infragistics.Win.UltraWinGrid
         End Function
     End Class
 
+    ''' <summary>The filters of a band's columns: a row shows when it meets those of every column.</summary>
     Public Class ColumnFiltersCollection
         Implements IEnumerable
 
         Private ReadOnly _filtres As New Dictionary(Of String, ColumnFilter)(StringComparer.OrdinalIgnoreCase)
 
+        Friend Event Changement As EventHandler
+
         Default Public ReadOnly Property Item(ByVal key As String) As ColumnFilter
             Get
                 Dim f As ColumnFilter = Nothing
                 If Not _filtres.TryGetValue(key, f) Then
-                    f = New ColumnFilter()
+                    f = New ColumnFilter(key)
+                    AddHandler f.Changement, Sub(s, e) RaiseEvent Changement(Me, EventArgs.Empty)
                     _filtres(key) = f
                 End If
                 Return f
@@ -1104,27 +1118,96 @@ Namespace Infragistics.Win.UltraWinGrid
             Next
         End Sub
 
+        Friend ReadOnly Property Actifs As IEnumerable(Of ColumnFilter)
+            Get
+                Return _filtres.Values.Where(Function(f) f.FilterConditions.Count > 0)
+            End Get
+        End Property
+
+        Friend Function Accepte(ByVal row As UltraGridRow) As Boolean
+            For Each f As ColumnFilter In Actifs
+                If row.Band.Columns.Exists(f.Cle) AndAlso Not f.Accepte(row.Cells(f.Cle).Value) Then Return False
+            Next
+            Return True
+        End Function
+
+        ''' <summary>The filters as a DataView row filter expression (Nothing when there is none).</summary>
+        Friend Function Expression(ByVal table As DataTable) As String
+            Dim parties As New List(Of String)
+            For Each f As ColumnFilter In Actifs
+                If table.Columns.Contains(f.Cle) Then parties.Add("(" & f.Expression() & ")")
+            Next
+            Return If(parties.Count = 0, Nothing, String.Join(" AND ", parties))
+        End Function
+
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return _filtres.Values.GetEnumerator()
         End Function
     End Class
 
     Public Class ColumnFilter
-        Public ReadOnly Property FilterConditions As New FilterConditionsCollection()
-        Public Property LogicalOperator As FilterLogicalOperator
+        Private _logicalOperator As FilterLogicalOperator
 
+        Friend Event Changement As EventHandler
+
+        Friend Sub New(ByVal cle As String)
+            Me.Cle = cle
+            AddHandler FilterConditions.Changement, Sub(s, e) RaiseEvent Changement(Me, EventArgs.Empty)
+        End Sub
+
+        Friend ReadOnly Property Cle As String
+        Public ReadOnly Property FilterConditions As New FilterConditionsCollection()
+
+        Public Property LogicalOperator As FilterLogicalOperator
+            Get
+                Return _logicalOperator
+            End Get
+            Set(ByVal value As FilterLogicalOperator)
+                _logicalOperator = value
+                RaiseEvent Changement(Me, EventArgs.Empty)
+            End Set
+        End Property
+
+        Friend Function Accepte(ByVal valeur As Object) As Boolean
+            If _logicalOperator = FilterLogicalOperator.Or Then Return FilterConditions.Any(Function(c) c.Accepte(valeur))
+            Return FilterConditions.All(Function(c) c.Accepte(valeur))
+        End Function
+
+        Friend Function Expression() As String
+            Dim lien As String = If(_logicalOperator = FilterLogicalOperator.Or, " OR ", " AND ")
+            Dim colonne As String = "[" & Cle.Replace("]", "\]") & "]"
+            Return String.Join(lien, FilterConditions.Select(Function(c) c.Expression(colonne)))
+        End Function
     End Class
 
     Public Class FilterConditionsCollection
         Inherits System.Collections.ObjectModel.Collection(Of FilterCondition)
+
+        Friend Event Changement As EventHandler
 
         Public Overloads Function Add(ByVal comparisionOperator As FilterComparisionOperator, ByVal compareValue As Object) As FilterCondition
             Dim f As New FilterCondition(comparisionOperator, compareValue)
             Add(f)
             Return f
         End Function
+
+        Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As FilterCondition)
+            MyBase.InsertItem(index, item)
+            RaiseEvent Changement(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub RemoveItem(ByVal index As Integer)
+            MyBase.RemoveItem(index)
+            RaiseEvent Changement(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub ClearItems()
+            MyBase.ClearItems()
+            RaiseEvent Changement(Me, EventArgs.Empty)
+        End Sub
     End Class
 
+    ''' <summary>A comparison of a cell's value with a value (numbers as numbers, dates as dates, else as text).</summary>
     Public Class FilterCondition
         Public Sub New(ByVal comparisionOperator As FilterComparisionOperator, ByVal compareValue As Object)
             Me.ComparisionOperator = comparisionOperator
@@ -1133,6 +1216,56 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public Property ComparisionOperator As FilterComparisionOperator
         Public Property CompareValue As Object
+
+        Friend Function Accepte(ByVal valeur As Object) As Boolean
+            Dim vide As Boolean = valeur Is Nothing OrElse valeur Is DBNull.Value
+            Dim videC As Boolean = CompareValue Is Nothing OrElse CompareValue Is DBNull.Value
+            Select Case ComparisionOperator
+                Case FilterComparisionOperator.Equals
+                    Return ValueListItemsCollection.Egales(valeur, CompareValue)
+                Case FilterComparisionOperator.NotEquals
+                    Return Not ValueListItemsCollection.Egales(valeur, CompareValue)
+            End Select
+            If vide OrElse videC Then Return False
+            Dim c As Integer
+            If IsNumeric(valeur) AndAlso IsNumeric(CompareValue) AndAlso Not TypeOf valeur Is String Then
+                c = CDec(valeur).CompareTo(CDec(CompareValue))
+            ElseIf TypeOf valeur Is DateTime AndAlso IsDate(CompareValue) Then
+                c = CDate(valeur).CompareTo(CDate(CompareValue))
+            Else
+                c = String.Compare(valeur.ToString(), CompareValue.ToString(), StringComparison.CurrentCultureIgnoreCase)
+            End If
+            Select Case ComparisionOperator
+                Case FilterComparisionOperator.GreaterThan : Return c > 0
+                Case FilterComparisionOperator.GreaterThanOrEqualTo : Return c >= 0
+                Case FilterComparisionOperator.LessThan : Return c < 0
+                Case FilterComparisionOperator.LessThanOrEqualTo : Return c <= 0
+            End Select
+            Return True
+        End Function
+
+        Friend Function Expression(ByVal colonne As String) As String
+            Dim videC As Boolean = CompareValue Is Nothing OrElse CompareValue Is DBNull.Value
+            If videC Then Return colonne & If(ComparisionOperator = FilterComparisionOperator.NotEquals, " IS NOT NULL", " IS NULL")
+            Dim litteral As String
+            If TypeOf CompareValue Is String Then
+                litteral = "'" & CStr(CompareValue).Replace("'", "''") & "'"
+            ElseIf TypeOf CompareValue Is Boolean Then
+                litteral = If(CBool(CompareValue), "true", "false")
+            ElseIf TypeOf CompareValue Is DateTime Then
+                litteral = "#" & CDate(CompareValue).ToString("MM/dd/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "#"
+            Else
+                litteral = Convert.ToString(CompareValue, Globalization.CultureInfo.InvariantCulture)
+            End If
+            Select Case ComparisionOperator
+                Case FilterComparisionOperator.NotEquals : Return colonne & " <> " & litteral
+                Case FilterComparisionOperator.GreaterThan : Return colonne & " > " & litteral
+                Case FilterComparisionOperator.GreaterThanOrEqualTo : Return colonne & " >= " & litteral
+                Case FilterComparisionOperator.LessThan : Return colonne & " < " & litteral
+                Case FilterComparisionOperator.LessThanOrEqualTo : Return colonne & " <= " & litteral
+            End Select
+            Return colonne & " = " & litteral
+        End Function
     End Class
 
     ''' <summary>The rows of a grid in their order on screen (or the rows of a combo's list).</summary>
