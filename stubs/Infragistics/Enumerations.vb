@@ -273,8 +273,8 @@ End Namespace
 Namespace Infragistics.Win.UltraWinGrid
 
     Public Enum Activation
+        [AllowEdit]
         ActivateOnly
-        AllowEdit
         Disabled
         NoEdit
     End Enum
@@ -295,30 +295,35 @@ Namespace Infragistics.Win.UltraWinGrid
     End Enum
 
     Public Enum AutoFitStyle
+        [Default]
         ExtendLastColumn
         None
         ResizeAllColumns
-            [Default]
     End Enum
 
     Public Enum BandOrigin
         RowCellArea
     End Enum
 
-    Public Enum ButtonDisplayStyle
-        Always
-        Never
-        OnCellActivate
-        OnCellActivation
-        OnFocus
-        OnMouseEnter
-        OnMouseEnterElseWhenRowActive
-        OnRowActivate
-    End Enum
+    ' The grid's ButtonDisplayStyle stands in a module: a file that imports both Infragistics.Win and
+    ' Infragistics.Win.UltraWinGrid then finds Infragistics.Win.ButtonDisplayStyle for the plain name, whose
+    ' values are the same, instead of two types of one name.
+    Public Module ButtonDisplayStyleGrille
+        Public Enum ButtonDisplayStyle
+            Always
+            Never
+            OnCellActivate
+            OnCellActivation
+            OnFocus
+            OnMouseEnter
+            OnMouseEnterElseWhenRowActive
+            OnRowActivate
+        End Enum
+    End Module
 
     Public Enum CellClickAction
-        CellSelect
         [Default]
+        CellSelect
         Edit
         EditAndSelectText
         RowSelect
@@ -330,6 +335,7 @@ Namespace Infragistics.Win.UltraWinGrid
     End Enum
 
     Public Enum ColumnStyle
+        [Default]
         [Button]
         Color
         Currency
@@ -447,10 +453,10 @@ Namespace Infragistics.Win.UltraWinGrid
     End Enum
 
     Public Enum SortIndicator
+        [None]
         Ascending
         Descending
         Disabled
-        None
     End Enum
 
     Public Enum SupportDataErrorInfo

@@ -4,20 +4,25 @@ Namespace Infragistics.Win.UltraWinGrid
 
     Public Class UltraComboBase
         Inherits ComboBox
-        Implements IValueList
+        Implements IValueList, System.ComponentModel.ISupportInitialize
 
+        Private _init As Boolean
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+            _init = True
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            _init = False
+            _dernier = Value
+        End Sub
 
         Public Event AfterSortChange As BandEventHandler
 
-
         Public Function GetRow(ByVal child As ChildRow) As UltraGridRow
-
             If Items.Count = 0 Then Return Nothing
-
             Return Row(If(child = ChildRow.Last, Items.Count - 1, 0))
-
         End Function
-
 
         Private _dataSource As Object
         Private _dernier As Object = New Object()
@@ -30,7 +35,10 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Event AfterCloseUp As EventHandler
 
         Public Sub New()
+            ' its own position in the list, which does not move the other controls bound to the same table
+            BindingContext = New BindingContext()
             DisplayLayout = New UltraGridLayout(Nothing)
+            DisplayLayout.Combo = Me
             MyBase.DropDownStyle = ComboBoxStyle.DropDown
         End Sub
 
@@ -61,7 +69,16 @@ Namespace Infragistics.Win.UltraWinGrid
                     Dim ds As DataSet = CType(src, DataSet)
                     src = If(ds.Tables.Count > 0, CObj(ds.Tables(0)), Nothing)
                 End If
-                Dim vm As String = ValueMember
+                ' a view of its own, which the filters of the list narrow without touching the table's view
+                _vue = Nothing
+                If TypeOf src Is DataTable Then _vue = New DataView(CType(src, DataTable))
+                If TypeOf src Is DataView Then
+                    Dim v As DataView = CType(src, DataView)
+                    _vue = New DataView(v.Table, v.RowFilter, v.Sort, v.RowStateFilter)
+                End If
+                _filtreSource = If(_vue Is Nothing, Nothing, _vue.RowFilter)
+                If _vue IsNot Nothing Then src = _vue
+                Dim vm As String = If(String.IsNullOrEmpty(MyBase.ValueMember), _vm, MyBase.ValueMember)
                 Dim dm As String = DisplayMember
                 _enLiaison = True
                 Try
@@ -80,6 +97,25 @@ Namespace Infragistics.Win.UltraWinGrid
         End Property
         Private _enLiaison As Boolean
         Private _valeurLiee As Boolean
+        Private _vue As DataView
+        Private _filtreSource As String
+
+        ''' <summary>Keeps in the list the rows that meet the column filters.</summary>
+        Friend Sub AppliquerFiltres()
+            If _vue Is Nothing Then Return
+            Dim expr As String = DisplayLayout.Bands(0).ColumnFilters.Expression(_vue.Table)
+            Dim parties As New List(Of String)
+            If Not String.IsNullOrEmpty(_filtreSource) Then parties.Add("(" & _filtreSource & ")")
+            If Not String.IsNullOrEmpty(expr) Then parties.Add(expr)
+            Dim v As Object = Value
+            _enLiaison = True
+            Try
+                _vue.RowFilter = String.Join(" AND ", parties)
+            Finally
+                _enLiaison = False
+            End Try
+            Value = v
+        End Sub
 
         Public Sub SetDataBinding(ByVal dataSource As Object, ByVal dataMember As String)
             If TypeOf dataSource Is DataSet AndAlso Not String.IsNullOrEmpty(dataMember) Then
@@ -115,7 +151,11 @@ Namespace Infragistics.Win.UltraWinGrid
                 If MyBase.DataSource Is Nothing Then
                     _vm = value
                 Else
+                    Dim avant As Integer = SelectedIndex
+                    _enLiaison = True
                     MyBase.ValueMember = value
+                    If avant < 0 Then MyBase.SelectedIndex = -1
+                    _enLiaison = False
                 End If
             End Set
         End Property
@@ -126,7 +166,11 @@ Namespace Infragistics.Win.UltraWinGrid
                 Return MyBase.DisplayMember
             End Get
             Set(ByVal value As String)
+                Dim avant As Integer = SelectedIndex
+                _enLiaison = True
                 MyBase.DisplayMember = value
+                If avant < 0 AndAlso MyBase.DataSource IsNot Nothing Then MyBase.SelectedIndex = -1
+                _enLiaison = False
             End Set
         End Property
 
@@ -205,14 +249,14 @@ Namespace Infragistics.Win.UltraWinGrid
             Dim v As Object = Value
             If Object.Equals(v, _dernier) Then Return
             _dernier = v
-            RaiseEvent RowSelected(Me, New RowSelectedEventArgs(SelectedRow))
-            RaiseEvent ValueChanged(Me, EventArgs.Empty)
+            If Not _init Then RaiseEvent RowSelected(Me, New RowSelectedEventArgs(SelectedRow))
+            If Not _init Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
         End Sub
 
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             MyBase.OnTextChanged(e)
             If _enLiaison OrElse MyBase.DataSource IsNot Nothing Then Return
-            RaiseEvent ValueChanged(Me, EventArgs.Empty)
+            If Not _init Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
         End Sub
 
         Protected Overrides Sub OnDropDown(ByVal e As EventArgs)
@@ -240,6 +284,11 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Function GetValue(ByVal index As Integer) As Object Implements IValueList.GetValue
             Dim vm As String = If(String.IsNullOrEmpty(MyBase.ValueMember), _vm, MyBase.ValueMember)
             Return Row(index).Cells(vm).Value
+        End Function
+
+        Public Function GetValue(ByVal text As String, ByRef index As Integer) As Object Implements IValueList.GetValue
+            index = FindStringExact(text)
+            Return If(index < 0, Nothing, GetValue(index))
         End Function
 
         Public Function GetText(ByVal dataValue As Object, ByRef index As Integer) As String Implements IValueList.GetText
