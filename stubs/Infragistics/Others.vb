@@ -378,9 +378,11 @@ Namespace Infragistics.Win.UltraWinStatusBar
         Public Property MarqueeScrollAmount As Integer
 
         Public Sub Start()
+            _IsActive = True
         End Sub
 
         Public Sub [Stop]()
+            _IsActive = False
         End Sub
 
         Public Sub Reset()

@@ -509,7 +509,17 @@ Namespace Infragistics.Win.UltraWinToolbars
         Inherits Panel
 
         Public Property ToolbarsManager As UltraToolbarsManager
+
         Public Property DockedPosition As DockedPosition
+            Get
+                Return _dockedPosition
+            End Get
+            Set(ByVal value As DockedPosition)
+                _dockedPosition = value
+                Dock = If(value = DockedPosition.Bottom, DockStyle.Bottom, If(value = DockedPosition.Left, DockStyle.Left, If(value = DockedPosition.Right, DockStyle.Right, DockStyle.Top)))
+            End Set
+        End Property
+        Private _dockedPosition As DockedPosition
     End Class
 
     Public Class ToolClickEventArgs
