@@ -5,33 +5,33 @@ Namespace Infragistics.Win.Misc
     Public Class UltraLabel
         Inherits Label
 
-
         Public Property ImageTransparentColor As Color
 
-
-
         Public Property BackColorInternal As Color
-
             Get
-
                 Return BackColor
-
             End Get
-
             Set(ByVal value As Color)
-
                 BackColor = value
-
             End Set
-
         End Property
 
-
         Public Sub New()
-            AddHandler Appearance.Changed, AddressOf Appliquer
+            Appearance = New Appearance()
         End Sub
 
-        Public Property Appearance As New Appearance()
+        Public Property Appearance As Appearance
+            Get
+                Return _appearance
+            End Get
+            Set(ByVal value As Appearance)
+                If _appearance IsNot Nothing Then RemoveHandler _appearance.Changed, AddressOf Appliquer
+                _appearance = If(value, New Appearance())
+                AddHandler _appearance.Changed, AddressOf Appliquer
+                Appliquer(Me, EventArgs.Empty)
+            End Set
+        End Property
+        Private _appearance As Appearance
         Public Property HotTrackAppearance As New Appearance()
         Public Property UseAppStyling As Boolean
         Public Property UseOsThemes As DefaultableBoolean
@@ -52,33 +52,33 @@ Namespace Infragistics.Win.Misc
     Public Class UltraButton
         Inherits Button
 
-
         Public Property AcceptsFocus As Boolean = True
 
-
-
         Public Property BackColorInternal As Color
-
             Get
-
                 Return BackColor
-
             End Get
-
             Set(ByVal value As Color)
-
                 BackColor = value
-
             End Set
-
         End Property
 
-
         Public Sub New()
-            AddHandler Appearance.Changed, AddressOf Appliquer
+            Appearance = New Appearance()
         End Sub
 
-        Public Property Appearance As New Appearance()
+        Public Property Appearance As Appearance
+            Get
+                Return _appearance
+            End Get
+            Set(ByVal value As Appearance)
+                If _appearance IsNot Nothing Then RemoveHandler _appearance.Changed, AddressOf Appliquer
+                _appearance = If(value, New Appearance())
+                AddHandler _appearance.Changed, AddressOf Appliquer
+                Appliquer(Me, EventArgs.Empty)
+            End Set
+        End Property
+        Private _appearance As Appearance
         Public Property HotTrackAppearance As New Appearance()
         Public Property PressedAppearance As New Appearance()
         Public Property UseAppStyling As Boolean
@@ -102,30 +102,44 @@ Namespace Infragistics.Win.Misc
 
     Public Class UltraGroupBox
         Inherits GroupBox
+        Implements System.ComponentModel.ISupportInitialize
 
-
-        Public Property BackColorInternal As Color
-
-            Get
-
-                Return BackColor
-
-            End Get
-
-            Set(ByVal value As Color)
-
-                BackColor = value
-
-            End Set
-
-        End Property
-
-
-        Public Sub New()
-            AddHandler Appearance.Changed, Sub(s, e) Appearance.AppliquerA(Me)
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
         End Sub
 
-        Public Property Appearance As New Appearance()
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
+
+        Public Property BackColorInternal As Color
+            Get
+                Return BackColor
+            End Get
+            Set(ByVal value As Color)
+                BackColor = value
+            End Set
+        End Property
+
+        Public Sub New()
+            Appearance = New Appearance()
+        End Sub
+
+        Public Property Appearance As Appearance
+            Get
+                Return _appearance
+            End Get
+            Set(ByVal value As Appearance)
+                If _appearance IsNot Nothing Then RemoveHandler _appearance.Changed, AddressOf Appliquer
+                _appearance = If(value, New Appearance())
+                AddHandler _appearance.Changed, AddressOf Appliquer
+                Appliquer(Me, EventArgs.Empty)
+            End Set
+        End Property
+        Private _appearance As Appearance
+
+        Private Sub Appliquer(ByVal sender As Object, ByVal e As EventArgs)
+            _appearance.AppliquerA(Me)
+        End Sub
+
         Public Property HeaderAppearance As New Appearance()
         Public Property ContentAreaAppearance As New Appearance()
         Public Property UseAppStyling As Boolean
@@ -138,10 +152,20 @@ Namespace Infragistics.Win.Misc
     ''' <summary>A group box whose content (its panel) folds away under its header.</summary>
     Public Class UltraExpandableGroupBox
         Inherits GroupBox
+        Implements System.ComponentModel.ISupportInitialize
+
+        Private _init As Boolean
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+            _init = True
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            _init = False
+        End Sub
 
         Public Property ContentAreaAppearance As New Appearance()
         Public Property UseHotTracking As DefaultableBoolean
-
 
         Public Property BackColorInternal As Color
             Get
@@ -151,7 +175,6 @@ Namespace Infragistics.Win.Misc
                 BackColor = value
             End Set
         End Property
-
 
         Private _expanded As Boolean = True
         Private _hauteur As Integer
@@ -182,7 +205,7 @@ Namespace Infragistics.Win.Misc
                 For Each c As Control In Controls
                     c.Visible = value
                 Next
-                RaiseEvent ExpandedStateChanged(Me, EventArgs.Empty)
+                If Not _init Then RaiseEvent ExpandedStateChanged(Me, EventArgs.Empty)
             End Set
         End Property
 
@@ -204,8 +227,6 @@ Namespace Infragistics.Win.Misc
         Public Property UseOsThemes As DefaultableBoolean
         Public Property PressedAppearance As New Appearance()
         Public Property HotTrackAppearance As New Appearance()
-
-
 
         Public Property Appearance As New Appearance()
         Public Property UseAppStyling As Boolean
