@@ -1,6 +1,8 @@
 Imports VELRELIA.Global
 Imports VELRELIA.Global.Variables
-Imports VELRELIA.AdoriaClientWS
+Imports Hote = VELRELIA.AdoriaClientWS.Hote
+Imports Conso = VELRELIA.AdoriaClientWS.Conso
+Imports Reserv = VELRELIA.AdoriaClientWS.Reserv
 
 Public Class CollectiviteTalsavoAdoria
     Inherits VELRELIA.Global.CollectiviteTalsavoAdoria

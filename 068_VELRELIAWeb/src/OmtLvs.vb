@@ -178,7 +178,7 @@ Public Class OmtLvs
 
     Public Function IsSynchroOppositionRequise() As Boolean
         Dim retIsSynchroRequise As Boolean
-        Dim DateHeureLimiteSynchro As DateTime
+        Dim DateHeureLimiteSynchro As Date
         Dim nLimiteSynchroHeure As Integer
         Dim nLimiteSynchroMin As Integer
         Try
@@ -392,7 +392,7 @@ Public Class OmtLvs
 
 #End Region
 
-    Public Function RecupererOppositions(ByVal dtJour As DateTime, ByRef dsResponse As DataSet) As Integer
+    Public Function RecupererOppositions(ByVal dtJour As Date, ByRef dsResponse As DataSet) As Integer
         Dim nNbTotOppo As Integer = 0
         Dim dr As DataRow = Nothing
         Try

@@ -9,7 +9,7 @@ Public Class SNTPClient
     Private Const offOriginateTimestamp As Integer = 24
     Private Const offReceiveTimestamp As Integer = 32
     Private Const offTransmitTimestamp As Integer = 40
-    Private DestinationTimestamp As DateTime
+    Private DestinationTimestamp As Date
 
     Public ReadOnly Property LocalClockOffset() As Long
         Get
@@ -53,7 +53,7 @@ Public Class SNTPClient
         Unknown
     End Enum
 
-    Public ReadOnly Property OriginateDateTime() As DateTime
+    Public ReadOnly Property OriginateDateTime() As Date
         Get
             ' The server echoes our transmit field here, and we filled it from DateTime.Now, so it
             ' is already local time and gets no UTC offset.
@@ -61,19 +61,19 @@ Public Class SNTPClient
         End Get
     End Property
 
-    Public ReadOnly Property ReceiveDateTime() As DateTime
+    Public ReadOnly Property ReceiveDateTime() As Date
         Get
             ' Server times are UTC. Adding the local offset makes them comparable with
             ' DateTime.Now.
-            Return ComputeDate(GetMilliSeconds(offReceiveTimestamp)).Add(TimeZone.CurrentTimeZone.GetUtcOffset(DateTime.Now))
+            Return ComputeDate(GetMilliSeconds(offReceiveTimestamp)).Add(TimeZone.CurrentTimeZone.GetUtcOffset(Date.Now))
         End Get
     End Property
 
-    Public Property TransmitDateTime() As DateTime
+    Public Property TransmitDateTime() As Date
         Get
-            Return ComputeDate(GetMilliSeconds(offTransmitTimestamp)).Add(TimeZone.CurrentTimeZone.GetUtcOffset(DateTime.Now))
+            Return ComputeDate(GetMilliSeconds(offTransmitTimestamp)).Add(TimeZone.CurrentTimeZone.GetUtcOffset(Date.Now))
         End Get
-        Set(ByVal value As DateTime)
+        Set(ByVal value As Date)
             ' Only the request's transmit field is ever written. Reading the getter back adds the
             ' UTC offset to it.
             SetDate(offTransmitTimestamp, value)
@@ -132,7 +132,7 @@ Public Class SNTPClient
             If IsResponseValid() = False Then Throw New Exception("Réponse invalide du serveur " & SNTPServer)
 
             'Enregistre l'heure de réception
-            DestinationTimestamp = DateTime.Now
+            DestinationTimestamp = Date.Now
 
             Return LocalClockOffset
 
@@ -157,9 +157,9 @@ Public Class SNTPClient
         messageReceived = True
     End Sub
 
-    Private Function ComputeDate(ByVal MilliSeconds As Decimal) As DateTime
+    Private Function ComputeDate(ByVal MilliSeconds As Decimal) As Date
         Dim span As TimeSpan = TimeSpan.FromMilliseconds(Convert.ToDouble(MilliSeconds))
-        Dim time As New DateTime(1900, 1, 1)
+        Dim time As New Date(1900, 1, 1)
         time = time.Add(span)
         Return time
     End Function
@@ -202,7 +202,7 @@ Public Class SNTPClient
         Next i
 
         ' Must come after the clearing loop, or the transmit timestamp would be zeroed.
-        TransmitDateTime = DateTime.Now
+        TransmitDateTime = Date.Now
     End Sub
 
     Private Function IsResponseValid() As Boolean
@@ -213,13 +213,13 @@ Public Class SNTPClient
         End If
     End Function
 
-    Private Sub SetDate(ByVal offset As Integer, ByVal dateval As DateTime)
+    Private Sub SetDate(ByVal offset As Integer, ByVal dateval As Date)
         Dim milliseconds As Double = 0
         Dim intpart As Double = 0
         Dim fractpart As Double = 0
 
         'Calcul de l'heure
-        Dim epoch As New DateTime(1900, 1, 1, 0, 0, 0)
+        Dim epoch As New Date(1900, 1, 1, 0, 0, 0)
         Dim span As TimeSpan = dateval.Subtract(epoch)
         milliseconds = Int(span.TotalMilliseconds)
 
