@@ -26,35 +26,6 @@ Partial Public Class TS_HoteIdentite
 
 #Region " Propriétés "
 
-    Public Property Hote_Id() As Integer
-        Get
-            Return _Hote_Id
-        End Get
-        Set(ByVal Value As Integer)
-            _Hote_Id = Value
-        End Set
-    End Property
-
-    Public Property HoteInfos_Id() As Integer
-
-    Public ReadOnly Property HoteInfos_Mail1() As String
-        Get
-            Return _HoteInfos_Mail1
-        End Get
-    End Property
-
-    Public ReadOnly Property HoteInfos_Mail2() As String
-        Get
-            Return _HoteInfos_Mail2
-        End Get
-    End Property
-
-    Public ReadOnly Property HoteInfos_Mail2_Bis() As String
-        Get
-            Return _HoteInfos_Mail2_Bis
-        End Get
-    End Property
-
 
 #End Region
 

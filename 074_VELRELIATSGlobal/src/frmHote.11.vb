@@ -19,59 +19,6 @@ Imports VELRELIA.Edition
 Partial Public Class frmHote
     Inherits FormTS
 
-    Friend WithEvents cboTri As VELRELIA.ControlsLook.TS_ComboTri
-    Friend WithEvents cboFiltreEtab As VELRELIA.ControlsLook.TS_ComboEtab
-    Friend WithEvents cboEtab As VELRELIA.ControlsLook.TS_ComboEtab
-    Friend WithEvents cboDivision As VELRELIA.ControlsLook.TS_ComboDivision
-    Friend WithEvents txtElePre As Infragistics.Win.UltraWinEditors.UltraTextEditor
-    Friend WithEvents txtEleNom As Infragistics.Win.UltraWinEditors.UltraTextEditor
-    Friend WithEvents cboRegime As Infragistics.Win.UltraWinGrid.UltraCombo
-    Friend WithEvents cboMode As Infragistics.Win.UltraWinGrid.UltraCombo
-    Friend WithEvents ErrorProvider As System.Windows.Forms.ErrorProvider
-    Friend WithEvents cmdLister As Infragistics.Win.Misc.UltraButton
-    Friend WithEvents txtCarte As VELRELIA.ControlsActif.TS_TextBoxNav
-    Friend WithEvents pnlBoutons As System.Windows.Forms.Panel
-    Friend WithEvents tabHote As Infragistics.Win.UltraWinTabControl.UltraTabControl
-    Friend WithEvents tabConfiguration As Infragistics.Win.UltraWinTabControl.UltraTabControl
-    Friend WithEvents optPresenceAbsence As Infragistics.Win.UltraWinEditors.UltraOptionSet
-    Friend WithEvents tabPageRetards As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-    Friend WithEvents tabPageAcces As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-    Friend WithEvents tabPageCle As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-    Friend WithEvents tabPagePhotocopie As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-    Friend WithEvents tabGeneral As Infragistics.Win.UltraWinTabControl.UltraTabControl
-    Friend WithEvents ctrlHoteIdentite As VELRELIA.TSGlobal.TS_HoteIdentite
-    Friend WithEvents chkFicheBloque As Infragistics.Win.UltraWinEditors.UltraCheckEditor
-    Friend WithEvents tabPageBail As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-    Friend WithEvents xgrpControlBarre As Infragistics.Win.Misc.UltraExpandableGroupBox
-    Friend WithEvents tabPageArticleAVendre As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-    Friend WithEvents tabPageSondage As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-
-    ''' <summary>
-    ''' These child controls are created on first load of their tab and reused afterwards, so each
-    ''' one stays Nothing until its tab has been opened once.
-    ''' </summary>
-    Private WithEvents ctrlHoteSelf As TSResto.TS_HoteSelf
-    Private WithEvents ctrlHoteReserv As TSReserv.TS_HoteReserv
-    Private WithEvents ctrlHoteCafet As TSResto.TS_HoteCafet
-    Private WithEvents ctrlHoteAcces As TSAcces.TS_HoteAcces
-    Private WithEvents ctrlHoteRetard As TSRetard.TS_HoteRetard
-    Private WithEvents ctrlHotePhotocop As TSPhotocop.TS_HotePhotocop
-    Private WithEvents ctrlHoteClef As TSClef.TS_HoteClef
-    Private WithEvents ctrlHoteArticleAVendre As TSArticleAVendre.TS_HoteArticleAVendre
-    Private WithEvents ctrlHoteSondage As TSSondage.TS_HoteSondage
-    Private WithEvents ctrlHoteBail As TSBail.TS_HoteBail
-
-#Region "Membres privés"
-    Private _Hote_EleCom As TypeHote
-    Private _Hote_Id As Integer
-    Private DateDebutAnneeSco As Date
-    ''' <summary>
-    ''' Keys are Appli values and items are HoteTarif. When this is Nothing, MajTarifs gives the
-    ''' person a default canteen tariff instead of updating tariffs.
-    ''' </summary>
-    Private TarifsAppliques As Hashtable
-#End Region
-
 #Region "méthodes privées"
     ''' <summary>
     ''' The control is built only on the first call. Every later call still pushes the current
