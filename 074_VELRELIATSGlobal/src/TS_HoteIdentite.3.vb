@@ -84,10 +84,10 @@ Partial Public Class TS_HoteIdentite
           txtPhoto.Text = dlgPhoto.FileName
           ' The event is raised only when a file was chosen. A cancelled dialog leaves the path
           ' unchanged.
-          RaiseEvent HotePhotoImage(dlgPhoto.FileName)
+          RaiseEvent HotePhotoImage(dlgPhoto.FileName, False)
         End If
       Case "Photo"
-        Dim frmPhotoUneHote As New frmPhoto
+        Dim frmPhotoUneHote As New VELRELIA.Forms.frmPhoto
 
         frmPhotoUneHote.MultiPhotos = False
         If txtPhoto.Text.Trim <> "" Then
@@ -100,7 +100,7 @@ Partial Public Class TS_HoteIdentite
 
         If frmPhotoUneHote.ShowDialog() = Windows.Forms.DialogResult.OK Then
           txtPhoto.Text = frmPhotoUneHote.Fichier
-          RaiseEvent HotePhotoImage(frmPhotoUneHote.Fichier)
+          RaiseEvent HotePhotoImage(frmPhotoUneHote.Fichier, False)
         End If
     End Select
   End Sub

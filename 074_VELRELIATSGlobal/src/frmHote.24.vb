@@ -91,6 +91,45 @@ Partial Public Class frmHote
 
 #Region " Méthodes "
 
+    ''' <summary>
+    ''' Ouverture de la fiche par la fenêtre principale (AfficherForm, RechargeHote), une fois
+    ''' Hote_EleCom donné : titre, année scolaire, listes, puis la liste des hôtes du type.
+    ''' </summary>
+    Public Overrides Sub ChargeFeuille()
+
+        ' Permet d'éviter un affichage pendant le temps de chargement de la fiche
+        Me.Visible = False
+        InitHandler(False)
+
+        Select Case _Hote_EleCom
+            Case TypeHote.Eleve
+                Me.Text = "Gestion des élèves"
+            Case TypeHote.Commensal
+                Me.Text = "Gestion des commensaux"
+            Case TypeHote.Stagiaire
+                Me.Text = "Gestion des stagiaires"
+        End Select
+
+        sAnneeSco = VELRELIA.Global.Data.GetAnneeScolaire(Date.Today)
+        DateDebutAnneeSco = VELRELIA.Global.Data.GetDateDebutAnneeScolaire(Date.Today)
+        DateFinAnneeSco = DateDebutAnneeSco.AddYears(1).AddDays(-1)
+
+        cboFiltreEtab.Init()
+        cboEtab.Init()
+        If cboTri.DataValue Is Nothing Then cboTri.DataValue = CInt(TriHote.Nom)
+        SelectListeRegime()
+        SelectListeMode()
+
+        ResetTab()
+        SelectListeHote(_Hote_Id, True)
+        SelectDerniereFiche()
+        InitHandler(True)
+
+        Me.Visible = True
+        Me.Focus()
+
+    End Sub
+
     Public Sub ChargeHote(ByVal EtabId As Integer, ByVal HoteId As Integer)
         cboFiltreEtab.Value = EtabId
         NavBarHote.DeplaceById(HoteId)

@@ -79,6 +79,112 @@ Partial Public Class frmPhoto
 
     End Sub
 
+    ''' <summary>
+    ''' Le format libre est valide s'il contient au moins une balise, toutes connues, et aucun
+    ''' caractère interdit dans un nom de fichier.
+    ''' </summary>
+    Private Function IsSaisieValideAttribAutoChampLibre() As Boolean
+        Dim sFormat As String = txtAttribAutoChampLibre.Text.Trim.ToUpper
+        Dim sReste As String = sFormat
+
+        If sFormat = "" Then Return False
+        For Each sBalise As String In BalisesAttribAuto.Keys
+            sReste = sReste.Replace(sBalise, "")
+        Next
+        If sReste.Length = sFormat.Length Then Return False
+        If sReste.IndexOfAny("[]".ToCharArray) >= 0 Then Return False
+        Return sReste.IndexOfAny(System.IO.Path.GetInvalidFileNameChars) < 0
+    End Function
+
+    ''' <summary>Balises du format libre et champ de la fiche que chacune remplace.</summary>
+    Private ReadOnly Property BalisesAttribAuto() As Dictionary(Of String, String)
+        Get
+            Dim lst As New Dictionary(Of String, String)
+            lst.Add("[NOM]", "Hote_Elenom")
+            lst.Add("[PRENOM]", "Hote_Elepre")
+            lst.Add("[ELENOET]", "HoteInfos_Elenoet")
+            lst.Add("[IDENTIFIANT]", "HoteInfos_Identifiant")
+            lst.Add("[INE]", "HoteInfos_INE")
+            lst.Add("[CARTE2]", "Hote_Carte2")
+            lst.Add("[CARTE]", "Hote_Carte")
+            Return lst
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Nom de fichier attendu (sans extension, en majuscules) pour une personne, selon le format
+    ''' prédéfini choisi ou le format libre.
+    ''' </summary>
+    Private Function GetNomFichierAttribAuto(ByVal row As DataRow) As String
+        Dim sNom As String
+        If optAttribAutoChamp.Value = "Libre" Then
+            sNom = txtAttribAutoChampLibre.Text.Trim.ToUpper
+            For Each balise As KeyValuePair(Of String, String) In BalisesAttribAuto
+                sNom = sNom.Replace(balise.Key, row(balise.Value).ToString.Trim)
+            Next
+        Else
+            Select Case cboAttribAutoChamp.Value
+                Case "Hote_ElenomElepre"
+                    sNom = row("Hote_Elenom").ToString.Trim & "_" & row("Hote_Elepre").ToString.Trim
+                Case "Hote_ElepreElenom"
+                    sNom = row("Hote_Elepre").ToString.Trim & "_" & row("Hote_Elenom").ToString.Trim
+                Case Else
+                    sNom = row(CStr(cboAttribAutoChamp.Value)).ToString.Trim
+            End Select
+        End If
+        Return sNom.ToUpper
+    End Function
+
+    ''' <summary>
+    ''' Attribue à chaque personne du filtre la photo du dossier choisi dont le nom correspond à
+    ''' son champ (sans tenir compte de la casse) ; les chemins existants ne sont remplacés que si
+    ''' "Ecraser les chemins existants" est coché.
+    ''' </summary>
+    Private Sub UpdateAttribPhotoAuto()
+        Dim ds As New DataSet
+        Dim sReq As String
+        Dim lstFichiers As New Dictionary(Of String, String)
+        Dim iNbAttrib As Integer = 0
+
+        If Not System.IO.Directory.Exists(txtAttribAutoChemin.Text) Then
+            MessageBox.Show("Veuillez sélectionner le dossier des photos.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
+
+        Cursor.Current = Affichage.Curseur(Affichage.Curseurs.Sablier)
+        Dim option_ As System.IO.SearchOption = IIf(chkAttribAutoParcourirSousRepertoires.Checked, System.IO.SearchOption.AllDirectories, System.IO.SearchOption.TopDirectoryOnly)
+        For Each sFichier As String In System.IO.Directory.GetFiles(txtAttribAutoChemin.Text, "*.*", option_)
+            If System.IO.Path.GetExtension(sFichier).ToUpper = ".JPG" AndAlso Not lstFichiers.ContainsKey(System.IO.Path.GetFileNameWithoutExtension(sFichier).ToUpper) Then
+                lstFichiers.Add(System.IO.Path.GetFileNameWithoutExtension(sFichier).ToUpper, sFichier)
+            End If
+        Next
+
+        sReq = "SELECT TSF_Hote.Hote_Id, TSF_Hote.Hote_Elenom, TSF_Hote.Hote_Elepre, TSF_Hote.Hote_Carte, TSF_Hote.Hote_Carte2, "
+        sReq &= "   TSF_HoteInfos.HoteInfos_Elenoet, TSF_HoteInfos.HoteInfos_Identifiant, TSF_HoteInfos.HoteInfos_INE "
+        sReq &= "FROM TSF_Hote "
+        sReq &= "   INNER JOIN TSF_HoteInfos ON TSF_Hote.HoteInfos_Id = TSF_HoteInfos.HoteInfos_Id "
+        sReq &= "   LEFT JOIN TSF_Division ON TSF_Hote.Division_Id = TSF_Division.Division_Id "
+        sReq &= "   LEFT JOIN TSF_Regime ON TSF_Hote.Regime_Id = TSF_Regime.Regime_Id "
+        sReq &= "WHERE TSF_Hote.Hote_Supprime = False "
+        sReq &= "   AND TSF_Hote.Etab_Id IN (" & Autorisation.GetListEtab() & ") "
+        If Not chkAttribAutoEffacer.Checked Then sReq &= "   AND COALESCE(TSF_Hote.Hote_Photo, '') = '' "
+        If filterHote.Checked Then sReq &= filterHote.WhereValue & " "
+
+        If Not BDD.ExecuteSelect(sReq, "Hote", ds) Then
+            MessageBox.Show(BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Else
+            For Each row As DataRow In ds.Tables("Hote").Rows
+                Dim sNom As String = GetNomFichierAttribAuto(row)
+                If sNom <> "" AndAlso lstFichiers.ContainsKey(sNom) Then
+                    If Not UpdateCheminPhoto(CInt(row("Hote_Id")), lstFichiers(sNom)) Then Exit For
+                    iNbAttrib += 1
+                End If
+            Next
+            MessageBox.Show(iNbAttrib & " photo(s) attribuée(s).", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End If
+        Cursor.Current = Affichage.Curseur(Affichage.Curseurs.Fleche)
+    End Sub
+
 #End Region
 
 #Region "Remise à Zéro des photos"
@@ -109,6 +215,41 @@ Partial Public Class frmPhoto
         End If
 
     End Sub
+    ''' <summary>
+    ''' Nombre de chemins de photo des personnes du filtre de remise à zéro ; -1 en cas d'erreur.
+    ''' </summary>
+    Private Function GetNbCheminsASupprimer() As Integer
+        Dim ds As New DataSet
+        If Not BDD.ExecuteSelect("SELECT COUNT(*) " & GetFromWhereRazPhoto(), "NbPhoto", ds) Then
+            MessageBox.Show(BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return -1
+        End If
+        Return CInt(ds.Tables("NbPhoto").Rows(0)(0))
+    End Function
+
+    Private Sub DeleteAttribPhoto()
+        Dim req As String
+        req = "UPDATE TSF_Hote SET Hote_Photo = NULL "
+        req &= "WHERE Hote_Id IN (SELECT TSF_Hote.Hote_Id " & GetFromWhereRazPhoto() & ") "
+        If Not BDD.ExecuteUpdate(req) Then
+            MessageBox.Show(BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End If
+    End Sub
+
+    ''' <summary>Personnes sélectionnées par filtreRaz qui ont un chemin de photo.</summary>
+    Private Function GetFromWhereRazPhoto() As String
+        Dim sReq As String
+        sReq = "FROM TSF_Hote "
+        sReq &= "   INNER JOIN TSF_HoteInfos ON TSF_Hote.HoteInfos_Id = TSF_HoteInfos.HoteInfos_Id "
+        sReq &= "   LEFT JOIN TSF_Division ON TSF_Hote.Division_Id = TSF_Division.Division_Id "
+        sReq &= "   LEFT JOIN TSF_Regime ON TSF_Hote.Regime_Id = TSF_Regime.Regime_Id "
+        sReq &= "WHERE TSF_Hote.Hote_Supprime = False "
+        sReq &= "   AND COALESCE(TSF_Hote.Hote_Photo, '') <> '' "
+        sReq &= "   AND TSF_Hote.Etab_Id IN (" & Autorisation.GetListEtab() & ") "
+        If filtreRaz.Checked Then sReq &= filtreRaz.WhereValue & " "
+        Return sReq
+    End Function
+
 #End Region
 
 #Region "Actions Controles"
@@ -192,6 +333,67 @@ Partial Public Class frmPhoto
 #End Region
 
 #Region "Méthodes"
+
+    ''' <summary>Enregistre le chemin de photo d'une personne (valeurs passées en paramètres).</summary>
+    Private Function UpdateCheminPhoto(ByVal Hote_Id As Integer, ByVal sChemin As String) As Boolean
+        Dim bConnect As Boolean = BDD.Connexion Is Nothing OrElse BDD.Connexion.State <> ConnectionState.Open
+        Try
+            If bConnect AndAlso Not BDD.Open() Then Throw New Exception(BDD.ErrorMessage)
+            Using cmd As New Npgsql.NpgsqlCommand("UPDATE TSF_Hote SET Hote_Photo = @Photo WHERE Hote_Id = @Id", BDD.Connexion)
+                cmd.Parameters.AddWithValue("Photo", sChemin)
+                cmd.Parameters.AddWithValue("Id", Hote_Id)
+                cmd.ExecuteNonQuery()
+            End Using
+            Return True
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
+        Finally
+            If bConnect Then BDD.Close()
+        End Try
+    End Function
+
+    Private Sub ChargeTabPageConfiguration()
+        Dim ds As New DataSet
+        ' Le chemin de référence est le dossier des photos déjà attribuées.
+        If BDD.ExecuteSelect("SELECT Hote_Photo FROM TSF_Hote WHERE Hote_Photo <> '' ORDER BY Hote_Elenom LIMIT 1 ", "Hote_Photo", ds) _
+           AndAlso ds.Tables(0).Rows.Count > 0 Then
+            txtRepertoirePhoto.Text = System.IO.Path.GetDirectoryName(CStr(ds.Tables(0).Rows(0)(0)))
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Optimisation : chaque photo du dossier source est réduite à IMAGE_WIDTH x IMAGE_HEIGHT au plus
+    ''' (proportions gardées) et écrite sous le même nom dans le dossier de destination, les JPEG en
+    ''' qualité IMAGE_QUALITY, pour que le chemin de référence puisse ensuite y être pointé.
+    ''' </summary>
+    Private Sub Traitement()
+        Dim extensions As String() = New String() {".BMP", ".GIF", ".JPG", ".JPEG", ".PNG"}
+        Dim encodeurJpeg As System.Drawing.Imaging.ImageCodecInfo = System.Drawing.Imaging.ImageCodecInfo.GetImageEncoders.First(Function(c) c.FormatID = System.Drawing.Imaging.ImageFormat.Jpeg.Guid)
+        Dim parametres As New System.Drawing.Imaging.EncoderParameters(1)
+        parametres.Param(0) = New System.Drawing.Imaging.EncoderParameter(System.Drawing.Imaging.Encoder.Quality, CLng(IMAGE_QUALITY))
+        Try
+            For Each sFichier As String In System.IO.Directory.GetFiles(sDossierSource)
+                If TraitementAnnule OrElse _CloseForm Then Exit For
+                If Array.IndexOf(extensions, System.IO.Path.GetExtension(sFichier).ToUpper) < 0 Then Continue For
+                Using img As Image = Image.FromFile(sFichier)
+                    Dim dRatio As Double = Math.Min(1.0, Math.Min(IMAGE_WIDTH / img.Width, IMAGE_HEIGHT / img.Height))
+                    Using bmp As New Bitmap(img, Math.Max(1, CInt(img.Width * dRatio)), Math.Max(1, CInt(img.Height * dRatio)))
+                        Dim sDest As String = System.IO.Path.Combine(sDossierDest, System.IO.Path.GetFileName(sFichier))
+                        Select Case System.IO.Path.GetExtension(sFichier).ToUpper
+                            Case ".JPG", ".JPEG"
+                                bmp.Save(sDest, encodeurJpeg, parametres)
+                            Case Else
+                                bmp.Save(sDest, img.RawFormat)
+                        End Select
+                    End Using
+                End Using
+            Next
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+        StopTraitement()
+    End Sub
     Private Sub ModeControlPhoto(ByVal Saisie As Boolean)
         Dim tab As UltraWinTabControl.UltraTab
 
@@ -475,5 +677,34 @@ Partial Public Class frmPhoto
 
 #End Region
 
+
+#Region "Affichage depuis le menu principal"
+
+    Public Sub AfficheTrombinoscope()
+        AfficheTab("Trombinoscope")
+    End Sub
+
+    Public Sub AfficheAttribution()
+        AfficheTab("Attribution")
+        tabAttribPhoto.Tabs("manuel").Selected = True
+    End Sub
+
+    Public Sub AfficheRazPhoto()
+        AfficheTab("Attribution")
+        tabAttribPhoto.Tabs("RAZ").Selected = True
+    End Sub
+
+    ''' <summary>
+    ''' Sélectionne l'onglet ; il est chargé ici s'il était déjà sélectionné (aucun changement
+    ''' d'onglet) et pas encore chargé.
+    ''' </summary>
+    Private Sub AfficheTab(ByVal sKey As String)
+        tabPhoto.Tabs(sKey).Selected = True
+        If tabPhoto.SelectedTab.Tag Is Nothing OrElse tabPhoto.SelectedTab.Tag = False Then
+            Me.ChargeTabPhoto()
+        End If
+    End Sub
+
+#End Region
 
 End Class
