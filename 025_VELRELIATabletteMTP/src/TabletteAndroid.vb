@@ -275,5 +275,7 @@ Public Class TabletteAndroid
 	Enum EmplacementFichier
 		Appli   ' Répertoire racine de LorbeVo
 		Photo   ' Répertoire Photos_PDA de LorbeVo
+		SorliensTSFiles = Appli
+		SorliensTSFiles_Images = Photo
 	End Enum
 End Class
