@@ -1213,6 +1213,19 @@ FinUpdate:
 #Region "méthodes privées"
 
     ''' <summary>
+    ''' En saisie, l'établissement, la période, la sélection et les autres actions sont bloqués.
+    ''' </summary>
+    Private Sub ModeControlCarteRemplace(ByVal bSaisie As Boolean)
+        cboEtab.Enabled = Not bSaisie
+        grpPeriode.Enabled = Not bSaisie
+        grpSelection.Enabled = Not bSaisie
+        cmdAppliquer.Enabled = Not bSaisie
+        cmdImprimer.Enabled = Not bSaisie
+        cmdNettoyerCarteRemplace.Enabled = Not bSaisie
+        ModeSaisie = bSaisie
+    End Sub
+
+    ''' <summary>
     ''' Each application has its own filter file. TSRestoELRETRA reads from a ELRETRA subfolder.
     ''' </summary>
     Private Sub InitFilter()

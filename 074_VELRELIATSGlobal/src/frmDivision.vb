@@ -511,6 +511,22 @@ Public Class frmDivision
     End Sub
 
     ''' <summary>
+    ''' En saisie, seul l'onglet en cours reste accessible, et l'établissement, la liste des élèves,
+    ''' les changements d'établissement ou de niveau et l'impression sont bloqués.
+    ''' </summary>
+    Private Sub ModeControlDivision(ByVal bSaisie As Boolean)
+        For Each tab As Infragistics.Win.UltraWinTabControl.UltraTab In tabDivision.Tabs
+            If Not tab.Selected Then tab.Enabled = Not bSaisie
+        Next
+        cboEtab.Enabled = Not bSaisie
+        cmdListeHote.Enabled = Not bSaisie
+        cmdChangerEtab.Enabled = Not bSaisie
+        cmdChangerNiveau.Enabled = Not bSaisie
+        cmdImprimer.Enabled = Not bSaisie
+        ModeSaisie = bSaisie
+    End Sub
+
+    ''' <summary>
     ''' Permet à chaque tabulation de se mettre à jour quand on charge une nouvelle fenetre
     ''' </summary>
     Private Sub ResetTab()

@@ -364,6 +364,34 @@ Partial Public Class frmEtab
 
     End Sub
 
+    ''' <summary>
+    ''' Les zones de saisie ne sont modifiables qu'en saisie ; seul l'onglet en cours reste alors
+    ''' accessible, et le choix de l'établissement et l'impression sont bloqués.
+    ''' </summary>
+    Private Sub ValideControl(ByVal bSaisie As Boolean)
+        grpAdministratif.Enabled = bSaisie
+        grpAffichage.Enabled = bSaisie
+        grpCoordonnee.Enabled = bSaisie
+        grpFonction.Enabled = bSaisie
+        grpLogo.Enabled = bSaisie
+        xgrpAutreInfo.Enabled = bSaisie
+        For Each ctrl As Control In pnlConfig.Controls
+            If ctrl IsNot grpCarte Then ctrl.Enabled = bSaisie
+        Next
+        ' Les cartes multiples ont leurs propres boutons de saisie, hors de la saisie de l'établissement.
+        For Each ctrl As Control In grpCarte.Controls
+            If ctrl IsNot grdCarteMulti AndAlso ctrl IsNot BoutonsCarteMulti Then ctrl.Enabled = bSaisie
+        Next
+        grpIdentiteBancaireSepa.Enabled = bSaisie
+        pnlIdentiteBancaire.Enabled = bSaisie
+        For Each tab As Infragistics.Win.UltraWinTabControl.UltraTab In tabEtab.Tabs
+            If Not tab.Selected Then tab.Enabled = Not bSaisie
+        Next
+        cboEtab.Enabled = Not bSaisie
+        cmdImprimer.Enabled = Not bSaisie
+        ModeSaisie = bSaisie
+    End Sub
+
 #Region "CARTES TSGLOBAL multiples"
 
     Private Sub BoutonsCarteMulti_AjouterClick() Handles BoutonsCarteMulti.AjouterClick

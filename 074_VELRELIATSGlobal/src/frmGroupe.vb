@@ -458,6 +458,18 @@ Public Class frmGroupe
 #Region "Déclaration des méthodes"
 
     ''' <summary>
+    ''' En saisie, seul l'onglet en cours reste accessible et les impressions sont bloquées.
+    ''' </summary>
+    Private Sub ModeControlGroupe(ByVal bSaisie As Boolean)
+        For Each tab As Infragistics.Win.UltraWinTabControl.UltraTab In tabGroupe.Tabs
+            If Not tab.Selected Then tab.Enabled = Not bSaisie
+        Next
+        cmdGroupeImprimer.Enabled = Not bSaisie
+        cmdMembreImprimer.Enabled = Not bSaisie
+        ModeSaisie = bSaisie
+    End Sub
+
+    ''' <summary>
     ''' The tag is set True before loading, so a load that ends on an error message is not retried
     ''' until ResetTab runs.
     ''' </summary>

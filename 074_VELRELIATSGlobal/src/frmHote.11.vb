@@ -382,6 +382,31 @@ Partial Public Class frmHote
     ''' Every tab of the three tab controls gets Tag = False. A child control is reset only if it
     ''' has already been created.
     ''' </summary>
+    ''' <summary>
+    ''' Onglet Identité : en saisie seul l'onglet en cours reste accessible ; sur l'onglet Général, la
+    ''' fiche (nom, établissement, division, carte...) et l'identité ne sont modifiables qu'en saisie,
+    ''' avec les boutons Valider et Annuler.
+    ''' </summary>
+    Private Sub ValideControlGeneral(ByVal bValue As Boolean)
+        For Each tab As Infragistics.Win.UltraWinTabControl.UltraTab In tabGeneral.Tabs
+            If Not tab.Selected Then tab.Enabled = Not bValue
+        Next
+        If tabGeneral.SelectedTab.Key = "General" Then
+            pnlHote.Enabled = bValue
+            txtCarte.Enabled = bValue
+            ctrlHoteIdentite.ValideControlIdentite(bValue)
+            cmdValiderHote.Visible = bValue
+            cmdAnnulerHote.Visible = bValue
+        End If
+    End Sub
+
+    ''' <summary>Onglet Configuration : en saisie seul l'onglet en cours reste accessible.</summary>
+    Private Sub ValideControlConfiguration(ByVal bValue As Boolean)
+        For Each tab As Infragistics.Win.UltraWinTabControl.UltraTab In tabConfiguration.Tabs
+            If Not tab.Selected Then tab.Enabled = Not bValue
+        Next
+    End Sub
+
     Private Sub ResetTab()
         Dim tab As Infragistics.Win.UltraWinTabControl.UltraTab
 

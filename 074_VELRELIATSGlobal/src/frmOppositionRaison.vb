@@ -312,6 +312,12 @@ Public Class frmOppositionRaison
 
 #Region " Saisie "
 
+    ''' <summary>En saisie, la suppression de toutes les raisons est bloquée.</summary>
+    Private Sub ValideControl(ByVal bSaisie As Boolean)
+        cmdSupprimerTout.Enabled = Not bSaisie
+        ModeSaisie = bSaisie
+    End Sub
+
     Private Function IsSaisieValideOppositionRaison() As Boolean
 
         Dim Row As Infragistics.Win.UltraWinGrid.UltraGridRow
