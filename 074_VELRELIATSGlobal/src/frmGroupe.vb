@@ -543,7 +543,7 @@ Public Class frmGroupe
     ''' be passed. Column 0 must hold the count. An empty collection returns 0.
     ''' </summary>
     Private Function CalculNbHote(ByVal rows As Object) As Integer
-        Dim row As Data.DataRow
+        Dim row As System.Data.DataRow
         For Each row In rows
             CalculNbHote += row(0)
         Next
@@ -787,7 +787,7 @@ Public Class frmGroupe
         code = 5100
 
         'envoyer la datasource en perdant les couleurs
-        dtsEdition.Tables.Add(CType(grdGroupe.DataSource, Data.DataTable).Copy)
+        dtsEdition.Tables.Add(CType(grdGroupe.DataSource, System.Data.DataTable).Copy)
 
         If TraitementAnnule Then Exit Sub
 
@@ -1340,7 +1340,7 @@ Public Class frmGroupe
         Dim dtsEdition As New DataSet
 
         'Passer le grid en datatable
-        dtsEdition.Tables.Add(CType(grdHote.DataSource, Data.DataTable).Copy)
+        dtsEdition.Tables.Add(CType(grdHote.DataSource, System.Data.DataTable).Copy)
 
         Return dtsEdition
 

@@ -467,7 +467,7 @@ Fin:
     Private Sub SelectListeHoteMajoration()
 
         ' Loads the surcharges assigned to the resident and checks them in the grid.
-        Dim ds As New Data.DataSet
+        Dim ds As New System.Data.DataSet
         Dim sSql As String
 
         sSql = "SELECT Majoration_Id, Hote_Id"
@@ -492,11 +492,11 @@ Fin:
     End Sub
 
     'Majorations associées
-    Private Sub AffectMajoration(ByVal table As Data.DataTable)
+    Private Sub AffectMajoration(ByVal table As System.Data.DataTable)
 
         Dim row As UltraGridRow
-        Dim rowFind As Data.DataRow
-        Dim pk(0) As Data.DataColumn
+        Dim rowFind As System.Data.DataRow
+        Dim pk(0) As System.Data.DataColumn
 
         ' Rows.Find needs a primary key, and setting it throws if Majoration_Id repeats in the
         ' table.

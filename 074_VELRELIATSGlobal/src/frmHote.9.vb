@@ -93,7 +93,7 @@ Partial Public Class frmHote
             Dim Path As String = ConfigTS.Value("sCheminLocal", "C:\VELRELIA") & "\Bin\EditeurRTF.exe"
             ' The template file is named after the numeric value of
             ' EnumEdition.DonneesEspaceNum, e.g. value n opens EditionDir\n.rtf.
-            OpenRTF(Path, EditionDir & "\" & CInt(EnumEdition.DonneesEspaceNum) & ".rtf")
+            VELRELIA.IO.File.OpenRTF(Path, EditionDir & "\" & CInt(EnumEdition.DonneesEspaceNum) & ".rtf")
         Catch ex As Exception
             MessageBox.Show(ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

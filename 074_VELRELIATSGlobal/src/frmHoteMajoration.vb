@@ -133,6 +133,55 @@ Public Class frmHoteMajoration
         frmS = Nothing
     End Sub
 
+    ''' <summary>
+    ''' Débite à chaque hôte choisi (Valeur) les majorations cochées, à la date choisie, sur les
+    ''' comptes par défaut de l'application de chaque majoration (Resto.SaveMajoration), dans une
+    ''' transaction : une erreur n'enregistre rien.
+    ''' </summary>
+    Private Function InsertMajoration() As Boolean
+        Dim BDD As Global.VELRELIA.Database.BddNpgsql = Global.VELRELIA.Global.Variables.BDD
+        Dim ds As DataSet
+        Dim bOk As Boolean = True
+
+        _Date_Action = CDate(dtMajoration.Value)
+        If Not BDD.Open() OrElse Not BDD.BeginTransaction(False) Then
+            MessageBox.Show(BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
+        End If
+        For Each sHote As String In _Valeur.Split(","c)
+            ds = New DataSet
+            If Not BDD.ExecuteSelect("SELECT Etab_Id, Hote_EleCom FROM TSF_Hote WHERE Hote_Id = " & CInt(sHote), "Hote", ds, False) _
+               OrElse ds.Tables("Hote").Rows.Count = 0 Then
+                bOk = False
+                Exit For
+            End If
+            Dim row As DataRow = ds.Tables("Hote").Rows(0)
+            For Each ligne As Infragistics.Win.UltraWinGrid.UltraGridRow In grdMajoration.Rows
+                If Not grdMajoration.RowChecked(ligne) Then Continue For
+                Dim eAppli As Global.VELRELIA.Global.Appli = CInt(ligne.Cells("Appli_Id").Value)
+                Dim eUsage As Global.VELRELIA.Global.Usage = CInt(Global.VELRELIA.Conversion.Convert.SiDbNull(ligne.Cells("Majoration_Usage").Value, Global.VELRELIA.Conversion.Convert.RetourDbNull.Zero))
+                Dim iTarif, iCompte4, iCompte7 As Integer
+                Global.VELRELIA.Global.Data.GetTarif(CInt(sHote), eAppli, eUsage, 1, iTarif)
+                Global.VELRELIA.Global.Data.GetDefaultCompte(CInt(row("Etab_Id")), Global.VELRELIA.Global.Data.GetCompteAffect(eAppli, CInt(row("Hote_EleCom"))), iCompte4, iCompte7)
+                If Not Global.VELRELIA.Global.Resto.SaveMajoration(CInt(sHote), iTarif, eUsage, _Date_Action, iCompte4, iCompte7, _
+                        Global.VELRELIA.Conversion.Convert.EncodeToBit(CInt(ligne.Cells("Majoration_Objet").Value)), "Majoration manuelle", False, _
+                        Global.VELRELIA.Global.Utils.GetNumSerie.ToString) Then
+                    bOk = False
+                    Exit For
+                End If
+            Next
+            If Not bOk Then Exit For
+        Next
+        If bOk Then
+            bOk = BDD.CommitTransaction(False)
+        Else
+            BDD.RollbackTransaction(False)
+        End If
+        If Not bOk Then MessageBox.Show(BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        BDD.Close()
+        Return bOk
+    End Function
+
     Private Sub SelectListeMajoration()
         Dim LeDSMajoration As New DataSet
         Dim Sql As String

@@ -40,7 +40,7 @@ Partial Public Class frmPanier
         ' Afficher la fiche de sélection des ressortissants
         If frm.ShowDialog() = DialogResult.OK AndAlso frm.Valeur.Trim <> "" Then
             ' Only a non-blank selection confirmed with OK is added.
-            Panier.AddToPanier(frm.Valeur)
+            Variables.Panier.AddToPanier(frm.Valeur)
             SelectListePanier()
         End If
 
@@ -59,7 +59,7 @@ Partial Public Class frmPanier
             If MessageBox.Show(rmMessage.GetString(Me.Name + ".MsgBoxSupprPanier"), Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = DialogResult.Yes Then
                 ' Supprimer les hôtes du panier
                 For Each row In grdPanier.Selected.Rows
-                    Panier.RemoveFromPanier(CStr(row.Cells("Hote_Id").Text))
+                    Variables.Panier.RemoveFromPanier(CStr(row.Cells("Hote_Id").Text))
                 Next row
                 ' Rafraichir l'affichage
                 grdPanier.ActiveRowSave()
@@ -78,7 +78,7 @@ Partial Public Class frmPanier
     Private Sub cmdViderPanier_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdViderPanier.Click
         If grdPanier.Rows.Count > 0 AndAlso MessageBox.Show(rmMessage.GetString(Me.Name + ".MsgBoxViderPanier"), Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = DialogResult.Yes Then
             ' Vider le panier
-            Panier.ViderPanier()
+            Variables.Panier.ViderPanier()
             ' The grid is cleared directly rather than re-queried, since the basket is now empty.
             grdPanier.Clear()
             BoutonsPanier.Suppression = False
@@ -95,7 +95,7 @@ Partial Public Class frmPanier
 
         Dim listeID As String
 
-        listeID = Panier.GetFromPanier()
+        listeID = Variables.Panier.GetFromPanier()
 
         ' Sélection des hôtes du panier
         Dim requete As String
