@@ -4,26 +4,51 @@ Namespace Infragistics.Win.UltraWinEditors
 
     Public Class UltraTextEditor
         Inherits TextBox
+        Implements System.ComponentModel.ISupportInitialize
 
+        Private _init As Boolean
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+            _init = True
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            _init = False
+        End Sub
 
         Public Event AfterEditorButtonCloseUp As EditorButtonEventHandler
 
-
         Public Sub ResetAppearance()
-
             Appearance = New Appearance()
-
         End Sub
-
 
         Public Event EditorButtonClick As EditorButtonEventHandler
         Public Event ValueChanged As EventHandler
 
         Public Sub New()
             ButtonsRight = New EditorButtonsCollection()
+            Appearance = New Appearance()
         End Sub
 
-        Public Property Appearance As New Appearance()
+        Public Property Appearance As Appearance
+            Get
+                Return _appearance
+            End Get
+            Set(ByVal value As Appearance)
+                If _appearance IsNot Nothing Then RemoveHandler _appearance.Changed, AddressOf Appliquer
+                _appearance = If(value, New Appearance())
+                AddHandler _appearance.Changed, AddressOf Appliquer
+                Appliquer(Me, EventArgs.Empty)
+            End Set
+        End Property
+        Private _appearance As Appearance
+
+        ''' <summary>Colours, font and alignment of the appearance on the text box.</summary>
+        Private Sub Appliquer(ByVal sender As Object, ByVal e As EventArgs)
+            _appearance.AppliquerA(Me)
+            TextAlign = If(_appearance.TextHAlign = HAlign.Right, HorizontalAlignment.Right, If(_appearance.TextHAlign = HAlign.Center, HorizontalAlignment.Center, HorizontalAlignment.Left))
+        End Sub
+
         Public Property UseAppStyling As Boolean
         Public Property UseOsThemes As DefaultableBoolean
         Public Property UseFlatMode As DefaultableBoolean
@@ -43,7 +68,7 @@ Namespace Infragistics.Win.UltraWinEditors
 
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             MyBase.OnTextChanged(e)
-            RaiseEvent ValueChanged(Me, EventArgs.Empty)
+            If Not _init Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
         End Sub
 
         Protected Overrides Sub OnDoubleClick(ByVal e As EventArgs)
@@ -55,6 +80,19 @@ Namespace Infragistics.Win.UltraWinEditors
     ''' <summary>Base of the numeric editors: a NumericUpDown whose Value may be Nothing.</summary>
     Public Class UltraWinEditorMaskedControlBase
         Inherits NumericUpDown
+        Implements System.ComponentModel.ISupportInitialize
+
+        Private _init As Boolean
+
+        Public Shadows Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+            _init = True
+            MyBase.BeginInit()
+        End Sub
+
+        Public Shadows Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            MyBase.EndInit()
+            _init = False
+        End Sub
 
         Public Event BeforeEnterEditMode As System.ComponentModel.CancelEventHandler
         Public Event AfterEnterEditMode As EventHandler
@@ -74,7 +112,6 @@ Namespace Infragistics.Win.UltraWinEditors
             If Not a.Cancel Then RaiseEvent AfterEnterEditMode(Me, EventArgs.Empty)
         End Sub
 
-
         Public Shadows Event ValueChanged As EventHandler
         Private _vide As Boolean
 
@@ -89,7 +126,25 @@ Namespace Infragistics.Win.UltraWinEditors
         Public Property DisplayStyle As EmbeddableElementDisplayStyle
         Public Property SpinButtonDisplayStyle As ButtonDisplayStyle
         Public Property PromptChar As Char
+        ''' <summary>The mask (n for a digit, {currency:4.2}); its decimals are those of the editor.</summary>
         Public Property MaskInput As String
+            Get
+                Return _maskInput
+            End Get
+            Set(ByVal value As String)
+                _maskInput = value
+                If String.IsNullOrEmpty(value) Then Return
+                Dim m As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(value, "\{\w+:\d+\.(\d+)\}")
+                If m.Success Then
+                    DecimalPlaces = CInt(m.Groups(1).Value)
+                ElseIf value.Contains(".") Then
+                    DecimalPlaces = value.Substring(value.LastIndexOf("."c) + 1).Count(Function(c) c = "n"c OrElse c = "#"c)
+                Else
+                    DecimalPlaces = 0
+                End If
+            End Set
+        End Property
+        Private _maskInput As String
         Public Property Nullable As Boolean
         Public Property NullText As String
         Public Property FormatString As String
@@ -123,7 +178,7 @@ Namespace Infragistics.Win.UltraWinEditors
                 If value Is Nothing OrElse value Is DBNull.Value OrElse (TypeOf value Is String AndAlso CStr(value) = "") Then
                     _vide = True
                     MyBase.Text = ""
-                    RaiseEvent ValueChanged(Me, EventArgs.Empty)
+                    If Not _init Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
                     Return
                 End If
                 _vide = False
@@ -132,7 +187,7 @@ Namespace Infragistics.Win.UltraWinEditors
                 If d > Maximum Then d = Maximum
                 If MyBase.Value = d Then
                     MyBase.Text = d.ToString()
-                    RaiseEvent ValueChanged(Me, EventArgs.Empty)
+                    If Not _init Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
                 Else
                     MyBase.Value = d
                 End If
@@ -147,7 +202,7 @@ Namespace Infragistics.Win.UltraWinEditors
         Protected Overrides Sub OnValueChanged(ByVal e As EventArgs)
             _vide = False
             MyBase.OnValueChanged(e)
-            RaiseEvent ValueChanged(Me, e)
+            If Not _init Then RaiseEvent ValueChanged(Me, e)
         End Sub
     End Class
 
@@ -169,12 +224,20 @@ Namespace Infragistics.Win.UltraWinEditors
 
     Public Class UltraDateTimeEditor
         Inherits DateTimePicker
+        Implements System.ComponentModel.ISupportInitialize
 
+        Private _init As Boolean
 
-        Public Sub SelectAll()
-
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+            _init = True
         End Sub
 
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            _init = False
+        End Sub
+
+        Public Sub SelectAll()
+        End Sub
 
         Public Shadows Event ValueChanged As EventHandler
         Private _vide As Boolean
@@ -184,7 +247,24 @@ Namespace Infragistics.Win.UltraWinEditors
         Public Property UseOsThemes As DefaultableBoolean
         Public Property DisplayStyle As EmbeddableElementDisplayStyle
         Public Property SpinButtonDisplayStyle As ButtonDisplayStyle
+        ''' <summary>The mask (dd/mm/yy hh:mm), shown as the picker's custom format.</summary>
         Public Property MaskInput As String
+            Get
+                Return _maskInput
+            End Get
+            Set(ByVal value As String)
+                _maskInput = value
+                If String.IsNullOrEmpty(value) OrElse value.StartsWith("{") Then Return
+                Dim parties As String() = value.Split(" "c)
+                parties(0) = parties(0).Replace("mm", "MM")
+                For i As Integer = 1 To parties.Length - 1
+                    parties(i) = parties(i).Replace("hh", "HH")
+                Next
+                CustomFormat = String.Join(" ", parties)
+                Format = DateTimePickerFormat.Custom
+            End Set
+        End Property
+        Private _maskInput As String
         Public Property PromptChar As Char
         Public Property Nullable As Boolean = True
         Public Property NullText As String
@@ -229,7 +309,7 @@ Namespace Infragistics.Win.UltraWinEditors
             Set(ByVal value As Object)
                 If value Is Nothing OrElse value Is DBNull.Value OrElse (TypeOf value Is String AndAlso CStr(value) = "") Then
                     _vide = True
-                    RaiseEvent ValueChanged(Me, EventArgs.Empty)
+                    If Not _init Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
                     Return
                 End If
                 _vide = False
@@ -237,7 +317,7 @@ Namespace Infragistics.Win.UltraWinEditors
                 If d < MyBase.MinDate Then d = MyBase.MinDate
                 If d > MyBase.MaxDate Then d = MyBase.MaxDate
                 If MyBase.Value = d Then
-                    RaiseEvent ValueChanged(Me, EventArgs.Empty)
+                    If Not _init Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
                 Else
                     MyBase.Value = d
                 End If
@@ -256,43 +336,28 @@ Namespace Infragistics.Win.UltraWinEditors
         Protected Overrides Sub OnValueChanged(ByVal e As EventArgs)
             _vide = False
             MyBase.OnValueChanged(e)
-            RaiseEvent ValueChanged(Me, e)
+            If Not _init Then RaiseEvent ValueChanged(Me, e)
         End Sub
     End Class
 
     Public Class UltraCheckEditor
         Inherits CheckBox
 
-
         Public Event CheckedValueChanged As EventHandler
 
-
         Protected Overrides Sub OnCheckStateChanged(ByVal e As EventArgs)
-
             MyBase.OnCheckStateChanged(e)
-
             RaiseEvent CheckedValueChanged(Me, e)
-
         End Sub
 
-
-
         Public Property BackColorInternal As Color
-
             Get
-
                 Return BackColor
-
             End Get
-
             Set(ByVal value As Color)
-
                 BackColor = value
-
             End Set
-
         End Property
-
 
         Public Property Appearance As New Appearance()
         Public Property UseAppStyling As Boolean
@@ -329,9 +394,19 @@ Namespace Infragistics.Win.UltraWinEditors
     ''' <summary>A set of options, one radio button per item, whose Value is the checked item's value.</summary>
     Public Class UltraOptionSet
         Inherits Panel
+        Implements System.ComponentModel.ISupportInitialize
+
+        Private _init As Boolean
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+            _init = True
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            _init = False
+        End Sub
 
         Public Property UseFlatMode As DefaultableBoolean
-
 
         Private _checkedIndex As Integer = -1
         Private _enConstruction As Boolean
@@ -365,7 +440,7 @@ Namespace Infragistics.Win.UltraWinEditors
                 For i As Integer = 0 To Controls.Count - 1
                     CType(Controls(i), RadioButton).Checked = (i = value)
                 Next
-                RaiseEvent ValueChanged(Me, EventArgs.Empty)
+                If Not _init Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
             End Set
         End Property
 
@@ -432,6 +507,17 @@ Namespace Infragistics.Win.UltraWinEditors
     ''' <summary>A list of value / text items in a ComboBox.</summary>
     Public Class UltraComboEditor
         Inherits ComboBox
+        Implements System.ComponentModel.ISupportInitialize
+
+        Private _init As Boolean
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+            _init = True
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            _init = False
+        End Sub
 
         Public Event BeforeDropDown As System.ComponentModel.CancelEventHandler
         Public Event AfterCloseUp As EventHandler
@@ -453,7 +539,6 @@ Namespace Infragistics.Win.UltraWinEditors
             MyBase.OnDropDownClosed(e)
             RaiseEvent AfterCloseUp(Me, e)
         End Sub
-
 
         Private _enConstruction As Boolean
         Private _dataSource As Object
@@ -587,13 +672,13 @@ Namespace Infragistics.Win.UltraWinEditors
         Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
             MyBase.OnSelectedIndexChanged(e)
             If _enConstruction Then Return
-            RaiseEvent ValueChanged(Me, e)
+            If Not _init Then RaiseEvent ValueChanged(Me, e)
         End Sub
 
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             MyBase.OnTextChanged(e)
             If _enConstruction OrElse SelectedIndex >= 0 OrElse MyBase.DropDownStyle = ComboBoxStyle.DropDownList Then Return
-            RaiseEvent ValueChanged(Me, e)
+            If Not _init Then RaiseEvent ValueChanged(Me, e)
         End Sub
     End Class
 
@@ -672,25 +757,15 @@ Namespace Infragistics.Win.UltraWinEditors
     Public Class DropDownEditorButton
         Inherits EditorButton
 
-
         Public Event AfterCloseUp As EventHandler
 
-
         Public Sub DropDown()
-
             If Control Is Nothing Then Return
-
             Dim h As New ToolStripDropDown()
-
             h.Items.Add(New ToolStripControlHost(Control))
-
             AddHandler h.Closed, Sub(s, e) RaiseEvent AfterCloseUp(Me, EventArgs.Empty)
-
             h.Show(Cursor.Position)
-
         End Sub
-
-
 
         Public Sub New()
         End Sub
@@ -732,7 +807,6 @@ Namespace Infragistics.Win.UltraWinEditors
     End Class
 
     Public Delegate Sub EditorButtonEventHandler(ByVal sender As Object, ByVal e As EditorButtonEventArgs)
-
     Public Class DefaultEditorOwnerSettings
         Public Property DataType As Type
         Public Property MaskInput As String
@@ -763,6 +837,17 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
     ''' <summary>A masked editor: a MaskedTextBox whose Value is read as its EditAs type.</summary>
     Public Class UltraMaskedEdit
         Inherits MaskedTextBox
+        Implements System.ComponentModel.ISupportInitialize
+
+        Private _init As Boolean
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+            _init = True
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            _init = False
+        End Sub
 
         Public Event EditorButtonClick As UltraWinEditors.EditorButtonEventHandler
         Public Property SpinButtonDisplayStyle As SpinButtonDisplayStyle
@@ -771,7 +856,6 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
         Public Sub ResetAppearance()
             Appearance = New Appearance()
         End Sub
-
 
         Public Event ValueChanged As EventHandler
         Public Event MaskValidationError As MaskValidationErrorEventHandler
@@ -864,7 +948,7 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
 
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             MyBase.OnTextChanged(e)
-            RaiseEvent ValueChanged(Me, e)
+            If Not _init Then RaiseEvent ValueChanged(Me, e)
         End Sub
 
         Private Sub Refus(ByVal sender As Object, ByVal e As MaskInputRejectedEventArgs) Handles Me.MaskInputRejected
@@ -875,7 +959,6 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
     Public Class MaskValidationErrorEventArgs
         Inherits EventArgs
 
-
         Public Property Revert As Boolean
 
         Public Sub New()
@@ -884,5 +967,4 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
     End Class
 
     Public Delegate Sub MaskValidationErrorEventHandler(ByVal sender As Object, ByVal e As MaskValidationErrorEventArgs)
-
 End Namespace

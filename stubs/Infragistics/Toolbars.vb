@@ -5,10 +5,21 @@ Namespace Infragistics.Win.UltraWinToolbars
 
     Public Class UltraToolbarsManager
         Inherits System.ComponentModel.Component
+        Implements System.ComponentModel.ISupportInitialize
 
+        Private _init As Boolean
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+            _init = True
+        End Sub
+
+        ''' <summary>The designer has added the tools: a container already shown gets its bars now.</summary>
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            _init = False
+            If _container IsNot Nothing AndAlso _container.IsHandleCreated Then Construire()
+        End Sub
 
         Public Property UseLargeImagesOnToolbar As Boolean
-
 
         Private _container As Control
         Private ReadOnly _strips As New List(Of ToolStrip)
@@ -64,7 +75,7 @@ Namespace Infragistics.Win.UltraWinToolbars
                 _container = value
                 If value Is Nothing Then Return
                 If value.IsHandleCreated Then
-                    Construire()
+                    If Not _init Then Construire()
                 Else
                     AddHandler value.HandleCreated, Sub(s, e) Construire()
                 End If
@@ -144,7 +155,6 @@ Namespace Infragistics.Win.UltraWinToolbars
 
     Public Class MenuSettings
 
-
         Public Property SideStripWidth As Integer
 
         Public Property SideStripText As String
@@ -158,7 +168,6 @@ Namespace Infragistics.Win.UltraWinToolbars
     End Class
 
     Public Class ToolbarSettings
-
 
         Public Property ToolSpacing As Integer
 
@@ -182,15 +191,10 @@ Namespace Infragistics.Win.UltraWinToolbars
 
     Public Class UltraToolbar
 
-
         Public ReadOnly Property NonInheritedTools As ToolsCollection
-
             Get
-
                 Return Tools
-
             End Get
-
         End Property
 
         Public Sub New(ByVal key As String)
@@ -350,7 +354,6 @@ Namespace Infragistics.Win.UltraWinToolbars
 
     Public Class AppearancesHolder
 
-
         Public Property AppearanceOnMenu As New Appearance()
 
         Public Property AppearanceOnToolbar As New Appearance()
@@ -394,7 +397,6 @@ Namespace Infragistics.Win.UltraWinToolbars
     Public Class MdiWindowListTool
         Inherits ToolBase
 
-
         Public Property MoreItemsText As String
 
         Public Property DisplayTileVerticalCommand As DefaultableBoolean
@@ -423,7 +425,6 @@ Namespace Infragistics.Win.UltraWinToolbars
                 Return Manager
             End Get
         End Property
-
 
         Public Sub New(ByVal key As String)
             MyBase.New(key)
@@ -508,7 +509,17 @@ Namespace Infragistics.Win.UltraWinToolbars
         Inherits Panel
 
         Public Property ToolbarsManager As UltraToolbarsManager
+
         Public Property DockedPosition As DockedPosition
+            Get
+                Return _dockedPosition
+            End Get
+            Set(ByVal value As DockedPosition)
+                _dockedPosition = value
+                Dock = If(value = DockedPosition.Bottom, DockStyle.Bottom, If(value = DockedPosition.Left, DockStyle.Left, If(value = DockedPosition.Right, DockStyle.Right, DockStyle.Top)))
+            End Set
+        End Property
+        Private _dockedPosition As DockedPosition
     End Class
 
     Public Class ToolClickEventArgs
@@ -531,5 +542,4 @@ Namespace Infragistics.Win.UltraWinToolbars
 
     Public Delegate Sub ToolClickEventHandler(ByVal sender As Object, ByVal e As ToolClickEventArgs)
     Public Delegate Sub BeforeToolDropdownEventHandler(ByVal sender As Object, ByVal e As BeforeToolDropdownEventArgs)
-
 End Namespace
