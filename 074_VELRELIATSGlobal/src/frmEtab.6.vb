@@ -168,7 +168,7 @@ Partial Public Class frmEtab
         End If
 
         ' Vérification du numéro d'établissement
-        If Not Validate.IsValidUAI_exRNE(txtNumEtab.Text.Trim) Then
+        If Not Validation.Validate.IsValidUAI_exRNE(txtNumEtab.Text.Trim) Then
             ' Only an explicit Yes keeps a UAI that fails the check; No and Cancel both send the
             ' user back to the field.
             If MessageBox.Show("Le numéro d'établissement (UAI) est incorrect." & vbCrLf & "Voulez-vous continuer avec cette valeur ?", Application.ProductName, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Warning) <> Windows.Forms.DialogResult.Yes Then

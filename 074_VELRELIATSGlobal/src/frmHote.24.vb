@@ -114,11 +114,12 @@ Partial Public Class frmHote
         DateDebutAnneeSco = VELRELIA.Global.Data.GetDateDebutAnneeScolaire(Date.Today)
         DateFinAnneeSco = DateDebutAnneeSco.AddYears(1).AddDays(-1)
 
-        cboFiltreEtab.Init()
-        cboEtab.Init()
+        ' Le tri et les listes d'abord : choisir l'établissement du filtre recharge la liste des hôtes.
         If cboTri.DataValue Is Nothing Then cboTri.DataValue = CInt(TriHote.Nom)
         SelectListeRegime()
         SelectListeMode()
+        cboEtab.Init()
+        cboFiltreEtab.Init()
 
         ResetTab()
         SelectListeHote(_Hote_Id, True)

@@ -218,8 +218,8 @@ Public Class frmOpposition : Inherits VELRELIA.Forms.FormTS
 
         If tsPeriode.DateDebut <> Nothing AndAlso tsPeriode.DateFin <> Nothing Then
             ' Les Oppositions actives à une certaines periode
-            sRequete &= "	AND TSF_Opposition.Opposition_Debut < " & Conversion.ToDateBDD(tsPeriode.DateFin.AddDays(1).ToString) & " "
-            sRequete &= "	AND (TSF_Opposition.Opposition_Fin >= " & Conversion.ToDateBDD(tsPeriode.DateDebut.ToString) & " "
+            sRequete &= "	AND TSF_Opposition.Opposition_Debut < " & Conversion.Convert.ToDateBDD(tsPeriode.DateFin.AddDays(1).ToString) & " "
+            sRequete &= "	AND (TSF_Opposition.Opposition_Fin >= " & Conversion.Convert.ToDateBDD(tsPeriode.DateDebut.ToString) & " "
             sRequete &= "		OR TSF_Opposition.Opposition_Fin IS Null) "
         End If
 
@@ -317,8 +317,8 @@ Public Class frmOpposition : Inherits VELRELIA.Forms.FormTS
         End If
 
         sRequete &= "	AND TSF_Hote.Etab_Id = " & cboEtab.Value & " "
-        sRequete &= "	AND TSF_Opposition.Opposition_Debut < " & Conversion.ToDateBDD(tsPeriode.DateFin.AddDays(1).ToString) & " "
-        sRequete &= "	AND (TSF_Opposition.Opposition_Fin >= " & Conversion.ToDateBDD(tsPeriode.DateDebut.ToString) & " "
+        sRequete &= "	AND TSF_Opposition.Opposition_Debut < " & Conversion.Convert.ToDateBDD(tsPeriode.DateFin.AddDays(1).ToString) & " "
+        sRequete &= "	AND (TSF_Opposition.Opposition_Fin >= " & Conversion.Convert.ToDateBDD(tsPeriode.DateDebut.ToString) & " "
         sRequete &= "		OR TSF_Opposition.Opposition_Fin IS Null) "
 
         If Not filterHote.Checked Then
@@ -346,7 +346,7 @@ Public Class frmOpposition : Inherits VELRELIA.Forms.FormTS
             Valeur = ""
             For iAppli = 0 To grdOppositionRaison.ValeurArray.Count - 1
                 If Valeur.Length > 0 Then Valeur &= ","
-                Valeur &= Conversion.ToTxtBDD(grdOppositionRaison.ValeurArray.Item(iAppli).ToString.Substring(1, grdOppositionRaison.ValeurArray.Item(iAppli).ToString.Length - 2))
+                Valeur &= Conversion.Convert.ToTxtBDD(grdOppositionRaison.ValeurArray.Item(iAppli).ToString.Substring(1, grdOppositionRaison.ValeurArray.Item(iAppli).ToString.Length - 2))
             Next
             sRequete &= " AND TSF_Opposition.Opposition_Raison IN (" & Valeur & ") "
         End If
@@ -451,7 +451,7 @@ Public Class frmOpposition : Inherits VELRELIA.Forms.FormTS
             If nbBornesMax > 0 Then
                 For i = 1 To nbBornesMax
                     val = "Bornes" & i.ToString
-                    Lig.Cells(val).Value = Conversion.IsBitTrue(CInt(Lig.Cells("Opposition_Borne").Value), i)
+                    Lig.Cells(val).Value = Conversion.Convert.IsBitTrue(CInt(Lig.Cells("Opposition_Borne").Value), i)
                 Next
             End If
 
@@ -490,7 +490,7 @@ Public Class frmOpposition : Inherits VELRELIA.Forms.FormTS
                 oCheckEdit.CheckAlign = System.Drawing.ContentAlignment.MiddleCenter
 
                 If Not IsDBNull(row.Cells("Opposition_Borne").Value) Then
-                    row.Cells(NoBorne).Value = Conversion.IsBitTrue(CInt(row.Cells("Opposition_Borne").Value), i)
+                    row.Cells(NoBorne).Value = Conversion.Convert.IsBitTrue(CInt(row.Cells("Opposition_Borne").Value), i)
                 Else
                     row.Cells(NoBorne).Value = False
                 End If
@@ -661,13 +661,13 @@ Public Class frmOpposition : Inherits VELRELIA.Forms.FormTS
         Requete &= Hote_Id & ", "
         Requete &= Appli_Id & ", "
         Requete &= "Null, "
-        Requete &= Conversion.ToDateBDD(Opposition_Debut.ToString) & ", "
+        Requete &= Conversion.Convert.ToDateBDD(Opposition_Debut.ToString) & ", "
         If Opposition_Fin = Nothing Then
             Requete &= "Null, "
         Else
-            Requete &= Conversion.ToDateBDD(Opposition_Fin.ToString) & ", "
+            Requete &= Conversion.Convert.ToDateBDD(Opposition_Fin.ToString) & ", "
         End If
-        Requete &= Conversion.ToTxtBDD(Opposition_Raison) & ", "
+        Requete &= Conversion.Convert.ToTxtBDD(Opposition_Raison) & ", "
         Requete &= Opposition_Usage & ", "
         Requete &= Opposition_Borne & " "
         Requete &= ")"
@@ -731,7 +731,7 @@ Public Class frmOpposition : Inherits VELRELIA.Forms.FormTS
 
         Dim requ As String = "  DELETE "
         requ &= " FROM TSF_Opposition "
-        requ &= " WHERE Opposition_Fin < " & Conversion.ToDateBDD(Now.ToShortDateString) & " "
+        requ &= " WHERE Opposition_Fin < " & Conversion.Convert.ToDateBDD(Now.ToShortDateString) & " "
         requ &= "   AND Opposition_Id IN (" & Ligne & ")"
 
         If Not BDD.ExecuteDelete(requ) Then

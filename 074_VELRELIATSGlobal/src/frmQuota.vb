@@ -256,7 +256,7 @@ Public Class frmQuota
         sql &= vbTab & "OR TSF_Quota.Quota_Frequence IS NOT Null) "
 
         ' Si les divisions sortantes ne sont pas visible
-        If Not Variables.ConfigTS("bVisuDivisionSortante", False) Then
+        If Not Variables.ConfigTS.Value("bVisuDivisionSortante", False) Then
             sql &= vbTab & "AND (TSF_Division.Division_Sortante = False "
             sql &= vbTab & vbTab & "OR TSF_Division.Division_Sortante IS Null) "
         End If
