@@ -183,8 +183,8 @@ Partial Public Class TS_HoteIdentite
   Public Sub ChargeIdentite()
 
     'gestion de la visibilité du champ photo (mais il est quand même chargé...)
-    txtPhoto.Visible = bVisuPhoto And Not (chkCartePass.Checked)
-    lblTitrePhoto.Visible = bVisuPhoto And Not (chkCartePass.Checked)
+    txtPhoto.Visible = CBool(ConfigTS.Value("bVisuPhoto", False)) And Not (chkCartePass.Checked)
+    lblTitrePhoto.Visible = CBool(ConfigTS.Value("bVisuPhoto", False)) And Not (chkCartePass.Checked)
 
     SelectHoteIdentite()
   End Sub

@@ -459,8 +459,8 @@ Partial Public Class frmHote
                 lnkPropagerOpposition.AccesBoutons(Acces.Consult)
                 AccesControl(Acces.Consult, cmdNettoyerOpposition)
 
-                BoutonsOpposition.ModeEdit = ModeEdit.Consult
-                grdOpposition.ModeEdit = ModeEdit.Consult
+                BoutonsOpposition.ModeEdit = ControlsLook.ModeEdit.Consult
+                grdOpposition.ModeEdit = ControlsLook.ModeEdit.Consult
 
                 ListOppositionRaison = ListeOppositionRaison()
                 ListLecteurOpposition = ListeLecteur()
@@ -472,8 +472,8 @@ Partial Public Class frmHote
                 lnkPropagerQuota.AccesBoutons(Acces.Consult)
                 AccesControl(Acces.Consult, cmdNettoyerQuota)
 
-                BoutonsQuota.ModeEdit = ModeEdit.Consult
-                grdQuota.ModeEdit = ModeEdit.Consult
+                BoutonsQuota.ModeEdit = ControlsLook.ModeEdit.Consult
+                grdQuota.ModeEdit = ControlsLook.ModeEdit.Consult
 
                 ListFrequence = ListeFrequence()
                 ListLecteurQuota = ListeLecteur()
@@ -483,8 +483,8 @@ Partial Public Class frmHote
                 AccesTab(MENU_HOTE_Majoration, tabConfiguration.Tabs.Item("Majoration"))
                 BoutonsMajoration.AccesBoutons(MENU_HOTE_Majoration)
 
-                BoutonsMajoration.ModeEdit = ModeEdit.Consult
-                grdMajoration.ModeEdit = ModeEdit.Consult
+                BoutonsMajoration.ModeEdit = ControlsLook.ModeEdit.Consult
+                grdMajoration.ModeEdit = ControlsLook.ModeEdit.Consult
 
                 SelectListeMajoration()
                 SelectListeMajorationHistorique()
@@ -494,7 +494,7 @@ Partial Public Class frmHote
                 BoutonsPlanningPresence.AccesBoutons(Acces.Consult)
                 lnkPropagerPlanning.AccesBoutons(Acces.Consult)
 
-                BoutonsPlanningPresence.ModeEdit = ModeEdit.Consult
+                BoutonsPlanningPresence.ModeEdit = ControlsLook.ModeEdit.Consult
 
                 ' Si on accède à cet onglet pour la toute première fois (et pendant l'année scolaire)
                 ' on affiche donc le mois actuel et non le mois de Septembre tel que dans le designer
@@ -534,8 +534,8 @@ Partial Public Class frmHote
 
             Case "Message"
                 BoutonsMessage.AccesBoutons(MENU_HOTE_Messagerie)
-                BoutonsMessage.ModeEdit = ModeEdit.Consult
-                grdMessage.ModeEdit = ModeEdit.Consult
+                BoutonsMessage.ModeEdit = ControlsLook.ModeEdit.Consult
+                grdMessage.ModeEdit = ControlsLook.ModeEdit.Consult
                 SelectListeMessage()
 
             Case "EspaceNum"
