@@ -81,15 +81,15 @@ Public Class frmHoteEdit
 
         ' Filter files are named by report code, and ELRETRA uses a different path prefix.
         Dim strPath As String = FilterDir & IIf(_Appli = Appli.ELRETRA, "\ELRETRA", "\")
-        filterSimple.Fichier = strPath & ConfigTS.Code_Edition.ENEtatHote
-        filterDetail.Fichier = strPath & ConfigTS.Code_Edition.ENDetailHote
-        filterRedoublant.Fichier = strPath & ConfigTS.Code_Edition.ENRedoublant
+        filterSimple.Fichier = strPath & Edition.GeneralTS.Simple
+        filterDetail.Fichier = strPath & Edition.GeneralTS.Detail
+        filterRedoublant.Fichier = strPath & Edition.GeneralTS.Redoublant
         ' Libre1 and Libre2 share code 5019; the -1 and -2 suffixes keep their filter files apart.
         filterLibre1.Fichier = strPath & 5019 & "-1"
         filterLibre2.Fichier = strPath & 5019 & "-2"
-        filterSimpleCodeBarre.Fichier = strPath & ConfigTS.Code_Edition.ENEtatHoteCodeBarre
-        filterBiometrie.Fichier = strPath & ConfigTS.Code_Edition.ENEtatHoteBiometrie
-        filterJourPassage.Fichier = strPath & ConfigTS.Code_Edition.ENListeHoteJourPassage
+        filterSimpleCodeBarre.Fichier = strPath & Edition.GeneralTS.SimpleCodeBarre
+        filterBiometrie.Fichier = strPath & Edition.GeneralTS.Biometrie
+        filterJourPassage.Fichier = strPath & Edition.GeneralTS.JourPassage
     End Sub
     Private Sub InitTri()
         Dim vlTri As New Infragistics.Win.ValueList
@@ -142,7 +142,7 @@ Public Class frmHoteEdit
             Case "Simple"
                 ds = EditionSimple(hTab)
 
-                Code_Edition = ConfigTS.Code_Edition.ENEtatHote
+                Code_Edition = Edition.GeneralTS.Simple
                 strTitre = "LISTE DES HOTES "
                 triEdition = triSimple
                 strLibSelect = filterSimple.WhereValueToText
@@ -150,7 +150,7 @@ Public Class frmHoteEdit
             Case "Detail"
                 ds = EditionDetail()
 
-                Code_Edition = ConfigTS.Code_Edition.ENDetailHote
+                Code_Edition = Edition.GeneralTS.Detail
                 triEdition = triDetail
                 strLibSelect = filterDetail.WhereValueToText
 
@@ -160,7 +160,7 @@ Public Class frmHoteEdit
                 ' The repeater list is printed with the simple list's report code, so its table is
                 ' renamed to the name that report reads. It also writes the same XML file as the
                 ' simple list.
-                Code_Edition = ConfigTS.Code_Edition.ENEtatHote
+                Code_Edition = Edition.GeneralTS.Simple
                 If Not ds Is Nothing Then
                     ds.Tables(0).TableName = "EditionSimple"
                 End If
@@ -196,7 +196,7 @@ Public Class frmHoteEdit
             Case "SimpleCodeBarre"
                 ds = EditionSimpleCodeBarre()
 
-                Code_Edition = ConfigTS.Code_Edition.ENEtatHoteCodeBarre
+                Code_Edition = Edition.GeneralTS.SimpleCodeBarre
                 strTitre = "LISTE DES HOTES "
                 triEdition = triSimpleCodeBarre
                 strLibSelect = filterSimpleCodeBarre.WhereValueToText
@@ -204,7 +204,7 @@ Public Class frmHoteEdit
             Case "Biometrie"
                 ds = EditionBiometrie()
 
-                Code_Edition = ConfigTS.Code_Edition.ENEtatHoteBiometrie
+                Code_Edition = Edition.GeneralTS.Biometrie
                 strTitre = "GABARITS BIOMETRIQUES MANQUANTS"
                 triEdition = triBiometrie
                 strLibSelect = filterBiometrie.WhereValueToText
@@ -213,7 +213,7 @@ Public Class frmHoteEdit
                 If chkJourPassageDetail.Checked Then
                     ds = EditionDetailGrillePassage()
 
-                    Code_Edition = ConfigTS.Code_Edition.ENListeHoteDetailGrillePassage
+                    Code_Edition = Edition.GeneralTS.JourPassageDetail
                     strTitre = "LISTE DES GRILLES D'ACCES ATTRIBUÉES"
                     strTitre &= ControlChars.CrLf & "Pour l'application '" & cboAppliJourPassage.Text & "'"
                     strTitre &= " du " & cboUsageJourPassage.Text.ToLower
@@ -227,7 +227,7 @@ Public Class frmHoteEdit
                 Else
                     ds = EditionJourPassage()
 
-                    Code_Edition = ConfigTS.Code_Edition.ENListeHoteJourPassage
+                    Code_Edition = Edition.GeneralTS.JourPassage
                     strTitre = "LISTE DES JOURS DE PASSAGE"
                     strTitre &= ControlChars.CrLf & "Pour l'application '" & cboAppliJourPassage.Text & "'"
                     If ConfigGeneral.Config_Nb_Semaine > 1 Then
