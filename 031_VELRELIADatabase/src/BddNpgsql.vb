@@ -526,6 +526,69 @@ Public Class BddNpgsql
 
     End Function
 
+    ''' <summary>
+    ''' ExecuteSelect d'une requête à paramètres : les valeurs passent en @p0, @p1, ... dans l'ordre donné.
+    ''' </summary>
+    Public Function ExecuteSelectParam(ByVal Requete As String, ByVal Nom As String, ByRef Resultat As DataSet, ByVal ParamArray Valeurs() As Object) As Boolean
+        Dim Connect As Boolean = Not bOpen
+        Try
+            If Connect AndAlso Open() = False Then
+                Return False
+            End If
+
+            _CurrentCommand = CommandeParam(Requete, Valeurs)
+            If Resultat Is Nothing Then
+                Resultat = New DataSet()
+            End If
+            Call New NpgsqlDataAdapter(_CurrentCommand).Fill(Resultat, Nom)
+
+            If Connect AndAlso Close() = False Then
+                Return False
+            End If
+
+            _ErrorMessage = ""
+            Return True
+        Catch ex As NpgsqlException
+            SetException(ex, Requete)
+            Return False
+        End Try
+
+    End Function
+
+    ''' <summary>
+    ''' ExecuteCommand d'une commande à paramètres : les valeurs passent en @p0, @p1, ... dans l'ordre donné.
+    ''' </summary>
+    Public Function ExecuteCommandParam(ByVal Commande As String, ByVal ParamArray Valeurs() As Object) As Boolean
+        Dim Connect As Boolean = Not bOpen
+        Try
+            If Connect AndAlso Open() = False Then
+                Return False
+            End If
+
+            _CurrentCommand = CommandeParam(Commande, Valeurs)
+            _CurrentCommand.ExecuteNonQuery()
+
+            If Connect AndAlso Close() = False Then
+                Return False
+            End If
+
+            _ErrorMessage = ""
+            Return True
+        Catch ex As NpgsqlException
+            SetException(ex, Commande)
+            Return False
+        End Try
+
+    End Function
+
+    Private Function CommandeParam(ByVal Requete As String, ByVal Valeurs() As Object) As NpgsqlCommand
+        Dim Commande As New NpgsqlCommand(Requete, _Connexion)
+        For i As Integer = 0 To Valeurs.Length - 1
+            Commande.Parameters.AddWithValue("p" & i, If(Valeurs(i), DBNull.Value))
+        Next
+        Return Commande
+    End Function
+
     Public Function ExecuteStoredProcedure(ByVal Procedure As String) As Boolean
         Dim lstParametre As New ArrayList
         Return ExecuteStoredProcedure(Procedure, lstParametre, Not bOpen)
