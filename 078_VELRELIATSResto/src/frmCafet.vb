@@ -769,7 +769,7 @@ Partial Public Class frmCafet
         '
         Me.GroupeBoutons.Ecran = 1
         Me.GroupeBoutons.Location = New System.Drawing.Point(14, 11)
-        Me.GroupeBoutons.ModeEdit = VELRELIA.ControlsLook.BoutonCafet.ModeEditTS.Edition
+        Me.GroupeBoutons.ModeEdit = VELRELIA.ControlsLook.BoutonCafet.AllowEdit
         Me.GroupeBoutons.Name = "GroupeBoutons"
         Me.GroupeBoutons.Size = New System.Drawing.Size(586, 404)
         Me.GroupeBoutons.TabIndex = 10

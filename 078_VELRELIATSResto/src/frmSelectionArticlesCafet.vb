@@ -208,8 +208,8 @@ Public Class frmSelectionArticlesCafet
             End If
         Next
 
-        grdArticle.AllowColSizing = AllowColSizing.Synchronized
-        grdArticle.AutoFitStyle = AutoFitStyle.ResizeAllColumns
+        grdArticle.AllowColSizing = Infragistics.Win.UltraWinGrid.AllowColSizing.Synchronized
+        grdArticle.AutoFitStyle = Infragistics.Win.UltraWinGrid.AutoFitStyle.ResizeAllColumns
 
         'Repositionnement de la table en première position
         grdArticle.UpdateData()
