@@ -215,7 +215,7 @@ Partial Public Class frmAide
 
     End Sub
    
-    Private Sub dtPeriodeEdition_ValueChanged()
+    Private Sub dtPeriodeEdition_ValueChanged() Handles dtPeriodeEdition.ValueChanged
         InitFilter()
     End Sub
 
