@@ -541,7 +541,7 @@ sortir:
         ' remplissage du titre qui s'affichera dans l'état
         ' ajout de la période
         If dtAbsencesPeriode.DateDebut.ToShortDateString = dtAbsencesPeriode.DateFin.ToShortDateString Then
-            Titre = Titre & ControlChars.NewLine & "Journée du " & DateTime.ToShortDateString(dtAbsencesPeriode.DateDebut, True)
+            Titre = Titre & ControlChars.NewLine & "Journée du " & DateTime.DateTime.ToShortDateString(dtAbsencesPeriode.DateDebut, True)
         Else
             Titre = Titre & ControlChars.NewLine & "Période du " & dtAbsencesPeriode.DateDebut.ToShortDateString & " au " & dtAbsencesPeriode.DateFin.ToShortDateString
         End If

@@ -48,7 +48,7 @@ Public Class frmDeplaceRepas
         VELRELIA.Global.Controls.RempliCombo(Liste.ListeUsage(Appli.TSResto), cboUsage)
 
         'Recherche la date du dernier repas pour l'établissement sélectionné
-        Dim dtLastJournal As DateTime = Data.GetLastDateBFM(cboEtab.Value)
+        Dim dtLastJournal As Date = Data.GetLastDateBFM(cboEtab.Value)
 
         ' A DateTime compared to Nothing is its default value. That means no date was returned, so
         ' the floor falls back to 1/1/1753.

@@ -7,7 +7,7 @@ Partial Public Class frmSelf
     ''' This adds a zero-count row for each day of dateDebut's month, one per group, division or
     ''' host type depending on tri. It lets monthly summaries show days without passages.
     ''' </summary>
-    Private Sub InsererDateButoirsRecapMois(ByVal dsEdition As DataSet, ByVal sUsage As String, ByVal dateDebut As DateTime, ByVal iNumRow As Integer, ByVal tri As VELRELIA.Global.Tri)
+    Private Sub InsererDateButoirsRecapMois(ByVal dsEdition As DataSet, ByVal sUsage As String, ByVal dateDebut As Date, ByVal iNumRow As Integer, ByVal tri As VELRELIA.Global.Tri)
 
         ' Stagiaire and CJ filler rows depend on these two parameters.
         Dim bUseStagiaire As Boolean = CBool(VELRELIA.Global.Variables.ListParametre.Item("UseStagiaire").Parametre_Valeur)
@@ -27,7 +27,7 @@ Partial Public Class frmSelf
                 For Each row As DataRow In dsAux.Tables(0).Rows
 
                     Dim rowNew As DataRow = dsEdition.Tables(0).NewRow
-                    rowNew("Jour") = New DateTime(dateDebut.Year, dateDebut.Month, jour)
+                    rowNew("Jour") = New Date(dateDebut.Year, dateDebut.Month, jour)
                     rowNew("Journal_Usage") = sUsage
                     rowNew("Journal_Usage_Lib") = Me.rmUsage.GetString(sUsage)
                     rowNew("Hote_EleCom_ID") = row("Groupe_Id")
@@ -52,7 +52,7 @@ Partial Public Class frmSelf
                     ' Insertion dans le DataSet s'il y a au moins un passage
                     If dsEdition.Tables(0).Select("Hote_EleCom_Id=" & row("Division_Id")).Length > 0 Then
                         Dim rowNew As DataRow = dsEdition.Tables(0).NewRow
-                        rowNew("Jour") = New DateTime(dateDebut.Year, dateDebut.Month, jour)
+                        rowNew("Jour") = New Date(dateDebut.Year, dateDebut.Month, jour)
                         rowNew("Journal_Usage") = sUsage
                         rowNew("Journal_Usage_Lib") = Me.rmUsage.GetString(sUsage)
                         rowNew("Hote_EleCom_Id") = row("Division_Id")
@@ -76,7 +76,7 @@ Partial Public Class frmSelf
                        (i = VELRELIA.Global.TypeHote.CJ And Not bUseCarteJetable) Then Continue For
 
                     Dim rowNew As DataRow = dsEdition.Tables(0).NewRow
-                    rowNew("Jour") = New DateTime(dateDebut.Year, dateDebut.Month, jour)
+                    rowNew("Jour") = New Date(dateDebut.Year, dateDebut.Month, jour)
                     rowNew("Journal_Usage") = sUsage
                     rowNew("Journal_Usage_Lib") = Me.rmUsage.GetString(sUsage)
                     rowNew("Hote_EleCom_ID") = i

@@ -13,11 +13,11 @@ Partial Public Class frmSelf
     ''' Adds a row with NbPassage 0 to the first table of dsEdition, in place, for each day from
     ''' dtDebut to dtFin and each usage that has no row yet. Always returns True.
     ''' </summary>
-    Private Function CompleterJoursVides(ByVal dtDebut As DateTime, _
-                                         ByVal dtFin As DateTime, _
+    Private Function CompleterJoursVides(ByVal dtDebut As Date, _
+                                         ByVal dtFin As Date, _
                                          ByVal lstUsages As String, _
                                          ByRef dsEdition As DataSet) As Boolean
-        Dim dtJourPassage As DateTime = dtDebut
+        Dim dtJourPassage As Date = dtDebut
         Dim rowJourVide As DataRow
         Dim drRowsUsages() As DataRow
         Dim TSHoteElecom As String
@@ -90,14 +90,14 @@ Partial Public Class frmSelf
     Private Function EditionDetailMois() As DataSet
         Dim SQL As String = String.Empty
         Dim dsDetailMois As New DataSet
-        Dim dtDebutMois, dtFinMois As DateTime
+        Dim dtDebutMois, dtFinMois As Date
         Dim NomFichierXML As String
 
         ' Always the whole month of DateDebut, whatever end date is chosen. A DateDebut in a
         ' leap-year February gives day 1 at 00:00:00 to day 29 at 23:59:59.
-        dtDebutMois = New DateTime(tsPeriodeEdition.DateDebut.Year, tsPeriodeEdition.DateDebut.Month, 1, 0, 0, 0)
-        dtFinMois = New DateTime(tsPeriodeEdition.DateDebut.Year, tsPeriodeEdition.DateDebut.Month, _
-                                 DateTime.DaysInMonth(tsPeriodeEdition.DateDebut.Year, tsPeriodeEdition.DateDebut.Month), _
+        dtDebutMois = New Date(tsPeriodeEdition.DateDebut.Year, tsPeriodeEdition.DateDebut.Month, 1, 0, 0, 0)
+        dtFinMois = New Date(tsPeriodeEdition.DateDebut.Year, tsPeriodeEdition.DateDebut.Month, _
+                                 Date.DaysInMonth(tsPeriodeEdition.DateDebut.Year, tsPeriodeEdition.DateDebut.Month), _
                                  23, _
                                  59, _
                                  59)
@@ -243,7 +243,7 @@ Partial Public Class frmSelf
         Dim SQL As String = String.Empty
         Dim dsRecapAnnul As New DataSet
         Dim Selection_Groupe As Boolean
-        Dim dtDebutAnnee, dtFinAnnee As DateTime
+        Dim dtDebutAnnee, dtFinAnnee As Date
         Dim NomFichierEditionXML As String
         Dim uneValeur As Integer
         Dim triSelectionne As Tri
@@ -330,13 +330,13 @@ Partial Public Class frmSelf
 
         ' Déterminer l'année scolaire en cours
         If tsPeriodeEdition.DateDebut.Month >= CDbl(ListParametre("MoisDebutAnneeSco").Parametre_Valeur) Then
-            dtDebutAnnee = New DateTime(tsPeriodeEdition.DateDebut.Year, _
+            dtDebutAnnee = New Date(tsPeriodeEdition.DateDebut.Year, _
                                         ListParametre("MoisDebutAnneeSco").Parametre_Valeur, _
                                         1, _
                                         0, 0, 0)
 
         Else
-            dtDebutAnnee = New DateTime(CDate(tsPeriodeEdition.DateDebut).AddYears(-1).Year, _
+            dtDebutAnnee = New Date(CDate(tsPeriodeEdition.DateDebut).AddYears(-1).Year, _
                                         ListParametre("MoisDebutAnneeSco").Parametre_Valeur, _
                                         1, _
                                         0, 0, 0)

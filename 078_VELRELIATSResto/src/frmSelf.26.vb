@@ -140,7 +140,7 @@ Partial Public Class frmSelf
             Dim S As New Date(Me.DMM.Date_Action.Year, Me.DMM.Date_Action.Month, Me.DMM.Date_Action.Day, 0, 0, 0)
             ' S and E are both midnight, a day apart, so the count covers the whole calendar day
             ' of Date_Action whatever its time.
-            Dim E As Date = (New DateTime(Me.DMM.Date_Action.Year, Me.DMM.Date_Action.Month, Me.DMM.Date_Action.Day, 0, 0, 0)).AddDays(1.0R)
+            Dim E As Date = (New Date(Me.DMM.Date_Action.Year, Me.DMM.Date_Action.Month, Me.DMM.Date_Action.Day, 0, 0, 0)).AddDays(1.0R)
             nbPass = Resto.GetNbPassages(_Hote_Id, Acte.DEJ, Me.DMM.Usage, S, E)
             oneAnoIsOn = True
         End If
