@@ -13,18 +13,7 @@ Public Class MailHote
     ''' <summary>Le courriel HoteMail_Id, lu dans TSF_HoteMail (table "HoteMail").</summary>
     Public Shared Function GetMailDataSet(ByVal HoteMail_Id As Integer) As DataSet
         Dim ds As New DataSet
-        Dim bConnect As Boolean = VELRELIA.Global.Variables.BDD.Connexion Is Nothing OrElse VELRELIA.Global.Variables.BDD.Connexion.State <> ConnectionState.Open
-        Try
-            If bConnect AndAlso Not VELRELIA.Global.Variables.BDD.Open() Then Throw New Exception(VELRELIA.Global.Variables.BDD.ErrorMessage)
-            Using cmd As New Npgsql.NpgsqlCommand("SELECT * FROM TSF_HoteMail WHERE HoteMail_Id = @Id", VELRELIA.Global.Variables.BDD.Connexion)
-                cmd.Parameters.AddWithValue("Id", HoteMail_Id)
-                Using da As New Npgsql.NpgsqlDataAdapter(cmd)
-                    da.Fill(ds, "HoteMail")
-                End Using
-            End Using
-        Finally
-            If bConnect Then VELRELIA.Global.Variables.BDD.Close()
-        End Try
+        If Not VELRELIA.Global.Variables.BDD.ExecuteSelectParam("SELECT * FROM TSF_HoteMail WHERE HoteMail_Id = @p0", "HoteMail", ds, HoteMail_Id) Then Throw New Exception(VELRELIA.Global.Variables.BDD.ErrorMessage)
         Return ds
     End Function
 

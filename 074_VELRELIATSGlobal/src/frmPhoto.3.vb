@@ -336,21 +336,9 @@ Partial Public Class frmPhoto
 
     ''' <summary>Enregistre le chemin de photo d'une personne (valeurs passées en paramètres).</summary>
     Private Function UpdateCheminPhoto(ByVal Hote_Id As Integer, ByVal sChemin As String) As Boolean
-        Dim bConnect As Boolean = BDD.Connexion Is Nothing OrElse BDD.Connexion.State <> ConnectionState.Open
-        Try
-            If bConnect AndAlso Not BDD.Open() Then Throw New Exception(BDD.ErrorMessage)
-            Using cmd As New Npgsql.NpgsqlCommand("UPDATE TSF_Hote SET Hote_Photo = @Photo WHERE Hote_Id = @Id", BDD.Connexion)
-                cmd.Parameters.AddWithValue("Photo", sChemin)
-                cmd.Parameters.AddWithValue("Id", Hote_Id)
-                cmd.ExecuteNonQuery()
-            End Using
-            Return True
-        Catch ex As Exception
-            MessageBox.Show(ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Return False
-        Finally
-            If bConnect Then BDD.Close()
-        End Try
+        If BDD.ExecuteCommandParam("UPDATE TSF_Hote SET Hote_Photo = @p0 WHERE Hote_Id = @p1", sChemin, Hote_Id) Then Return True
+        MessageBox.Show(BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Return False
     End Function
 
     Private Sub ChargeTabPageConfiguration()

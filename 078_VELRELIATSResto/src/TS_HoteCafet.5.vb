@@ -83,7 +83,7 @@ Partial Public Class TS_HoteCafet
         Dim ds As New DataSet
         Dim bResultat As Boolean = False
         Cursor.Current = Affichage.Curseur(Affichage.Curseurs.Attendre)
-        If SelectParam("SELECT TSC_HoteTarif.Tarif_Id FROM TSC_HoteTarif INNER JOIN TSC_Tarif ON TSC_HoteTarif.Tarif_Id = TSC_Tarif.Tarif_Id WHERE Hote_Id = @p0 AND Appli_Id = @p1", "HoteTarif", ds, HoteId, CInt([Global].Appli.Hote)) Then
+        If BDD.ExecuteSelectParam("SELECT TSC_HoteTarif.Tarif_Id FROM TSC_HoteTarif INNER JOIN TSC_Tarif ON TSC_HoteTarif.Tarif_Id = TSC_Tarif.Tarif_Id WHERE Hote_Id = @p0 AND Appli_Id = @p1", "HoteTarif", ds, HoteId, CInt([Global].Appli.Hote)) Then
             bResultat = ds.Tables("HoteTarif").Rows.Count > 0
         End If
         Cursor.Current = Affichage.Curseur(Affichage.Curseurs.Defaut)
@@ -139,7 +139,7 @@ Partial Public Class TS_HoteCafet
         Dim ds As New DataSet
 
         Cursor.Current = Affichage.Curseur(Affichage.Curseurs.AttenteBDD)
-        If Not SelectParam("SELECT HoteProfil_Forfait_Module FROM TSF_HoteProfil WHERE Hote_Id = @p0", "Profil", ds, _Hote_Id) Then GoTo Fin
+        If Not BDD.ExecuteSelectParam("SELECT HoteProfil_Forfait_Module FROM TSF_HoteProfil WHERE Hote_Id = @p0", "Profil", ds, _Hote_Id) Then GoTo Fin
         If _Hote_Mode = Mode.Forfait AndAlso ds.Tables("Profil").Rows.Count > 0 Then
             ModuleForfait = CInt(Conversion.Convert.SiDbNull(ds.Tables("Profil").Rows(0).Item("HoteProfil_Forfait_Module"), Conversion.Convert.RetourDbNull.Zero))
         End If
@@ -279,7 +279,7 @@ Fin:
         sSql &= "   AND Hote_Id = @p0 AND Journal_Acte = @p1 "
         sSql &= "   AND Journal_Date_Heure_Action >= @p2 AND Journal_Date_Heure_Action < @p3 "
         sSql &= " GROUP BY Mois ORDER BY Mois "
-        If SelectParam(sSql, "Annuel", ds, _Hote_Id, CInt(Acte.ClicCafet), dDebut, dFin) Then
+        If BDD.ExecuteSelectParam(sSql, "Annuel", ds, _Hote_Id, CInt(Acte.ClicCafet), dDebut, dFin) Then
             grdCafetAnnuel.BeginUpdate()
             grdCafetAnnuel.DataSource = ds
             grdCafetAnnuel.DataBind()

@@ -39,7 +39,7 @@ Partial Public Class TS_HoteSelf
         sSql &= "   LEFT JOIN TSC_Journal ON Date(TSC_Journal.Journal_Date_Heure_Action) = j.Jour::date "
         sSql &= "     AND TSC_Journal.Hote_Id = @p0 AND TSC_Journal.Jet_Id IS Null AND TSC_Journal.Journal_Acte = @p3 "
         sSql &= " GROUP BY j.Jour ORDER BY j.Jour "
-        If SelectParam(sSql, "Jour", ds, _Hote_Id, dtSelfHisto.DateDebut.Date, dtSelfHisto.DateFin.Date, CInt(Acte.PassageHote)) Then
+        If BDD.ExecuteSelectParam(sSql, "Jour", ds, _Hote_Id, dtSelfHisto.DateDebut.Date, dtSelfHisto.DateFin.Date, CInt(Acte.PassageHote)) Then
             AddDetail(ds)
         End If
     End Sub
@@ -94,7 +94,7 @@ Partial Public Class TS_HoteSelf
         sSql &= "   AND Hote_Id = @p0 AND Journal_Acte = @p1 "
         sSql &= "   AND Journal_Date_Heure_Action >= @p2 AND Journal_Date_Heure_Action < @p3 "
         sSql &= " GROUP BY Mois ORDER BY Mois "
-        If SelectParam(sSql, "Annuel", ds, _Hote_Id, CInt(Acte.PassageHote), dDebut, dFin) Then
+        If BDD.ExecuteSelectParam(sSql, "Annuel", ds, _Hote_Id, CInt(Acte.PassageHote), dDebut, dFin) Then
             grdSelfAnnuel.BeginUpdate()
             grdSelfAnnuel.DataSource = ds
             grdSelfAnnuel.DataBind()
@@ -139,7 +139,7 @@ Partial Public Class TS_HoteSelf
         sSql &= "   LEFT JOIN AID_Source ON AID_Aide.Source_Id = AID_Source.Source_Id "
         sSql &= "   LEFT JOIN AID_HoteAide ON AID_Aide.Aide_Id = AID_HoteAide.Aide_Id AND AID_HoteAide.Hote_Id = @p0 "
         sSql &= " ORDER BY Source_Lib, AID_Aide.Aide_Usage "
-        If SelectParam(sSql, "HoteAide", ds, _Hote_Id) Then
+        If BDD.ExecuteSelectParam(sSql, "HoteAide", ds, _Hote_Id) Then
             grdHoteAide.BeginUpdate()
             grdHoteAide.DataSource = ds
             grdHoteAide.DataBind()
@@ -172,7 +172,7 @@ Partial Public Class TS_HoteSelf
         sSQL &= "   LEFT JOIN TSF_Division ON TSF_Hote.Division_Id = TSF_Division.Division_Id "
         sSQL &= "   LEFT JOIN TSF_Regime ON TSF_Hote.Regime_Id = TSF_Regime.Regime_Id "
         sSQL &= " WHERE TSF_Hote.Hote_Id = @p0 "
-        If Not SelectParam(sSQL, "DecisionAide", BDS, _Hote_Id) Then Return Nothing
+        If Not BDD.ExecuteSelectParam(sSQL, "DecisionAide", BDS, _Hote_Id) Then Return Nothing
 
         sSQL = " SELECT TSF_Hote.Hote_Id, "
         sSQL &= "  SUM(Aide_Mnt_Aide) As Mnt_Aide, Max(Prix_Montant) As Prix_Repas, "
@@ -192,7 +192,7 @@ Partial Public Class TS_HoteSelf
         sSQL &= " WHERE TSF_Hote.Hote_Id = @p0 "
         sSQL &= " GROUP BY TSF_Hote.Hote_Id, Prix_Usage "
         sSQL &= " ORDER BY Prix_Usage "
-        If Not SelectParam(sSQL, "Montant", BDS, _Hote_Id) Then Return Nothing
+        If Not BDD.ExecuteSelectParam(sSQL, "Montant", BDS, _Hote_Id) Then Return Nothing
 
         Return BDS
     End Function

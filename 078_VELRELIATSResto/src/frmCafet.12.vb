@@ -126,8 +126,8 @@ Partial Public Class frmCafet
         For Each rowArticle As UltraGridRow In grdArticle.Selected.Rows
             If rowArticle.Band.Index = 0 Then
                 Dim Article_Id As Integer = CInt(rowArticle.Cells("Article_Id").Value)
-                If Not ExecuteParam("DELETE FROM CFT_ArticleEcran WHERE Article_Id = @p0", Article_Id) Then Exit For
-                If Not ExecuteParam("DELETE FROM CFT_Article WHERE Article_Id = @p0", Article_Id) Then Exit For
+                If Not BDD.ExecuteCommandParam("DELETE FROM CFT_ArticleEcran WHERE Article_Id = @p0", Article_Id) Then Exit For
+                If Not BDD.ExecuteCommandParam("DELETE FROM CFT_Article WHERE Article_Id = @p0", Article_Id) Then Exit For
             End If
         Next
         SelectListeArticle()
@@ -182,7 +182,7 @@ Partial Public Class frmCafet
         Next
         bPremierEcranLibre = True
 
-        If SelectParam("SELECT Ecran_Num, Ecran_Lib FROM CFT_Ecran WHERE Caisse_Id = @p0 ORDER BY Ecran_Num", "Ecran", ds, CInt(cboCaisse.Value)) Then
+        If BDD.ExecuteSelectParam("SELECT Ecran_Num, Ecran_Lib FROM CFT_Ecran WHERE Caisse_Id = @p0 ORDER BY Ecran_Num", "Ecran", ds, CInt(cboCaisse.Value)) Then
             If ds.Tables("Ecran").Rows.Count = 0 Then
                 AddEcran(True)
             Else
@@ -206,10 +206,10 @@ Partial Public Class frmCafet
 
         If Nouveau Then
             Dim ds As New DataSet
-            If Not SelectParam("SELECT COALESCE(Max(Ecran_Num) + 1, 0) AS Ecran_Num FROM CFT_Ecran WHERE Caisse_Id = @p0", "Num", ds, Caisse_Id) Then Exit Sub
+            If Not BDD.ExecuteSelectParam("SELECT COALESCE(Max(Ecran_Num) + 1, 0) AS Ecran_Num FROM CFT_Ecran WHERE Caisse_Id = @p0", "Num", ds, Caisse_Id) Then Exit Sub
             Ecran_Num = CInt(ds.Tables("Num").Rows(0)("Ecran_Num"))
             Ecran_Lib = "Ecran" & (Ecran_Num + 1).ToString
-            If Not ExecuteParam("INSERT INTO CFT_Ecran (Ecran_Id, Ecran_Num, Ecran_Lib, Caisse_Id) VALUES (NextId('CFT_Ecran'), @p0, @p1, @p2)", Ecran_Num, Ecran_Lib, Caisse_Id) Then Exit Sub
+            If Not BDD.ExecuteCommandParam("INSERT INTO CFT_Ecran (Ecran_Id, Ecran_Num, Ecran_Lib, Caisse_Id) VALUES (NextId('CFT_Ecran'), @p0, @p1, @p2)", Ecran_Num, Ecran_Lib, Caisse_Id) Then Exit Sub
         End If
 
         If bPremierEcranLibre Then
@@ -236,8 +236,8 @@ Partial Public Class frmCafet
     Private Sub RemoveEcran()
         Dim grp As TS_BoutonCafetGroupe = GetGroupeBoutons(tabEcrans.SelectedTab)
         If grp Is Nothing Then Exit Sub
-        If Not ExecuteParam("DELETE FROM CFT_ArticleEcran WHERE Ecran_Id IN (SELECT Ecran_Id FROM CFT_Ecran WHERE Caisse_Id = @p0 AND Ecran_Num = @p1)", CInt(cboCaisse.Value), grp.Ecran) Then Exit Sub
-        If Not ExecuteParam("DELETE FROM CFT_Ecran WHERE Caisse_Id = @p0 AND Ecran_Num = @p1", CInt(cboCaisse.Value), grp.Ecran) Then Exit Sub
+        If Not BDD.ExecuteCommandParam("DELETE FROM CFT_ArticleEcran WHERE Ecran_Id IN (SELECT Ecran_Id FROM CFT_Ecran WHERE Caisse_Id = @p0 AND Ecran_Num = @p1)", CInt(cboCaisse.Value), grp.Ecran) Then Exit Sub
+        If Not BDD.ExecuteCommandParam("DELETE FROM CFT_Ecran WHERE Caisse_Id = @p0 AND Ecran_Num = @p1", CInt(cboCaisse.Value), grp.Ecran) Then Exit Sub
         InitGroupeBoutons()
     End Sub
 
@@ -276,7 +276,7 @@ Partial Public Class frmCafet
         Dim grp As TS_BoutonCafetGroupe = GetGroupeBoutons(tabEcrans.SelectedTab)
         txtModifTextOnglet.Visible = False
         If grp Is Nothing OrElse txtModifTextOnglet.Text.Trim = String.Empty Then Exit Sub
-        If ExecuteParam("UPDATE CFT_Ecran SET Ecran_Lib = @p0 WHERE Caisse_Id = @p1 AND Ecran_Num = @p2", txtModifTextOnglet.Text.Trim, CInt(cboCaisse.Value), grp.Ecran) Then
+        If BDD.ExecuteCommandParam("UPDATE CFT_Ecran SET Ecran_Lib = @p0 WHERE Caisse_Id = @p1 AND Ecran_Num = @p2", txtModifTextOnglet.Text.Trim, CInt(cboCaisse.Value), grp.Ecran) Then
             tabEcrans.SelectedTab.Text = txtModifTextOnglet.Text.Trim
         End If
     End Sub
@@ -289,8 +289,8 @@ Partial Public Class frmCafet
     Private Sub SaveBouton(ByVal FileName As String)
         Dim ds As New DataSet
         Cursor.Current = Affichage.Affichage.Curseur(Affichage.Affichage.Curseurs.Attente)
-        If SelectParam("SELECT Ecran_Num, Ecran_Lib FROM CFT_Ecran WHERE Caisse_Id = @p0 ORDER BY Ecran_Num", "CFT_EcranCaisse", ds, CInt(cboCaisse.Value)) _
-           AndAlso SelectParam("SELECT CFT_Ecran.Ecran_Num, CFT_ArticleEcran.Article_Id, CFT_ArticleEcran.ArticleEcran_Index_Bouton FROM CFT_ArticleEcran INNER JOIN CFT_Ecran ON CFT_ArticleEcran.Ecran_Id = CFT_Ecran.Ecran_Id WHERE CFT_Ecran.Caisse_Id = @p0 ORDER BY CFT_Ecran.Ecran_Num, CFT_ArticleEcran.ArticleEcran_Index_Bouton", "CFT_ArticleEcran", ds, CInt(cboCaisse.Value)) Then
+        If BDD.ExecuteSelectParam("SELECT Ecran_Num, Ecran_Lib FROM CFT_Ecran WHERE Caisse_Id = @p0 ORDER BY Ecran_Num", "CFT_EcranCaisse", ds, CInt(cboCaisse.Value)) _
+           AndAlso BDD.ExecuteSelectParam("SELECT CFT_Ecran.Ecran_Num, CFT_ArticleEcran.Article_Id, CFT_ArticleEcran.ArticleEcran_Index_Bouton FROM CFT_ArticleEcran INNER JOIN CFT_Ecran ON CFT_ArticleEcran.Ecran_Id = CFT_Ecran.Ecran_Id WHERE CFT_Ecran.Caisse_Id = @p0 ORDER BY CFT_Ecran.Ecran_Num, CFT_ArticleEcran.ArticleEcran_Index_Bouton", "CFT_ArticleEcran", ds, CInt(cboCaisse.Value)) Then
             Try
                 ds.WriteXml(FileName, XmlWriteMode.WriteSchema)
             Catch ex As Exception

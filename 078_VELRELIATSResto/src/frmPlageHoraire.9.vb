@@ -74,15 +74,15 @@ Partial Public Class frmPlageHoraire
 
         ListMode = Liste.ListeMode()
         ' Droits d'accès du self et de la cafétéria proposés pour chaque régime
-        If SelectParam("SELECT DroitResto_Id, DroitResto_Lib, DroitResto_Borne, DroitResto_En_Service FROM TSF_DroitResto WHERE Appli_Id = @p0 ORDER BY DroitResto_Lib", "Self", ds, 1) Then
+        If BDD.ExecuteSelectParam("SELECT DroitResto_Id, DroitResto_Lib, DroitResto_Borne, DroitResto_En_Service FROM TSF_DroitResto WHERE Appli_Id = @p0 ORDER BY DroitResto_Lib", "Self", ds, 1) Then
             uddSelf.DataSource = ds.Tables("Self")
             ModifComboDroitResto([Global].Appli.TS_Self)
         End If
-        If SelectParam("SELECT DroitResto_Id, DroitResto_Lib, DroitResto_Borne, DroitResto_En_Service FROM TSF_DroitResto WHERE Appli_Id = @p0 ORDER BY DroitResto_Lib", "Cafet", ds, 3) Then
+        If BDD.ExecuteSelectParam("SELECT DroitResto_Id, DroitResto_Lib, DroitResto_Borne, DroitResto_En_Service FROM TSF_DroitResto WHERE Appli_Id = @p0 ORDER BY DroitResto_Lib", "Cafet", ds, 3) Then
             uddCafet.DataSource = ds.Tables("Cafet")
             ModifComboDroitResto([Global].Appli.TS_Cafet)
         End If
-        If SelectParam("SELECT Tarif_Id, Tarif_Lib FROM TSC_Tarif WHERE Appli_Id = @p0 ORDER BY Tarif_Lib", "Tarif", ds, CInt([Global].Appli.Self)) Then
+        If BDD.ExecuteSelectParam("SELECT Tarif_Id, Tarif_Lib FROM TSC_Tarif WHERE Appli_Id = @p0 ORDER BY Tarif_Lib", "Tarif", ds, CInt([Global].Appli.Self)) Then
             uddTarif.DataSource = ds.Tables("Tarif")
             uddTarif.ValueMember = "Tarif_Id"
             uddTarif.DisplayMember = "Tarif_Lib"
@@ -204,7 +204,7 @@ Partial Public Class frmPlageHoraire
             Next
             If MessageBox.Show(rmMessage.GetString(Me.Name & ".MsgBoxPropagerQualite").Replace("[NBHOTES]", lstHotes.Count.ToString), Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                 Cursor.Current = Affichage.Curseur(Curseurs.Sablier)
-                If ExecuteParam("UPDATE TSF_Hote SET Regime_Id = @p0 WHERE Hote_Id::int = ANY(@p1)", CInt(grdRegime.ActiveRow.Cells("Regime_Id").Value), lstHotes.ToArray) Then
+                If BDD.ExecuteCommandParam("UPDATE TSF_Hote SET Regime_Id = @p0 WHERE Hote_Id::int = ANY(@p1)", CInt(grdRegime.ActiveRow.Cells("Regime_Id").Value), lstHotes.ToArray) Then
                     Me.tabDroitResto.Tabs("RecapPlageHoraire").Tag = False
                 End If
                 Cursor.Current = Affichage.Curseur(Curseurs.Normal)
@@ -451,7 +451,7 @@ Partial Public Class frmPlageHoraire
     Private Function IsGrilleSupprimable(ByVal grd As ControlsLook.TS_Grid) As Boolean
         Dim ds As New DataSet
         For Each row As UltraGridRow In grd.Selected.Rows
-            If Not SelectParam("SELECT COUNT(*) AS Nb FROM TSF_RegimeDroitResto WHERE DroitResto_Id = @p0", "Nb", ds, CInt(row.Cells("DroitResto_Id").Value)) Then Return False
+            If Not BDD.ExecuteSelectParam("SELECT COUNT(*) AS Nb FROM TSF_RegimeDroitResto WHERE DroitResto_Id = @p0", "Nb", ds, CInt(row.Cells("DroitResto_Id").Value)) Then Return False
             If CInt(ds.Tables("Nb").Rows(ds.Tables("Nb").Rows.Count - 1)("Nb")) > 0 Then
                 MessageBox.Show(rmMessage.GetString(Me.Name & ".MsgBoxNonSupprPlage"), Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Return False
@@ -474,9 +474,9 @@ Partial Public Class frmPlageHoraire
         Cursor.Current = Affichage.Curseur(Curseurs.Sablier)
         For Each row As UltraGridRow In grd.Selected.Rows
             Dim Id As Integer = CInt(row.Cells("DroitResto_Id").Value)
-            If Not ExecuteParam("DELETE FROM TSF_DroitRestoGrille WHERE DroitResto_Id = @p0", Id) Then Exit For
-            If Not ExecuteParam("DELETE FROM TSF_HoteDroitResto WHERE DroitResto_Id = @p0", Id) Then Exit For
-            If Not ExecuteParam("DELETE FROM TSF_DroitResto WHERE DroitResto_Id = @p0", Id) Then Exit For
+            If Not BDD.ExecuteCommandParam("DELETE FROM TSF_DroitRestoGrille WHERE DroitResto_Id = @p0", Id) Then Exit For
+            If Not BDD.ExecuteCommandParam("DELETE FROM TSF_HoteDroitResto WHERE DroitResto_Id = @p0", Id) Then Exit For
+            If Not BDD.ExecuteCommandParam("DELETE FROM TSF_DroitResto WHERE DroitResto_Id = @p0", Id) Then Exit For
         Next
         Cursor.Current = Affichage.Curseur(Curseurs.Normal)
     End Sub
@@ -503,9 +503,9 @@ Partial Public Class frmPlageHoraire
         Dim ds As New DataSet
         Dim row As UltraGridRow = grd.Rows(grd.Rows.Count - 1)
         Cursor.Current = Affichage.Curseur(Curseurs.Sablier)
-        If SelectParam("SELECT NextId('TSF_DroitResto') AS Id", "Id", ds) Then
+        If BDD.ExecuteSelectParam("SELECT NextId('TSF_DroitResto') AS Id", "Id", ds) Then
             Dim Id As Integer = CInt(ds.Tables("Id").Rows(0)("Id"))
-            If ExecuteParam("INSERT INTO TSF_DroitResto (DroitResto_Id, Appli_Id, DroitResto_Elecom, DroitResto_En_Service, DroitResto_Borne, DroitResto_Note, DroitResto_Lib) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6)", _
+            If BDD.ExecuteCommandParam("INSERT INTO TSF_DroitResto (DroitResto_Id, Appli_Id, DroitResto_Elecom, DroitResto_En_Service, DroitResto_Borne, DroitResto_Note, DroitResto_Lib) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6)", _
                             Id, Appli_Id, CShort(row.Cells("DroitResto_Elecom").Value), CBool(Conversion.Convert.SiDbNull(row.Cells("DroitResto_En_Service").Value, Conversion.Convert.RetourDbNull.False)), _
                             CShort(GetBornes(row)), Conversion.Convert.SiDbNull(row.Cells("DroitResto_Note").Value, Conversion.Convert.RetourDbNull.Nothing), row.Cells("DroitResto_Lib").Text.Trim) Then
                 SaveGrilleDroitResto(Id, "0", lstGrille, tabSemaine, tabUsage)
@@ -519,7 +519,7 @@ Partial Public Class frmPlageHoraire
         For Each row As UltraGridRow In grd.Rows
             Dim Id As Integer = CInt(row.Cells("DroitResto_Id").Value)
             If row.DataChanged Then
-                If Not ExecuteParam("UPDATE TSF_DroitResto SET DroitResto_Elecom = @p0, DroitResto_En_Service = @p1, DroitResto_Borne = @p2, DroitResto_Note = @p3, DroitResto_Lib = @p4 WHERE DroitResto_Id = @p5", _
+                If Not BDD.ExecuteCommandParam("UPDATE TSF_DroitResto SET DroitResto_Elecom = @p0, DroitResto_En_Service = @p1, DroitResto_Borne = @p2, DroitResto_Note = @p3, DroitResto_Lib = @p4 WHERE DroitResto_Id = @p5", _
                                     CShort(row.Cells("DroitResto_Elecom").Value), CBool(Conversion.Convert.SiDbNull(row.Cells("DroitResto_En_Service").Value, Conversion.Convert.RetourDbNull.False)), _
                                     CShort(GetBornes(row)), Conversion.Convert.SiDbNull(row.Cells("DroitResto_Note").Value, Conversion.Convert.RetourDbNull.Nothing), row.Cells("DroitResto_Lib").Text.Trim, Id) Then Exit For
             End If
@@ -535,12 +535,12 @@ Partial Public Class frmPlageHoraire
     ''' </summary>
     Private Function SaveGrilleDroitResto(ByVal DroitResto_Id As Integer, ByVal Cle As String, ByVal lstGrille As Hashtable, ByVal tabSemaine As UltraTabControl, ByVal tabUsage As UltraTabControl) As Boolean
         If lstGrille Is Nothing Then Return True
-        If Not ExecuteParam("DELETE FROM TSF_DroitRestoGrille WHERE DroitResto_Id = @p0", DroitResto_Id) Then Return False
+        If Not BDD.ExecuteCommandParam("DELETE FROM TSF_DroitRestoGrille WHERE DroitResto_Id = @p0", DroitResto_Id) Then Return False
         For Each _TabSemaine As UltraTab In tabSemaine.Tabs
             For Each _TabUsage As UltraTab In tabUsage.Tabs
                 Dim Valeur() As String = CType(lstGrille(Cle & "|" & _TabSemaine.Key & "|" & _TabUsage.Key), String())
                 If Valeur IsNot Nothing Then
-                    If Not ExecuteParam("INSERT INTO TSF_DroitRestoGrille (DroitRestoGrille_Id, DroitResto_Id, DroitRestoGrille_Semaine, DroitRestoGrille_Usage, DroitRestoGrille_Lun, DroitRestoGrille_Mar, DroitRestoGrille_Mer, DroitRestoGrille_Jeu, DroitRestoGrille_Ven, DroitRestoGrille_Sam, DroitRestoGrille_Dim) " & _
+                    If Not BDD.ExecuteCommandParam("INSERT INTO TSF_DroitRestoGrille (DroitRestoGrille_Id, DroitResto_Id, DroitRestoGrille_Semaine, DroitRestoGrille_Usage, DroitRestoGrille_Lun, DroitRestoGrille_Mar, DroitRestoGrille_Mer, DroitRestoGrille_Jeu, DroitRestoGrille_Ven, DroitRestoGrille_Sam, DroitRestoGrille_Dim) " & _
                                         "VALUES (NextId('TSF_DroitRestoGrille'), @p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9)", _
                                         DroitResto_Id, CShort(_TabSemaine.Key), CShort(_TabUsage.Key), Valeur(0), Valeur(1), Valeur(2), Valeur(3), Valeur(4), Valeur(5), Valeur(6)) Then Return False
                 End If
@@ -553,7 +553,7 @@ Partial Public Class frmPlageHoraire
     ''' Enregistre la semaine actuelle et le nombre de semaines, puis relit la configuration.
     ''' </summary>
     Private Sub UpdateSemaine()
-        If ExecuteParam("UPDATE ZZZ_Config SET Config_Nb_Semaine = @p0, Config_Semaine_Actuel = @p1, Config_Semaine_Changement = @p2", _
+        If BDD.ExecuteCommandParam("UPDATE ZZZ_Config SET Config_Nb_Semaine = @p0, Config_Semaine_Actuel = @p1, Config_Semaine_Changement = @p2", _
                         CShort(updConfig_Nb_Semaine.Value), CShort(updConfig_Semaine_Actuel.Value), VELRELIA.DateTime.DateTime.GetWeekOfYear(Now, DayOfWeek.Monday)) Then
             GlobalInit.InitConfigGeneral()
             updConfig_Nb_Semaine.Tag = updConfig_Nb_Semaine.Value
@@ -581,7 +581,7 @@ Partial Public Class frmPlageHoraire
         Dim ds As New DataSet
         Dim Jours() As String = {"Lun", "Mar", "Mer", "Jeu", "Ven", "Sam", "Dim"}
         listGrilleCafet = New Hashtable
-        If Not SelectParam("SELECT * FROM TSF_DroitRestoGrille WHERE DroitResto_Id IN (SELECT DroitResto_Id FROM TSF_DroitResto WHERE Appli_Id = @p0)", "Grille", ds, 3) Then Exit Sub
+        If Not BDD.ExecuteSelectParam("SELECT * FROM TSF_DroitRestoGrille WHERE DroitResto_Id IN (SELECT DroitResto_Id FROM TSF_DroitResto WHERE Appli_Id = @p0)", "Grille", ds, 3) Then Exit Sub
         For Each row As UltraGridRow In grdGrilleCafet.Rows
             For Each _TabSemaine As UltraTab In tabSemaineCafet.Tabs
                 For Each _TabUsage As UltraTab In tabUsageCafet.Tabs
@@ -683,8 +683,8 @@ Partial Public Class frmPlageHoraire
             Dim lHoteId As Integer
             For Each sHote As String In asHotes
                 If Not Integer.TryParse(sHote.Trim, lHoteId) Then Continue For
-                If Not bAjouter AndAlso Not ExecuteParam("DELETE FROM TSF_HoteDroitResto WHERE Hote_Id = @p0 AND DroitResto_Id IN (SELECT DroitResto_Id FROM TSF_DroitResto WHERE Appli_Id = 3) AND NOT (DroitResto_Id::int = ANY(@p1))", lHoteId, lstDroits.ToArray) Then Exit For
-                If Not ExecuteParam("INSERT INTO TSF_HoteDroitResto (Hote_Id, DroitResto_Id) SELECT @p0, d FROM unnest(@p1) AS d WHERE NOT EXISTS (SELECT 1 FROM TSF_HoteDroitResto h WHERE h.Hote_Id = @p0 AND h.DroitResto_Id = d)", lHoteId, lstDroits.ToArray) Then Exit For
+                If Not bAjouter AndAlso Not BDD.ExecuteCommandParam("DELETE FROM TSF_HoteDroitResto WHERE Hote_Id = @p0 AND DroitResto_Id IN (SELECT DroitResto_Id FROM TSF_DroitResto WHERE Appli_Id = 3) AND NOT (DroitResto_Id::int = ANY(@p1))", lHoteId, lstDroits.ToArray) Then Exit For
+                If Not BDD.ExecuteCommandParam("INSERT INTO TSF_HoteDroitResto (Hote_Id, DroitResto_Id) SELECT @p0, d FROM unnest(@p1) AS d WHERE NOT EXISTS (SELECT 1 FROM TSF_HoteDroitResto h WHERE h.Hote_Id = @p0 AND h.DroitResto_Id = d)", lHoteId, lstDroits.ToArray) Then Exit For
             Next
             Me.tabDroitResto.Tabs("RecapPlageHoraire").Tag = False
             Cursor.Current = Affichage.Curseur(Curseurs.Normal)

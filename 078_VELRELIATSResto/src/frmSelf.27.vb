@@ -55,11 +55,11 @@ Partial Public Class frmSelf
         Next
 
         Cursor.Current = Affichage.Affichage.Curseur(Affichage.Affichage.Curseurs.Attente)
-        If Not SelectParam("SELECT ExploitSelf_Id FROM TSF_ExploitSelf WHERE Etab_Id = @p0", "ExploitSelf", ds, CInt(cboEtab.Value)) Then GoTo Fin
+        If Not BDD.ExecuteSelectParam("SELECT ExploitSelf_Id FROM TSF_ExploitSelf WHERE Etab_Id = @p0", "ExploitSelf", ds, CInt(cboEtab.Value)) Then GoTo Fin
         If ds.Tables("ExploitSelf").Rows.Count = 0 Then
-            If Not ExecuteParam("INSERT INTO TSF_ExploitSelf (ExploitSelf_Id, Etab_Id) VALUES (NextId('TSF_ExploitSelf'), @p0)", CInt(cboEtab.Value)) Then GoTo Fin
+            If Not BDD.ExecuteCommandParam("INSERT INTO TSF_ExploitSelf (ExploitSelf_Id, Etab_Id) VALUES (NextId('TSF_ExploitSelf'), @p0)", CInt(cboEtab.Value)) Then GoTo Fin
         End If
-        ExecuteParam("UPDATE TSF_ExploitSelf SET ExploitSelf_Autorisations = @p0, " & _
+        BDD.ExecuteCommandParam("UPDATE TSF_ExploitSelf SET ExploitSelf_Autorisations = @p0, " & _
                      "ExploitSelf_NbMulti_Elv_Arg = @p1, ExploitSelf_NbMulti_Elv_For = @p2, ExploitSelf_NbMulti_Com_Arg = @p3, ExploitSelf_NbMulti_Com_For = @p4, " & _
                      "ExploitSelf_NbMulti_Stg_Arg = @p5, ExploitSelf_NbMulti_Stg_For = @p6, ExploitSelf_NbRepasNeg_Elv = @p7, ExploitSelf_NbRepasNeg_Com = @p8, " & _
                      "ExploitSelf_NbRepasNeg_Stg = @p9, ExploitSelf_Save_Tentative = @p10, ExploitSelf_Seuil_Averto = @p11 " & _
