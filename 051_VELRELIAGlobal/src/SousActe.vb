@@ -25,4 +25,14 @@ Public Enum SousActe
     BlEnfance_Consommations
     BlEnfance_Absents
     ValraZo_Bretagne
+    ' Noms employés par les autres parties (autre version de l'énumération)
+    AUCUN
+    AffectationJour = PronoteAffectationJours
+    ConsosTalsavo = TalsavoAdoriaConso
+    HotesTalsavo = TalsavoAdoriaHote
+    PaiementTalsavo = TalsavoAdoriaPaiement
+    RemonteePresence = PronoteRemonteePresence
+    RemonteePrevi = PronotePrevisionnel
+    ReservTalsavo = TalsavoAdoriaReserv
+    SansObjet = Aucun
 End Enum
