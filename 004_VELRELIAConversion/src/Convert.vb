@@ -47,6 +47,94 @@ Public Class Convert
         Zero
         [Nothing]
         [False]
+        VieilleDate
+        DateMin
+        DateFuture
+        DateHeureNow
+        AucuneModif
+        Deux
+        RetourneMoinsUn
+        _4000000000_
+        'Les autres noms qu'emploient les appelants
+        _null_ = [Null]
+        ChaineVide = [Empty]
+        ChaîneVide = [Empty]
+        Chaine_Vide = [Empty]
+        RetChaineVide = [Empty]
+        retourVide = [Empty]
+        RetourneVide = [Empty]
+        RetourneValeurDefaut = [Empty]
+        Vide = [Empty]
+        EmptyString = [Empty]
+        DBNullToStringEmpty = [Empty]
+        ZeroLength = [Empty]
+        ZeroLengthString = [Empty]
+        Chaine = [Empty]
+        ChainePourLeBas = [Empty]
+        [String] = [Empty]
+        RetourString = [Empty]
+        Retour_String = [Empty]
+        RetourneString = [Empty]
+        Texte = [Empty]
+        Blank = [Empty]
+        Blanc = [Empty]
+        _0_ = Zero
+        Chaine0 = Zero
+        Valeur0 = Zero
+        AvecZero = Zero
+        eZero = Zero
+        RetourZero = Zero
+        retour_zero = Zero
+        RetourneZero = Zero
+        ZeroBigInt = Zero
+        ZeroLong = Zero
+        ZeroNombre = Zero
+        ZeroNumerique = Zero
+        ZeroOuBlanc = Zero
+        ZeroParDefaut = Zero
+        ZeroPourStringNumeric = Zero
+        ZeroText = Zero
+        ZéroEntier = Zero
+        DoubleZero = Zero
+        DBNullToZero = Zero
+        DBNullToIntegerZero = Zero
+        DBNullToDecimalZero = Zero
+        Entier = Zero
+        Int = Zero
+        [Integer] = Zero
+        IntegerDefaut0 = Zero
+        Numerique = Zero
+        ValeurNumParDefaut = Zero
+        RetourneValeurMini = Zero
+        NewDefault = Zero
+        Témoin = Zero
+        _nothing_ = [Nothing]
+        IsNothing = [Nothing]
+        RetourNothing = [Nothing]
+        Rien = [Nothing]
+        ValeurNulle = [Nothing]
+        Defaut = [Empty]
+        ValeurParDefaut = [Empty]
+        Indefini = [Nothing]
+        [Date] = [Nothing]
+        DateHeure = [Nothing]
+        DateTime = [Nothing]
+        DateVide = [Nothing]
+        DBNullToDateEmptyValue = [Nothing]
+        Faux = [False]
+        FalseBoolean = [False]
+        FalseBooleen = [False]
+        FalsePourNull = [False]
+        FaussePourDbNull = [False]
+        RetourneFalse = [False]
+        RetourneFaux = [False]
+        DBNullToBoolFalse = [False]
+        [Boolean] = [False]
+        Booleen = [False]
+        Aucun = [False]
+        ConvertDefaut = [False]
+        RienFaire = AucuneModif
+        RetourneNegatif = RetourneMoinsUn
     End Enum
 
     ''' <summary>
@@ -378,6 +466,26 @@ Public Class Convert
             Return System.Convert.ToBase64String(ByteHash)
         End Function
 
+        ''' <summary>
+        ''' Empreinte SHA256 d'un tableau d'octets
+        ''' </summary>
+        Public Shared Function ToSHA256(ByVal Data() As Byte) As Byte()
+            Using Sha256 As New SHA256Managed()
+                Return Sha256.ComputeHash(Data)
+            End Using
+        End Function
+
+        ''' <summary>
+        ''' Empreinte MD5 des premiers octets d'un tableau
+        ''' </summary>
+        ''' <param name="Data">Octets</param>
+        ''' <param name="Longueur">Nombre d'octets pris depuis le début</param>
+        Public Shared Function ToMD5(ByVal Data() As Byte, ByVal Longueur As Integer) As Byte()
+            Using Md5 As New MD5CryptoServiceProvider()
+                Return Md5.ComputeHash(Data, 0, Longueur)
+            End Using
+        End Function
+
         Public Shared Function ToSHA384(ByVal SourceText As String) As String
             Dim ByteSourceText() As Byte = Encoding.Unicode.GetBytes(SourceText)
             Dim Sha384 As SHA384Managed = New SHA384Managed()
@@ -585,6 +693,33 @@ Public Class Convert
             Return LitJson.JsonMapper.ToObject(Of T)(myJson)
         End Function
 
+        ''' <summary>
+        ''' Chiffre des octets avec une clé publique RSA (clé au format XML RSAKeyValue)
+        ''' </summary>
+        ''' <param name="Data">Octets à chiffrer</param>
+        ''' <param name="ClePublique">Clé publique</param>
+        ''' <param name="TailleCle">Taille de la clé en bits</param>
+        Public Shared Function EncryptAsymRSA(ByVal Data() As Byte, ByVal ClePublique As String, ByVal TailleCle As Integer) As Byte()
+            Using Rsa As New RSACryptoServiceProvider(TailleCle)
+                Rsa.PersistKeyInCsp = False
+                Rsa.FromXmlString(ClePublique)
+                Return Rsa.Encrypt(Data, False)
+            End Using
+        End Function
+
+        ''' <summary>
+        ''' Déchiffre des octets avec une clé privée RSA (clé au format XML RSAKeyValue)
+        ''' </summary>
+        ''' <param name="Data">Octets chiffrés</param>
+        ''' <param name="ClePrivee">Clé privée</param>
+        Public Shared Function DecryptAsymRSA(ByVal Data() As Byte, ByVal ClePrivee As String) As Byte()
+            Using Rsa As New RSACryptoServiceProvider()
+                Rsa.PersistKeyInCsp = False
+                Rsa.FromXmlString(ClePrivee)
+                Return Rsa.Decrypt(Data, False)
+            End Using
+        End Function
+
         Private Function GetLegalKey(ByVal Key As String) As Byte()
             Dim sTemp As String
             Dim kLength() As Byte
@@ -625,9 +760,10 @@ Public Class Convert
     ''' <param name="sError">Paramètre de retour contenant l'erreur</param>
     ''' <param name="sTableName">Nom de la Table</param>
     ''' <param name="sSepColonne">Séparateur des champs</param>
+    ''' <param name="bEntete">La première ligne donne le nom des colonnes (sinon : Column1, Column2, ...)</param>
     ''' <returns>DataTable ou Nothing en cas d'erreur</returns>
     ''' <remarks></remarks>
-    Public Shared Function FromCsvToDataTable(ByVal sFichierCsv As String, ByRef sError As String, Optional ByVal sTableName As String = "", Optional ByVal sSepColonne As String = ";", Optional ByVal sDelimiteurChamp As String = "", Optional ByVal encoding As Encoding = Nothing) As DataTable
+    Public Shared Function FromCsvToDataTable(ByVal sFichierCsv As String, ByRef sError As String, Optional ByVal sTableName As String = "", Optional ByVal sSepColonne As String = ";", Optional ByVal sDelimiteurChamp As String = "", Optional ByVal encoding As Encoding = Nothing, Optional ByVal bEntete As Boolean = True) As DataTable
         Dim dtTable As New DataTable
         Try
             Dim lesLignes As String() = Nothing
@@ -644,11 +780,11 @@ Public Class Convert
             'Génération des colonnes
             Dim sChamps As String() = GetListeChamps(lesLignes(0), sSepColonne, sDelimiteurChamp)
             For Each sNomColonne As String In sChamps
-                dtTable.Columns.Add(sNomColonne)
+                If bEntete Then dtTable.Columns.Add(sNomColonne) Else dtTable.Columns.Add()
             Next
 
             'Chargement des valeurs des champs
-            For lg = 1 To lesLignes.Length - 1
+            For lg = If(bEntete, 1, 0) To lesLignes.Length - 1
                 sChamps = GetListeChamps(lesLignes(lg), sSepColonne, sDelimiteurChamp)
                 Dim nDataRow As DataRow = dtTable.NewRow
                 For c = 0 To sChamps.Length - 1
@@ -1321,6 +1457,16 @@ Public Class Convert
     End Function
 
     ''' <summary>
+    ''' Converti une date (sans l'heure) en chaine pour la base
+    ''' </summary>
+    ''' <param name="DateJour">Date à convertir</param>
+    ''' <returns>Valeur convertie</returns>
+    ''' <remarks></remarks>
+    Public Shared Function ToSimpleDateBDD(ByVal DateJour As Date) As String
+        Return "'" & Format(DateJour, "yyyy-MM-dd") & "'"
+    End Function
+
+    ''' <summary>
     ''' Converti une heure en chaine
     ''' </summary>
     ''' <param name="Heure">Heure à convertir</param>
@@ -1681,6 +1827,30 @@ Public Class Convert
 
                 Case RetourDbNull.False
                     Return False
+
+                Case RetourDbNull.VieilleDate
+                    Return New Date(1900, 1, 1)
+
+                Case RetourDbNull.DateMin
+                    Return Date.MinValue
+
+                Case RetourDbNull.DateFuture
+                    Return Date.MaxValue
+
+                Case RetourDbNull.DateHeureNow
+                    Return Now
+
+                Case RetourDbNull.AucuneModif
+                    Return Valeur
+
+                Case RetourDbNull.Deux
+                    Return 2
+
+                Case RetourDbNull.RetourneMoinsUn
+                    Return -1
+
+                Case RetourDbNull._4000000000_
+                    Return 4000000000L
 
             End Select
             Return Nothing
