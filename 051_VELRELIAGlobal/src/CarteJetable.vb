@@ -581,7 +581,7 @@ Public Class CarteJetable
     ''' </summary>
     ''' <param name="Jet_Id">Identifiant de la carte jetable à tester.</param>
     ''' <returns>Type de suppression</returns>
-    Public Shared Function GetTypeSuppression(ByVal Jet_Id As Integer) As TypeSuppression
+    Public Shared Function GetTypeSuppression(ByVal Jet_Id As Integer) As Data.TypeSuppression
         Dim DS As New DataSet
         Dim strSQL As String = ""
         ' Only journal rows with a JournalResto line count, and any such row makes the card
@@ -592,13 +592,13 @@ Public Class CarteJetable
         strSQL &= " WHERE		TSC_Journal.Jet_Id = " & Jet_Id
         'Execution de la requête
         If Bdd.ExecuteSelect(strSQL, "Liste", DS) = False Then
-            MessageBox.Show(Bdd.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error) : Return TypeSuppression.NonSupprimable
+            MessageBox.Show(Bdd.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error) : Return Data.TypeSuppression.NonSupprimable
         End If
         'S'il n'y a pas de journal on peut supprimer
         If DS.Tables(0).Rows(0)("NbJournal") = 0 Then
-            Return TypeSuppression.Suppression
+            Return Data.TypeSuppression.Suppression
         End If
-        Return TypeSuppression.NonSupprimable
+        Return Data.TypeSuppression.NonSupprimable
 
     End Function
 
@@ -846,7 +846,7 @@ Public Class CarteJetable
     ''' <param name="_Compte_Id7">Identifiant du compte associé au journal pour le débit.</param>
     ''' <param name="_Detail">Détail du passage enregistré au journal.</param>
     ''' <returns>Retourne vrai ou faux pour la réussite de l'enregistrement, sinon lance une erreur.</returns>
-    Public Overloads Shared Function SavePassage(ByVal _BDD As Database.BddNpgsql, ByVal _MessageErreur As Boolean, _
+    Public Overloads Shared Function SavePassage(ByVal _BDD As VELRELIA.Database.BddNpgsql, ByVal _MessageErreur As Boolean, _
                                                 ByVal _Jet_Id As Integer, _
                                                 ByVal _Acte As Acte, _
                                                 ByVal _Usage As Usage, _

@@ -79,7 +79,7 @@ Public Class Centrale
     ''' The printer comes before the slip data here but after the id in the other overload; e.g. id
     ''' 42, printer 2 sends "1", "42", "2".
     ''' </summary>
-    Public Function RetardImprimerTicket(ByVal _Imprimante As Integer, ByVal infosRetard As InfosRetard) As Boolean
+    Public Function RetardImprimerTicket(ByVal _Imprimante As Integer, ByVal infosRetard As Retard.InfosRetard) As Boolean
         Dim _msg As String = CStr(Ordre.RetardImprimerTicket)
         _msg = _msg & Separateur(0) & _Imprimante
         _msg = _msg & Separateur(0) & infosRetard.Hote_EleNom

@@ -16,6 +16,10 @@ Partial Public Class CollectiviteValraZo
         APPRENTIS = 3
     End Enum
 
+    Public Enum MODELE
+        VELRELIA = 1
+    End Enum
+
 #End Region
 
 #Region "Attributs"

@@ -1,22 +1,26 @@
 Public Class Constantes
 
     ' ### Caféteria
-    Public Const PDJ_DEBUT As DateTime = #5:00:00 AM#
+    Public Const PDJ_DEBUT As Date = #5:00:00 AM#
     ''' <summary>
     ''' Neighbouring windows overlap by an hour, for example PDJ ends at 9:59 while COLL starts
     ''' at 9:00. Each end is set at minute 59 so the window covers its whole last hour.
     ''' </summary>
-    Public Const PDJ_FIN As DateTime = #9:59:00 AM#
-    Public Const COLL_DEBUT As DateTime = #9:00:00 AM#
-    Public Const COLL_FIN As DateTime = #10:59:00 AM#
-    Public Const DEJ_DEBUT As DateTime = #10:00:00 AM#
-    Public Const DEJ_FIN As DateTime = #3:59:00 PM#
-    Public Const GOUT_DEBUT As DateTime = #3:00:00 PM#
-    Public Const GOUT_FIN As DateTime = #5:59:00 PM#
-    Public Const DIN_DEBUT As DateTime = #5:00:00 PM#
-    Public Const DIN_FIN As DateTime = #10:59:00 PM#
+    Public Const PDJ_FIN As Date = #9:59:00 AM#
+    Public Const COLL_DEBUT As Date = #9:00:00 AM#
+    Public Const COLL_FIN As Date = #10:59:00 AM#
+    Public Const DEJ_DEBUT As Date = #10:00:00 AM#
+    Public Const DEJ_FIN As Date = #3:59:00 PM#
+    Public Const GOUT_DEBUT As Date = #3:00:00 PM#
+    Public Const GOUT_FIN As Date = #5:59:00 PM#
+    Public Const DIN_DEBUT As Date = #5:00:00 PM#
+    Public Const DIN_FIN As Date = #10:59:00 PM#
 
     ' ### Global
+    ''' <summary>
+    ''' Error result of the Aide functions and default establishment id of CollectiviteEasilys.
+    ''' </summary>
+    Public Const UN_MOINS As Integer = -1
     Public Const GRD_WIDTH_BORNE As Integer = 30
     Public Const GRD_WIDTH_APPLI As Integer = 80
     Public Const GRD_WIDTH_ELECOM As Integer = 90

@@ -14,6 +14,13 @@ Partial Public Class Data
         NonSupprimable
         Archivage
         Suppression
+        ' Noms employés par 074 (autre version de l'énumération)
+        Aucun = NonSupprimable
+        Impossible = NonSupprimable
+        Partielle = Archivage
+        Complete = Suppression
+        Totale = Suppression
+        Definitive = Suppression
     End Enum
 
 #End Region

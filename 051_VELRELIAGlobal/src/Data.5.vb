@@ -16,7 +16,7 @@ Partial Public Class Data
     ''' <param name="_Jour">Jour pour la verif (obsoleta : non utilisé, gardé pour compatibilite ascendante)</param>
     ''' <returns>Statut eleve aide</returns>
     ''' <remarks></remarks>
-    Public Shared Function IsEleveAide(ByVal _Hote_Id As Int32, ByVal _Jour As DateTime) As Boolean
+    Public Shared Function IsEleveAide(ByVal _Hote_Id As Int32, ByVal _Jour As Date) As Boolean
         ' Aided means GetTotalAide returns more than 0 across all usages. _Jour is forwarded as
         ' given.
         Return GetTotalAide(_Hote_Id, Usage.Tous, _Jour) > 0
@@ -30,7 +30,7 @@ Partial Public Class Data
     ''' <param name="_Jour">Jour pour la verif (obsoleta : non utilisé, gardé pour compatibilite ascendante)</param>
     ''' <returns>Statut eleve aide</returns>
     ''' <remarks></remarks>
-    Public Shared Function IsEleveAide(ByVal _Hote_Id As Int32, ByVal _Usage As Usage, ByVal _Jour As DateTime) As Boolean
+    Public Shared Function IsEleveAide(ByVal _Hote_Id As Int32, ByVal _Usage As Usage, ByVal _Jour As Date) As Boolean
         ' Same rule as above, limited to one usage.
         Return GetTotalAide(_Hote_Id, _Usage, _Jour) > 0
     End Function
@@ -49,7 +49,7 @@ Partial Public Class Data
     ''' <returns>True si toutes les conditions sont satisfaites sinon False avec tout de meme le retour des erreurs dans le rapport</returns>
     ''' <remarks></remarks>
     Public Shared Function IsAccesPermis(ByVal _Hote_Id As Int32, ByVal _TypeHote As TypeHote, _
-                                         ByVal _Etab_Id As Int32, ByVal _Jour As DateTime, ByVal _Appli_Id As Appli, _
+                                         ByVal _Etab_Id As Int32, ByVal _Jour As Date, ByVal _Appli_Id As Appli, _
                                          ByVal _Usage As Usage, ByVal _NumBorne As Int32, ByVal _AfficheRapport As Boolean) As Boolean
 
         'Si 1er indicateur ko
@@ -101,7 +101,7 @@ Partial Public Class Data
     ''' <returns>True si toutes les conditions sont satisfaites sinon False</returns>
     ''' <remarks></remarks>
     Public Shared Function IsAccesPermis(ByVal _Hote_Id As Int32, ByVal _TypeHote As TypeHote, _
-                                         ByVal _Etab_Id As Int32, ByVal _Jour As DateTime, _
+                                         ByVal _Etab_Id As Int32, ByVal _Jour As Date, _
                                          ByVal _Appli_Id As Appli, ByVal _Usage As Usage, _
                                          ByVal _NumBorne As Int32) As Boolean
 
@@ -118,7 +118,7 @@ Partial Public Class Data
     Public Shared Function IsAnniversaire(ByVal _Hote_Id As Int32) As Boolean
         Dim ds As New DataSet
         Dim sSql As String
-        Dim datNaissance As DateTime
+        Dim datNaissance As Date
 
         sSql = "SELECT Hote_Naissance "
         sSql &= "FROM TSF_Hote "
@@ -143,7 +143,7 @@ Partial Public Class Data
     ''' <param name="_DateNaissance">Date de naissance a verifier</param>
     ''' <returns>Vrai si l'anniversaire est ce jour</returns>
     ''' <remarks></remarks>
-    Public Shared Function IsAnniversaire(ByVal _DateNaissance As DateTime) As Boolean
+    Public Shared Function IsAnniversaire(ByVal _DateNaissance As Date) As Boolean
         ' Day and month are compared with the machine clock, not a passed date, and the year is
         ' ignored. A leap-day birth date therefore matches only in leap years.
         If _DateNaissance.Day = Now.Day And _DateNaissance.Month = Now.Month Then
@@ -325,7 +325,7 @@ Partial Public Class Data
     ''' <param name="_Jour">Jour pour la verif</param>
     ''' <returns>Vrai si il a une carte valide pour la journee</returns>
     ''' <remarks></remarks>
-    Public Shared Function IsCarteValide(ByVal _Hote_Id As Int32, ByVal _Jour As DateTime) As Boolean
+    Public Shared Function IsCarteValide(ByVal _Hote_Id As Int32, ByVal _Jour As Date) As Boolean
         Dim ds As New DataSet
         Dim sSql As String
 
@@ -344,7 +344,7 @@ Partial Public Class Data
 
     End Function
 
-    Public Shared Function IsCarteValide(ByVal _Carte_Expiration As DateTime, ByVal _Jour As DateTime) As Boolean
+    Public Shared Function IsCarteValide(ByVal _Carte_Expiration As Date, ByVal _Jour As Date) As Boolean
         'Si date <> que la valeur nulle
         If Not _Carte_Expiration = Nothing Then
             ' Comparing against _Jour.Date keeps the card valid through its whole expiry day. For
@@ -418,7 +418,7 @@ Partial Public Class Data
     ''' <param name="_bFutur">vrai si une opposition est prevue dans le futur</param>
     ''' <returns>Vrai si une opposition est trouvee ce jour, faux sinon</returns>
     ''' <remarks>Pas d'historique du comportement par date => Pas possible de voir si une personne etait en regle dans le passe, uniquement le statut du jour</remarks>
-    Public Shared Function IsInOpposition(ByVal _Hote_Id As Int32, ByVal _Jour As DateTime, Optional ByRef _bFutur As Boolean = False) As Boolean
+    Public Shared Function IsInOpposition(ByVal _Hote_Id As Int32, ByVal _Jour As Date, Optional ByRef _bFutur As Boolean = False) As Boolean
         Dim ds As New DataSet
         Dim sSql As String
 
@@ -480,7 +480,7 @@ Partial Public Class Data
     ''' <param name="_Raison">Raison de l'opposition à vérifier</param>
     ''' <returns>Vrai si oui, faux sinon</returns>
     ''' <remarks></remarks>
-    Public Shared Function IsInOpposition(ByVal _Hote_Id As Int32, ByVal _Jour As DateTime, ByVal _Raison As String) As Boolean
+    Public Shared Function IsInOpposition(ByVal _Hote_Id As Int32, ByVal _Jour As Date, ByVal _Raison As String) As Boolean
         Dim ds As New DataSet
         Dim sSql As String
 
@@ -521,7 +521,7 @@ Partial Public Class Data
     ''' <param name="_Raison">Raison de l'opposition</param>
     ''' <returns>False si eleve PAS en opposition</returns>
     ''' <remarks>Pas d'historique du comportement par date => Pas possible de voir si une personne etait en regle dans le passe, uniquement le statut du jour</remarks>
-    Public Shared Function IsInOpposition(ByVal _Hote_Id As Int32, ByVal _Jour As DateTime, _
+    Public Shared Function IsInOpposition(ByVal _Hote_Id As Int32, ByVal _Jour As Date, _
                                           ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _NumBorne As Int32, _
                                           ByRef _Raison As String) As Boolean
 
@@ -588,7 +588,7 @@ Partial Public Class Data
 
     End Function
 
-    Public Shared Function IsInOpposition(ByVal _Hote_Id As Int32, ByVal _Jour As DateTime, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _NumBorne As Int32) As Boolean
+    Public Shared Function IsInOpposition(ByVal _Hote_Id As Int32, ByVal _Jour As Date, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _NumBorne As Int32) As Boolean
         ' String.Empty is passed ByRef through a temporary, so the reason text is discarded.
         Return IsInOpposition(_Hote_Id, _Jour, _Appli_Id, _Usage, _NumBorne, String.Empty)
     End Function
@@ -600,7 +600,7 @@ Partial Public Class Data
     ''' <param name="_Jour">Date</param>
     ''' <returns>Vrai si c'est un jour d'ecole (ouvre et pas vacances), faux sinon</returns>
     ''' <remarks></remarks>
-    Public Shared Function IsJourEcole(ByVal _Etab_Id As Int32, ByVal _Jour As DateTime) As Boolean
+    Public Shared Function IsJourEcole(ByVal _Etab_Id As Int32, ByVal _Jour As Date) As Boolean
 
         ' And does not short-circuit, so the holiday check, and its query, runs even on a
         ' non-working day.
@@ -615,7 +615,7 @@ Partial Public Class Data
     ''' <param name="_Jour">Date</param>
     ''' <returns>Vrai si c'est un jour ouvre</returns>
     ''' <remarks></remarks>
-    Public Shared Function IsJourOuvre(ByVal _Etab_Id As Int32, ByVal _Jour As DateTime) As Boolean
+    Public Shared Function IsJourOuvre(ByVal _Etab_Id As Int32, ByVal _Jour As Date) As Boolean
 
         ' 0 means the first configured establishment with Id 1 to 99, and Ids above 99 are never
         ' chosen. If none is configured, the Id stays 0 and the lookup below needs a key 0.
@@ -641,7 +641,7 @@ Partial Public Class Data
     ''' <param name="_Jour">Jour a verifier</param>
     ''' <returns>Vrai si pas de cours pour cause de vacances (rien vu sur le cd), sinon faux</returns>
     ''' <remarks></remarks>
-    Public Shared Function IsJourVacances(ByVal _Etab_Id As Int32, ByVal _Jour As DateTime) As Boolean
+    Public Shared Function IsJourVacances(ByVal _Etab_Id As Int32, ByVal _Jour As Date) As Boolean
 
         Dim ds As New DataSet
         Dim sSql As String
@@ -767,7 +767,7 @@ Partial Public Class Data
     ''' <param name="_Jour">Date du jour de la verif</param>
     ''' <returns>Vrai si on peut acceder, Faux sinon</returns>
     ''' <remarks></remarks>
-    Public Shared Function IsPresent(ByVal _Hote_Id As Int32, ByVal _Jour As DateTime) As Boolean
+    Public Shared Function IsPresent(ByVal _Hote_Id As Int32, ByVal _Jour As Date) As Boolean
         ' Both the holiday and working-day checks are switched on.
         Return IsPresent(_Hote_Id, _Jour, True, True)
     End Function
@@ -780,15 +780,15 @@ Partial Public Class Data
     ''' <param name="_Jour">Date du jour de la verif</param>
     ''' <returns>Vrai si on peut acceder, Faux sinon</returns>
     ''' <remarks></remarks>
-    Public Shared Function IsPresent(ByVal _Hote_Id As Int32, ByVal _Etab_Id As Int32, ByVal _Jour As DateTime) As Boolean
+    Public Shared Function IsPresent(ByVal _Hote_Id As Int32, ByVal _Etab_Id As Int32, ByVal _Jour As Date) As Boolean
         ' All three flags are forwarded as True.
         Return IsPresent(_Hote_Id, _Etab_Id, _Jour, True, True, True)
     End Function
 
-    Public Shared Function IsPresent(ByVal _Hote_Id As Int32, ByVal _Jour As DateTime, ByVal _Vacances As Boolean, ByVal _JoursOuvres As Boolean) As Boolean
+    Public Shared Function IsPresent(ByVal _Hote_Id As Int32, ByVal _Jour As Date, ByVal _Vacances As Boolean, ByVal _JoursOuvres As Boolean) As Boolean
         Dim ds As New DataSet
         Dim sSql As String
-        Dim datSortie As DateTime
+        Dim datSortie As Date
 
         sSql = "SELECT Etab_Id, Hote_Date_Sortie "
         sSql &= "FROM TSF_Hote "

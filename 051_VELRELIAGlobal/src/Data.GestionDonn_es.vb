@@ -57,11 +57,5 @@ Partial Public Class Data
         Return True
     End Function
 
-    Public Enum TypeSuppression
-        NonSupprimable = 0
-        Archivage = 1
-        Suppression = 2
-    End Enum
-
 
 End Class

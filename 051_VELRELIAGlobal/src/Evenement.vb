@@ -1,7 +1,7 @@
 Imports Convert = VELRELIA.Conversion.Convert
 
 Public Class Evenement
-    Public Shared Function GetLastEventSynchroReussie(ByVal _Acte As Acte) As DateTime
+    Public Shared Function GetLastEventSynchroReussie(ByVal _Acte As Acte) As Date
         Dim ds As New DataSet
         Dim sSql As String
         sSql = "  SELECT MAX(EventSynchro_Date_Heure)"
@@ -9,9 +9,9 @@ Public Class Evenement
         sSql &= " WHERE EventSynchro_Ok = True "
         sSql &= "   AND EventSynchro_Acte = " & _Acte
         If Not BDD.ExecuteSelect(sSql, "LastEventSynchroReussie", ds) Then Throw New Exception(BDD.ErrorMessage)
-        Dim retour As New DateTime
+        Dim retour As New Date
         If ds.Tables("LastEventSynchroReussie").Rows.Count > 0 AndAlso Not IsDBNull(ds.Tables("LastEventSynchroReussie").Rows(0).Item(0)) Then
-            retour = CType(ds.Tables("LastEventSynchroReussie").Rows(0).Item(0), DateTime)
+            retour = CType(ds.Tables("LastEventSynchroReussie").Rows(0).Item(0), Date)
         End If
         Return retour
     End Function
@@ -82,7 +82,7 @@ Public Class Evenement
 
 #Region "Evènement Service"
 
-    Public Shared Function SetEvenService(ByVal _Paiement_Id As Integer, ByVal _Hote_Id As Integer, ByVal _Detail As String, ByVal _Montant As Integer, ByVal _Appli_Id As Appli, ByVal _Transaction_Id As String, ByVal _DateHeure_Paiement As DateTime, ByVal _Paiement_Ok As Boolean, Optional ByVal _AlwaysInsert As Boolean = False) As Boolean
+    Public Shared Function SetEvenService(ByVal _Paiement_Id As Integer, ByVal _Hote_Id As Integer, ByVal _Detail As String, ByVal _Montant As Integer, ByVal _Appli_Id As Appli, ByVal _Transaction_Id As String, ByVal _DateHeure_Paiement As Date, ByVal _Paiement_Ok As Boolean, Optional ByVal _AlwaysInsert As Boolean = False) As Boolean
         Dim ds As New DataSet
         Dim sSQL As String
         sSQL = " SELECT Paiement_Id "
@@ -141,7 +141,7 @@ Public Class Evenement
         Return True
     End Function
 
-    Public Shared Function SetEvenSynchro(ByVal _Acte As Acte, ByVal _Ok As Boolean, ByVal _Detail As String, ByVal _DateHeure As DateTime) As Boolean
+    Public Shared Function SetEvenSynchro(ByVal _Acte As Acte, ByVal _Ok As Boolean, ByVal _Detail As String, ByVal _DateHeure As Date) As Boolean
         Dim sSQL As String
         sSQL = "INSERT INTO TSF_EventSynchro "
         sSQL &= vbTab & "(EventSynchro_Id, EventSynchro_User, EventSynchro_Acte, EventSynchro_Date_Heure, EventSynchro_Ok, EventSynchro_Detail) "

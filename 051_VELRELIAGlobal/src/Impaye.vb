@@ -252,7 +252,7 @@ Public Class Impaye
             AcquitterImpaye(Impaye_Id)
 
             '-- Récupération du compte débité et du montant --
-            Dim dDateSortieRepresentation As DateTime = Now
+            Dim dDateSortieRepresentation As Date = Now
             Dim dsResult As New DataSet
             ' récupération des infos de la pièce
             sSQL = "  SELECT TSC_Journal.Compte_Id," & _

@@ -42,7 +42,7 @@ Public Class ImportOppositions
     '               Hote_Elenom, Hote_Elepre, Hote_Naissance, Hote_Id (TSF_Hote), HoteInfos_Ine, HoteInfos_Identifiant (TSF_HoteInfos), Division_Divcod (TSF_Division)
     '               Jour, Motif, Appli, Usage (TSF_Opposition)
     Public Function AjouterOppositionDansTable(ByRef sExplicationEleveNonTrouve As String, _
-        ByVal Hote_Elenom As String, ByVal Hote_Elepre As String, Optional ByVal HoteInfos_Ine As String = "", Optional ByVal HoteInfos_Identifiant As String = "", Optional ByVal Division_Divcod As String = "", Optional ByVal Hote_Naissance As Date = Nothing, Optional ByVal Hote_Id As Integer = 0, Optional ByVal Jour As DateTime = Nothing, Optional ByVal Motif As String = "", Optional ByVal Appli As [Global].Appli = [Global].Appli.Self, Optional ByVal Usage As [Global].Usage = [Global].Usage.Dejeuner) As Boolean
+        ByVal Hote_Elenom As String, ByVal Hote_Elepre As String, Optional ByVal HoteInfos_Ine As String = "", Optional ByVal HoteInfos_Identifiant As String = "", Optional ByVal Division_Divcod As String = "", Optional ByVal Hote_Naissance As Date = Nothing, Optional ByVal Hote_Id As Integer = 0, Optional ByVal Jour As Date = Nothing, Optional ByVal Motif As String = "", Optional ByVal Appli As [Global].Appli = [Global].Appli.Self, Optional ByVal Usage As [Global].Usage = [Global].Usage.Dejeuner) As Boolean
 
         Dim pbOk As Boolean
 
@@ -203,7 +203,7 @@ Public Class ImportOppositions
         _dtImportOppositions.Columns.Add("HoteInfos_Ine", GetType(String))
         _dtImportOppositions.Columns.Add("HoteInfos_Identifiant", GetType(String))
         _dtImportOppositions.Columns.Add("Division_Divcod", GetType(String))
-        _dtImportOppositions.Columns.Add("Hote_Naissance", GetType(DateTime))
+        _dtImportOppositions.Columns.Add("Hote_Naissance", GetType(Date))
         ' Hote_Id is Integer so it can be concatenated into the Select filter used for the
         ' duplicate test.
         _dtImportOppositions.Columns.Add("Hote_Id", GetType(Integer))

@@ -661,7 +661,7 @@ Public Class Kiosk
         ''' numTicketExist and its distribution date in dateDistrib. numTicketExist is left
         ''' untouched when nothing is found.
         ''' </summary>
-        Public Shared Function IsTicketExists(ByVal hoteId As Integer, ByRef numTicketExist As Integer, Optional ByRef dateDistrib As DateTime = #12:00:00 AM#) As Boolean
+        Public Shared Function IsTicketExists(ByVal hoteId As Integer, ByRef numTicketExist As Integer, Optional ByRef dateDistrib As Date = #12:00:00 AM#) As Boolean
             Dim ds As New DataSet
             Dim sSql As String
 

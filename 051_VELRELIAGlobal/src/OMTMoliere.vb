@@ -216,7 +216,7 @@ Public Class OMTMoliere
     Public Function ImportAbsentFichier(ByVal MettreEnOpposition As Boolean) As String
         Return ImportAbsentFichier(Date.Today, MettreEnOpposition)
     End Function
-    Public Function ImportAbsentFichier(ByVal dateAbs As DateTime, ByVal MettreEnOpposition As Boolean) As String
+    Public Function ImportAbsentFichier(ByVal dateAbs As Date, ByVal MettreEnOpposition As Boolean) As String
         Dim bddDbf As New VELRELIA.Database.BddOleDb
         Dim dsGlossmatin As New DataSet
         Dim ErrMessage As String

@@ -71,7 +71,7 @@ Public Class Reserv
 
     End Function
 
-    Public Shared Function GetDateReservPour(ByVal _NumBorne As Integer, ByVal _Etab_Id As Integer, ByVal _DateHeureReserv As DateTime, ByVal _TypeHote As TypeHote, ByRef _Appli As Appli, ByRef _Usage As Usage, ByRef _Borne As Integer) As DateTime
+    Public Shared Function GetDateReservPour(ByVal _NumBorne As Integer, ByVal _Etab_Id As Integer, ByVal _DateHeureReserv As Date, ByVal _TypeHote As TypeHote, ByRef _Appli As Appli, ByRef _Usage As Usage, ByRef _Borne As Integer) As Date
 
         Dim req As String
 
@@ -94,7 +94,7 @@ Public Class Reserv
                 _Appli = ds.Tables(0).Rows(0)("Appli_Id")
                 _Usage = ds.Tables(0).Rows(0)("Reserv_Usage")
                 _Borne = ds.Tables(0).Rows(0)("Reserv_Borne_Self")
-                Dim retour As DateTime
+                Dim retour As Date
                 Select Case ds.Tables(0).Rows(0)("Reserv_Pour")
                     Case AujourdhuiDemain.Aujourdhui
                         retour = GetNextJourEcole(_Etab_Id, _DateHeureReserv, 0)
@@ -110,7 +110,7 @@ Public Class Reserv
 
     End Function
 
-    Public Shared Function GetNextRepas(ByVal _Heure As DateTime, ByVal _Appli As Appli, ByRef _Repas As Usage) As DateTime
+    Public Shared Function GetNextRepas(ByVal _Heure As Date, ByVal _Appli As Appli, ByRef _Repas As Usage) As Date
 
         Dim req As String
 
@@ -146,8 +146,8 @@ Public Class Reserv
         Dim drEtab As DataRow
         Dim Etab_Id As Integer
         Dim repas As Usage
-        Dim retour As DateTime
-        Dim NextRepas As DateTime
+        Dim retour As Date
+        Dim NextRepas As Date
         For Each dr In ds.Tables(0).Rows
             For Each drEtab In dsEtab.Tables(0).Rows
                 Etab_Id = drEtab("Etab_Id")
@@ -174,49 +174,49 @@ Public Class Reserv
 
     End Function
 
-    Public Shared Function GetTotalReserv(ByVal _Jour As DateTime, ByVal _Appli_Id As Appli, ByVal _Usage As Usage) As Integer
+    Public Shared Function GetTotalReserv(ByVal _Jour As Date, ByVal _Appli_Id As Appli, ByVal _Usage As Usage) As Integer
 
         Return GetTotalReserv(-1, -1, _Jour, _Appli_Id, _Usage, -1, -1)
 
     End Function
 
-    Public Shared Function GetTotalReserv(ByVal _Etab_Id As Integer, ByVal _Jour As DateTime, ByVal _Appli_Id As Appli, ByVal _Usage As Usage) As Integer
+    Public Shared Function GetTotalReserv(ByVal _Etab_Id As Integer, ByVal _Jour As Date, ByVal _Appli_Id As Appli, ByVal _Usage As Usage) As Integer
 
         Return GetTotalReserv(-1, _Etab_Id, _Jour, _Appli_Id, _Usage, -1, -1)
 
     End Function
 
-    Public Shared Function GetTotalReserv(ByVal _Hote_Id As Integer, ByVal _Etab_Id As Integer, ByVal _Jour As DateTime, ByVal _Appli_Id As Appli, ByVal _Usage As Usage) As Integer
+    Public Shared Function GetTotalReserv(ByVal _Hote_Id As Integer, ByVal _Etab_Id As Integer, ByVal _Jour As Date, ByVal _Appli_Id As Appli, ByVal _Usage As Usage) As Integer
 
         Return GetTotalReserv(_Hote_Id, _Etab_Id, _Jour, _Appli_Id, _Usage, -1, -1)
 
     End Function
 
-    Public Shared Function GetTotalReserv(ByVal _Jour As DateTime, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _TypeHote As TypeHote) As Integer
+    Public Shared Function GetTotalReserv(ByVal _Jour As Date, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _TypeHote As TypeHote) As Integer
 
         Return GetTotalReserv(-1, -1, _Jour, _Appli_Id, _Usage, _TypeHote, -1)
 
     End Function
 
-    Public Shared Function GetTotalReserv(ByVal _Etab_Id As Integer, ByVal _Jour As DateTime, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _TypeHote As TypeHote) As Integer
+    Public Shared Function GetTotalReserv(ByVal _Etab_Id As Integer, ByVal _Jour As Date, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _TypeHote As TypeHote) As Integer
 
         Return GetTotalReserv(-1, _Etab_Id, _Jour, _Appli_Id, _Usage, _TypeHote, -1)
 
     End Function
 
-    Public Shared Function GetTotalReserv(ByVal _Jour As DateTime, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _Borne As Integer) As Integer
+    Public Shared Function GetTotalReserv(ByVal _Jour As Date, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _Borne As Integer) As Integer
 
         Return GetTotalReserv(-1, -1, _Jour, _Appli_Id, _Usage, -1, _Borne)
 
     End Function
 
-    Public Shared Function GetTotalReserv(ByVal _Etab_Id As Integer, ByVal _Jour As DateTime, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _Borne As Integer) As Integer
+    Public Shared Function GetTotalReserv(ByVal _Etab_Id As Integer, ByVal _Jour As Date, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _Borne As Integer) As Integer
 
         Return GetTotalReserv(-1, _Etab_Id, _Jour, _Appli_Id, _Usage, -1, _Borne)
 
     End Function
 
-    Public Shared Function GetTotalReserv(ByVal _Hote_Id As Integer, ByVal _Etab_Id As Integer, ByVal _Jour As DateTime, _
+    Public Shared Function GetTotalReserv(ByVal _Hote_Id As Integer, ByVal _Etab_Id As Integer, ByVal _Jour As Date, _
                                           ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _TypeHote As TypeHote, ByVal _Borne As Integer) As Integer
 
         Dim ds As New DataSet
@@ -260,13 +260,13 @@ Public Class Reserv
 
     End Function
 
-    Public Shared Function GetTotalReservBornes(ByVal _Jour As DateTime, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _Bornes As Integer) As Integer
+    Public Shared Function GetTotalReservBornes(ByVal _Jour As Date, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _Bornes As Integer) As Integer
 
         Return GetTotalReservBornes(-1, _Jour, _Appli_Id, _Usage, _Bornes)
 
     End Function
 
-    Public Shared Function GetTotalReservBornes(ByVal _Hote_Id As Integer, ByVal _Jour As DateTime, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _Bornes As Integer) As Integer
+    Public Shared Function GetTotalReservBornes(ByVal _Hote_Id As Integer, ByVal _Jour As Date, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _Bornes As Integer) As Integer
 
         Dim req As String
         Dim ds As New DataSet
@@ -349,24 +349,24 @@ Public Class Reserv
 
     End Function
 
-    Public Shared Function GetNbReservFutur(ByVal _Hote_Id As Integer, ByVal _Jour As DateTime, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _Bornes As Integer) As Integer
+    Public Shared Function GetNbReservFutur(ByVal _Hote_Id As Integer, ByVal _Jour As Date, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _Bornes As Integer) As Integer
 
         Return GetNbReservFutur(_Hote_Id, _Jour, _Jour, _Appli_Id, _Usage, _Bornes)
 
     End Function
-    Public Shared Function GetNbReservFutur(ByVal _Hote_Id As Integer, ByVal _Jour As DateTime, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _Bornes As Integer, ByVal _bAfficheMessageBox As Boolean) As Integer
+    Public Shared Function GetNbReservFutur(ByVal _Hote_Id As Integer, ByVal _Jour As Date, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _Bornes As Integer, ByVal _bAfficheMessageBox As Boolean) As Integer
 
         Return GetNbReservFutur(_Hote_Id, _Jour, _Jour, _Appli_Id, _Usage, _Bornes, _bAfficheMessageBox)
 
     End Function
 
-    Public Shared Function GetNbReservFutur(ByVal _Hote_Id As Integer, ByVal _DateDebut As DateTime, ByVal _DateFin As DateTime, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _Bornes As Integer) As Integer
+    Public Shared Function GetNbReservFutur(ByVal _Hote_Id As Integer, ByVal _DateDebut As Date, ByVal _DateFin As Date, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _Bornes As Integer) As Integer
 
         Return GetNbReservFutur(_Hote_Id, _DateDebut, _DateFin, _Appli_Id, _Usage, _Bornes, True)
 
     End Function
 
-    Public Shared Function GetNbReservFutur(ByVal _Hote_Id As Integer, ByVal _DateDebut As DateTime, ByVal _DateFin As DateTime, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _Bornes As Integer, ByVal _bAfficheMessageBox As Boolean) As Integer
+    Public Shared Function GetNbReservFutur(ByVal _Hote_Id As Integer, ByVal _DateDebut As Date, ByVal _DateFin As Date, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _Bornes As Integer, ByVal _bAfficheMessageBox As Boolean) As Integer
 
         Dim reqPreparation As String
         Dim req As String
@@ -435,8 +435,8 @@ Public Class Reserv
         Else ' Si la préparation n'est pas faite ou non controlée on compte les reservations par HoteReserv - qui va suppléer
             ' le manque d'enregistrements de reservations par Passage
 
-            Dim HeureDebut As DateTime
-            Dim HeureFin As DateTime
+            Dim HeureDebut As Date
+            Dim HeureFin As Date
             Select Case _Usage
                 Case Usage.Petit_Dejeuner
                     HeureDebut = Variables.ConfigGeneral.Config_Pdj_Debut
@@ -496,7 +496,7 @@ Public Class Reserv
 
     End Function
 
-    Public Shared Function GetNextReserv(ByVal _Hote_Id As Integer, ByVal _DateDebut As DateTime, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _Bornes As Integer) As DateTime
+    Public Shared Function GetNextReserv(ByVal _Hote_Id As Integer, ByVal _DateDebut As Date, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _Bornes As Integer) As Date
 
         Dim req As String
         Dim ds As New DataSet
@@ -571,14 +571,14 @@ Public Class Reserv
 
     End Function
 
-    Public Shared Function GetListDateReservFutur(ByVal _Hote_Id As Integer, ByVal _DateDebut As DateTime, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _Bornes As Integer) As List(Of DateTime)
+    Public Shared Function GetListDateReservFutur(ByVal _Hote_Id As Integer, ByVal _DateDebut As Date, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _Bornes As Integer) As List(Of Date)
 
         Dim ds As New DataSet
 
         Dim reqWhereBornes As String = ""
         Dim i As Integer
         Dim Borne As Integer
-        Dim retour As New List(Of DateTime)
+        Dim retour As New List(Of Date)
 
         For i = 1 To ListAppli.Item(1).Appli_Nb_Bornes_Used
             If IsBitTrue(_Bornes, i) Then
@@ -660,7 +660,7 @@ Public Class Reserv
         Dim UsageReserv As Usage
 
         Dim Num_Prestation As Integer = 0
-        Dim dateDebut As DateTime = Nothing
+        Dim dateDebut As Date = Nothing
 
         If IsCartePass(_Hote_Id) Then
         Else
@@ -849,9 +849,9 @@ Public Class Reserv
                                     Acces = Solde < PrixRepas
                                     NbRepasAutorise = IIf(Neg, NbRepasAutorise, 1)
 
-                                    Dim ListDateReserv As List(Of DateTime) = GetListDateReservFutur(_Hote_Id, Now, AppliReserv, UsageReserv, BorneReserv)
+                                    Dim ListDateReserv As List(Of Date) = GetListDateReservFutur(_Hote_Id, Now, AppliReserv, UsageReserv, BorneReserv)
                                     RepasPrevu = 0
-                                    Dim uneDate As DateTime
+                                    Dim uneDate As Date
                                     For Each uneDate In ListDateReserv
                                         If IsBitTrue(ds.Tables(0).Rows(0)("HoteProfil_Forfait_Module"), uneDate.DayOfWeek + 1) Then
                                             RepasPrevu += 1
@@ -931,7 +931,7 @@ Public Class Reserv
 
     End Function
 
-    Public Shared Function IsQuotaOk(ByVal _Hote_Id As Integer, ByVal _DateReserv As DateTime, ByVal _AppliReserv As Appli, ByVal _UsageReserv As Usage, ByVal _BorneSelfReserv As Integer) As Boolean
+    Public Shared Function IsQuotaOk(ByVal _Hote_Id As Integer, ByVal _DateReserv As Date, ByVal _AppliReserv As Appli, ByVal _UsageReserv As Usage, ByVal _BorneSelfReserv As Integer) As Boolean
 
         Dim PrixRepas As Integer = 0
         Dim i As Integer = 0
@@ -949,13 +949,13 @@ Public Class Reserv
 
     End Function
 
-    Public Shared Function IsRepasReserv(ByVal _Hote_Id As Integer, ByVal _Jour As DateTime, ByVal _Appli_Id As Appli, ByVal _Usage As Usage) As Boolean
+    Public Shared Function IsRepasReserv(ByVal _Hote_Id As Integer, ByVal _Jour As Date, ByVal _Appli_Id As Appli, ByVal _Usage As Usage) As Boolean
 
         Return IsRepasReserv(_Hote_Id, _Jour, _Appli_Id, _Usage, -1)
 
     End Function
 
-    Public Shared Function IsRepasReserv(ByVal _Hote_Id As Integer, ByVal _Jour As DateTime, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _NumBorne As Integer) As Boolean
+    Public Shared Function IsRepasReserv(ByVal _Hote_Id As Integer, ByVal _Jour As Date, ByVal _Appli_Id As Appli, ByVal _Usage As Usage, ByVal _NumBorne As Integer) As Boolean
 
         Dim ds As New DataSet
 
@@ -986,7 +986,7 @@ Public Class Reserv
                     Dim i As Integer = 1
                     For i = 1 To 20
                         If IsBitTrue(Reserv_borne, i) Then
-                            Dim NbPassage As Integer = Resto.GetNbPassages(_Hote_Id, GetActe(_Appli_Id), _Usage, New DateTime(_Jour.Year, _Jour.Month, _Jour.Day, 0, 0, 0), New DateTime(_Jour.Year, _Jour.Month, _Jour.Day, 0, 0, 0).AddDays(1), i)
+                            Dim NbPassage As Integer = Resto.GetNbPassages(_Hote_Id, GetActe(_Appli_Id), _Usage, New Date(_Jour.Year, _Jour.Month, _Jour.Day, 0, 0, 0), New Date(_Jour.Year, _Jour.Month, _Jour.Day, 0, 0, 0).AddDays(1), i)
                             Dim j As Integer
                             For j = ds.Tables(0).Rows.Count - 1 To 0 Step -1
                                 If NbPassage <= 0 Then
@@ -1061,7 +1061,7 @@ Public Class Reserv
 
     End Function
 
-    Public Shared Function IsReservEnCoursUnique(ByVal _NumBorne As Integer, ByVal _Heure As DateTime, ByRef _Repas As Usage, ByRef _DateRepas As DateTime) As Boolean
+    Public Shared Function IsReservEnCoursUnique(ByVal _NumBorne As Integer, ByVal _Heure As Date, ByRef _Repas As Usage, ByRef _DateRepas As Date) As Boolean
 
         Dim req As String
 
@@ -1086,8 +1086,8 @@ Public Class Reserv
                 Dim Res As Boolean = True
                 Dim dr As DataRow
                 Dim Repas As Usage
-                Dim retour As DateTime
-                Dim NextRepas As DateTime
+                Dim retour As Date
+                Dim NextRepas As Date
 
                 For Each dr In ds.Tables(0).Rows
 
@@ -1262,38 +1262,38 @@ Public Class Reserv
 
 #Region "Enregistrement"
 
-    Public Shared Function SavePassage(ByVal _Hote_Id As Integer, ByVal _Etab_Id As Integer, ByVal _Date_Repas As DateTime, ByVal _Appli As Appli, ByVal _Usage As Usage, ByVal _Manuel As Boolean, ByVal _Local As Boolean, ByVal _NumSerie As String, ByVal _Debit As Boolean) As Boolean
+    Public Shared Function SavePassage(ByVal _Hote_Id As Integer, ByVal _Etab_Id As Integer, ByVal _Date_Repas As Date, ByVal _Appli As Appli, ByVal _Usage As Usage, ByVal _Manuel As Boolean, ByVal _Local As Boolean, ByVal _NumSerie As String, ByVal _Debit As Boolean) As Boolean
 
         Return SavePassage(_Hote_Id, _Etab_Id, _Date_Repas, _Appli, _Usage, -1, -1, _Manuel, _Local, _NumSerie, _Debit)
 
     End Function
 
-    Public Shared Function SavePassage(ByVal _Hote_Id As Integer, ByVal _Etab_Id As Integer, ByVal _Date_Repas As DateTime, ByVal _Appli As Appli, ByVal _Usage As Usage, ByVal _Manuel As Boolean, ByVal _BorneReserv As Integer, ByVal _Local As Boolean, ByVal _NumSerie As String, ByVal _Debit As Boolean) As Boolean
+    Public Shared Function SavePassage(ByVal _Hote_Id As Integer, ByVal _Etab_Id As Integer, ByVal _Date_Repas As Date, ByVal _Appli As Appli, ByVal _Usage As Usage, ByVal _Manuel As Boolean, ByVal _BorneReserv As Integer, ByVal _Local As Boolean, ByVal _NumSerie As String, ByVal _Debit As Boolean) As Boolean
 
         Return SavePassage(_Hote_Id, _Etab_Id, _Date_Repas, _Appli, _Usage, -1, _BorneReserv, _Manuel, _Local, _NumSerie, _Debit)
 
     End Function
 
-    Public Shared Function SavePassage(ByVal _Hote_Id As Integer, ByVal _Etab_Id As Integer, ByVal _Date_Repas As DateTime, ByVal _Appli As Appli, ByVal _Usage As Usage, ByVal _BorneSelf As Integer, ByVal _Manuel As Boolean, ByVal _Local As Boolean, ByVal _NumSerie As String, ByVal _Debit As Boolean) As Boolean
+    Public Shared Function SavePassage(ByVal _Hote_Id As Integer, ByVal _Etab_Id As Integer, ByVal _Date_Repas As Date, ByVal _Appli As Appli, ByVal _Usage As Usage, ByVal _BorneSelf As Integer, ByVal _Manuel As Boolean, ByVal _Local As Boolean, ByVal _NumSerie As String, ByVal _Debit As Boolean) As Boolean
 
         Return SavePassage(_Hote_Id, _Etab_Id, _Date_Repas, _Appli, _Usage, _BorneSelf, -1, _Manuel, _Local, _NumSerie, _Debit)
 
     End Function
 
-    Public Shared Function SavePassage(ByVal _Hote_Id As Integer, ByVal _Etab_Id As Integer, ByVal _Date_Repas As DateTime, ByVal _Appli As Appli, ByVal _Usage As Usage, ByVal _BorneSelf As Integer, ByVal _BorneReserv As Integer, ByVal _Manuel As Boolean, ByVal _Local As Boolean, ByVal _NumSerie As String, ByVal _Debit As Boolean) As Boolean
+    Public Shared Function SavePassage(ByVal _Hote_Id As Integer, ByVal _Etab_Id As Integer, ByVal _Date_Repas As Date, ByVal _Appli As Appli, ByVal _Usage As Usage, ByVal _BorneSelf As Integer, ByVal _BorneReserv As Integer, ByVal _Manuel As Boolean, ByVal _Local As Boolean, ByVal _NumSerie As String, ByVal _Debit As Boolean) As Boolean
 
         Return SavePassage(BDD, True, _Hote_Id, _Etab_Id, _Date_Repas, _Appli, _Usage, _BorneSelf, _BorneReserv, _Manuel, _Local, _NumSerie, _Debit)
 
     End Function
 
-    Public Shared Function SavePassage(ByVal _BDD As BddNpgsql, ByVal _MessageErreur As Boolean, ByVal _Hote_Id As Integer, ByVal _Etab_Id As Integer, ByVal _Date_Repas As DateTime, ByVal _Appli As Appli, ByVal _Usage As Usage, ByVal _Manuel As Boolean, ByVal _BorneReserv As Integer, ByVal _Local As Boolean, ByVal _NumSerie As String, ByVal _Debit As Boolean) As Boolean
+    Public Shared Function SavePassage(ByVal _BDD As BddNpgsql, ByVal _MessageErreur As Boolean, ByVal _Hote_Id As Integer, ByVal _Etab_Id As Integer, ByVal _Date_Repas As Date, ByVal _Appli As Appli, ByVal _Usage As Usage, ByVal _Manuel As Boolean, ByVal _BorneReserv As Integer, ByVal _Local As Boolean, ByVal _NumSerie As String, ByVal _Debit As Boolean) As Boolean
 
         Return SavePassage(_BDD, _MessageErreur, _Hote_Id, _Etab_Id, _Date_Repas, _Appli, _Usage, -1, _BorneReserv, _Manuel, _Local, _NumSerie, _Debit)
 
     End Function
 
 
-    Public Shared Function SavePassage(ByVal _BDD As BddNpgsql, ByVal _MessageErreur As Boolean, ByVal _Hote_Id As Integer, ByVal _Etab_Id As Integer, ByVal _Date_Repas As DateTime, ByVal _Appli As Appli, ByVal _Usage As Usage, ByVal _BorneSelf As Integer, ByVal _BorneReserv As Integer, ByVal _Manuel As Boolean, ByVal _Local As Boolean, ByVal _NumSerie As String, ByVal _Debit As Boolean) As Boolean
+    Public Shared Function SavePassage(ByVal _BDD As BddNpgsql, ByVal _MessageErreur As Boolean, ByVal _Hote_Id As Integer, ByVal _Etab_Id As Integer, ByVal _Date_Repas As Date, ByVal _Appli As Appli, ByVal _Usage As Usage, ByVal _BorneSelf As Integer, ByVal _BorneReserv As Integer, ByVal _Manuel As Boolean, ByVal _Local As Boolean, ByVal _NumSerie As String, ByVal _Debit As Boolean) As Boolean
 
         Dim dsReserv As New DataSet
         If Not _BDD.ExecuteStoredProcedure("SELECT NextId('RSV_Passage')", dsReserv, False) Then

@@ -57,7 +57,7 @@ Partial Public Class Resto
 	''' </summary>
 	''' <param name="_Usage">Usage du repas</param>
 	''' <remarks></remarks>
-	Public Shared Function GetHeureDebutRepas(ByVal _Usage As Usage) As DateTime
+	Public Shared Function GetHeureDebutRepas(ByVal _Usage As Usage) As Date
 		If _Usage = Usage.Petit_Dejeuner Then
 			Return Variables.ConfigGeneral.Config_Pdj_Debut
 		ElseIf _Usage = Usage.Collation Then
@@ -80,7 +80,7 @@ Partial Public Class Resto
 	''' </summary>
 	''' <param name="_Usage">Usage du repas</param>
 	''' <remarks></remarks>
-	Public Shared Function GetHeureFinRepas(ByVal _Usage As Usage) As DateTime
+	Public Shared Function GetHeureFinRepas(ByVal _Usage As Usage) As Date
 		If _Usage = Usage.Petit_Dejeuner Then
 			Return Variables.ConfigGeneral.Config_Pdj_Fin
 		ElseIf _Usage = Usage.Collation Then
@@ -106,7 +106,7 @@ Partial Public Class Resto
 	''' <param name="_Debut">Heure de debut du repas passé en ByRef</param>
 	''' <param name="_Fin">Heure de fin du repas passé en ByRef</param>
 	''' <remarks></remarks>
-	Public Shared Sub GetHeuresRepas(ByVal _Usage As Usage, ByRef _Debut As DateTime, ByRef _Fin As DateTime)
+	Public Shared Sub GetHeuresRepas(ByVal _Usage As Usage, ByRef _Debut As Date, ByRef _Fin As Date)
 		' A _Debut equal to Nothing (DateTime.MinValue) means no window was supplied, so both
 		' bounds are taken straight from the configuration. Only _Debut is tested, and _Fin is
 		' overwritten in that case.

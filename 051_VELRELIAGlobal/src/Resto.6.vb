@@ -326,7 +326,7 @@ Partial Public Class Resto
 	''' <param name="_Num_Borne">Numéro de la borne</param>
 	''' <param name="_Anomalie">Anomalie</param>
 	Public Shared Function SaveAnomalie( _
-		ByVal _BDD As Database.BddNpgsql, _
+		ByVal _BDD As VELRELIA.Database.BddNpgsql, _
 		ByVal _MessageErreur As Boolean, _
 		ByVal _Hote_Id As Integer, _
 		ByVal _Acte As Acte, _

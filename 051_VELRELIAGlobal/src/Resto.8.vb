@@ -158,12 +158,12 @@ Partial Public Class Resto
   ''' Uses the shared connection and always shows error boxes.
   ''' </summary>
   Public Overloads Shared Function SaveMajoration(ByVal _Hote_Id As Integer, ByVal _Prix_Montant As Integer, ByVal _Usage As Usage, _
-  ByVal _Date_Passage As DateTime, ByVal _Compte_Id4 As Integer, ByVal _Compte_Id7 As Integer, _
+  ByVal _Date_Passage As Date, ByVal _Compte_Id4 As Integer, ByVal _Compte_Id7 As Integer, _
   ByVal _Anomalie As Long, ByVal _Detail As String, ByVal _Local As Boolean, ByVal _NumSerie As String, Optional ByVal _Rapport As clsRapport = Nothing) As Boolean
     Return SaveMajoration(BDD, True, _Prix_Montant, _Hote_Id, _Usage, _Date_Passage, _Compte_Id4, _Compte_Id7, _Anomalie, _Detail, _Local, _NumSerie, _Rapport)
   End Function
 
-  Public Overloads Shared Function SaveMajoration(ByVal _BDD As BddNpgsql, ByVal _MessageErreur As Boolean, ByVal _Prix_Montant As Integer, ByVal _Hote_Id As Integer, ByVal _Usage As Usage, ByVal _Date_Passage As DateTime, ByVal _Compte_Id4 As Integer, ByVal _Compte_Id7 As Integer, _
+  Public Overloads Shared Function SaveMajoration(ByVal _BDD As BddNpgsql, ByVal _MessageErreur As Boolean, ByVal _Prix_Montant As Integer, ByVal _Hote_Id As Integer, ByVal _Usage As Usage, ByVal _Date_Passage As Date, ByVal _Compte_Id4 As Integer, ByVal _Compte_Id7 As Integer, _
   ByVal _Anomalie As Long, ByVal _Detail As String, ByVal _Local As Boolean, ByVal _NumSerie As String, Optional ByVal _Rapport As clsRapport = Nothing) As Boolean
     Dim StrSQL As String
     Dim IdPiece As Integer = 0
