@@ -20,11 +20,11 @@ Partial Public Class CollectiviteValraZo
         Try
 
             ' The rights check comes before any database work.
-            If Not Global.VELRELIA.Autorisation.IsEtabAutorised(Etab_Id) Then
+            If Not Global.VELRELIA.Global.Autorisation.IsEtabAutorised(Etab_Id) Then
                 Throw New Exception("Vos droits d'utilisateur ne vous permettent pas d'exécuter cette action.")
             End If
 
-            BDD.CommencerTransaction(True)
+            CommencerTransaction(True)
 
             ' Détermination de l'année scolaire travaillée au regard de la date courante
 
@@ -158,7 +158,7 @@ Partial Public Class CollectiviteValraZo
                 sNomFichierDossiers = "DOS_ELEVE_" & ds.Tables("DOS_ELEVE").Rows(0).Item("CODE_UAI") & "_" & Now.ToString("yyyyMMdd") & "_" & Now.ToString("HHmm") & ".csv"
             End If
 
-            BDD.FinirTransaction(True)
+            FinirTransaction(True)
 
         Catch ex As Exception
             ' On failure the caller gets Nothing. sError is only assigned on this path, so
@@ -169,7 +169,7 @@ Partial Public Class CollectiviteValraZo
             ' The rollback has its own Try, so a failure there is reported without replacing
             ' the first error message.
             Try
-                BDD.AnnulerTransaction(True)
+                AnnulerTransaction(True)
             Catch ex3 As Exception
                 If bAfficherMessage Then MessageBox.Show(ex3.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
@@ -194,11 +194,11 @@ Partial Public Class CollectiviteValraZo
         bTypeNombre_4_PsgMultHorsDRRNC_Supprime = False
         Dim sSql As String
         Try
-            If Not Global.VELRELIA.Autorisation.IsEtabAutorised(Etab_Id) Then
+            If Not Global.VELRELIA.Global.Autorisation.IsEtabAutorised(Etab_Id) Then
                 Throw New Exception("Vos droits d'utilisateur ne vous permettent pas d'exécuter cette action.")
             End If
 
-            BDD.CommencerTransaction(True)
+            CommencerTransaction(True)
 
             ' Les libellés de barème vides sont ramenés à Null
             sSql = "UPDATE TSC_Journal SET Bareme_Lib = Null WHERE LENGTH(TRIM(Bareme_Lib)) = 0 AND Bareme_Lib IS NOT NULL"
@@ -408,7 +408,7 @@ Partial Public Class CollectiviteValraZo
             If ds.Tables.Contains("Tranches") Then ds.Tables.Remove("Tranches")
             ds.Tables("Passages").TableName = "TotalRepasReelsPrisParQualiteTranche"
 
-            BDD.FinirTransaction(True)
+            FinirTransaction(True)
 
         Catch ex As Exception
             ds = Nothing
@@ -416,7 +416,7 @@ Partial Public Class CollectiviteValraZo
             ' is no error string for the caller.
             MessageBox.Show("Erreur lors de la préparation de l'explication des repas pris pour la Région Ile de France (RENMEMEX)." & vbNewLine & vbNewLine & "Détails :" & vbNewLine & ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Try
-                BDD.AnnulerTransaction(True)
+                AnnulerTransaction(True)
             Catch ex3 As Exception
                 MessageBox.Show(ex3.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try

@@ -21,6 +21,7 @@ Public Class Constantes
     ''' Error result of the Aide functions and default establishment id of CollectiviteEasilys.
     ''' </summary>
     Public Const UN_MOINS As Integer = -1
+    Public Const Cte_Un As Integer = 1
     Public Const GRD_WIDTH_BORNE As Integer = 30
     Public Const GRD_WIDTH_APPLI As Integer = 80
     Public Const GRD_WIDTH_ELECOM As Integer = 90

@@ -238,14 +238,14 @@ Partial Public Class Data
 
     If Not BDD.ExecuteSelect(SqlSelect, "Division", ResultSelect, False) Then
       MessageBox.Show(BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-      Trace.AddToLogFile("GetDivisionId1 - " & SqlSelect)
+      Variables.Trace.AddToLogFile("GetDivisionId1 - " & SqlSelect)
     ElseIf ResultSelect.Tables(0).Rows.Count > 0 Then
       Return ResultSelect.Tables(0).Rows(0).Item("Division_Id")
     Else
       'Recherche du prochain Id
       If Not BDD.ExecuteSelect("SELECT NextId('TSF_Division')", "Division_Id", ResultSelect, False) Then
         MessageBox.Show(BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-        Trace.AddToLogFile("GetDivisionId2")
+        Variables.Trace.AddToLogFile("GetDivisionId2")
       Else
         Dim Division_Id As Integer = ResultSelect.Tables("Division_Id").Rows(0).Item(0)
 
@@ -253,7 +253,7 @@ Partial Public Class Data
         If EtabId = 0 Then
           If Not BDD.ExecuteSelect("SELECT Min(Etab_Id) FROM TSF_Etab", "Etab_Id", ResultSelect, False) Then
             MessageBox.Show(BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            Trace.AddToLogFile("SelectEtabId - " & SqlSelect)
+            Variables.Trace.AddToLogFile("SelectEtabId - " & SqlSelect)
             Return -1
           Else
             If ResultSelect.Tables("Etab_Id").Rows.Count > 0 Then
@@ -284,7 +284,7 @@ Partial Public Class Data
 
         If Not BDD.ExecuteInsert(SqlSelect, False) Then
           MessageBox.Show(BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-          Trace.AddToLogFile("InsertDivision - " & SqlSelect)
+          Variables.Trace.AddToLogFile("InsertDivision - " & SqlSelect)
         Else
           ' Commit and Close are reached only on the insert path.
           If Connect Then

@@ -534,7 +534,7 @@ Partial Public Class Data
         Req &= " WHERE Regime_Lib = " & ToTxtBDD(Regime_Lib)
         If Not BDD.ExecuteSelect(Req, "Regime", DSRegime, False) Then
             MessageBox.Show(BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            Trace.AddToLogFile("GetRegimeId1 - " & Req)
+            Variables.Trace.AddToLogFile("GetRegimeId1 - " & Req)
         Else
             If DSRegime.Tables(0).Rows.Count > 0 Then
                 Return DSRegime.Tables(0).Rows(0).Item("regime_Id")
@@ -543,7 +543,7 @@ Partial Public Class Data
                 ' "Regime_Id".
                 If Not BDD.ExecuteSelect("SELECT NextId('TSF_Regime')", "Regime_Id", DSRegime, False) Then
                     MessageBox.Show(BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                    Trace.AddToLogFile("GetRegimeId2")
+                    Variables.Trace.AddToLogFile("GetRegimeId2")
                 Else
                     RegimeId = DSRegime.Tables("Regime_Id").Rows(0).Item(0)
 
@@ -557,7 +557,7 @@ Partial Public Class Data
 
                     If Not BDD.ExecuteInsert(Req, False) Then
                         MessageBox.Show(BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                        Trace.AddToLogFile("InsertRegime - " & Req)
+                        Variables.Trace.AddToLogFile("InsertRegime - " & Req)
                     Else
                         If Connect Then
                             If Not BDD.CommitTransaction(False) Then

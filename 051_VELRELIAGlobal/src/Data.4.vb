@@ -177,7 +177,7 @@ Partial Public Class Data
                 Dim NbRepasTotalAide As Integer = 0
 
                 NbRepasTotalAide = Resto.GetNbPassages(_Hote_Id, _
-                                                        Resto.Acte.Self, _
+                                                        Acte.Self, _
                                                         _Usage, _
                                                         VELRELIA.DateTime.DateTime.GetDateTime(_Jour, Resto.GetHeureDebutRepas(_Usage)), _
                                                         _Jour, False)
@@ -196,7 +196,7 @@ Partial Public Class Data
                 ' reach that threshold. Below it, the row adds nothing.
                 If Not IsDBNull(Ligne("HoteAide_Nb_Repas_Seuil")) Then
                     If Resto.GetNbPassages(_Hote_Id, _
-                                           Resto.Acte.Self, _
+                                           Acte.Self, _
                                            _Usage, _
                                            CType(Ligne("HoteAide_Date_Debut"), Date), _
                                            CType(IIf(IsDBNull(Ligne("HoteAide_Date_Fin")), Nothing, Ligne("HoteAide_Date_Fin")), Date), _

@@ -72,8 +72,8 @@ LValiderTransaction:
     ''' the tool runs, so it is returned whatever the tool produced.
     ''' </summary>
     Public Overloads Shared Function SaveBDDDansTemp(Optional sNomSansExtension As String = Nothing) As String
-        If Not IO.Directory.Exists(AppDir & "\Temp") Then
-            IO.Directory.CreateDirectory(AppDir & "\Temp")
+        If Not System.IO.Directory.Exists(AppDir & "\Temp") Then
+            System.IO.Directory.CreateDirectory(AppDir & "\Temp")
         End If
 
         ' In VB, comparing a String to Nothing is also True for an empty string. Both cases

@@ -290,12 +290,12 @@ Partial Public Class ELRETRA
         strSQL = "INSERT INTO ELRETRA_BlocageCreance (BlocageCreance_Id, BlocageCreance_User, BlocageCreance_Date, BlocageCreance_PC, BlocageCreance_Detail)"
         strSQL &= "VALUES ("
         strSQL &= BlocageCreance_Id & ", "
-        strSQL &= User_Nom.ToTxtBDD & ", "
-        strSQL &= Now.ToDateBDD & ", "
-        strSQL &= My.Computer.Name.ToTxtBDD & ", "
+        strSQL &= ToTxtBDD(User_Nom) & ", "
+        strSQL &= ToDateBDD(Now) & ", "
+        strSQL &= ToTxtBDD(My.Computer.Name) & ", "
         ' Keeps at most the first 49 characters: a 60-character detail is cut to 49, and a shorter
         ' one is stored whole.
-        strSQL &= Detail.Substring(0, Min(Detail.Length, 49)).ToTxtBDD() & ") " '## Mise À Jour #7.2.26.4 Pour Tronquer le texte à 50 Cars Max ## on enlever -1
+        strSQL &= ToTxtBDD(Detail.Substring(0, Min(Detail.Length, 49))) & ") " '## Mise À Jour #7.2.26.4 Pour Tronquer le texte à 50 Cars Max ## on enlever -1
         If Not BDD.ExecuteInsert(strSQL, False) Then ' Insertion
             msgBox.Show(BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return -1

@@ -114,7 +114,7 @@ Partial Public Class ELRETRA
 
         ' With Option Strict Off a non-zero Length counts as True, so an empty message records no
         ' event. A failure to record the event stops everything before the claim is updated.
-        If sMessageEvenFiche.Length AndAlso Not VELRELIA.Evenement.SetEvenFicheELRETRA(rowCreance.Item("Hote_Id"), sMessageEvenFiche, rowCreance.Item("Periode_Id")) Then
+        If sMessageEvenFiche.Length AndAlso Not Evenement.SetEvenFicheELRETRA(rowCreance.Item("Hote_Id"), sMessageEvenFiche, rowCreance.Item("Periode_Id")) Then
             Throw New Exception(BDD.ErrorMessage)
         End If
 

@@ -168,7 +168,7 @@ Public Class GlobalInit
         FilterDir = AppDir & "\Filtres"
 
         'Trace du logiciel
-        Trace = New FileRW(AppDir & "\Trace.txt")
+        Variables.Trace = New FileRW(AppDir & "\Trace.txt")
         'Trace des Enregistrement
         Memoire = New FileRW(AppDir & "\Memoire.txt")
         'Fichier panier
@@ -240,7 +240,7 @@ Public Class GlobalInit
         FilterDir = AppDir & "\Editions\Fitres"
 
         'Trace du logiciel
-        Trace = New FileRW(AppDir & "\Trace.txt")
+        Variables.Trace = New FileRW(AppDir & "\Trace.txt")
         'Trace des Enregistrement
         Memoire = New FileRW(AppDir & "\Memoire.txt")
         'Creation du dossier local s'il n'existe pas
@@ -1139,7 +1139,7 @@ Public Class GlobalInit
         Catch ex As Exception
             Try
                 Evenement.SetEvenSoft(Acte.Maintenance_base_de_donnees, "Erreur lors de la mise à jour BDD, patch V" & PatchBddVersion & ": " & ex.Message)
-                Trace.AddToLogFile("Erreur mise à jour BDD patch V" & PatchBddVersion & ": " & ex.Message)
+                Variables.Trace.AddToLogFile("Erreur mise à jour BDD patch V" & PatchBddVersion & ": " & ex.Message)
             Catch
             End Try
             Return False

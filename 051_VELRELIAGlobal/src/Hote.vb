@@ -150,7 +150,7 @@ Public Class Hote
     Private Sub SelectHote()
         Dim dsHote As New DataSet
         Dim hshRessources As New Hashtable
-        Dim rm As System.Resources.ResourceManager = New System.Resources.ResourceManager("VELRELIA.Ressources.Mode", GetType(Ressources).Assembly)
+        Dim rm As System.Resources.ResourceManager = New System.Resources.ResourceManager("VELRELIA.Ressources.Mode", GetType(Ressources.Ressources).Assembly)
 
         ' Chaîne SQL
         Dim sSql As String = "SELECT Hote_Elenom, Hote_Elepre, Division_Divcod, Regime_Lib, Hote_Carte, Hote_Elecom, Hote_Mode, "
@@ -576,7 +576,7 @@ Public Class Hote
             Dim dsDonnees As New DataSet
             Dim sSql As String
             Dim rowDonnees As DataRow
-            Dim rm As System.Resources.ResourceManager = New System.Resources.ResourceManager("VELRELIA.Ressources.Mode", GetType(Ressources).Assembly)
+            Dim rm As System.Resources.ResourceManager = New System.Resources.ResourceManager("VELRELIA.Ressources.Mode", GetType(Ressources.Ressources).Assembly)
 
             ' Interrogation BDD indépendtan du client
             sSql = "  SELECT Hote_Mode "

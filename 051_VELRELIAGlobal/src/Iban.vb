@@ -73,7 +73,7 @@ Public Class Iban
             If Not IO.File.Exists(codesBICFile) OrElse bForcerTelechargement Then
 
                 Try
-                    If Not IO.Directory.Exists(ressourcesDir) Then IO.Directory.CreateDirectory(ressourcesDir)
+                    If Not System.IO.Directory.Exists(ressourcesDir) Then System.IO.Directory.CreateDirectory(ressourcesDir)
 
                     If IO.File.Exists(codesBICFile) Then
                         IO.File.Move(codesBICFile, ressourcesDir & "CodesBIC_avant_DL.xml")

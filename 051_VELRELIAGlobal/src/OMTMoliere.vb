@@ -149,7 +149,7 @@ Public Class OMTMoliere
         ' Start and end are both the current day, even when dateAbs names another date.
         instr += ToDateBDD(Date.Today.ToShortDateString) & ", "
         instr += ToDateBDD(Date.Today.ToShortDateString) & ", "
-        instr &= Convert.ToTxtBDD(dr.Item("Opposition_Raison")) & ", "
+        instr &= ToTxtBDD(dr.Item("Opposition_Raison")) & ", "
         instr += 3 & ", "
         ' Bitmask with the lowest appli_nb_bornes_used bits set, one per terminal. The ^ operator
         ' is applied before the subtraction, so 3 terminals give 2^3 - 1 = 7.
@@ -166,12 +166,12 @@ Public Class OMTMoliere
     Private Function InsertOppositionRaison(ByVal sRaison As String) As String
         Dim instr As String = "INSERT INTO TSF_OppositionRaison "
         instr += " SELECT NextId('TSF_OppositionRaison') As OppositionRaison_Id, "
-        instr += Convert.ToTxtBDD(sRaison) & " As OppositionRaison_Libelle"
+        instr += ToTxtBDD(sRaison) & " As OppositionRaison_Libelle"
         ' NOT EXISTS keeps labels unique. A label that already exists adds no row and counts as
         ' success.
         instr += " WHERE NOT EXISTS ("
         instr += "   SELECT 1 FROM TSF_OppositionRaison "
-        instr += "       WHERE OppositionRaison_Libelle = " & Convert.ToTxtBDD(sRaison) & ")"
+        instr += "       WHERE OppositionRaison_Libelle = " & ToTxtBDD(sRaison) & ")"
         If BDD.ExecuteInsert(instr) = False Then Return BDD.ErrorMessage
         Return ""
     End Function

@@ -212,8 +212,8 @@ Partial Public Class Resto
 		strSQL += "	AND TO_CHAR(Journal_Date_Heure_Action, 'DD/MM/YY') IN (" & _Jours & ") "
 
 		Dim DataSet_Journal As New DataSet
-		If Data.Variables.BDD.ExecuteSelect(strSQL, "JourRepas", DataSet_Journal) = False Then
-			MessageBox.Show(Data.Variables.BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+		If Variables.BDD.ExecuteSelect(strSQL, "JourRepas", DataSet_Journal) = False Then
+			MessageBox.Show(Variables.BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
 			' On a query failure the message is shown and the function returns Nothing, not an
 			' empty array.
 			Exit Function
@@ -371,7 +371,7 @@ Partial Public Class Resto
 		If strCondParamBorne <> "" Then strSQL += "   AND (" & strCondParamBorne & ")"
 
 		DataSet_LimiteCouvert = New DataSet
-		If Data.Variables.BDD.ExecuteSelect(strSQL, "LimiteCouvert", DataSet_LimiteCouvert) = False Then
+		If Variables.BDD.ExecuteSelect(strSQL, "LimiteCouvert", DataSet_LimiteCouvert) = False Then
 			' A failed query and a missing limit row both return 0, so callers cannot tell
 			' them apart.
 			Return 0
@@ -538,9 +538,9 @@ Partial Public Class Resto
 		End If
 
 		Dim DataSet_NbPassage As New DataSet
-		If Data.Variables.BDD.ExecuteSelect(strSQL, "NbPassage", DataSet_NbPassage) = False Then
+		If Variables.BDD.ExecuteSelect(strSQL, "NbPassage", DataSet_NbPassage) = False Then
 			If _bAfficheMessageBox Then
-				MessageBox.Show(Data.Variables.BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+				MessageBox.Show(Variables.BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
 			End If
 			' A failed query returns 0, the same as a period with no meals.
 			Return 0
@@ -605,9 +605,9 @@ Partial Public Class Resto
 		End If
 
 		Dim DataSet_NbPassage As New DataSet
-		If Data.Variables.BDD.ExecuteSelect(strSQL, "NbPassage", DataSet_NbPassage) = False Then
+		If Variables.BDD.ExecuteSelect(strSQL, "NbPassage", DataSet_NbPassage) = False Then
 			' Unlike GetNbPassages, the error box is always shown here before 0 is returned.
-			MessageBox.Show(Data.Variables.BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+			MessageBox.Show(Variables.BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
 			Return 0
 		End If
 

@@ -42,13 +42,13 @@ Partial Public Class Resto
                 End If
             End While
 
-            If File.Exists(AppDir + "\Temp\RetourSelf.zip") Then
-                File.Delete(AppDir + "\Temp\RetourSelf.zip")
+            If System.IO.File.Exists(AppDir + "\Temp\RetourSelf.zip") Then
+                System.IO.File.Delete(AppDir + "\Temp\RetourSelf.zip")
             End If
 
             ' The XML copy stays in Temp after zipping, which is where the refusal message
             ' points the user.
-            File.Copy(SourceFile, AppDir + "\Temp\RetourSelf.xml", True)
+            System.IO.File.Copy(SourceFile, AppDir + "\Temp\RetourSelf.xml", True)
 
             ' Guarantees a trailing backslash so the file name can be appended, e.g.
             ' "D:\Navette" becomes "D:\Navette\".
@@ -59,7 +59,7 @@ Partial Public Class Resto
 
             ' A refusal returns before any copy, so the existing destination file is left as
             ' it was.
-            If File.Exists(DestinationDir + "RetourSelf.zip") Then
+            If System.IO.File.Exists(DestinationDir + "RetourSelf.zip") Then
 
                 Message = "Le fichier """ + DestinationDir + "RetourSelf.zip"" existe déjà." + vbCrLf
                 Message &= "Voulez-vous le remplacer ?"
@@ -96,7 +96,7 @@ Partial Public Class Resto
 
             ' Overwrite is allowed here because the file was either absent or the user agreed
             ' to replace it.
-            File.Copy(AppDir + "\Temp\RetourSelf.zip", DestinationDir + "RetourSelf.zip", True)
+            System.IO.File.Copy(AppDir + "\Temp\RetourSelf.zip", DestinationDir + "RetourSelf.zip", True)
 
             Message = "Copie du fichier ""RetourSelf.zip"" terminée." + vbCr + vbCr
             Message &= "Vous devez maintenant faire une réception de repas sur le PC Intendance."

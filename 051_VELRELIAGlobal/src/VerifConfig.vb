@@ -373,11 +373,11 @@ Public Class VerifConfig
 
         ' At least one meal must be enabled. Any one of breakfast, collation, lunch, snack or
         ' dinner is enough.
-        If Not (VELRELIA.Environnement.Variables.ConfigGeneral.Config_Pdj_Use _
-                    Or VELRELIA.Environnement.Variables.ConfigGeneral.Config_Coll_Use _
-                    Or VELRELIA.Environnement.Variables.ConfigGeneral.Config_Dej_Use _
-                    Or VELRELIA.Environnement.Variables.ConfigGeneral.Config_Gout_Use _
-                    Or VELRELIA.Environnement.Variables.ConfigGeneral.Config_Din_Use) Then
+        If Not (VELRELIA.Global.Variables.ConfigGeneral.Config_Pdj_Use _
+                    Or VELRELIA.Global.Variables.ConfigGeneral.Config_Coll_Use _
+                    Or VELRELIA.Global.Variables.ConfigGeneral.Config_Dej_Use _
+                    Or VELRELIA.Global.Variables.ConfigGeneral.Config_Gout_Use _
+                    Or VELRELIA.Global.Variables.ConfigGeneral.Config_Din_Use) Then
             Return Result.Erreur
         End If
         Return Result.OK

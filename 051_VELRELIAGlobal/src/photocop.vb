@@ -37,7 +37,7 @@ Public Class Photocop
 
 
     Public Overloads Shared Function GetQuantitePhotocop(ByVal _Hote_Id As Integer, ByVal _Acte As Acte, ByVal _Usage As Usage, ByVal _DateDebut As Date, ByVal _DateFin As Date, ByVal _Borne As Integer, ByVal _Etab_Id as Integer) As Integer
-        Return GetQuantitePhotocop(_Hote_Id, _Acte, _Usage, _DateDebut, _DateFin, _Borne, CType(-1, Config.TypeHote), _Etab_Id)
+        Return GetQuantitePhotocop(_Hote_Id, _Acte, _Usage, _DateDebut, _DateFin, _Borne, CType(-1, TypeHote), _Etab_Id)
     End Function
 
 
@@ -72,7 +72,7 @@ Public Class Photocop
         strSQL &= " AND TSC_Journal.Journal_Date_Heure_Action <= " & ToDateBDD(_DateFin.ToString()) & " "
         If _Borne <> -1 Then strSQL &= " AND TSC_JournalPhotocopie.JournalPhotocopie_Borne = " & _Borne & " "
 
-        If _Elecom <> CType(-1, Config.TypeHote) Then
+        If _Elecom <> CType(-1, TypeHote) Then
             strSQL &= vbTab & "AND TSF_Hote.Hote_Elecom = " & _Elecom & " "
         End If
 
