@@ -304,7 +304,7 @@ Public Class Aide
         If dstListe.Tables("CompteExistant").Rows.Count > 0 Then
             Compte_Id = CInt(dstListe.Tables("CompteExistant").Rows(0)("Compte_Id"))
         Else
-            Compte_Id = Journal.InsertCompte(Compte_Lib, Compte_Cpt_Affect, True, "")
+            Compte_Id = Journal.InsertCompte(Compte_Lib, Compte_Cpt_Affect, True)
         End If
         If Compte_Id = UN_MOINS Then Return GererRetourErreur("Erreur d'insertion du compte", UN_MOINS, bThrowExceptionAuLieuDeMessageBox)
         ' The account is tied to the Aides application whether it was found or has just been

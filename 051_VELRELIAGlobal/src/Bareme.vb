@@ -598,6 +598,15 @@ Partial Public Class Bareme
 
 #Region "Test l'utilisation du barème et donc savoir s'il est géré ou non"
     ''' <summary>
+    ''' Dates de validité d'une aide attribuée le jour _Jour : l'année scolaire qui le contient, du
+    ''' premier au dernier jour.
+    ''' </summary>
+    Public Shared Sub GetDatesDebutFinAide(ByVal _Jour As Date, ByRef _DateDebut As Date, ByRef _DateFin As Date)
+        _DateDebut = Data.GetDateDebutAnneeScolaire(_Jour)
+        _DateFin = _DateDebut.AddYears(1).AddDays(-1)
+    End Sub
+
+    ''' <summary>
     ''' Retourne TRUE si la gestion du Barème est activé (=si on en a saisi au moins 1 dans notre TSC_Bareme)
     ''' </summary>
     ''' <returns># si pas de gestion du barème</returns>

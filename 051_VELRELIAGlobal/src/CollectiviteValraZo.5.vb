@@ -17,6 +17,39 @@ Partial Public Class CollectiviteValraZo
     ''' </summary>
     Private Const QUALITE_TICKET As String = "TICKET"
 
+    Public Sub New(Optional ByVal Etab_Id As Integer = UN_MOINS)
+        MyBase.New(Etab_Id, CollectiviteSpecificite.ValraZo)
+    End Sub
+
+    ''' <summary>
+    ''' Tarif Self de la Région, lu dans la première ligne de COL_IdfConfig (UN_MOINS s'il n'est
+    ''' pas renseigné).
+    ''' </summary>
+    Public Shared Function GetConfigTarif() As Integer
+        Return GetConfigIdf("Tarif_Id")
+    End Function
+
+    ''' <summary>
+    ''' Source d'aide Self de la Région, lue dans COL_IdfConfig (UN_MOINS si elle manque).
+    ''' </summary>
+    Public Shared Function GetConfigSourceAide() As Integer
+        Return GetConfigIdf("Source_Id")
+    End Function
+
+    ''' <summary>
+    ''' Subvention variable ELRETRA de la Région, lue dans COL_IdfConfig (UN_MOINS si elle manque).
+    ''' </summary>
+    Public Shared Function GetConfigSubventionVar() As Integer
+        Return GetConfigIdf("SubventionVar_Id")
+    End Function
+
+    Private Shared Function GetConfigIdf(ByVal sColonne As String) As Integer
+        Dim ds As New DataSet
+        If Not BDD.ExecuteSelect("SELECT " & sColonne & " FROM COL_IdfConfig", "IdfConfig", ds, False) Then Throw New Exception(BDD.ErrorMessage)
+        If ds.Tables("IdfConfig").Rows.Count = 0 OrElse IsDBNull(ds.Tables("IdfConfig").Rows(0)(0)) Then Return UN_MOINS
+        Return CInt(ds.Tables("IdfConfig").Rows(0)(0))
+    End Function
+
 
 #Region "Méthodes privées"
 

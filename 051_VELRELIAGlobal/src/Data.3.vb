@@ -372,7 +372,7 @@ Partial Public Class Data
         End If
 
         ' Outgoing divisions are excluded unless the bVisuDivisionSortante setting is true.
-        If Not CBoolean(ConfigTS.Value("bVisuDivisionSortante", False)) Then
+        If Not CBool(ConfigTS.Value("bVisuDivisionSortante", False)) Then
             Req &= "AND Division_Sortante = False "
         End If
 

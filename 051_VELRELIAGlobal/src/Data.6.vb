@@ -235,7 +235,7 @@ Partial Public Class Data
         ' itself, so -12 gives Compte_Id 12. Any other value takes the establishment's default
         ' Kiosk account for this application and pupil type.
         If _AppliCompte = Appli.Cantine Then
-            Compte_Id = Compte.SansCompte
+            Compte_Id = COMPTE_INEXISTANT
         ElseIf _AppliCompte < 0 Then
             Compte_Id = -_AppliCompte
         Else
@@ -267,7 +267,7 @@ Partial Public Class Data
 
         ' Same account resolution as GetMntEncaissAttente.
         If _AppliCompte = Appli.Cantine Then
-            Compte_Id = Compte.SansCompte
+            Compte_Id = COMPTE_INEXISTANT
         ElseIf _AppliCompte < 0 Then
             Compte_Id = -_AppliCompte
         Else

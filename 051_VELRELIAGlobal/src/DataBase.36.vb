@@ -159,7 +159,7 @@ Partial Public Class DataBase
         SQL &= "  INSERT INTO ZZZ_Parametre (Parametre_Nom, Parametre_Valeur) " & _
                "    VALUES ('ProxyUser', ''); " & vbCrLf
         SQL &= "  INSERT INTO ZZZ_Parametre (Parametre_Nom, Parametre_Valeur) " & _
-               "    VALUES ('ProxyPwd', '" & EncryptedData("") & "'); " & vbCrLf
+               "    VALUES ('ProxyPwd', '" & CrypteDecrypte.EncryptedData("") & "'); " & vbCrLf
         SQL &= "  INSERT INTO ZZZ_Parametre (Parametre_Nom, Parametre_Valeur) " & _
                "    VALUES ('ProxyDomain', ''); " & vbCrLf
 

@@ -1697,6 +1697,16 @@ Public Enum GroupeUser
     Administrateurs = 1
 End Enum
 
+''' <summary>
+''' Position du bit de TSF_HoteProfil.HoteProfil_Acces (IsBitTrue) : 1 carte passe, 2 et 3 les
+''' deux cases suivantes du profil d'accès.
+''' </summary>
+Public Enum HoteAutorisationAcces
+    Carte = 1
+    SansHeberge = 2
+    Heberge = 3
+End Enum
+
 Public Enum KioskBinDataUsed
     Menu = 0
 End Enum

@@ -3,6 +3,11 @@ Imports VELRELIA.Ressources
 
 Public Class Etab
 
+    ''' <summary>
+    ''' Etab_Id valant « tous les établissements » (SetCompteVisibleParEtab).
+    ''' </summary>
+    Public Const Tout As Integer = -1
+
     Private Shared rmMessageGlobal As ResourceManager = New ResourceManager("VELRELIA.Ressources.Message_TSGlobal", GetType(VELRELIA.Ressources.Ressources).Assembly)
 
     ''' <summary>

@@ -1913,6 +1913,47 @@ ErrClose:
     End Function
 
     ''' <summary>
+    ''' Période [début, fin[ du quota qui contient _Jour, selon sa fréquence. Retourne False quand
+    ''' le quota n'est pas actif ce jour-là : hors de Quota_Debut..Quota_Fin (bornes incluses, Null
+    ''' pour sans limite), autre jour de la semaine pour une fréquence Lundi..Dimanche, fréquence
+    ''' inconnue ou vide.
+    ''' </summary>
+    Public Shared Function GetPeriodeQuota(ByVal _Jour As Date, ByVal _Quota_Frequence As Object, ByVal _Quota_Debut As Object, ByVal _Quota_Fin As Object, ByRef _DebutPeriode As Date, ByRef _FinPeriode As Date) As Boolean
+        If IsDBNull(_Quota_Frequence) OrElse _Quota_Frequence Is Nothing Then Return False
+        If Not IsDBNull(_Quota_Debut) AndAlso _Quota_Debut IsNot Nothing AndAlso _Jour.Date < CDate(_Quota_Debut).Date Then Return False
+        If Not IsDBNull(_Quota_Fin) AndAlso _Quota_Fin IsNot Nothing AndAlso _Jour.Date > CDate(_Quota_Fin).Date Then Return False
+
+        Dim Jour As Date = _Jour.Date
+        Select Case CType(CInt(_Quota_Frequence), Frequence)
+            Case Frequence.Matin
+                _DebutPeriode = Jour : _FinPeriode = Jour.AddHours(12)
+            Case Frequence.ApresMidi
+                _DebutPeriode = Jour.AddHours(12) : _FinPeriode = Jour.AddDays(1)
+            Case Frequence.Journee
+                _DebutPeriode = Jour : _FinPeriode = Jour.AddDays(1)
+            Case Frequence.Lundi To Frequence.Dimanche
+                ' Lundi (4) est le jour 1 de DayOfWeek, Dimanche (10) le jour 0.
+                If (CInt(_Quota_Frequence) - Frequence.Lundi + 1) Mod 7 <> Jour.DayOfWeek Then Return False
+                _DebutPeriode = Jour : _FinPeriode = Jour.AddDays(1)
+            Case Frequence.Semaine
+                _DebutPeriode = Jour.AddDays(-((Jour.DayOfWeek + 6) Mod 7)) : _FinPeriode = _DebutPeriode.AddDays(7)
+            Case Frequence.Mois
+                _DebutPeriode = New Date(Jour.Year, Jour.Month, 1) : _FinPeriode = _DebutPeriode.AddMonths(1)
+            Case Frequence.Trimestre
+                _DebutPeriode = New Date(Jour.Year, ((Jour.Month - 1) \ 3) * 3 + 1, 1) : _FinPeriode = _DebutPeriode.AddMonths(3)
+            Case Frequence.Semestre
+                _DebutPeriode = New Date(Jour.Year, ((Jour.Month - 1) \ 6) * 6 + 1, 1) : _FinPeriode = _DebutPeriode.AddMonths(6)
+            Case Frequence.AnneeScolaire
+                _DebutPeriode = Data.GetDateDebutAnneeScolaire(Jour) : _FinPeriode = _DebutPeriode.AddYears(1)
+            Case Frequence.AnneeCivile
+                _DebutPeriode = New Date(Jour.Year, 1, 1) : _FinPeriode = _DebutPeriode.AddYears(1)
+            Case Else
+                Return False
+        End Select
+        Return True
+    End Function
+
+    ''' <summary>
     ''' Text state of one quota. Here both kinds read as reached at equality, unlike the amount
     ''' test in IsQuotaOK.
     ''' </summary>
