@@ -555,7 +555,7 @@ Public Class CollectiviteTalsavoAdoria
                 End If
 
 
-                Dim Usage As Usage = Resto.GetUsage
+                Dim Usage As Usage = Resto.GetRepas
 
                 If Usage <> Usage.Aucun Then
                     Dim dtDebutUsage As Date = CollectiviteTalsavoAdoria.GetDateUsage(Usage, dtCurentDate, True)

@@ -384,6 +384,25 @@ Partial Public Class Data
   End Function
 
   ''' <summary>
+  ''' Heure de traitement des synchronisations ("HH:mm") : 02:00 plus 3 secondes par unité du code
+  ''' du premier établissement, pour étaler les appels des établissements ; 01:00 en cas d'erreur.
+  ''' </summary>
+  Public Shared Function GetHeureTraitementParDefaut() As String
+
+    Try
+      Dim Code As Integer = 0
+      For Each EtabKey As Integer In ListEtabConfig.Keys
+        Code = CInt(ListEtabConfig(EtabKey).EtabInfos_Code_2p5)
+        Exit For
+      Next
+      Return New Date(1, 1, 1, 1, 0, 0).AddSeconds(3600 + 3 * Code).ToString("HH:mm")
+    Catch ex As Exception
+      Return "01:00"
+    End Try
+
+  End Function
+
+  ''' <summary>
   ''' Reads the database server's clock. On any failure it falls back to the local clock, so callers
   ''' always get a date, though a fallback may differ from server time.
   ''' </summary>

@@ -16,6 +16,25 @@ Public Class Evenement
         Return retour
     End Function
 
+    ''' <summary>
+    ''' Dernière synchronisation réussie de l'acte pour un sous-acte donné.
+    ''' </summary>
+    Public Shared Function GetLastEventSynchroReussie(ByVal _Acte As Acte, ByVal _SousActe As SousActe) As Date
+        Dim ds As New DataSet
+        Dim sSql As String
+        sSql = "  SELECT MAX(EventSynchro_Date_Heure)"
+        sSql &= " FROM TSF_EventSynchro "
+        sSql &= " WHERE EventSynchro_Ok = True "
+        sSql &= "   AND EventSynchro_Acte = " & _Acte
+        sSql &= "   AND EventSynchro_SousActe = " & _SousActe
+        If Not BDD.ExecuteSelect(sSql, "LastEventSynchroReussie", ds) Then Throw New Exception(BDD.ErrorMessage)
+        Dim retour As New Date
+        If ds.Tables("LastEventSynchroReussie").Rows.Count > 0 AndAlso Not IsDBNull(ds.Tables("LastEventSynchroReussie").Rows(0).Item(0)) Then
+            retour = CType(ds.Tables("LastEventSynchroReussie").Rows(0).Item(0), Date)
+        End If
+        Return retour
+    End Function
+
     Public Shared Function RemoveNote(ByVal _IdNote As Integer) As Boolean
         Dim sSql As String
         sSql = " DELETE FROM TSF_Note "
@@ -152,6 +171,25 @@ Public Class Evenement
         sSQL &= Convert.ToDateBDD(_DateHeure) & ", "
         sSQL &= Convert.ToTxtBDD(_Ok) & ", "
         sSQL &= Convert.ToTxtBDD(_Detail) & ")"
+        If Not BDD.ExecuteInsert(sSQL) Then Throw New Exception(BDD.ErrorMessage)
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Synchronisation d'un sous-acte (EventSynchro_SousActe), lue par GetLastEventSynchroReussie.
+    ''' </summary>
+    Public Shared Function SetEvenSynchro(ByVal _Acte As Acte, ByVal _Ok As Boolean, ByVal _Detail As String, ByVal _DateHeure As Date, ByVal _SousActe As SousActe) As Boolean
+        Dim sSQL As String
+        sSQL = "INSERT INTO TSF_EventSynchro "
+        sSQL &= vbTab & "(EventSynchro_Id, EventSynchro_User, EventSynchro_Acte, EventSynchro_Date_Heure, EventSynchro_Ok, EventSynchro_Detail, EventSynchro_SousActe) "
+        sSQL &= "VALUES ("
+        sSQL &= vbTab & "NextId('TSF_EventSynchro'), "
+        sSQL &= Convert.ToTxtBDD(User_Nom) & ", "
+        sSQL &= _Acte & ", "
+        sSQL &= Convert.ToDateBDD(_DateHeure) & ", "
+        sSQL &= Convert.ToTxtBDD(_Ok) & ", "
+        sSQL &= Convert.ToTxtBDD(_Detail) & ", "
+        sSQL &= _SousActe & ")"
         If Not BDD.ExecuteInsert(sSQL) Then Throw New Exception(BDD.ErrorMessage)
         Return True
     End Function

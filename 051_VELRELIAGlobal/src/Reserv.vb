@@ -1344,6 +1344,31 @@ Public Class Reserv
 
     End Function
 
+    ''' <summary>
+    ''' Réservation reçue d'un service en ligne pour le repas _Usage du jour _Date_Repas, sur les
+    ''' bornes de réservation _BorneReserv. Elle est datée de son enregistrement, comme les autres.
+    ''' </summary>
+    Public Shared Function SavePassage(ByVal _Hote_Id As Integer, ByVal _Reserv_Le As Date, ByVal _Date_Repas As Date, ByVal _Appli As Appli, ByVal _Usage As Usage, ByVal _BorneReserv As Integer) As Boolean
+
+        Return SavePassage(BDD, False, _Hote_Id, -1, _Date_Repas, _Appli, _Usage, -1, _BorneReserv, False, False, "Null", False)
+
+    End Function
+
+    ''' <summary>
+    ''' Supprime les réservations de l'hôte pour le repas _Usage du jour _Jour.
+    ''' </summary>
+    Public Shared Function DeletePassage(ByVal _Hote_Id As Integer, ByVal _Jour As Date, ByVal _Appli As Appli, ByVal _Usage As Usage) As Boolean
+
+        Dim req As String
+        req = "DELETE FROM RSV_Passage "
+        req &= "WHERE Hote_Id = " & _Hote_Id & " "
+        req &= "	AND Appli_Id = " & _Appli & " "
+        req &= "	AND Passage_Usage = " & _Usage & " "
+        req &= "	AND Passage_Reserv_Pour = " & ToDateBDD(_Jour.Date) & " "
+        Return BDD.ExecuteDelete(req, False)
+
+    End Function
+
     Public Shared Function SaveAnomalie(ByVal _Hote_Id As Integer, ByVal _Appli As Appli, ByVal _BorneReserv As Integer, ByVal _Anomalie As Long, ByVal _Local As Boolean, ByVal _NumSerie As String) As Boolean
 
         Return SaveAnomalie(BDD, True, _Hote_Id, _Appli, _BorneReserv, _Anomalie, _Local, _NumSerie)
