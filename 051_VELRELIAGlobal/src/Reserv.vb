@@ -844,7 +844,7 @@ Public Class Reserv
                                 Dim RepasPrevu As Integer
 
                                 If CInt(ds.Tables(0).Rows(0)("Hote_Mode")) = Mode.Forfait OrElse IsBitTrue(ds.Tables(0).Rows(0)("HoteProfil_Forfait_Module"), dateDebut.DayOfWeek + 1) Then
-                                    Solde = GetSoldeCompte(GetDefaultCompte(_Etab_Id, compte, Tarif.telNull), _Hote_Id)
+                                    Solde = GetSoldeCompte(GetDefaultCompte(_Etab_Id, compte, 4), _Hote_Id)
                                     PrixRepas = GetPrixRepas(_Hote_Id, Appli.Self, UsageReserv, GetFirstBorne(BorneReserv, Appli.Self))
                                     Acces = Solde < PrixRepas
                                     NbRepasAutorise = IIf(Neg, NbRepasAutorise, 1)
