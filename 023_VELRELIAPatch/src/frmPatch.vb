@@ -93,13 +93,13 @@ Public Class frmPatch
 
                 ' Verif de la présence des fichiers d'install
                 ' - Le fichier Patch.Zip 
-                sFichierZip = Application.StartupPath & "\patch.zip"
+                sFichierZip = Application.StartupPath & "\Patch.zip"
                 If Not File.Exists(sFichierZip) Then
                     Throw New Exception("Le paquet d'installation de ce patch est absent." & vbCrLf & "(Fichier 'Patch.zip' introuvable)")
                 End If
 
                 ' On stoppe LorbeVo
-                For Each sc In ServiceController.GetServices
+                For Each sc In GetServices()
                     ' Service name compared case-insensitively. WaitForStatus throws after 60 s,
                     ' and that exception also ends the install.
                     If sc.ServiceName.ToLower = "LorbeVo".ToLower Then
@@ -149,7 +149,7 @@ Public Class frmPatch
 
                 ' On redemarre LorbeVo
                 Dim oService As ServiceController
-                For Each oService In ServiceController.GetServices
+                For Each oService In GetServices()
                     If oService.ServiceName.ToLower = "LorbeVo".ToLower Then
                         ' Définir un timeout de 1 minute
                         timeout = New TimeSpan(0, 0, 60)
@@ -295,7 +295,9 @@ Public Class frmPatch
         Dim stream As New ZipInputStream(New System.IO.FileStream(zipFilename, FileMode.Open, FileAccess.Read))
 
         ' Init du ProgressBar
-        InitProgressBar(stream.Length)
+        ' The bar runs over the zip file, whose read position is stream.Position (stream.Length is only
+        ' the size of the current entry, and there is none yet).
+        InitProgressBar(New FileInfo(zipFilename).Length)
 
         entry = stream.GetNextEntry()
         Directory.CreateDirectory(ExtractDir)
@@ -616,14 +618,31 @@ Public Class frmPatch
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Services of this PC. Outside Windows, Mono has no service manager and throws
+    ''' NotImplementedException: no service is listed, so the install goes on as on a PC without
+    ''' the LorbeVo service.
+    ''' </summary>
+    Private Shared Function GetServices() As ServiceController()
+        Try
+            Return ServiceController.GetServices()
+        Catch ex As NotImplementedException
+            Return New ServiceController() {}
+        End Try
+    End Function
+
     Private Sub ArreteProcess(ByVal sProcessName As String)
         Dim oProcess As Process
         For Each oProcess In System.Diagnostics.Process.GetProcesses()
-            If oProcess.ProcessName.ToUpper.Equals(sProcessName.ToUpper) Then
-                Call oProcess.Kill()
-                Call oProcess.WaitForExit()
-                Return
-            End If
+            ' Outside Windows, a process that ended after the list was taken has no readable name: it is skipped.
+            Try
+                If oProcess.ProcessName.ToUpper.Equals(sProcessName.ToUpper) Then
+                    Call oProcess.Kill()
+                    Call oProcess.WaitForExit()
+                    Return
+                End If
+            Catch ex As InvalidOperationException
+            End Try
         Next
     End Sub
 
@@ -635,12 +654,14 @@ Public Class frmPatch
     Public Delegate Sub SetValueProgressBarCallback(ByVal iValue As Int32)
     Public Delegate Sub SetFichierProgressBarCallback(ByVal sFichier As String)
 
+    ' Each call is marshalled through the control whose InvokeRequired it tests: under Mono, the form
+    ' itself does not report InvokeRequired while its Load runs, where HYPER mode does the install.
     ' Définition du maximum de la progressBar
     Public Sub InitProgressBar(ByVal iMaximum As Int32)
         ' On doit utiliser l'Invoke si le thread en cours ne possede pas la barre de progression
         If cmdProgress.InvokeRequired Then
             Dim x As New InitProgressBarCallback(AddressOf InitProgressBar)
-            Me.Invoke(x, New Object() {iMaximum})
+            cmdProgress.Invoke(x, New Object() {iMaximum})
         Else
             Me.cmdProgress.Maximum = iMaximum
         End If
@@ -651,7 +672,7 @@ Public Class frmPatch
         ' On doit utiliser l'Invoke si le thread en cours ne possede pas la barre de progression
         If cmdProgress.InvokeRequired Then
             Dim x As New SetValueProgressBarCallback(AddressOf SetValueProgressBar)
-            Me.Invoke(x, New Object() {iValue})
+            cmdProgress.Invoke(x, New Object() {iValue})
         Else
             Me.cmdProgress.Value = iValue
             Me.cmdProgress.Refresh()
@@ -663,7 +684,7 @@ Public Class frmPatch
         ' On doit utiliser l'Invoke si le thread en cours ne possede pas la barre de progression
         If txtFichier.InvokeRequired Then
             Dim x As New SetFichierProgressBarCallback(AddressOf SetFichierProgressBar)
-            Me.Invoke(x, New Object() {sFichier})
+            txtFichier.Invoke(x, New Object() {sFichier})
         Else
             Me.txtFichier.Text = "..\" & sFichier
             Me.txtFichier.Refresh()
