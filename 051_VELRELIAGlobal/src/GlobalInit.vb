@@ -605,7 +605,8 @@ Public Class GlobalInit
         Dim MsgError As String
         Dim _TSF_Appli As TSF_Appli
         For Each enumItem In [Enum].GetValues(GetType(Appli))
-            If enumItem <> 0 Then
+            ' Appli gives some ids under several names: each id is loaded once.
+            If enumItem <> 0 AndAlso Not ListAppli.ContainsKey(enumItem) Then
                 'Chargement de la config établissement
                 _TSF_Appli = New TSF_Appli(BDD)
                 _TSF_Appli.Charger(enumItem)
@@ -652,7 +653,8 @@ Public Class GlobalInit
         Dim MsgError As String
         Dim _TSF_Appli As TSF_Appli
         For Each enumItem In [Enum].GetValues(GetType(Appli))
-            If enumItem <> 0 Then
+            ' Appli gives some ids under several names: each id is loaded once.
+            If enumItem <> 0 AndAlso Not ListAppli.ContainsKey(enumItem) Then
                 'Chargement de la config établissement
                 _TSF_Appli = New TSF_Appli(BDD)
                 _TSF_Appli.Charger(enumItem)
