@@ -1733,16 +1733,16 @@ Public Class BaguetteMagique
         ' The Frequence values are concatenated into the function text when this method runs, so a
         ' change to that enumeration takes effect only after the method runs again. CURRENT_DATE
         ' here is the remote server's date at import time, not DateJour.
-        Requete.AppendLine("                         " + "   (Quota_Frequence IN (" & Ressources.Frequence.Enum.Jours & "," & Ressources.Frequence.Enum.AvanHier & "," & Ressources.Frequence.Enum.Hier & ")             AND Passage_Date_Heure::date >= (CURRENT_DATE - 1)) ")
+        Requete.AppendLine("                         " + "   (Quota_Frequence IN (" & Frequence.Matin & "," & Frequence.ApresMidi & "," & Frequence.Journee & ")             AND Passage_Date_Heure::date >= (CURRENT_DATE - 1)) ")
         ' The windows reach back from CURRENT_DATE: 1 day for the day frequencies, 8 days for the
         ' week ones, 32 for one month, 100 for three months, 190 for six months and 370 for one or
         ' two years. With UnMois and a remote date D, for instance, passages from D - 32 onward
         ' come across.
-        Requete.AppendLine("                         " + "OR (Quota_Frequence IN (" & Ressources.Frequence.Enum.UneSemaine & "," & Ressources.Frequence.Enum.DeuxSemaine & "," & Ressources.Frequence.Enum.TroisSemaine & "," & Ressources.Frequence.Enum.QuatreSemaine & "," & Ressources.Frequence.Enum.CinqSemaine & "," & Ressources.Frequence.Enum.SixSemaine & "," & Ressources.Frequence.Enum.SeptSemaine & "," & Ressources.Frequence.Enum.HuitSemaine & ") AND Passage_Date_Heure::date >= (CURRENT_DATE - 8)) ")
-        Requete.AppendLine("                         " + "OR (Quota_Frequence = " & Ressources.Frequence.Enum.UnMois & "                   AND Passage_Date_Heure::date >= (CURRENT_DATE - 32)) ")
-        Requete.AppendLine("                         " + "OR (Quota_Frequence = " & Ressources.Frequence.Enum.TroisMois & "                   AND Passage_Date_Heure::date >= (CURRENT_DATE - 100)) ")
-        Requete.AppendLine("                         " + "OR (Quota_Frequence = " & Ressources.Frequence.Enum.SixMois & "                   AND Passage_Date_Heure::date >= (CURRENT_DATE - 190)) ")
-        Requete.AppendLine("                         " + "OR (Quota_Frequence IN (" & Ressources.Frequence.Enum.UnAn & "," & Ressources.Frequence.Enum.DeuxAn & ")             AND Passage_Date_Heure::date >= (CURRENT_DATE - 370)) ")
+        Requete.AppendLine("                         " + "OR (Quota_Frequence IN (" & Frequence.Lundi & "," & Frequence.Mardi & "," & Frequence.Mercredi & "," & Frequence.Jeudi & "," & Frequence.Vendredi & "," & Frequence.Samedi & "," & Frequence.Dimanche & "," & Frequence.Semaine & ") AND Passage_Date_Heure::date >= (CURRENT_DATE - 8)) ")
+        Requete.AppendLine("                         " + "OR (Quota_Frequence = " & Frequence.Mois & "                   AND Passage_Date_Heure::date >= (CURRENT_DATE - 32)) ")
+        Requete.AppendLine("                         " + "OR (Quota_Frequence = " & Frequence.Trimestre & "                   AND Passage_Date_Heure::date >= (CURRENT_DATE - 100)) ")
+        Requete.AppendLine("                         " + "OR (Quota_Frequence = " & Frequence.Semestre & "                   AND Passage_Date_Heure::date >= (CURRENT_DATE - 190)) ")
+        Requete.AppendLine("                         " + "OR (Quota_Frequence IN (" & Frequence.AnneeScolaire & "," & Frequence.AnneeCivile & ")             AND Passage_Date_Heure::date >= (CURRENT_DATE - 370)) ")
         ' Frequency values of 17 and above keep every passage with no date limit. A frequency
         ' below 17 that appears in none of the lists above keeps no passage.
         Requete.AppendLine("                         " + "OR (Quota_Frequence >= 17) ")
@@ -2017,7 +2017,7 @@ Public Class BaguetteMagique
             Texte.Append(") VALUES (")
             Texte.Append("NextId('INT_CompteSynchro'),")
             Texte.Append("null,")
-            Texte.Append(Ressources.Front_Office.Enum.Self & ",")
+            Texte.Append(Appli.Hote & ",")
             Texte.Append(Row.Item("Etab_Id") & ",")
             Texte.Append("'" & "Self" & "'")
             Texte.Append(");")
@@ -2027,7 +2027,7 @@ Public Class BaguetteMagique
             Texte.Append(") VALUES (")
             Texte.Append("NextId('INT_CompteSynchro'),")
             Texte.Append("null,")
-            Texte.Append(Ressources.Front_Office.Enum.Forfait & ",")
+            Texte.Append(Appli.HoteForfait & ",")
             Texte.Append(Row.Item("Etab_Id") & ",")
             Texte.Append("'" & "Forfait" & "'")
             Texte.Append(");")

@@ -325,7 +325,7 @@ Partial Public Class Resto
             ' On vérifie si l'hôte a bien réservé le repas en cours (uniquement si le repas est défini)... 
             If _Usage <> Usage.Tous Then
                 If Not IsRepasPrevu(_Hote_Id, _Jour, _Usage, _NumBorne, 1, Appli.Cafeteria) Then
-                    Variables.Rapport.Add(rmAnomalie.GetString(VELRELIA.Ressources.Anomalie.Cafet_PasReservation), Color.Red)
+                    Variables.Rapport.Add(rmAnomalie.GetString(Anomalie.Repas_non_reserve), Color.Red)
                     If Not _WithRapport Then
                         Return False
                     Else
@@ -405,7 +405,7 @@ Partial Public Class Resto
                             Forfait = Journal.GetSoldeCompte(Data.GetDefaultCompte(_Etab_Id, dCompteAffecte, 4), _Hote_Id)
                             AccesAutorise = Forfait <= 0
                             If AccesAutorise Then
-                                Variables.Rapport.Add(rmAnomalie.GetString(VELRELIA.Ressources.Anomalie.Resto_SoldeInsuffisant) & " (" & Convert.AmountToDecimal(Forfait) & ")", Color.Red)
+                                Variables.Rapport.Add(rmAnomalie.GetString(Anomalie.Solde_insuffisant) & " (" & Convert.AmountToDecimal(Forfait) & ")", Color.Red)
                                 If Not _WithRapport Then
                                     Return False
                                 Else
@@ -427,7 +427,7 @@ Partial Public Class Resto
                             Forfait = Journal.GetSoldeCompte(Data.GetDefaultCompte(_Etab_Id, dCompteAffecte, 4), _Hote_Id)
                             AccesAutorise = Forfait <= 0
                             If AccesAutorise Then
-                                Variables.Rapport.Add(rmAnomalie.GetString(VELRELIA.Ressources.Anomalie.Resto_SoldeInsuffisant) & " (" & Convert.AmountToDecimal(Forfait) & ")", Color.Red)
+                                Variables.Rapport.Add(rmAnomalie.GetString(Anomalie.Solde_insuffisant) & " (" & Convert.AmountToDecimal(Forfait) & ")", Color.Red)
                                 If Not _WithRapport Then
                                     Return False
                                 Else
