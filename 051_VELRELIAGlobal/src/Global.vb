@@ -332,7 +332,7 @@ Public Class Variables
 
 	Private Shared Function InitialiserConfigDir() As Boolean
 		Try
-			_ConfigDir = "C:\VELRELIA\Config"
+			_ConfigDir = VELRELIA.Config.CheminMachine("C:\VELRELIA\Config")
 			If Not Directory.Exists(_ConfigDir) Then
 				Directory.CreateDirectory(_ConfigDir)
 			End If
