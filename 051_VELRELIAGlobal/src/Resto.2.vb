@@ -57,7 +57,7 @@ Partial Public Class Resto
 	''' </summary>
 	''' <param name="_Usage">Usage du repas</param>
 	''' <remarks></remarks>
-	Public Shared Function GetHeureDebutRepas(ByVal _Usage As Usage) As DateTime
+	Public Shared Function GetHeureDebutRepas(ByVal _Usage As Usage) As Date
 		If _Usage = Usage.Petit_Dejeuner Then
 			Return Variables.ConfigGeneral.Config_Pdj_Debut
 		ElseIf _Usage = Usage.Collation Then
@@ -80,7 +80,7 @@ Partial Public Class Resto
 	''' </summary>
 	''' <param name="_Usage">Usage du repas</param>
 	''' <remarks></remarks>
-	Public Shared Function GetHeureFinRepas(ByVal _Usage As Usage) As DateTime
+	Public Shared Function GetHeureFinRepas(ByVal _Usage As Usage) As Date
 		If _Usage = Usage.Petit_Dejeuner Then
 			Return Variables.ConfigGeneral.Config_Pdj_Fin
 		ElseIf _Usage = Usage.Collation Then
@@ -106,7 +106,7 @@ Partial Public Class Resto
 	''' <param name="_Debut">Heure de debut du repas passé en ByRef</param>
 	''' <param name="_Fin">Heure de fin du repas passé en ByRef</param>
 	''' <remarks></remarks>
-	Public Shared Sub GetHeuresRepas(ByVal _Usage As Usage, ByRef _Debut As DateTime, ByRef _Fin As DateTime)
+	Public Shared Sub GetHeuresRepas(ByVal _Usage As Usage, ByRef _Debut As Date, ByRef _Fin As Date)
 		' A _Debut equal to Nothing (DateTime.MinValue) means no window was supplied, so both
 		' bounds are taken straight from the configuration. Only _Debut is tested, and _Fin is
 		' overwritten in that case.
@@ -212,8 +212,8 @@ Partial Public Class Resto
 		strSQL += "	AND TO_CHAR(Journal_Date_Heure_Action, 'DD/MM/YY') IN (" & _Jours & ") "
 
 		Dim DataSet_Journal As New DataSet
-		If Data.Variables.BDD.ExecuteSelect(strSQL, "JourRepas", DataSet_Journal) = False Then
-			MessageBox.Show(Data.Variables.BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+		If Variables.BDD.ExecuteSelect(strSQL, "JourRepas", DataSet_Journal) = False Then
+			MessageBox.Show(Variables.BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
 			' On a query failure the message is shown and the function returns Nothing, not an
 			' empty array.
 			Exit Function
@@ -371,7 +371,7 @@ Partial Public Class Resto
 		If strCondParamBorne <> "" Then strSQL += "   AND (" & strCondParamBorne & ")"
 
 		DataSet_LimiteCouvert = New DataSet
-		If Data.Variables.BDD.ExecuteSelect(strSQL, "LimiteCouvert", DataSet_LimiteCouvert) = False Then
+		If Variables.BDD.ExecuteSelect(strSQL, "LimiteCouvert", DataSet_LimiteCouvert) = False Then
 			' A failed query and a missing limit row both return 0, so callers cannot tell
 			' them apart.
 			Return 0
@@ -538,9 +538,9 @@ Partial Public Class Resto
 		End If
 
 		Dim DataSet_NbPassage As New DataSet
-		If Data.Variables.BDD.ExecuteSelect(strSQL, "NbPassage", DataSet_NbPassage) = False Then
+		If Variables.BDD.ExecuteSelect(strSQL, "NbPassage", DataSet_NbPassage) = False Then
 			If _bAfficheMessageBox Then
-				MessageBox.Show(Data.Variables.BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+				MessageBox.Show(Variables.BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
 			End If
 			' A failed query returns 0, the same as a period with no meals.
 			Return 0
@@ -605,9 +605,9 @@ Partial Public Class Resto
 		End If
 
 		Dim DataSet_NbPassage As New DataSet
-		If Data.Variables.BDD.ExecuteSelect(strSQL, "NbPassage", DataSet_NbPassage) = False Then
+		If Variables.BDD.ExecuteSelect(strSQL, "NbPassage", DataSet_NbPassage) = False Then
 			' Unlike GetNbPassages, the error box is always shown here before 0 is returned.
-			MessageBox.Show(Data.Variables.BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+			MessageBox.Show(Variables.BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
 			Return 0
 		End If
 
