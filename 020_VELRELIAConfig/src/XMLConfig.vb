@@ -55,31 +55,38 @@ Public Class XMLConfig
     ''' Retourne la valeur d'une clé
     ''' </summary>
     ''' <param name="Key">Clé</param>
-    ''' <returns>La valeur, ou selon le préfixe de la clé False (b), 0 (i) ou une chaîne vide si elle est absente</returns>
-    Public Function Value(ByVal Key As String) As Object
-        If Key.StartsWith("b", StringComparison.Ordinal) Then Return Value(Key, False)
-        If Key.StartsWith("i", StringComparison.Ordinal) Then Return Value(Key, 0)
-        Dim Row As DataRow = Ligne(Key)
-        If Row Is Nothing OrElse IsDBNull(Row("value")) Then Return String.Empty
-        Return CStr(Row("value"))
-    End Function
+    ''' <returns>La valeur, ou selon le préfixe de la clé False (b), 0 (i) ou une chaîne vide si elle est absente ; l'affecter la donne à la clé (SetValue)</returns>
+    Public Property Value(ByVal Key As String) As Object
+        Get
+            If Key.StartsWith("b", StringComparison.Ordinal) Then Return Value(Key, False)
+            If Key.StartsWith("i", StringComparison.Ordinal) Then Return Value(Key, 0)
+            Dim Row As DataRow = Ligne(Key)
+            If Row Is Nothing OrElse IsDBNull(Row("value")) Then Return String.Empty
+            Return CStr(Row("value"))
+        End Get
+        Set(ByVal Valeur As Object)
+            SetValue(Key, Valeur)
+        End Set
+    End Property
 
     ''' <summary>
     ''' Retourne la valeur d'une clé, convertie dans le type de la valeur par défaut
     ''' </summary>
     ''' <param name="Key">Clé</param>
     ''' <param name="ValeurDefaut">Valeur retournée si la clé est absente ou illisible</param>
-    Public Function Value(ByVal Key As String, ByVal ValeurDefaut As Object) As Object
-        Dim Row As DataRow = Ligne(Key)
-        If Row Is Nothing OrElse IsDBNull(Row("value")) Then Return ValeurDefaut
-        Dim sValeur As String = CStr(Row("value"))
-        If ValeurDefaut Is Nothing OrElse TypeOf ValeurDefaut Is String Then Return sValeur
-        Try
-            Return CTypeDynamic(sValeur, ValeurDefaut.GetType)
-        Catch ex As Exception
-            Return ValeurDefaut
-        End Try
-    End Function
+    Public ReadOnly Property Value(ByVal Key As String, ByVal ValeurDefaut As Object) As Object
+        Get
+            Dim Row As DataRow = Ligne(Key)
+            If Row Is Nothing OrElse IsDBNull(Row("value")) Then Return ValeurDefaut
+            Dim sValeur As String = CStr(Row("value"))
+            If ValeurDefaut Is Nothing OrElse TypeOf ValeurDefaut Is String Then Return sValeur
+            Try
+                Return CTypeDynamic(sValeur, ValeurDefaut.GetType)
+            Catch ex As Exception
+                Return ValeurDefaut
+            End Try
+        End Get
+    End Property
 
     ''' <summary>
     ''' Retourne la valeur d'une clé dans le type demandé (la valeur par défaut du type si elle est absente)

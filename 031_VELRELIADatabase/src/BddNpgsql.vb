@@ -511,7 +511,7 @@ Public Class BddNpgsql
             End If
             ' Rows are added to the DataTable named Nom. If the table already exists, rows go
             ' into it, merging on the primary key when one is defined.
-            NpgsqlDataAdapter.Fill(Resultat, Nom)
+            Remplir(NpgsqlDataAdapter, Resultat, Nom)
 
             If Connect AndAlso Close() = False Then
                 Return False
@@ -540,7 +540,7 @@ Public Class BddNpgsql
             If Resultat Is Nothing Then
                 Resultat = New DataSet()
             End If
-            Call New NpgsqlDataAdapter(_CurrentCommand).Fill(Resultat, Nom)
+            Remplir(New NpgsqlDataAdapter(_CurrentCommand), Resultat, Nom)
 
             If Connect AndAlso Close() = False Then
                 Return False
@@ -580,6 +580,32 @@ Public Class BddNpgsql
         End Try
 
     End Function
+
+    ''' <summary>
+    ''' Remplit la table Nom de Resultat. Ce pilote rend les colonnes time en TimeSpan, alors que le code
+    ''' les lit en DateTime (le jour 01/01/0001 à cette heure), comme les rendait le pilote d'origine.
+    ''' </summary>
+    Private Shared Sub Remplir(ByVal Adapter As NpgsqlDataAdapter, ByVal Resultat As DataSet, ByVal Nom As String)
+        Dim Table As New DataTable(Nom)
+        Adapter.Fill(Table)
+        For Each Colonne As DataColumn In Table.Columns.Cast(Of DataColumn).Where(Function(c) c.DataType Is GetType(TimeSpan)).ToList
+            Dim Heure As New DataColumn(Colonne.ColumnName & "#", GetType(Date))
+            Table.Columns.Add(Heure)
+            For Each Ligne As DataRow In Table.Rows
+                If Not IsDBNull(Ligne(Colonne)) Then Ligne(Heure) = Date.MinValue.Add(CType(Ligne(Colonne), TimeSpan))
+            Next
+            Dim Position As Integer = Colonne.Ordinal
+            Table.Columns.Remove(Colonne)
+            Heure.ColumnName = Colonne.ColumnName
+            Heure.SetOrdinal(Position)
+        Next
+        Table.AcceptChanges()
+        If Resultat.Tables.Contains(Nom) Then
+            Resultat.Tables(Nom).Merge(Table, False, MissingSchemaAction.Add)
+        Else
+            Resultat.Tables.Add(Table)
+        End If
+    End Sub
 
     Private Function CommandeParam(ByVal Requete As String, ByVal Valeurs() As Object) As NpgsqlCommand
         Dim Commande As New NpgsqlCommand(Requete, _Connexion)
