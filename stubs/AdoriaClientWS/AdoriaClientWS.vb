@@ -57,6 +57,25 @@ Namespace Hote
         Public priceSpecified As Boolean
     End Class
 
+    ' Résultat d'un envoi asynchrone des hôtes (068 en a le gestionnaire postCompleted).
+    Public Class postCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+
+        Private ReadOnly _Result As result()
+
+        Public Sub New(ByVal results As result(), ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            _Result = results
+        End Sub
+
+        Public ReadOnly Property Result As result()
+            Get
+                RaiseExceptionIfNecessary()
+                Return _Result
+            End Get
+        End Property
+    End Class
+
     Public Class result
         Public status As Integer
         Public message As String
