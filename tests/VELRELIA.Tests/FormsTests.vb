@@ -1,6 +1,7 @@
 Imports System.Threading
 Imports Xunit
 Imports VELRELIA.Forms
+Imports VELRELIA.Global
 
 ''' <summary>
 ''' VELRELIA.Forms : une fenêtre de module (FormTS) ouverte dans la fenêtre principale comme le
@@ -212,6 +213,67 @@ Public Class FormsTests
             Assert.Equal("Traitement terminé avec des erreurs", rapport.Titre)
             Assert.Contains("2 réservations ajoutées", rapport.Controls.OfType(Of RichTextBox).First().Text)
             rapport.Close()
+        End Using
+    End Sub
+
+    ' Le démarrage du programme (GlobalInit) sur la base locale (db/setup.sh), avec
+    ' l'utilisateur 1, qui voit l'établissement 1.
+    Private Shared Sub ConnecterBase()
+        Dim Dossier As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "VELRELIAFormsTests")
+        System.IO.Directory.CreateDirectory(Dossier)
+        Dim Cfg As New VELRELIA.Config.XMLConfig(System.IO.Path.Combine(Dossier, "TS.CFG"))
+        Cfg.SetValue("sCheminLocal", Dossier)
+        Cfg.SetValue("sIpServerBDD", "127.0.0.1")
+        Cfg.SetValue("sPortServerBDD", "5432")
+        Variables._ConfigDir = Dossier
+        Assert.True(GlobalInit.InitGlobalConfigTS())
+        Assert.True(GlobalInit.InitConnexionBDD(False), Variables.BDD.ErrorMessage)
+        Variables.User_Id = 1
+        Assert.True(GlobalInit.InitGlobalData("TS", True))
+    End Sub
+
+    ' Comme TS_IdentiteHote.Rechercher (007) : la recherche par le nom rend l'hôte choisi.
+    <Fact>
+    Public Sub HoteRechercheRendLHoteTrouve()
+        ConnecterBase()
+        Assert.True(Variables.BDD.ExecuteInsert("INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_EleNom, Hote_ElePre, Hote_Carte) VALUES (990001, 1, 0, 'ZZESSAI', 'Jean', 4242), (990002, 1, 0, 'ZZAUTRE', 'Paul', 4243), (990003, 1, 1, 'ZZESSAI', 'Commensal', 4244)"), Variables.BDD.ErrorMessage)
+        Try
+            Using f As New frmHoteRecherche
+                f.ListerVisible = True
+                f.SelectBand = HoteRechercheReponse.Hote
+                f.Hote_EleCom = TypeHote.Eleve
+                f.SetFocus(TriHote.Nom)
+                AddHandler f.Shown, Sub()
+                                        f.Controls.OfType(Of TextBox).First().Text = "zzes"
+                                        f.Controls.OfType(Of Button).First(Function(b) b.Text = "&Rechercher").PerformClick()
+                                        Dim grd As DataGridView = f.Controls.OfType(Of DataGridView).First()
+                                        Assert.Equal(1, grd.Rows.Count)
+                                        f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                    End Sub
+                Assert.Equal(DialogResult.OK, f.ShowDialog())
+                Assert.Equal(990001, f.Hote_Id)
+                Assert.Equal(1, f.Etab_Id)
+                Assert.Equal(HoteRechercheReponse.Hote, f.Reponse)
+            End Using
+        Finally
+            Variables.BDD.ExecuteDelete("DELETE FROM TSF_Hote WHERE Hote_Id BETWEEN 990001 AND 990003")
+        End Try
+    End Sub
+
+    ' Comme frmCompte (062) : l'établissement choisi parmi ceux que l'utilisateur voit.
+    <Fact>
+    Public Sub EtabSelectRendLEtablissement()
+        ConnecterBase()
+        Using f As New frmEtabSelect
+            AddHandler f.Shown, Sub()
+                                    Dim lst As ListBox = f.Controls.OfType(Of ListBox).First()
+                                    Assert.Equal(1, lst.Items.Count)
+                                    Assert.Equal("Etablissement", lst.GetItemText(lst.Items(0)))
+                                    lst.SelectedIndex = 0
+                                    f.AcceptButton.PerformClick()
+                                End Sub
+            Assert.Equal(DialogResult.OK, f.ShowDialog())
+            Assert.Equal(1, f.Etab_Id)
         End Using
     End Sub
 
