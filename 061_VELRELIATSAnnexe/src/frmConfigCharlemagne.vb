@@ -87,8 +87,8 @@ Public Class frmConfigCharlemagne
     Private Sub txtCharlemagneImportFichierXml_EditorButtonClick(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinEditors.EditorButtonEventArgs) Handles txtCharlemagneImportFichierXml.EditorButtonClick
         ' The Length guard avoids calling GetDirectoryName on an empty string, which throws. The
         ' start folder is set only when the saved folder still exists.
-        If txtCharlemagneImportFichierXml.Text.Length > 0 AndAlso IO.Directory.Exists(IO.Path.GetDirectoryName(Me.txtCharlemagneImportFichierXml.Text)) Then
-            OpenFileDialogCharlemagneImportFichierXml.InitialDirectory = IO.Path.GetDirectoryName(Me.txtCharlemagneImportFichierXml.Text)
+        If txtCharlemagneImportFichierXml.Text.Length > 0 AndAlso System.IO.Directory.Exists(System.IO.Path.GetDirectoryName(Me.txtCharlemagneImportFichierXml.Text)) Then
+            OpenFileDialogCharlemagneImportFichierXml.InitialDirectory = System.IO.Path.GetDirectoryName(Me.txtCharlemagneImportFichierXml.Text)
         End If
         ' CheckFileExists is off on this dialog, so a path can be chosen before Charlemagne has
         ' generated the file. Existence is checked only when an import is launched.
@@ -115,7 +115,7 @@ Public Class frmConfigCharlemagne
         End If
 
         ' Vérif de l'existence du fichier d'import
-        If Not IO.File.Exists(configCharlemagne.ConfigCharlemagne_ImportFichierXml) Then
+        If Not System.IO.File.Exists(configCharlemagne.ConfigCharlemagne_ImportFichierXml) Then
             MessageBox.Show("Le fichier suivant à importer n'existe pas." _
                             & vbCrLf & configCharlemagne.ConfigCharlemagne_ImportFichierXml _
                             & vbCrLf & vbCrLf & "Il faut d'abord aller le générer depuis le logiciel Charlemagne." _
@@ -166,8 +166,8 @@ Public Class frmConfigCharlemagne
     End Sub
 
     Private Sub txtCharlemagneExportFichierTxt_EditorButtonClick(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinEditors.EditorButtonEventArgs) Handles txtCharlemagneExportFichierTxt.EditorButtonClick
-        If txtCharlemagneExportFichierTxt.Text.Length > 0 AndAlso IO.Directory.Exists(IO.Path.GetDirectoryName(Me.txtCharlemagneExportFichierTxt.Text)) Then
-            SaveFileDialogCharlemagneExportFichierTxt.InitialDirectory = IO.Path.GetDirectoryName(Me.txtCharlemagneExportFichierTxt.Text)
+        If txtCharlemagneExportFichierTxt.Text.Length > 0 AndAlso System.IO.Directory.Exists(System.IO.Path.GetDirectoryName(Me.txtCharlemagneExportFichierTxt.Text)) Then
+            SaveFileDialogCharlemagneExportFichierTxt.InitialDirectory = System.IO.Path.GetDirectoryName(Me.txtCharlemagneExportFichierTxt.Text)
         End If
         ' OverwritePrompt is off, so an existing file can be chosen without a warning.
         If SaveFileDialogCharlemagneExportFichierTxt.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -206,9 +206,9 @@ Public Class frmConfigCharlemagne
         ' Lieu d'affectation du Badge
         Lvalue = New Infragistics.Win.ValueList
         ' The enum values are the stored values; the texts are display only.
-        Lvalue.ValueListItems.Add(VELRELIA.Global.Charlemagne.ImportChampBadge.AucunAppli, "Ne pas l'importer")
-        Lvalue.ValueListItems.Add(VELRELIA.Global.Charlemagne.ImportChampBadge.CarteTurbo, "Mettre dans le champ Carte LorbeVo")
-        Lvalue.ValueListItems.Add(VELRELIA.Global.Charlemagne.ImportChampBadge.SecondeCarte, "Mettre dans le champ 2nd Carte")
+        Lvalue.ValueListItems.Add(VELRELIA.Global.Charlemagne.ImportChampBadge.NePasImporter, "Ne pas l'importer")
+        Lvalue.ValueListItems.Add(VELRELIA.Global.Charlemagne.ImportChampBadge.MettreDansCarte, "Mettre dans le champ Carte LorbeVo")
+        Lvalue.ValueListItems.Add(VELRELIA.Global.Charlemagne.ImportChampBadge.MettreDansCarte2, "Mettre dans le champ 2nd Carte")
         Lvalue.MaxDropDownItems = 30
         VELRELIA.Global.Controls.RempliCombo(Lvalue, cboCharlemagneImportChampBadge)
 
@@ -281,7 +281,7 @@ Public Class frmConfigCharlemagne
         txtCharlemagneImportFichierXml.Text = configCharlemagne.ConfigCharlemagne_ImportFichierXml
 
         ' Config de la Dernière importation
-        If configCharlemagne.ConfigCharlemagne_ImportLastSynchroOk = DateTime.MinValue Then
+        If configCharlemagne.ConfigCharlemagne_ImportLastSynchroOk = Date.MinValue Then
             lblCharlemagneImportLastSynchroOk.Text = "Jamais"
         Else
             ' The day name follows the current culture.
@@ -312,7 +312,7 @@ Public Class frmConfigCharlemagne
         txtCharlemagneExportFichierTxt.Text = configCharlemagne.ConfigCharlemagne_ExportFichierTxt
 
         ' Config de la Date du dernier export
-        If configCharlemagne.ConfigCharlemagne_ExportLastSynchroOk = DateTime.MinValue Then
+        If configCharlemagne.ConfigCharlemagne_ExportLastSynchroOk = Date.MinValue Then
             lblCharlemagneExportLastSynchroOk.Text = "Jamais"
         Else
             lblCharlemagneExportLastSynchroOk.Text = configCharlemagne.ConfigCharlemagne_ExportLastSynchroOk.ToString("dddd dd/MM/yyyy à HH:mm")

@@ -273,10 +273,10 @@ Public Class frmConfigOmt
 #Region "Méthodes privées"
 
     Private Sub ActualiserOmtLvsDateLastSynchro()
-        Dim d As DateTime
+        Dim d As Date
         d = Evenement.GetLastEventSynchroReussie(Acte.aeOMTLvs)
         ' MinValue means no successful sync has been recorded.
-        If d = DateTime.MinValue Then
+        If d = Date.MinValue Then
             lblOmtLvsDateLastSynchro.Text = "Jamais"
         Else
             ' Day name, day/month/year and 24-hour time; the day name follows the current culture.

@@ -355,6 +355,13 @@ Public Class frmNote
         grdNote.ActiveRow = Nothing
     End Sub
 
+    ''' <summary>
+    ''' Mise en mode saisie ou consultation : la fenêtre en saisie ne se rafraîchit pas d'elle-même.
+    ''' </summary>
+    Private Sub ValideControl(ByVal Saisie As Boolean)
+        ModeSaisie = Saisie
+    End Sub
+
     Private Function IsSaisieValideNote() As Boolean
         Return True
     End Function

@@ -40,7 +40,7 @@ Public Class frmPronote
     End Sub
 
     Private Sub cmdRemonteePresence_Click(sender As Object, e As EventArgs) Handles cmdRemonteePresence.Click
-        SynchroPronote([Global].Pronote.TypeTransfert.RemonteesPresence)
+        SynchroPronote([Global].Pronote.TypeTransfert.RemonteePresence)
     End Sub
 
     Private Sub cmdRapprochement_Click(sender As Object, e As EventArgs) Handles cmdRapprochement.Click
@@ -320,7 +320,7 @@ Public Class frmPronote
                 message = message & "AVANT l'ouverture du Self. " & vbCrLf
                 message = message & "Les hôtes absents dans PRONOTE" & vbCrLf
                 message = message & "seront mis en opposition dans LORBEVO." & vbCrLf & vbCrLf
-            Case [Global].Pronote.TypeTransfert.RemonteesPresence
+            Case [Global].Pronote.TypeTransfert.RemonteePresence
                 message = "Cette opération peut être effectuée manuellement" & vbCrLf
                 message = message & "APRES les passages au Self. " & vbCrLf
                 message = message & "Les hôtes présent/absents au Self" & vbCrLf

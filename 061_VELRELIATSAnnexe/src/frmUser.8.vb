@@ -244,6 +244,29 @@ Partial Public Class frmUser
     End Sub
 
     ''' <summary>
+    ''' Mise en mode saisie ou consultation : pendant la saisie seul l'onglet affiché reste accessible,
+    ''' et sur l'onglet Groupe les droits du groupe ouvert suivent le mode.
+    ''' </summary>
+    Private Sub ModeControlUser(ByVal Saisie As Boolean)
+        Dim tab As UltraWinTabControl.UltraTab
+
+        For Each tab In tabUser.Tabs
+            If tab.Selected Then
+                tab.Enabled = True
+            Else
+                tab.Enabled = Not Saisie
+            End If
+        Next
+
+        Select Case tabUser.SelectedTab.Key
+            Case "Groupe"
+                ModeGroupe(Saisie)
+        End Select
+
+        ModeSaisie = Saisie
+    End Sub
+
+    ''' <summary>
     ''' Clears the loaded mark on every tab except the selected one. After a save or delete, the
     ''' other tabs count as not loaded.
     ''' </summary>

@@ -94,6 +94,16 @@ Public Class frmVacances
         SelectVacances()
     End Sub
 
+    ''' <summary>
+    ''' Mise en mode saisie ou consultation : les jours ne se cochent qu'en saisie, et l'année
+    ''' scolaire ne change pas pendant la saisie, Valider remplaçant les jours de l'année affichée.
+    ''' </summary>
+    Private Sub ValideControl(ByVal Saisie As Boolean)
+        calVacances.Enabled = Saisie
+        cboAnneeSco.Enabled = Not Saisie
+        ModeSaisie = Saisie
+    End Sub
+
     Public Sub SelectListeAnneeSco()
         ' Only the current and the next school year are offered, both derived from the current
         ' date.
