@@ -658,7 +658,7 @@ Partial Public Class frmConfigGlobal
 
 #Region "Proxy"
     ' bouton affichage pour sélection du dossier d'extraction par défaut
-    Private Sub txtAttachmentDirectory_EditorButtonClick(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinEditors.EditorButtonEventArgs) Handles txtConfig_PCRef_Time.EditorButtonClick, txtAttachmentDirectory.EditorButtonClick
+    Private Sub txtAttachmentDirectory_EditorButtonClick(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinEditors.EditorButtonEventArgs) Handles txtAttachmentDirectory.EditorButtonClick
         Dim folderBrowser As New System.Windows.Forms.FolderBrowserDialog
 
         If folderBrowser.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
