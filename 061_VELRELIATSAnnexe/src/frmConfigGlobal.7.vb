@@ -397,7 +397,7 @@ Partial Public Class frmConfigGlobal
             ' With trainees turned off, trainee hosts are left out, so they cannot block disabling
             ' a mode.
             If Not CBool(ListParametre.Item("UseStagiaire").Parametre_Valeur) Then
-                strMode &= " AND Hote_Elecom <> " & CInt(Fichier.Hote.ElecomEnum.Stagiaire) & " "
+                strMode &= " AND Hote_Elecom <> " & CInt(enumElecom.Stagiaire) & " "
             End If
             ' Hosts with no division still count. Hosts in an outgoing division are ignored.
             strMode &= " AND ((TSF_Hote.Division_Id IS NOT Null "
