@@ -283,7 +283,7 @@ Partial Public Class TS_BoutonCafet
     '    METHOD -> Clear
 
 
-    Public Sub Clear()
+    Public Overridable Sub Clear()
         ' Hiding the shortcut already sets KeyCode to -1 and Text to "". Setting KeyCode to -1
         ' only hides it again and does not store -1 itself.
         Me._Raccourci.Visible = False

@@ -20,7 +20,7 @@ Public Class TS_BoutonCafetGroupe
     ''' Maps a shortcut character to its button index and page number. It is filled by Init.
     ''' </summary>
     Dim htabKeyChar As New Hashtable
-    Dim WithEvents _Buttons As New ButtonsCafet
+    Protected WithEvents _Buttons As New ButtonsCafet
     Dim _Caisse_Id As Int32 = 1
     Dim _Ecran As Int32 = 1
     Dim _MaxEcran As Int32 = 1
@@ -338,7 +338,7 @@ Public Class TS_BoutonCafetGroupe
     ''' Reloads one button from the database and clears it when no link exists. Unlike Init, it
     ''' leaves ArticleInfo and ShortCut.Visible untouched.
     ''' </summary>
-    Private Sub SelectBoutons(ByVal Index As Int32)
+    Protected Overridable Sub SelectBoutons(ByVal Index As Int32)
         Dim DsTmp As New DataSet
         Dim TmpButton As TS_BoutonCafet
 

@@ -47,13 +47,7 @@ Partial Public Class TS_Grid
     Public Delegate Sub MouseEnterElementEventHandler(ByVal sender As Object, ByVal e As Infragistics.Win.UIElementEventArgs)
     Public Delegate Sub NoDataEventHandler()
     Public Delegate Sub SelectChangeEventHandler()
-    Public Delegate Sub SetAucuneDonneeSizeCallback()
-    Public Delegate Sub SetAucuneDonneeVisibleCallback(ByVal Value As Boolean)
-    Public Delegate Sub SetClearLabelCallback(ByVal Value As Boolean)
-    Public Delegate Sub SetClearLabelPositionCallback(ByVal _Top As Integer, ByVal _Left As Integer, ByVal _Width As Integer)
-    Public Delegate Sub SetNbLigneCallback(ByVal Value As String)
     Public Delegate Sub SummaryValueChangedEventHandler(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.SummaryValueChangedEventArgs)
-    Public Delegate Sub UpdateLigneActiveCallback()
 
     Public Event CellDataError As CellDataErrorEventHandler
     Public Event KeyPress As KeyPressEventHandler
@@ -61,6 +55,26 @@ Partial Public Class TS_Grid
     Public Event MouseDown As MouseDownEventHandler
     Public Event MouseEnterElement As MouseEnterElementEventHandler
     Public Event SummaryValueChanged As SummaryValueChangedEventHandler
+    Public Event BeforeCellActivate As BeforeCellActivateEventHandler
+    Public Event BeforeCellUpdate As BeforeCellUpdateEventHandler
+    Public Event BeforeRowActivate As BeforeRowActivateEventHandler
+    Public Event BeforeRowCollapsed As BeforeRowCollapsedEventHandler
+    Public Event BeforeRowDeactivate As BeforeRowDeactivateEventHandler
+    Public Event BeforeRowExpanded As BeforeRowExpandedEventHandler
+    Public Event BeforeRowFilterDropDown As BeforeRowFilterDropDownEventHandler
+    Public Event BeforeRowRegionScroll As BeforeRowRegionScrollEventHandler
+    Public Event BeforeSelectChange As BeforeSelectChangeEventHandler
+    Public Event BeforeSortChange As BeforeSortChangeEventHandler
+    Public Event CellChange As CellChangeEventHandler
+    Public Event Cleared As ClearedEventHandler
+    Public Event ClickCellButton As ClickCellButtonEventHandler
+    Public Event DoubleClick As DoubleClickEventHandler
+    Public Event InitializeLayout As InitializeLayoutEventHandler
+    Public Event InitializePrintPreview As InitializePrintPreviewEventHandler
+    Public Event InitializeRow As InitializeRowEventHandler
+    Public Event KeyDown As KeyDownEventHandler
+    Public Event NoData As NoDataEventHandler
+    Public Event SelectChange As SelectChangeEventHandler
 
 #Region "Evènement des Contrôles Infragistics Implémentés"
 
@@ -155,7 +169,7 @@ Partial Public Class TS_Grid
     ''' Makes the error cell blink by flipping its text between transparent and opaque; one tick is
     ''' half a blink, so a full cycle takes two ticks.
     ''' </summary>
-    Private Sub tmrClignote_Tick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tmrClignote_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrClignote.Tick
         If Not cellError Is Nothing Then
             ' A cell whose row has been deleted is left untouched.
             If Not cellError.Row.IsDeleted Then
