@@ -18,7 +18,7 @@ Partial Public Class TS_BoutonCafet
     '    PROPERTY -> Article_Id
 
 
-    Private _Article_Id As Int32 = -1
+    Protected _Article_Id As Int32 = -1
     <ComponentModel.Browsable(False)> _
     <ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)> _
     Public Property Article_Id() As Int32
@@ -464,6 +464,13 @@ Public Class ArticleEventArgs
             Me._Detache = value
         End Set
     End Property
+
+    ' Famille de l'article (la famille parente quand l'article est dans une sous-famille),
+    ' sous-famille, formule dont il fait partie et stock
+    Property Famille_Id() As Integer = -1
+    Property SousFamille_Id() As Integer = -1
+    Property Formule_Id() As Integer = -1
+    Property ArticleStock() As Integer
 
     Private _Plateau As Boolean = False
     Property Plateau() As Boolean

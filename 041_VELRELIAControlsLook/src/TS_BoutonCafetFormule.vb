@@ -2,6 +2,16 @@ Public Class TS_BoutonCafetFormule
     Inherits TS_BoutonCafet
 
     Private _FormuleInfo As FormuleEventArgs
+    Private _Formule_Id As Integer = -1
+    Public Property Formule_Id() As Integer
+        Get
+            Return _Formule_Id
+        End Get
+        Set(value As Integer)
+            _Formule_Id = value
+        End Set
+    End Property
+
     ''' <summary>
     ''' The designer neither serialises nor shows this, so the set meal is assigned at runtime.
     ''' </summary>

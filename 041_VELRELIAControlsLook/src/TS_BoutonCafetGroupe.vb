@@ -19,16 +19,16 @@ Public Class TS_BoutonCafetGroupe
     ''' <summary>
     ''' Maps a shortcut character to its button index and page number. It is filled by Init.
     ''' </summary>
-    Dim htabKeyChar As New Hashtable
+    Protected htabKeyChar As New Hashtable
     Protected WithEvents _Buttons As New ButtonsCafet
-    Dim _Caisse_Id As Int32 = 1
-    Dim _Ecran As Int32 = 1
-    Dim _MaxEcran As Int32 = 1
-    Dim _FirstEcran As Boolean = False
-    Dim _LastEcran As Boolean = False
+    Protected _Caisse_Id As Int32 = 1
+    Protected _Ecran As Int32 = 1
+    Protected _MaxEcran As Int32 = 1
+    Protected _FirstEcran As Boolean = False
+    Protected _LastEcran As Boolean = False
     Dim _Locked As Boolean = False
     Dim _ModeEdit As BoutonCafet = BoutonCafet.AllowEdit
-    Dim dragBoxFromMouseDown As Rectangle
+    Protected dragBoxFromMouseDown As Rectangle
 #End Region
 
 #Region "Constructeur"
@@ -171,6 +171,15 @@ Public Class TS_BoutonCafetGroupe
 
     Private Sub _Boutons_ContentChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles _Buttons.ContentChanged
 
+    End Sub
+
+    ''' <summary>
+    ''' Records the drag-size rectangle around the pressed point; MouseMove starts the drag once
+    ''' the pointer leaves it.
+    ''' </summary>
+    Private Sub _Buttons_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        Dim dragSize As Size = SystemInformation.DragSize
+        dragBoxFromMouseDown = New Rectangle(New Point(e.X - (dragSize.Width \ 2), e.Y - (dragSize.Height \ 2)), dragSize)
     End Sub
 
     Private Sub _Buttons_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles _Buttons.MouseMove

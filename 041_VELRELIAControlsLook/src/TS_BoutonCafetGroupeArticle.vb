@@ -341,7 +341,7 @@ Public Class TS_BoutonCafetGroupeArticle
                 SQLString &= " AND CFT_Ecran.Ecran_Num = " & _Ecran.ToString
 
                 If gererArticleJour Then
-                    Dim jour As Integer = DateTime.GetDayOfWeek(Now)
+                    Dim jour As Integer = DateTime.DateTime.GetDayOfWeek(Now)
                     ' article_article_du_jour is a weekday bitmask, and day number jour is tested
                     ' on bit jour - 1. For jour = 3 the mask is ANDed with 4, so a stored value of
                     ' 5 passes and 2 does not. The power result is cast to integer so the AND has
@@ -485,7 +485,7 @@ Public Class TS_BoutonCafetGroupeArticle
         ' FamilleId.
         SQLString &= " AND (familleParent.famille_Id = " & FamilleId & " OR familleEnfant.famille_Id = " & FamilleId & ")"
         If gererArticleJour Then
-            Dim jour As Integer = DateTime.GetDayOfWeek(Now)
+            Dim jour As Integer = DateTime.DateTime.GetDayOfWeek(Now)
             SQLString &= " AND a.article_article_du_jour & CAST(power(2, " & (jour - 1) & ") AS integer) = power(2, " & (jour - 1) & ")  "
         End If
         ' Sorting by label before LIMIT and OFFSET keeps pages stable. 35 rows fill one screen of
@@ -599,7 +599,7 @@ Public Class TS_BoutonCafetGroupeArticle
                 SQLString &= " AND CFT_Ecran.Ecran_Num = " & Ecran.ToString
 
                 If gererArticleJour Then
-                    Dim jour As Integer = DateTime.GetDayOfWeek(Now)
+                    Dim jour As Integer = DateTime.DateTime.GetDayOfWeek(Now)
                     SQLString &= " AND CFT_Article.article_article_du_jour & CAST(power(2, " & (jour - 1) & ") AS integer) = power(2, " & (jour - 1) & ")  "
                 End If
 

@@ -265,6 +265,21 @@ Public Class TS_ClavierAlpha
         _MoveControl = False
     End Sub
 
+    ''' <summary>
+    ''' Dragging the move handle moves the keyboard by the pointer's travel from where it was
+    ''' pressed, and raises ControlMove.
+    ''' </summary>
+    Private Sub cmdMove_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdMove.MouseDown
+        _Drag = (e.Button = MouseButtons.Left)
+        _StartPoint = e.Location
+    End Sub
+
+    Private Sub cmdMove_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdMove.MouseMove
+        If Not _Drag Then Exit Sub
+        Me.Location = New Point(Me.Left + e.X - _StartPoint.X, Me.Top + e.Y - _StartPoint.Y)
+        RaiseEvent ControlMove(Me, e)
+    End Sub
+
 #End Region
 
     ''' <summary>

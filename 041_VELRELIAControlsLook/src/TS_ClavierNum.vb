@@ -264,6 +264,21 @@ Partial Public Class TS_ClavierNum
         Me._MoveControl = False
     End Sub
 
+    ''' <summary>
+    ''' Dragging the move handle moves the keyboard by the pointer's travel from where it was
+    ''' pressed, and raises ControlMove.
+    ''' </summary>
+    Private Sub cmdMove_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        Me._Drag = (e.Button = MouseButtons.Left)
+        Me._StartPoint = e.Location
+    End Sub
+
+    Private Sub cmdMove_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        If Not Me._Drag Then Exit Sub
+        Me.Location = New Point(Me.Left + e.X - Me._StartPoint.X, Me.Top + e.Y - Me._StartPoint.Y)
+        RaiseEvent ControlMove(Me, e)
+    End Sub
+
 #End Region
 
 #Region "Autres Méthodes"

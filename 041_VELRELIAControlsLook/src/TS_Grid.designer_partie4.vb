@@ -470,13 +470,13 @@ Partial Public Class TS_Grid
 
     Private Function EnteteEtab(ByVal Etab_Id As Integer) As String
         Dim Requete As String
-        Dim RetourSQL As Data.DataSet
+        Dim RetourSQL As System.Data.DataSet
         Dim Resultat As String
 
         ' -1 means no establishment and gives an empty header.
         If Etab_Id <> -1 Then
             Requete = String.Empty
-            RetourSQL = New Data.DataSet
+            RetourSQL = New System.Data.DataSet
 
             Requete = " SELECT TSF_Etab.Etab_Nom, TSF_EtabInfos.* FROM TSF_Etab"
             Requete += " INNER JOIN TSF_EtabInfos ON TSF_Etab.EtabInfos_Id = TSF_EtabInfos.EtabInfos_Id "
