@@ -4,6 +4,7 @@
 ''' </summary>
 Public Enum GeneralTS
     Hote                    = 5000
+    ENTete                              = 50000
     Simple                  = 5001
     Detail                  = 5002
     Trombinoscope           = 5003

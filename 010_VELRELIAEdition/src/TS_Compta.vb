@@ -5,7 +5,9 @@
 ''' </summary>
 Public Enum TS_Compta
     Hote                                = 2000
+    TSCompta                            = 20000
     BE                                  = 2001
+    TSC_Libellé_Bordereau               = 20010
     FQE                                 = 2002
     BFM_JOUR                            = 20030
     BFM_CUMUL                           = 20031
@@ -16,9 +18,11 @@ Public Enum TS_Compta
     Encaissement                        = 2004
     EncaissementParDebit                = 20040
     EncaissementReçu                    = 20041
+    TSC_2004                            = 20042
     Situation                           = 2005
     HoteRib                             = 2006
     DemandeRIB                          = 2007
+    RelanceRIB                          = 20070
     JournalEcritures                    = 2008
     Facture                             = 2009
     VirementDiskROLMRE                  = 20090
@@ -47,6 +51,7 @@ Public Enum TS_Compta
     PrelevementAvis                     = 2032
     PrelevementEcheancier               = 2033
     PrelevementHistorique               = 2034
+    PrelevementHisto                    = 20340
     PrelevementMandatSepa               = 2035
     PrelevementAvisMigrationSepa        = 2036
     ''' <summary>Jeton appel paiement Facture</summary>
