@@ -243,8 +243,7 @@ Partial Public Class frmMain
                     fHoteEditGlobal = AfficherForm(fHoteEditGlobal, GetType(VELRELIA.TSGlobal.frmHoteEdit))
                 End If
             Case "mnuEditEcran"
-                Dim Print As New Affichage
-                Print.PrintScreen(Me)
+                Affichage.PrintScreen(Me)
             Case "mnuEditIndividuel"
                 If Autorisation.AccesMenu(Droit.mnuFichierEleve, e.Tool) Then
                     Try
@@ -730,6 +729,7 @@ Partial Public Class frmMain
                             End Using
                             ' The worker thread is created here but not started here. It is handed
                             ' to fStopTraitement before that window is shown modally.
+                            fStopTraitement = New VELRELIA.Forms.frmStopTraitement
                             fStopTraitement.ThreadAppele = New System.Threading.Thread(AddressOf Biometrie_SauvegarderLecteurEnrolement)
                             fStopTraitement.ShowDialog()
                         Catch err As UnauthorizedAccessException

@@ -22,6 +22,8 @@ Namespace My
                         'code extrait du LoadMainForm d'INCA
                         Environnement.SetFocusAppli(Apps(0).ProcessName)
                         FermeAppli()
+                        e.Cancel = True
+                        Exit Sub
                     End If
                 End If
             End If
@@ -40,7 +42,8 @@ Namespace My
         Private Sub MyApplication_UnhandledException(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs) Handles Me.UnhandledException
             'v4.45-760 :
             'Change de système de gestion d'erreur
-            ErreurInconnue(sender, e)
+            e.ExitApplication = False
+            ErreurInconnue(sender, New System.Threading.ThreadExceptionEventArgs(e.Exception))
         End Sub
     End Class
 
