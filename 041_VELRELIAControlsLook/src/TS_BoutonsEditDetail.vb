@@ -53,6 +53,7 @@ Public Class TS_BoutonsEditDetail
 
     Private Function NouveauBouton(ByVal Texte As String) As System.Windows.Forms.Button
         Dim cmd As New System.Windows.Forms.Button
+        cmd.Name = "cmd" & Texte
         cmd.Text = Texte
         cmd.UseVisualStyleBackColor = True
         Me.Controls.Add(cmd)

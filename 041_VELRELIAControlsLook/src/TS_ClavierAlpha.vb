@@ -112,6 +112,11 @@ Public Class TS_ClavierAlpha
     Public Event BackSpaceMouseUp(ByVal e As KeyEventArgs)
 
 
+    Public Sub New()
+        InitializeComponent()
+        InitKeys()
+    End Sub
+
 #Region "Evnenements du controle"
 
     ''' <summary>

@@ -19,6 +19,7 @@ Partial Public Class TS_ClavierNum
 
     Public Sub New()
         InitializeComponent()
+        InitKeys()
         AddHandler Me.cmdMove.MouseMove, AddressOf cmdMove_MouseMove
         AddHandler Me.cmdMove.MouseDown, AddressOf cmdMove_MouseDown
     End Sub
