@@ -41,6 +41,34 @@ Public Class TS_SelectGrid
 
     Public Property Etab As Long
     Public Property Appli As VELRELIA.[Global].Appli
+    ''' <summary>Check box in the header of the check column (the grid always shows it).</summary>
+    Public Property CheckBoxOnColumnHeaderGrid As Boolean
+
+    Private _TextGrid As String = ""
+
+    ''' <summary>Title of the list: the caption of its label column.</summary>
+    Public Property TextGrid() As String
+        Get
+            Return _TextGrid
+        End Get
+        Set(ByVal Value As String)
+            _TextGrid = If(Value, "")
+            Titrer()
+        End Set
+    End Property
+
+    <System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property NbLignes() As Integer
+        Get
+            Return Me.Rows.Count
+        End Get
+    End Property
+
+    Private Sub Titrer()
+        If _TextGrid <> "" AndAlso Me.Bands.Count > 0 AndAlso Me.Bands(0).Columns.Count > 2 Then
+            Me.Bands(0).Columns(2).Header.Caption = _TextGrid
+        End If
+    End Sub
 
     ''' <summary>Lists the rows of Requete; the captions are read as NomForm.Colonne in rm.</summary>
     Public Sub Charger(ByVal Requete As String, ByVal NomForm As String, ByVal rm As System.Resources.ResourceManager)
@@ -70,6 +98,7 @@ Public Class TS_SelectGrid
                 If Not String.IsNullOrEmpty(Libelle) Then uCol.Header.Caption = Libelle
             Next
         End If
+        Titrer()
     End Sub
 
     Public Sub Charger(ByVal Type As TypeGrille)
