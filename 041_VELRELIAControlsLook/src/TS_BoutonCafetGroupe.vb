@@ -122,7 +122,7 @@ Public Class TS_BoutonCafetGroupe
 #End Region
 
 #Region "Procédures privées"
-    Private Sub _Buttons_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles _Buttons.MouseUp
+    Protected Overridable Sub _Buttons_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles _Buttons.MouseUp
         ' While Locked, clicks neither edit nor sell.
         If _Locked Then Exit Sub
         Dim LeButon As Int32 = DirectCast(sender, TS_BoutonCafet).Index
@@ -157,7 +157,7 @@ Public Class TS_BoutonCafetGroupe
 
     End Sub
 
-    Private Sub _Buttons_ContextMenuClick(ByVal Index As Integer) Handles _Buttons.ContextMenuClick
+    Protected Overridable Sub _Buttons_ContextMenuClick(ByVal Index As Integer) Handles _Buttons.ContextMenuClick
         ' This removes only the link between this page's button and the article, not the article
         ' itself.
         If MessageBox.Show("Etes-vous sûr de vouloir supprimer les données de ce bouton ?", Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
@@ -203,7 +203,7 @@ Public Class TS_BoutonCafetGroupe
 
     End Sub
 
-    Private Sub _Buttons_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles _Buttons.DragDrop
+    Protected Overridable Sub _Buttons_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles _Buttons.DragDrop
         If e.Data.GetDataPresent(GetType(TS_BoutonCafet)) AndAlso e.Effect = DragDropEffects.Move Then
 
             If DirectCast(e.Data.GetData(GetType(TS_BoutonCafet)), TS_BoutonCafet).Article_Id > 0 Then

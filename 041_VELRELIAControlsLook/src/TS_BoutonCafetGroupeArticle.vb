@@ -185,7 +185,7 @@ Public Class TS_BoutonCafetGroupeArticle
 
     End Sub
 
-    Protected Shadows Sub _Buttons_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles _Buttons.MouseUp
+    Protected Overrides Sub _Buttons_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 
         ' A locked group ignores clicks entirely.
         If Locked Then Exit Sub
@@ -234,7 +234,7 @@ Public Class TS_BoutonCafetGroupeArticle
     Public Event CurrentButtonClick(ByVal e As ArticleEventArgs)
     Public Event ArticleChanged()
 
-    Private Sub _Buttons_ContextMenuClick(ByVal Index As Integer) Handles _Buttons.ContextMenuClick
+    Protected Overrides Sub _Buttons_ContextMenuClick(ByVal Index As Integer)
 
         If MessageBox.Show("Etes-vous sûr de vouloir supprimer les données de ce bouton ?", Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
             DeleteBoutons(Index)
@@ -617,7 +617,7 @@ Public Class TS_BoutonCafetGroupeArticle
 
     End Function
 
-    Private Sub _Buttons_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles _Buttons.DragDrop
+    Protected Overrides Sub _Buttons_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
 
         ' Only a Move drop of a button holding an article (Article_Id > 0) is handled, and other
         ' drops are ignored.

@@ -72,7 +72,7 @@ Public Class TS_BoutoncafetGroupeFormule
 
     End Sub
 
-    Protected Overloads Sub _Buttons_MouseUp(sender As Object, e As MouseEventArgs) Handles _Buttons.MouseUp
+    Protected Overrides Sub _Buttons_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 
         ' A locked panel ignores the press and leaves the drag box unchanged.
         If Locked Then
