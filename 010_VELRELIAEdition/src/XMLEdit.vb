@@ -120,10 +120,10 @@ Public Class XMLEdit
         For Each c As Control In obj.Controls
             If TypeOf c Is TS_SelectChkOpt Then
                 ChkOpt(c, ReadWrite.Read)
-            ElseIf TypeOf c Is TS_Grid Then
-                Grille(c, ReadWrite.Read)
             ElseIf TypeOf c Is TS_SelectGrid Then
                 SelectGrid(c, ReadWrite.Read)
+            ElseIf TypeOf c Is TS_Grid Then
+                Grille(c, ReadWrite.Read)
             ElseIf TypeOf c Is TS_SelectPrinter Then
                 SelectPrinter(c, ReadWrite.Read)
             ElseIf TypeOf c Is TS_ComboTri Then
@@ -170,10 +170,10 @@ Public Class XMLEdit
         For Each c As Control In obj.Controls
             If TypeOf c Is TS_SelectChkOpt Then
                 ChkOpt(c, ReadWrite.Write)
-            ElseIf TypeOf c Is TS_Grid Then
-                Grille(c, ReadWrite.Write)
             ElseIf TypeOf c Is TS_SelectGrid Then
                 SelectGrid(c, ReadWrite.Write)
+            ElseIf TypeOf c Is TS_Grid Then
+                Grille(c, ReadWrite.Write)
             ElseIf TypeOf c Is TS_SelectPrinter Then
                 SelectPrinter(c, ReadWrite.Write)
             ElseIf TypeOf c Is TS_ComboEtab Then
