@@ -88,15 +88,6 @@ Public Class TS_BoutonAction
         End Set
     End Property
 
-    Public Overrides Property ForeColor() As System.Drawing.Color
-        Get
-            Return Me.bouton.ForeColor
-        End Get
-        Set(ByVal Value As System.Drawing.Color)
-            Me.bouton.ForeColor = Value
-        End Set
-    End Property
-
     Public Property Image() As System.Drawing.Image
         Get
             Return Me.bouton.Image

@@ -50,6 +50,17 @@ Partial Public Class TS_Grid
     Private cellError As UltraGridCell
     Private RechercheCommnencePar As Boolean
     Private bSelect As Boolean
+    ''' <summary>
+    ''' Builds the grid, its status bar and the progress panel that ProgressBar hands to callers;
+    ''' the labels of the status bar are read from Libelle_ControlsLook.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+        rmLibelle = New System.Resources.ResourceManager("VELRELIA.Ressources.Libelle_ControlsLook", GetType(VELRELIA.Ressources.Ressources).Assembly)
+        filter = New VELRELIA.ControlsLook.UltraWinGrid.HeaderCheckBox
+        _ProgressBar = New TS_StatusProgressBar(StatusBarGrid.Panels("Progress"))
+    End Sub
+
 #Region "Propriétés"
 #Region "Propriétés Hidden"
     ''' <summary>

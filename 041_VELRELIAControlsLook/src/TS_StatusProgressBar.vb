@@ -1,37 +1,50 @@
 ''' <summary>
-''' Progress bar of the main window's status bar: Position runs from 0 to 100 and LabelMessage is
-''' the text shown on it. Long treatments (grids, editions) move it from any thread.
+''' The progress panel of a status bar (the main window's, a grid's): Position runs from 0 to
+''' Maximum (100 unless set), LabelMessage is the text shown on it, Visible shows the panel. Long
+''' treatments (grids, editions) move it as they go.
 ''' </summary>
 Public Class TS_StatusProgressBar
-    Inherits Infragistics.Win.UltraWinProgressBar.UltraProgressBar
 
-    Private Delegate Sub SetPositionCallback(ByVal Value As Integer)
-    Private Delegate Sub SetTexteCallback(ByVal Value As String)
+    Private _Panel As Infragistics.Win.UltraWinStatusBar.UltraStatusPanel
+
+    Public Sub New(ByVal Panel As Infragistics.Win.UltraWinStatusBar.UltraStatusPanel)
+        _Panel = Panel
+        If _Panel.ProgressBarInfo.Maximum <= _Panel.ProgressBarInfo.Minimum Then _Panel.ProgressBarInfo.Maximum = 100
+    End Sub
 
     Public Property Position() As Integer
         Get
-            Return Me.Value
+            Return _Panel.ProgressBarInfo.Value
         End Get
         Set(ByVal Value As Integer)
-            If Me.InvokeRequired Then
-                Me.Invoke(New SetPositionCallback(Sub(v) Me.Position = v), Value)
-            Else
-                Me.Value = Value
-            End If
+            _Panel.ProgressBarInfo.Value = Math.Max(_Panel.ProgressBarInfo.Minimum, Math.Min(_Panel.ProgressBarInfo.Maximum, Value))
+        End Set
+    End Property
+
+    Public Property Maximum() As Integer
+        Get
+            Return _Panel.ProgressBarInfo.Maximum
+        End Get
+        Set(ByVal Value As Integer)
+            _Panel.ProgressBarInfo.Maximum = Value
         End Set
     End Property
 
     Public Property LabelMessage() As String
         Get
-            Return Me.Text
+            Return _Panel.ProgressBarInfo.Label
         End Get
         Set(ByVal Value As String)
-            If Me.InvokeRequired Then
-                Me.Invoke(New SetTexteCallback(Sub(v) Me.LabelMessage = v), Value)
-            Else
-                Me.Text = Value
-                Me.Refresh()
-            End If
+            _Panel.ProgressBarInfo.Label = Value
+        End Set
+    End Property
+
+    Public Property Visible() As Boolean
+        Get
+            Return _Panel.Visible
+        End Get
+        Set(ByVal Value As Boolean)
+            _Panel.Visible = Value
         End Set
     End Property
 
