@@ -204,7 +204,7 @@ Public Class TS_BoutonsEditDetail
     ''' refused.
     ''' </summary>
     Public Sub AccesBoutons(ByVal Droit As VELRELIA.[Global].Droit)
-        _Acces = VELRELIA.[Global].Autorisation.AccesControl(Droit, New System.Windows.Forms.Button)
+        _Acces = VELRELIA.[Global].Autorisation.AccesControl(Droit, cmdAjouter)
         lblLock.Visible = Not _Acces
         lblLock.Image = Graphisme.Image.GetFromRessource("VELRELIA.Ressources.lock_ctrl.png")
         lblLock.Location = New System.Drawing.Point(Me.Width - lblLock.Width, 0)
