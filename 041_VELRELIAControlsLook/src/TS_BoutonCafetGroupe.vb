@@ -19,16 +19,16 @@ Public Class TS_BoutonCafetGroupe
     ''' <summary>
     ''' Maps a shortcut character to its button index and page number. It is filled by Init.
     ''' </summary>
-    Dim htabKeyChar As New Hashtable
-    Dim WithEvents _Buttons As New ButtonsCafet
-    Dim _Caisse_Id As Int32 = 1
-    Dim _Ecran As Int32 = 1
-    Dim _MaxEcran As Int32 = 1
-    Dim _FirstEcran As Boolean = False
-    Dim _LastEcran As Boolean = False
+    Protected htabKeyChar As New Hashtable
+    Protected WithEvents _Buttons As New ButtonsCafet
+    Protected _Caisse_Id As Int32 = 1
+    Protected _Ecran As Int32 = 1
+    Protected _MaxEcran As Int32 = 1
+    Protected _FirstEcran As Boolean = False
+    Protected _LastEcran As Boolean = False
     Dim _Locked As Boolean = False
     Dim _ModeEdit As BoutonCafet = BoutonCafet.AllowEdit
-    Dim dragBoxFromMouseDown As Rectangle
+    Protected dragBoxFromMouseDown As Rectangle
 #End Region
 
 #Region "Constructeur"
@@ -122,7 +122,7 @@ Public Class TS_BoutonCafetGroupe
 #End Region
 
 #Region "Procédures privées"
-    Private Sub _Buttons_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles _Buttons.MouseUp
+    Protected Overridable Sub _Buttons_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles _Buttons.MouseUp
         ' While Locked, clicks neither edit nor sell.
         If _Locked Then Exit Sub
         Dim LeButon As Int32 = DirectCast(sender, TS_BoutonCafet).Index
@@ -157,7 +157,7 @@ Public Class TS_BoutonCafetGroupe
 
     End Sub
 
-    Private Sub _Buttons_ContextMenuClick(ByVal Index As Integer) Handles _Buttons.ContextMenuClick
+    Protected Overridable Sub _Buttons_ContextMenuClick(ByVal Index As Integer) Handles _Buttons.ContextMenuClick
         ' This removes only the link between this page's button and the article, not the article
         ' itself.
         If MessageBox.Show("Etes-vous sûr de vouloir supprimer les données de ce bouton ?", Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
@@ -171,6 +171,15 @@ Public Class TS_BoutonCafetGroupe
 
     Private Sub _Boutons_ContentChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles _Buttons.ContentChanged
 
+    End Sub
+
+    ''' <summary>
+    ''' Records the drag-size rectangle around the pressed point; MouseMove starts the drag once
+    ''' the pointer leaves it.
+    ''' </summary>
+    Private Sub _Buttons_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        Dim dragSize As Size = SystemInformation.DragSize
+        dragBoxFromMouseDown = New Rectangle(New Point(e.X - (dragSize.Width \ 2), e.Y - (dragSize.Height \ 2)), dragSize)
     End Sub
 
     Private Sub _Buttons_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles _Buttons.MouseMove
@@ -194,7 +203,7 @@ Public Class TS_BoutonCafetGroupe
 
     End Sub
 
-    Private Sub _Buttons_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles _Buttons.DragDrop
+    Protected Overridable Sub _Buttons_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles _Buttons.DragDrop
         If e.Data.GetDataPresent(GetType(TS_BoutonCafet)) AndAlso e.Effect = DragDropEffects.Move Then
 
             If DirectCast(e.Data.GetData(GetType(TS_BoutonCafet)), TS_BoutonCafet).Article_Id > 0 Then
@@ -338,7 +347,7 @@ Public Class TS_BoutonCafetGroupe
     ''' Reloads one button from the database and clears it when no link exists. Unlike Init, it
     ''' leaves ArticleInfo and ShortCut.Visible untouched.
     ''' </summary>
-    Private Sub SelectBoutons(ByVal Index As Int32)
+    Protected Overridable Sub SelectBoutons(ByVal Index As Int32)
         Dim DsTmp As New DataSet
         Dim TmpButton As TS_BoutonCafet
 

@@ -367,9 +367,13 @@ Namespace Infragistics.Win.UltraWinStatusBar
         Public Property Key As KeyState
     End Class
 
+    Public Enum Direction
+        Left
+    End Enum
+
     Public Class MarqueeInfo
 
-        Public Property MarqueeDirection As Object
+        Public Property MarqueeDirection As Direction
 
         Public ReadOnly Property IsActive As Boolean
 
