@@ -277,4 +277,112 @@ Public Class FormsTests
         End Using
     End Sub
 
+    ''' <summary>Assistant comme l'import (034) : l'étape 0 saute l'étape 1, l'étape 2 se refuse.</summary>
+    Private Class frmAssistant
+        Inherits frmWizard
+
+        Public Etapes As New List(Of Integer)
+        Public RefuserEtape2 As Boolean = True
+
+        Public Sub New()
+            Me.StatusBarTexte = "Assistant d'importation"
+        End Sub
+
+        Public Sub Suivant()
+            cmdSuivant.PerformClick()
+        End Sub
+
+        Public Sub Precedent()
+            cmdPrecedent.PerformClick()
+        End Sub
+
+        Public ReadOnly Property Page() As Integer
+            Get
+                Return tabControl.SelectedTab.Index
+            End Get
+        End Property
+
+        Public ReadOnly Property PrecedentActif() As Boolean
+            Get
+                Return cmdPrecedent.Enabled
+            End Get
+        End Property
+
+        Private Sub frmAssistant_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+            Me.InitStep()
+        End Sub
+
+        Public Overrides Sub Etape0()
+            Etapes.Add(0)
+        End Sub
+
+        Public Overrides Sub Etape2()
+            Etapes.Add(2)
+            EnabledSuivant = True
+        End Sub
+
+        Public Overrides Sub Etape3()
+            Etapes.Add(3)
+        End Sub
+
+        Private Sub frmAssistant_ValideEtape(ByVal sender As Object, ByVal e As NextEventArgs) Handles Me.ValideEtape
+            Select Case e.CurrentStep
+                Case 0 : e.NextStep = 2
+                Case 2 : e.Cancel = RefuserEtape2
+            End Select
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub AssistantPasseLesEtapesValidees()
+        Using f As New frmAssistant
+            f.Show()
+            Application.DoEvents()
+            Assert.False(f.PrecedentActif)
+            f.Suivant()
+            Assert.Equal(2, f.Page)
+            f.Suivant()
+            Assert.Equal(2, f.Page)
+            f.RefuserEtape2 = False
+            f.Suivant()
+            Assert.Equal(3, f.Page)
+            f.Precedent()
+            f.Precedent()
+            Assert.Equal(0, f.Page)
+            Assert.False(f.PrecedentActif)
+            Assert.Equal(New Integer() {0, 2, 3, 2, 0}, f.Etapes.ToArray)
+            Assert.Equal("Assistant d'importation", f.StatusBarTexte)
+        End Using
+    End Sub
+
+    ' Comme frmMajoration (062) : le mode 1 est écarté ; les fiches cachées et supprimées ne sont
+    ' pas proposées ; l'hôte coché est rendu dans Valeur.
+    <Fact>
+    Public Sub HoteSelectRendLHoteCoche()
+        ConnecterBase()
+        Assert.True(Variables.BDD.ExecuteInsert("INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre, Hote_Cache, Hote_Supprime) VALUES " & _
+            "(990011, 1, 0, 0, 'ZZSELECT', 'Anne', False, False), (990012, 1, 0, 1, 'ZZSELECT', 'Bruno', False, False), " & _
+            "(990013, 1, 0, 0, 'ZZSELECT', 'Cache', True, False), (990014, 1, 0, 0, 'ZZSELECT', 'Supprime', False, True)"), Variables.BDD.ErrorMessage)
+        Try
+            Using f As New frmHoteSelect
+                f.FiltreFicheBloque = False
+                f.FiltreFicheCache = False
+                f.FiltreFicheSupprime = False
+                f.selMode.ValeurDisabled = CStr(1)
+                AddHandler f.Shown, Sub()
+                                        f.Controls.OfType(Of TextBox).First().Text = "ZZSEL"
+                                        Dim grd As DataGridView = f.Controls.OfType(Of DataGridView).First()
+                                        Assert.Equal(1, grd.Rows.Count)
+                                        Assert.Equal("Anne", grd.Rows(0).Cells("Prénom").Value)
+                                        grd.Rows(0).Cells("Selection").Value = True
+                                        f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                    End Sub
+                Assert.Equal(DialogResult.OK, f.ShowDialog())
+                Assert.Equal("990011", f.Valeur)
+            End Using
+        Finally
+            Variables.BDD.ExecuteDelete("DELETE FROM TSF_Hote WHERE Hote_Id BETWEEN 990011 AND 990014")
+        End Try
+    End Sub
+
 End Class
