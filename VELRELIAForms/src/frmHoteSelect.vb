@@ -185,7 +185,7 @@ Public Class frmHoteSelect
 
     ' La liste restreinte par l'établissement, les types et modes cochés et le début du nom.
     Private Sub Filtrer()
-        If dtHote Is Nothing Then Exit Sub
+        If grdHote.DataSource Is Nothing OrElse cboEtab.SelectedItem Is Nothing Then Exit Sub
         Dim Filtre As New List(Of String)
         Dim Etab As Integer = CInt(CType(cboEtab.SelectedItem, KeyValuePair(Of Integer, String)).Key)
         If Etab <> 0 Then Filtre.Add("Etab_Id = " & Etab)

@@ -385,4 +385,61 @@ Public Class FormsTests
         End Try
     End Sub
 
+    ' Répond aux boîtes que PropagerProfil ouvre : tous les hôtes « ZZPROP » cochés, puis Oui.
+    Private Shared Sub RepondrePropagation()
+        Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+                                   If TypeOf f Is frmHoteSelect AndAlso f.Visible Then
+                                       f.Controls.OfType(Of TextBox).First().Text = "ZZPROP"
+                                       f.Controls.OfType(Of Button).First(Function(b) b.Text = "Tout cocher").PerformClick()
+                                       f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                   ElseIf TypeOf f Is frmPropager AndAlso f.Visible Then
+                                       t.Stop()
+                                       CType(f, frmPropager).AcceptButton.PerformClick()
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    Private Shared Function ProfilSelf() As String
+        Dim ds As DataSet = Nothing
+        Assert.True(Variables.BDD.ExecuteSelect("SELECT HoteProfil_Self FROM TSF_HoteProfil WHERE Hote_Id IN (990021, 990022) ORDER BY Hote_Id", "P", ds), Variables.BDD.ErrorMessage)
+        Return String.Join(",", ds.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString))
+    End Function
+
+    ' Comme TS_HoteSelf (078) : une case du profil Self, cochée puis décochée, est propagée aux
+    ' hôtes choisis sans toucher leurs autres cases.
+    <Fact>
+    Public Sub PropagationDUneCaseDuProfil()
+        ConnecterBase()
+        Assert.True(Variables.BDD.ExecuteInsert("INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre) VALUES " & _
+            "(990021, 1, 0, 0, 'ZZPROP', 'Un'), (990022, 1, 0, 0, 'ZZPROP', 'Deux')"), Variables.BDD.ErrorMessage)
+        Assert.True(Variables.BDD.ExecuteInsert("INSERT INTO TSF_HoteProfil (HoteProfil_Id, Hote_Id, HoteProfil_Self) VALUES (990021, 990021, 1), (990022, 990022, 33)"), Variables.BDD.ErrorMessage)
+        Try
+            Dim p As New frmPropager.structProfil
+            p.AllProfil = False
+            p.Check = True
+            p.Value = frmPropager.EnumProfil.Bilan
+            p.Profil = frmPropager.structProfil.TypeProfil.Self
+            RepondrePropagation()
+            Using f As New frmPropager
+                f.PropagerProfil(1, Appli.Self, p)
+            End Using
+            Assert.Equal("3,35", ProfilSelf())
+
+            p.Check = False
+            p.Value = frmPropager.EnumProfil.Analyse
+            RepondrePropagation()
+            Using f As New frmPropager
+                f.PropagerProfil(1, Appli.Self, p)
+            End Using
+            Assert.Equal("2,34", ProfilSelf())
+        Finally
+            Variables.BDD.ExecuteDelete("DELETE FROM TSF_HoteProfil WHERE Hote_Id IN (990021, 990022)")
+            Variables.BDD.ExecuteDelete("DELETE FROM TSF_Hote WHERE Hote_Id IN (990021, 990022)")
+        End Try
+    End Sub
+
 End Class
