@@ -49,6 +49,7 @@ Friend Class frmLogin
         chkConserverMdp.Visible = Not _Verrou AndAlso ProposerConserverMdp
         If _Verrou Then
             Text = "Session verrouillée"
+            cmdAnnuler.Text = "Quitter"
             txtUser.Text = Variables.User_Nom
             Dim Users As DataTable = Utilisateurs()
             If Users IsNot Nothing Then
