@@ -7,7 +7,6 @@ Namespace Infragistics.Win.UltraWinGrid
     Public Class UltraGrid
         Inherits DataGridView
 
-
         Public Event InitializePrint As CancelablePrintEventHandler
 
         Public Event InitializePrintPreview As CancelablePrintPreviewEventHandler
@@ -34,178 +33,118 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public Event AfterRowResize As RowEventHandler
 
-
         Private _miseAJour As Integer
 
-
         Public Sub BeginUpdate()
-
             _miseAJour += 1
-
             SuspendLayout()
-
         End Sub
-
 
         Public Sub EndUpdate()
-
             If _miseAJour > 0 Then _miseAJour -= 1
-
             ResumeLayout()
-
             Invalidate()
-
         End Sub
 
-
         Public Function GetRow(ByVal child As ChildRow) As UltraGridRow
-
             Dim r As RowsCollection = Rows
-
             If r.Count = 0 Then Return Nothing
-
             Return If(child = ChildRow.Last, r(r.Count - 1), r(0))
-
         End Function
-
 
         Public ReadOnly Property ActiveRowScrollRegion As New RowScrollRegion()
 
         Public ReadOnly Property ActiveColScrollRegion As New ColScrollRegion()
 
-
-        ' <summary>Prints the rows and columns shown, through a PrintDocument.</summary>
+        ''' <summary>Prints the rows and columns shown, through a PrintDocument.</summary>
 
         Public Sub Print()
-
             Print(RowPropertyCategories.All)
-
         End Sub
-
 
         Public Sub Print(ByVal categories As RowPropertyCategories)
-
-            Using doc As PrintDocument = Document()
-
-                Dim a As New CancelablePrintEventArgs()
-
+            Dim a As New CancelablePrintEventArgs()
+            Using doc As PrintDocument = Document(a.DefaultLogicalPageLayoutInfo)
                 a.PrintDocument = doc
-
-        
                 RaiseEvent InitializePrint(Me, a)
-
                 If Not a.Cancel Then doc.Print()
-
             End Using
-
         End Sub
-
 
         Public Sub PrintPreview()
-
             PrintPreview(RowPropertyCategories.All)
-
         End Sub
-
 
         Public Sub PrintPreview(ByVal categories As RowPropertyCategories)
-
-            Using doc As PrintDocument = Document()
-
-                Dim a As New CancelablePrintPreviewEventArgs()
-
+            Dim a As New CancelablePrintPreviewEventArgs()
+            Using doc As PrintDocument = Document(a.DefaultLogicalPageLayoutInfo)
                 a.PrintDocument = doc
-
-        
                 RaiseEvent InitializePrintPreview(Me, a)
-
                 If a.Cancel Then Return
-
                 Using dlg As New PrintPreviewDialog()
-
                     dlg.Document = doc
-
                     If a.PrintPreviewSettings.DialogHeight > 0 Then dlg.Height = a.PrintPreviewSettings.DialogHeight
-
                     If a.PrintPreviewSettings.DialogWidth > 0 Then dlg.Width = a.PrintPreviewSettings.DialogWidth
-
+                    If a.PrintPreviewSettings.DialogTop > 0 OrElse a.PrintPreviewSettings.DialogLeft > 0 Then
+                        dlg.StartPosition = FormStartPosition.Manual
+                        dlg.Location = New Point(a.PrintPreviewSettings.DialogLeft, a.PrintPreviewSettings.DialogTop)
+                    End If
                     dlg.ShowDialog(FindForm())
-
                 End Using
-
             End Using
-
         End Sub
 
-
-        ' <summary>A document that prints the visible columns and rows, page after page.</summary>
-
-        Private Function Document() As PrintDocument
-
+        ''' <summary>A document that prints the page header, the visible columns and rows page after page,
+        ''' and the page footer (where &lt;#&gt; stands for the page number).</summary>
+        Private Function Document(ByVal pages As LogicalPageLayoutInfo) As PrintDocument
             Dim doc As New PrintDocument()
-
             Dim ligne As Integer = 0
-
-            AddHandler doc.BeginPrint, Sub(s, e) ligne = 0
-
+            Dim page As Integer = 0
+            AddHandler doc.BeginPrint, Sub(s, e)
+                                           ligne = 0
+                                           page = 0
+                                       End Sub
             AddHandler doc.PrintPage, Sub(s, e)
-
+                                          page += 1
                                           Dim cols As List(Of DataGridViewColumn) = Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).ToList()
-
                                           Dim total As Integer = Math.Max(1, cols.Sum(Function(c) c.Width))
-
                                           Dim echelle As Single = Math.Min(1.0F, CSng(e.MarginBounds.Width / total))
-
                                           Dim h As Single = Font.GetHeight(e.Graphics) + 4
-
                                           Dim y As Single = e.MarginBounds.Top
-
                                           Dim x As Single = e.MarginBounds.Left
-
+                                          Dim bas As Single = e.MarginBounds.Bottom
                                           Using gras As New Font(Font, FontStyle.Bold)
-
+                                              If Not String.IsNullOrEmpty(pages.PageHeader) Then
+                                                  Dim hauteur As Single = Math.Max(h, pages.PageHeaderHeight)
+                                                  e.Graphics.DrawString(pages.PageHeader, gras, Brushes.Black, New RectangleF(x, y, e.MarginBounds.Width, hauteur))
+                                                  y += hauteur
+                                              End If
+                                              If Not String.IsNullOrEmpty(pages.PageFooter) Then
+                                                  bas -= h
+                                                  Dim pied As String = pages.PageFooter.Replace("<#>", page.ToString())
+                                                  e.Graphics.DrawString(pied, Font, Brushes.Black, New RectangleF(x, bas, e.MarginBounds.Width, h), New StringFormat() With {.Alignment = StringAlignment.Center})
+                                              End If
                                               For Each c As DataGridViewColumn In cols
-
                                                   e.Graphics.DrawString(c.HeaderText, gras, Brushes.Black, New RectangleF(x, y, c.Width * echelle, h))
-
                                                   x += c.Width * echelle
-
                                               Next
-
                                           End Using
-
                                           y += h
-
                                           Dim lignes As List(Of DataGridViewRow) = MyBase.Rows.Cast(Of DataGridViewRow)().Where(Function(r) r.Visible AndAlso Not r.IsNewRow).ToList()
-
-                                          While ligne < lignes.Count AndAlso y + h <= e.MarginBounds.Bottom
-
+                                          While ligne < lignes.Count AndAlso y + h <= bas
                                               x = e.MarginBounds.Left
-
                                               For Each c As DataGridViewColumn In cols
-
                                                   Dim v As Object = lignes(ligne).Cells(c.Index).FormattedValue
-
                                                   e.Graphics.DrawString(If(v Is Nothing, "", v.ToString()), Font, Brushes.Black, New RectangleF(x, y, c.Width * echelle, h))
-
                                                   x += c.Width * echelle
-
                                               Next
-
                                               y += h
-
                                               ligne += 1
-
                                           End While
-
                                           e.HasMorePages = ligne < lignes.Count
-
                                       End Sub
-
             Return doc
-
         End Function
-
 
         Private _dataSource As Object
         Private _liaisonFaite As Boolean
@@ -274,12 +213,16 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Private Sub Lier()
             _liaisonFaite = False
+            _filtrees.Clear()
             Dim src As Object = _dataSource
             If TypeOf src Is DataSet AndAlso String.IsNullOrEmpty(MyBase.DataMember) Then
                 Dim ds As DataSet = CType(src, DataSet)
                 If ds.Tables.Count > 0 Then src = ds.Tables(0) Else src = Nothing
             End If
             AutoGenerateColumns = True
+            ' the columns of the former source go; the layout's columns are put again on the new ones
+            MyBase.DataSource = Nothing
+            Columns.Clear()
             MyBase.DataSource = src
             If src Is Nothing Then
                 Columns.Clear()
@@ -325,6 +268,24 @@ Namespace Infragistics.Win.UltraWinGrid
             For Each r As DataGridViewRow In MyBase.Rows
                 If Not r.IsNewRow Then RaiseEvent InitializeRow(Me, New InitializeRowEventArgs(Ligne(r), reinit))
             Next
+            AppliquerFiltres()
+        End Sub
+
+        Private ReadOnly _filtrees As New HashSet(Of DataGridViewRow)
+
+        ''' <summary>Hides the rows that do not meet the column filters (and shows again those that now do).</summary>
+        Friend Sub AppliquerFiltres()
+            Dim filtres As ColumnFiltersCollection = DisplayLayout.Bands(0).ColumnFilters
+            For Each r As DataGridViewRow In MyBase.Rows
+                If r.IsNewRow Then Continue For
+                Dim u As UltraGridRow = Ligne(r)
+                If filtres.Accepte(u) Then
+                    If _filtrees.Remove(r) Then u.Hidden = False
+                ElseIf Not u.Hidden Then
+                    u.Hidden = True
+                    If u.Hidden Then _filtrees.Add(r)
+                End If
+            Next
         End Sub
 
         Protected Overrides Sub OnRowsAdded(ByVal e As DataGridViewRowsAddedEventArgs)
@@ -352,9 +313,9 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
         End Property
 
-        Public ReadOnly Property Selected As SelectedRows
+        Public ReadOnly Property Selected As Selected
             Get
-                Return New SelectedRows(Me)
+                Return New Selected(Me)
             End Get
         End Property
 
@@ -414,8 +375,11 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Sub UpdateData()
             EndEdit()
             If BindingContext IsNot Nothing AndAlso MyBase.DataSource IsNot Nothing Then
-                Dim cm As BindingManagerBase = BindingContext(MyBase.DataSource, MyBase.DataMember)
-                If cm IsNot Nothing Then cm.EndCurrentEdit()
+                Dim cm As CurrencyManager = TryCast(BindingContext(MyBase.DataSource, MyBase.DataMember), CurrencyManager)
+                If cm Is Nothing Then Return
+                cm.EndCurrentEdit()
+                ' the grid shows again the rows of its list when a committed new row left it one row too many
+                If MyBase.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow) <> cm.Count Then cm.Refresh()
             End If
         End Sub
 
@@ -426,6 +390,60 @@ Namespace Infragistics.Win.UltraWinGrid
                 _derniereLigne = CurrentRow
                 If CurrentRow IsNot Nothing Then RaiseEvent AfterRowActivate(Me, EventArgs.Empty)
             End If
+        End Sub
+
+        Protected Overrides Sub OnRowEnter(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnRowEnter(e)
+            If Not _enInitialisation AndAlso e.RowIndex >= 0 AndAlso e.RowIndex < MyBase.Rows.Count Then RaiseEvent BeforeRowActivate(Me, New RowEventArgs(Ligne(MyBase.Rows(e.RowIndex))))
+        End Sub
+
+        ''' <summary>A cancel keeps the row that is left active.</summary>
+        Protected Overrides Sub OnRowValidating(ByVal e As DataGridViewCellCancelEventArgs)
+            MyBase.OnRowValidating(e)
+            If _enInitialisation OrElse e.Cancel Then Return
+            Dim a As New System.ComponentModel.CancelEventArgs()
+            RaiseEvent BeforeRowDeactivate(Me, a)
+            e.Cancel = a.Cancel
+        End Sub
+
+        Protected Overrides Sub OnUserAddedRow(ByVal e As DataGridViewRowEventArgs)
+            MyBase.OnUserAddedRow(e)
+            Dim i As Integer = e.Row.Index - 1
+            If i >= 0 Then RaiseEvent AfterRowInsert(Me, New RowEventArgs(Ligne(MyBase.Rows(i))))
+        End Sub
+
+        Friend Sub SignalerInsertion(ByVal row As UltraGridRow)
+            RaiseEvent AfterRowInsert(Me, New RowEventArgs(row))
+        End Sub
+
+        Protected Overrides Sub OnRowHeightChanged(ByVal e As DataGridViewRowEventArgs)
+            MyBase.OnRowHeightChanged(e)
+            If e.Row.Index >= 0 Then RaiseEvent AfterRowResize(Me, New RowEventArgs(Ligne(e.Row)))
+        End Sub
+
+        Protected Overrides Sub OnCellMouseEnter(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnCellMouseEnter(e)
+            If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Return
+            Dim el As New CellUIElement()
+            el.Control = Me
+            el.Rect = GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, False)
+            el.Contexte = Cellule(e.RowIndex, e.ColumnIndex)
+            RaiseEvent MouseEnterElement(Me, New UIElementEventArgs(el))
+        End Sub
+
+        ''' <summary>The list of a cell closing up (a list column being edited).</summary>
+        Protected Overrides Sub OnEditingControlShowing(ByVal e As DataGridViewEditingControlShowingEventArgs)
+            MyBase.OnEditingControlShowing(e)
+            Dim cb As ComboBox = TryCast(e.Control, ComboBox)
+            If cb Is Nothing Then Return
+            RemoveHandler cb.DropDownClosed, AddressOf ListeFermee
+            AddHandler cb.DropDownClosed, AddressOf ListeFermee
+        End Sub
+
+        Private Sub ListeFermee(ByVal sender As Object, ByVal e As EventArgs)
+            If CurrentCell Is Nothing Then Return
+            CommitEdit(DataGridViewDataErrorContexts.Commit)
+            RaiseEvent AfterCellListCloseUp(Me, New CellEventArgs(Cellule(CurrentCell.RowIndex, CurrentCell.ColumnIndex)))
         End Sub
 
         Protected Overrides Sub OnCellEnter(ByVal e As DataGridViewCellEventArgs)
@@ -487,15 +505,40 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Protected Overrides Sub OnColumnHeaderMouseClick(ByVal e As DataGridViewCellMouseEventArgs)
             Dim col As UltraGridColumn = DisplayLayout.Bands(0).ColonneDe(Columns(e.ColumnIndex))
-            Dim a As New BeforeSortChangeEventArgs(DisplayLayout.Bands(0))
-            RaiseEvent BeforeSortChange(Me, a)
-            If a.Cancel Then Return
+            If col IsNot Nothing AndAlso Columns(e.ColumnIndex).SortMode <> DataGridViewColumnSortMode.NotSortable Then
+                Dim a As New BeforeSortChangeEventArgs(DisplayLayout.Bands(0), New SortedColumnsCollection(DisplayLayout.Bands(0), col))
+                RaiseEvent BeforeSortChange(Me, a)
+                If a.Cancel Then Return
+            End If
             MyBase.OnColumnHeaderMouseClick(e)
+        End Sub
+
+        ''' <summary>Tells of the row that a click is about to select; a cancel keeps the selection.</summary>
+        Protected Overrides Sub OnCellMouseDown(ByVal e As DataGridViewCellMouseEventArgs)
+            If e.RowIndex >= 0 AndAlso e.RowIndex < MyBase.Rows.Count AndAlso e.Button = MouseButtons.Left Then
+                Dim a As New BeforeSelectChangeEventArgs(GetType(UltraGridRow), New Selected(Me, New List(Of UltraGridRow) From {Ligne(MyBase.Rows(e.RowIndex))}))
+                RaiseEvent BeforeSelectChange(Me, a)
+                If a.Cancel Then Return
+            End If
+            MyBase.OnCellMouseDown(e)
         End Sub
 
         Protected Overrides Sub OnSorted(ByVal e As EventArgs)
             MyBase.OnSorted(e)
             RaiseEvent AfterSortChange(Me, New BandEventArgs(DisplayLayout.Bands(0)))
+        End Sub
+
+        ''' <summary>Shows the text of a column's list for the values of its cells.</summary>
+        Protected Overrides Sub OnCellFormatting(ByVal e As DataGridViewCellFormattingEventArgs)
+            MyBase.OnCellFormatting(e)
+            If e.ColumnIndex < 0 OrElse e.RowIndex < 0 Then Return
+            Dim col As UltraGridColumn = DisplayLayout.Bands(0).ColonneDe(Columns(e.ColumnIndex))
+            If col Is Nothing OrElse col.ValueList Is Nothing Then Return
+            Dim t As String = col.ValueList.TexteDe(e.Value)
+            If t IsNot Nothing Then
+                e.Value = t
+                e.FormattingApplied = True
+            End If
         End Sub
 
         Protected Overrides Sub OnDataError(ByVal displayErrorDialogIfNoHandler As Boolean, ByVal e As DataGridViewDataErrorEventArgs)
@@ -580,7 +623,7 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
         End Property
 
-        ' <summary>The first, last, next or previous row of the same grid (Nothing at the ends).</summary>
+        ''' <summary>The first, last, next or previous row of the same grid (Nothing at the ends).</summary>
         Public Function GetSibling(ByVal sibling As SiblingRow) As UltraGridRow
             If _grid Is Nothing Then Return Nothing
             Dim rows As RowsCollection = _grid.Rows
@@ -597,6 +640,10 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public Function HasPrevSibling() As Boolean
             Return GetSibling(SiblingRow.Previous) IsNot Nothing
+        End Function
+
+        Public Function GetUIElement(ByVal region As RowScrollRegion) As UIElement
+            Return GetUIElement()
         End Function
 
         Public Function GetUIElement() As UIElement
@@ -697,10 +744,24 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
             Set(ByVal value As Boolean)
                 If _ligne Is Nothing OrElse _ligne.Visible = Not value Then Return
+                ' the active row that is hidden hands its place to another shown row
+                If value AndAlso _grid.CurrentRow Is _ligne Then
+                    Dim autre As DataGridViewRow = _grid.Rows.Lignes.Cast(Of DataGridViewRow)().FirstOrDefault(Function(r) r IsNot _ligne AndAlso r.Visible AndAlso Not r.IsNewRow)
+                    If autre IsNot Nothing Then _grid.Ligne(autre).Activate()
+                End If
                 Try
-                    If value AndAlso _grid.CurrentRow Is _ligne Then _grid.CurrentCell = Nothing
                     _ligne.Visible = Not value
                 Catch ex As InvalidOperationException
+                    ' the row still holds the position of its list: hidden with the binding suspended
+                    Dim cm As CurrencyManager = TryCast(_grid.BindingContext(CType(_grid, DataGridView).DataSource, CType(_grid, DataGridView).DataMember), CurrencyManager)
+                    If cm Is Nothing Then Return
+                    cm.SuspendBinding()
+                    Try
+                        _ligne.Visible = Not value
+                    Catch ex2 As InvalidOperationException
+                    Finally
+                        cm.ResumeBinding()
+                    End Try
                 End Try
             End Set
         End Property
@@ -926,15 +987,10 @@ Namespace Infragistics.Win.UltraWinGrid
     Public Class ChildBandsCollection
         Inherits System.Collections.ObjectModel.Collection(Of UltraGridChildBand)
 
-
         Public ReadOnly Property HasChildRows As Boolean
-
             Get
-
                 Return Me.Any(Function(b) b.Rows.Count > 0)
-
             End Get
-
         End Property
 
     End Class
