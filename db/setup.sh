@@ -11,7 +11,7 @@ pg_ctlcluster "$ver" main start 2>/dev/null || true
 for i in $(seq 30); do pg_isready -q -h localhost && break; sleep 1; done
 psql_su() { su postgres -c "psql -v ON_ERROR_STOP=1 -q $*"; }
 psql_su "-c \"ALTER USER postgres PASSWORD '${PGPASSWORD_TS:-DB_PASSWORD}'\""
-psql_su "-c 'DROP DATABASE IF EXISTS \"LorbeVo\"'"
+psql_su "-c 'DROP DATABASE IF EXISTS \"LorbeVo\" WITH (FORCE)'"
 psql_su "-c \"CREATE DATABASE \\\"LorbeVo\\\" ENCODING 'UTF8' TEMPLATE template0\""
 for f in $(ls *.sql 2>/dev/null | sort); do
   su postgres -c "psql -v ON_ERROR_STOP=1 -v pc_nom='$(hostname)' -q -d LorbeVo -f '$PWD/$f'" >/dev/null
