@@ -128,17 +128,8 @@ Public Class frmPropager
             Case Else : Exit Sub
         End Select
 
-        Dim Ids As Decimal()
-        Using Selection As New frmHoteSelect
-            Selection.Etab_Id = Etab_Id
-            Selection.FiltreFicheBloque = False
-            Selection.FiltreFicheCache = False
-            Selection.FiltreFicheSupprime = False
-            If Selection.ShowDialog() <> DialogResult.OK OrElse Selection.Valeur.Trim = "" Then Exit Sub
-            Ids = Selection.Valeur.Split(","c).Select(Function(s) CDec(s)).ToArray
-        End Using
-        Me.Message = "Propager cette configuration aux " & Ids.Length & " hôte" & IIf(Ids.Length > 1, "s", "") & " sélectionné" & IIf(Ids.Length > 1, "s", "") & " ?"
-        If Me.ShowDialog() <> DialogResult.Yes Then Exit Sub
+        Dim Ids As Decimal() = ChoisirHotes(Etab_Id)
+        If Ids Is Nothing Then Exit Sub
 
         Dim Commande As String
         Dim Valeurs As New List(Of Object)
@@ -172,5 +163,38 @@ Public Class frmPropager
         End If
         Cursor.Current = Cursors.Default
     End Sub
+
+    ''' <summary>
+    ''' Propage l'accès à l'espace numérique aux hôtes choisis de l'établissement, après
+    ''' confirmation : paiement et réservation en ligne, chacun dans la limite de ce que
+    ''' l'établissement permet (comme la fiche de l'hôte l'enregistre).
+    ''' </summary>
+    Public Sub PropagerProfilEspaceNum(ByVal Etab_Id As Integer, ByVal Autorise As Boolean)
+        Dim Ids As Decimal() = ChoisirHotes(Etab_Id)
+        If Ids Is Nothing Then Exit Sub
+        Dim Config As VELRELIA.DataClass.TSF_EtabConfig = Variables.ListEtabConfig(Etab_Id)
+        Cursor.Current = Cursors.WaitCursor
+        If Not Variables.BDD.ExecuteCommandParam("UPDATE INT_HoteEspaceNum SET HoteEspaceNum_AutorisePaiement = @p0, HoteEspaceNum_AutoriseReserv = @p1 WHERE Hote_Id = ANY(@p2)", _
+                                                 Autorise AndAlso Config.EtabEspaceNum_AutorisePaiement, Autorise AndAlso Config.EtabEspaceNum_AuroriseReserv, Ids) Then
+            MessageBox.Show(Variables.BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End If
+        Cursor.Current = Cursors.Default
+    End Sub
+
+    ' Les hôtes choisis (frmHoteSelect) une fois la propagation confirmée ; Nothing sinon.
+    Private Function ChoisirHotes(ByVal Etab_Id As Integer) As Decimal()
+        Dim Ids As Decimal()
+        Using Selection As New frmHoteSelect
+            Selection.Etab_Id = Etab_Id
+            Selection.FiltreFicheBloque = False
+            Selection.FiltreFicheCache = False
+            Selection.FiltreFicheSupprime = False
+            If Selection.ShowDialog() <> DialogResult.OK OrElse Selection.Valeur.Trim = "" Then Return Nothing
+            Ids = Selection.Valeur.Split(","c).Select(Function(s) CDec(s)).ToArray
+        End Using
+        Me.Message = "Propager cette configuration aux " & Ids.Length & " hôte" & IIf(Ids.Length > 1, "s", "") & " sélectionné" & IIf(Ids.Length > 1, "s", "") & " ?"
+        If Me.ShowDialog() <> DialogResult.Yes Then Return Nothing
+        Return Ids
+    End Function
 
 End Class
