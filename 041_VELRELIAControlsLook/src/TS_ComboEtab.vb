@@ -164,9 +164,10 @@ Public Class TS_ComboEtab
 
         ' Reprendre le dernier etablissement choisi
         If Not (User_Id = -99) Then
-            ' The saved last choice is read as an integer; 0 means no establishment was saved, so
-            ' the first row is taken.
-            Dim idEtab As Integer = CInt(ListDroits.Item(Droit.DernierEtablissementChoisi).Particularite)
+            ' The saved last choice is read as an integer; 0 means no establishment was saved (nor is
+            ' any when the user's groups hold no such right), so the first row is taken.
+            Dim idEtab As Integer = 0
+            If ListDroits.ContainsKey(Droit.DernierEtablissementChoisi) Then idEtab = CInt(ListDroits.Item(Droit.DernierEtablissementChoisi).Particularite)
             If idEtab = 0 Then
                 cboEtab.Rows(0).Selected = True
             Else

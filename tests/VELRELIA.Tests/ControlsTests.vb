@@ -164,6 +164,7 @@ Public Class ControlsTests
         VELRELIA.Global.Variables.BDD = BDD
         Try
             Assert.True(BDD.ExecuteCommand("INSERT INTO TSF_Etab (Etab_Id, EtabInfos_Id, Etab_Nom) VALUES (901, 1, 'Collège'), (902, 1, 'Lycée')"), BDD.ErrorMessage)
+            VELRELIA.Global.GlobalInit.InitEtab()
             VELRELIA.Global.Variables.User_Id = 5
             VELRELIA.Global.Variables.ListDroits.Clear()
             VELRELIA.Global.Variables.ListDroits.Add(VELRELIA.Global.Droit.Etablissements_Autorises_Affichage,
