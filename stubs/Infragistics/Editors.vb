@@ -7,6 +7,7 @@ Namespace Infragistics.Win.UltraWinEditors
         Implements System.ComponentModel.ISupportInitialize
 
         Private _init As Boolean
+        Public Shadows Property BorderStyle As UIElementBorderStyle
 
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
             _init = True
@@ -83,6 +84,7 @@ Namespace Infragistics.Win.UltraWinEditors
         Implements System.ComponentModel.ISupportInitialize
 
         Private _init As Boolean
+        Public Shadows Property BorderStyle As UIElementBorderStyle
 
         Public Shadows Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
             _init = True
@@ -687,6 +689,7 @@ Namespace Infragistics.Win.UltraWinEditors
         Inherits PictureBox
 
         Public Property Appearance As New Appearance()
+        Public Shadows Property BorderStyle As UIElementBorderStyle
         Public Property BorderShadowColor As Color
         Public Property BorderColor As Color
         Public Property UseAppStyling As Boolean
@@ -841,6 +844,7 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
         Implements System.ComponentModel.ISupportInitialize
 
         Private _init As Boolean
+        Public Shadows Property BorderStyle As UIElementBorderStyle
 
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
             _init = True
