@@ -80,4 +80,77 @@ Public Class GlobalTests
         End Try
     End Sub
 
+    ' Menus de 072 frmMain.4 (InitMenu) selon les droits du groupe de l'utilisateur : accordé, refusé
+    ' sans accès, absent, ou sous-droit sans le droit du module.
+    <Fact>
+    Public Sub AccesAuxMenusSelonLesDroitsDuGroupe()
+        Demarrer()
+        Assert.True(GlobalInit.InitGlobalConfigTS())
+        Assert.True(GlobalInit.InitConnexionBDD(False), Variables.BDD.ErrorMessage)
+        Dim BDD = Variables.BDD
+        Assert.True(BDD.Open() AndAlso BDD.BeginTransaction(False), BDD.ErrorMessage)
+        Try
+            Assert.True(BDD.ExecuteInsert("INSERT INTO TSF_User (User_Id, User_Nom, User_Pwd) VALUES (900, 'essai', 'essai')", False), BDD.ErrorMessage)
+            Assert.True(BDD.ExecuteInsert("INSERT INTO TSF_GroupeUser (GroupeUser_Id, GroupeUser_Lib) VALUES (900, 'Essai')", False), BDD.ErrorMessage)
+            Assert.True(BDD.ExecuteInsert("INSERT INTO TSF_UsersInGroupe (GroupeUser_Id, User_Id) VALUES (900, 900)", False), BDD.ErrorMessage)
+            Assert.True(BDD.ExecuteInsert("INSERT INTO TSF_DroitGroupe (DroitGroupe_Id, GroupeUser_Id, DroitGroupe_Droit_Soft, DroitGroupe_Type_Acces, DroitGroupe_Particularite) VALUES " &
+                "(NextId('TSF_DroitGroupe'), 900, " & CInt(Droit.Eleve) & ", 2, ''), " &
+                "(NextId('TSF_DroitGroupe'), 900, " & CInt(Droit.Commensaux) & ", 0, ''), " &
+                "(NextId('TSF_DroitGroupe'), 900, " & CInt(Droit.Self_Historique) & ", 1, '')", False), BDD.ErrorMessage)
+
+            Variables.User_Id = 900
+            GlobalInit.InitGlobalDroit()
+            Dim Menu As New Infragistics.Win.UltraWinToolbars.ButtonTool("mnuFichierEleve")
+            Assert.True(Autorisation.AccesMenu(Droit.Eleve, Menu, False))
+            Assert.Equal(System.Drawing.Color.Empty, Menu.SharedProps.AppearancesSmall.Appearance.ForeColor)
+            Assert.False(Autorisation.AccesMenu(Droit.Commensaux, Menu, False))
+            Assert.Equal(System.Drawing.Color.Gray, Menu.SharedProps.AppearancesSmall.Appearance.ForeColor)
+            Assert.True(Menu.SharedProps.Enabled)
+            Assert.False(Autorisation.AccesMenu(Droit.Division, Menu, False))
+            Assert.False(Autorisation.AccesMenu(Droit.Self_Historique, Menu, False))
+        Finally
+            Variables.User_Id = 1
+            BDD.RollbackTransaction(False)
+            BDD.Close()
+        End Try
+    End Sub
+
+    ' Encaissement (062, dans la transaction de l'appelant comme frmFactureCharlemagne) puis passage au
+    ' self (070 PassageSelf) sur les comptes self de l'hôte ; le solde est relu comme les programmes le
+    ' lisent (TSC_HoteCompteSolde, tenu par maj_solde) et le repas compté comme 070 le compte.
+    <Fact>
+    Public Sub EncaissementPassageSelfEtSolde()
+        Demarrer()
+        Assert.True(GlobalInit.InitGlobalConfigTS())
+        Assert.True(GlobalInit.InitConnexionBDD(False), Variables.BDD.ErrorMessage)
+        Variables.User_Id = 1
+        Variables.User_Nom = "admin"
+        Assert.True(GlobalInit.InitGlobalData("TS", True))
+        Dim BDD = Variables.BDD
+        Assert.True(BDD.Open() AndAlso BDD.BeginTransaction(False), BDD.ErrorMessage)
+        Try
+            Assert.True(BDD.ExecuteInsert("INSERT INTO TSC_Compte (Compte_Id, Compte_Cpt_Affect, Compte_Lib) VALUES (900, '4111', 'Self élèves'), (901, '7061', 'Repas élèves'), (902, '5311', 'Caisse')", False), BDD.ErrorMessage)
+            Assert.True(BDD.ExecuteInsert("INSERT INTO TSC_CptAffect (CptAffect_Id, Etab_Id, Compte_Id, CptAffect_Application) VALUES (900, 1, 900, " & CInt(CompteAffecte.SelfEleves) & "), (901, 1, 901, " & CInt(CompteAffecte.SelfEleves) & ")", False), BDD.ErrorMessage)
+            Assert.True(BDD.ExecuteInsert("INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_EleNom, Hote_ElePre, Hote_Mode) VALUES (900, 1, " & CInt(TypeHote.Eleve) & ", 'ESSAI', 'Hôte', " & CInt(Mode.Argent) & ")", False), BDD.ErrorMessage)
+            Dim Compte4, Compte7 As Integer
+            Resto.GetCompteSelf(TypeHote.Eleve, 1, Compte4, Compte7)
+            Assert.Equal(900, Compte4)
+            Assert.Equal(901, Compte7)
+
+            Dim Credit As New Journal.DetailCredit With {.Hote_Id = 900, .Compte_Credit_Id = Compte4, .Mnt_Credit = 1000, .Solde_Avant = Journal.GetSoldeCompte(Compte4, 900)}
+            Dim Encaiss As New Journal.DetailEncaiss With {.Date_Heure = Now, .Detail_Vente = "Essai"}
+            Assert.True(Journal.InsertEncaiss(New ArrayList From {Credit}, Encaiss, 902, 1000, Journal.TypeEncaiss.Encaissement, 900, -1, -1, -1, False), BDD.ErrorMessage)
+            Assert.Equal(1000, Journal.GetSoldeCompte(Compte4, 900))
+
+            Dim Repas As Integer = Resto.GetTotalRepas(Now, Acte.AccesSelf, Usage.Dejeuner)
+            Dim Anomalie As Long = 0, Forfait As Integer = 0
+            Assert.True(Resto.SavePassageSelf(900, Acte.Passage, Usage.Dejeuner, 350, Now, Mode.Argent, 0, 1, Compte4, Compte7, Journal.GetSoldeCompte(Compte4, 900), "1", "Tarif 1", Anomalie, "", False, CStr(Utils.GetNumSerie()), True, Forfait), BDD.ErrorMessage)
+            Assert.Equal(650, Journal.GetSoldeCompte(Compte4, 900))
+            Assert.Equal(Repas + 1, Resto.GetTotalRepas(Now, Acte.AccesSelf, Usage.Dejeuner))
+        Finally
+            BDD.RollbackTransaction(False)
+            BDD.Close()
+        End Try
+    End Sub
+
 End Class
