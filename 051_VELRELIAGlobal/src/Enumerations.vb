@@ -123,6 +123,7 @@ Public Enum Acte
     Synchro_ValraZo_RazTranche = 1311
     Kiosk_Monnayeur = 1350
     ' Noms employés par les autres parties (autre version de l'énumération)
+    ' Ceux qui désignent un acte ci-dessus (passage au self, à la cafétéria...) en prennent la valeur.
     _ChangerLaDate = 1351
     _Vir_depuisCollectivite = 1352
     AccepterHote = 1353
@@ -154,7 +155,7 @@ Public Enum Acte
     AvantEntree = 1379
     BDRCM = 1380
     BonDesert = 1381
-    BorneMeteor = 1382
+    BorneMeteor = Self
     Cafeteria_Debit = 1383
     Cafeteria_DeletePassage = 1384
     CarteParrainage = 1385
@@ -234,7 +235,7 @@ Public Enum Acte
     Insertion = 1458
     JournalResto = 1459
     LecteurCarte = 1460
-    LUSSIApp = 1461
+    LUSSIApp = Cafeteria
     Maintenance_Usage = 1462
     Maj = 1463
     maj_carteregion = 1464
@@ -297,7 +298,7 @@ Public Enum Acte
     Repas = 1521
     RepriseMontantDu = 1522
     RESER_IMPOS_SAISIE_INTERNET = 1523
-    ResRepasPris = 1524
+    ResRepasPris = Self
     RestaurationFiche = 1525
     Restaurer = 1526
     Resto_Dejeuner = 1527
@@ -343,9 +344,9 @@ Public Enum Acte
     Validation = 1567
     ValidationBe = 1568
     ValidationFQE = 1569
-    Vente = 1570
+    Vente = Majoration
     VenteArticle = 1571
-    VenteDirecte = 1572
+    VenteDirecte = ArticleAVendre
     Verrou = 1573
     WARNING = 1574
 End Enum
