@@ -1,6 +1,7 @@
 Imports System.Threading
 Imports Xunit
 Imports VELRELIA.Forms
+Imports VELRELIA.Global
 
 ''' <summary>
 ''' VELRELIA.Forms : une fenêtre de module (FormTS) ouverte dans la fenêtre principale comme le
@@ -213,6 +214,232 @@ Public Class FormsTests
             Assert.Contains("2 réservations ajoutées", rapport.Controls.OfType(Of RichTextBox).First().Text)
             rapport.Close()
         End Using
+    End Sub
+
+    ' Le démarrage du programme (GlobalInit) sur la base locale (db/setup.sh), avec
+    ' l'utilisateur 1, qui voit l'établissement 1.
+    Private Shared Sub ConnecterBase()
+        Dim Dossier As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "VELRELIAFormsTests")
+        System.IO.Directory.CreateDirectory(Dossier)
+        Dim Cfg As New VELRELIA.Config.XMLConfig(System.IO.Path.Combine(Dossier, "TS.CFG"))
+        Cfg.SetValue("sCheminLocal", Dossier)
+        Cfg.SetValue("sIpServerBDD", "127.0.0.1")
+        Cfg.SetValue("sPortServerBDD", "5432")
+        Variables._ConfigDir = Dossier
+        Assert.True(GlobalInit.InitGlobalConfigTS())
+        Assert.True(GlobalInit.InitConnexionBDD(False), Variables.BDD.ErrorMessage)
+        Variables.User_Id = 1
+        Assert.True(GlobalInit.InitGlobalData("TS", True))
+    End Sub
+
+    ' Comme TS_IdentiteHote.Rechercher (007) : la recherche par le nom rend l'hôte choisi.
+    <Fact>
+    Public Sub HoteRechercheRendLHoteTrouve()
+        ConnecterBase()
+        Assert.True(Variables.BDD.ExecuteInsert("INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_EleNom, Hote_ElePre, Hote_Carte) VALUES (990001, 1, 0, 'ZZESSAI', 'Jean', 4242), (990002, 1, 0, 'ZZAUTRE', 'Paul', 4243), (990003, 1, 1, 'ZZESSAI', 'Commensal', 4244)"), Variables.BDD.ErrorMessage)
+        Try
+            Using f As New frmHoteRecherche
+                f.ListerVisible = True
+                f.SelectBand = HoteRechercheReponse.Hote
+                f.Hote_EleCom = TypeHote.Eleve
+                f.SetFocus(TriHote.Nom)
+                AddHandler f.Shown, Sub()
+                                        f.Controls.OfType(Of TextBox).First().Text = "zzes"
+                                        f.Controls.OfType(Of Button).First(Function(b) b.Text = "&Rechercher").PerformClick()
+                                        Dim grd As DataGridView = f.Controls.OfType(Of DataGridView).First()
+                                        Assert.Equal(1, grd.Rows.Count)
+                                        f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                    End Sub
+                Assert.Equal(DialogResult.OK, f.ShowDialog())
+                Assert.Equal(990001, f.Hote_Id)
+                Assert.Equal(1, f.Etab_Id)
+                Assert.Equal(HoteRechercheReponse.Hote, f.Reponse)
+            End Using
+        Finally
+            Variables.BDD.ExecuteDelete("DELETE FROM TSF_Hote WHERE Hote_Id BETWEEN 990001 AND 990003")
+        End Try
+    End Sub
+
+    ' Comme frmCompte (062) : l'établissement choisi parmi ceux que l'utilisateur voit.
+    <Fact>
+    Public Sub EtabSelectRendLEtablissement()
+        ConnecterBase()
+        Using f As New frmEtabSelect
+            AddHandler f.Shown, Sub()
+                                    Dim lst As ListBox = f.Controls.OfType(Of ListBox).First()
+                                    Assert.Equal(1, lst.Items.Count)
+                                    Assert.Equal("Etablissement", lst.GetItemText(lst.Items(0)))
+                                    lst.SelectedIndex = 0
+                                    f.AcceptButton.PerformClick()
+                                End Sub
+            Assert.Equal(DialogResult.OK, f.ShowDialog())
+            Assert.Equal(1, f.Etab_Id)
+        End Using
+    End Sub
+
+    ''' <summary>Assistant comme l'import (034) : l'étape 0 saute l'étape 1, l'étape 2 se refuse.</summary>
+    Private Class frmAssistant
+        Inherits frmWizard
+
+        Public Etapes As New List(Of Integer)
+        Public RefuserEtape2 As Boolean = True
+
+        Public Sub New()
+            Me.StatusBarTexte = "Assistant d'importation"
+        End Sub
+
+        Public Sub Suivant()
+            cmdSuivant.PerformClick()
+        End Sub
+
+        Public Sub Precedent()
+            cmdPrecedent.PerformClick()
+        End Sub
+
+        Public ReadOnly Property Page() As Integer
+            Get
+                Return tabControl.SelectedTab.Index
+            End Get
+        End Property
+
+        Public ReadOnly Property PrecedentActif() As Boolean
+            Get
+                Return cmdPrecedent.Enabled
+            End Get
+        End Property
+
+        Private Sub frmAssistant_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+            Me.InitStep()
+        End Sub
+
+        Public Overrides Sub Etape0()
+            Etapes.Add(0)
+        End Sub
+
+        Public Overrides Sub Etape2()
+            Etapes.Add(2)
+            EnabledSuivant = True
+        End Sub
+
+        Public Overrides Sub Etape3()
+            Etapes.Add(3)
+        End Sub
+
+        Private Sub frmAssistant_ValideEtape(ByVal sender As Object, ByVal e As NextEventArgs) Handles Me.ValideEtape
+            Select Case e.CurrentStep
+                Case 0 : e.NextStep = 2
+                Case 2 : e.Cancel = RefuserEtape2
+            End Select
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub AssistantPasseLesEtapesValidees()
+        Using f As New frmAssistant
+            f.Show()
+            Application.DoEvents()
+            Assert.False(f.PrecedentActif)
+            f.Suivant()
+            Assert.Equal(2, f.Page)
+            f.Suivant()
+            Assert.Equal(2, f.Page)
+            f.RefuserEtape2 = False
+            f.Suivant()
+            Assert.Equal(3, f.Page)
+            f.Precedent()
+            f.Precedent()
+            Assert.Equal(0, f.Page)
+            Assert.False(f.PrecedentActif)
+            Assert.Equal(New Integer() {0, 2, 3, 2, 0}, f.Etapes.ToArray)
+            Assert.Equal("Assistant d'importation", f.StatusBarTexte)
+        End Using
+    End Sub
+
+    ' Comme frmMajoration (062) : le mode 1 est écarté ; les fiches cachées et supprimées ne sont
+    ' pas proposées ; l'hôte coché est rendu dans Valeur.
+    <Fact>
+    Public Sub HoteSelectRendLHoteCoche()
+        ConnecterBase()
+        Assert.True(Variables.BDD.ExecuteInsert("INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre, Hote_Cache, Hote_Supprime) VALUES " & _
+            "(990011, 1, 0, 0, 'ZZSELECT', 'Anne', False, False), (990012, 1, 0, 1, 'ZZSELECT', 'Bruno', False, False), " & _
+            "(990013, 1, 0, 0, 'ZZSELECT', 'Cache', True, False), (990014, 1, 0, 0, 'ZZSELECT', 'Supprime', False, True)"), Variables.BDD.ErrorMessage)
+        Try
+            Using f As New frmHoteSelect
+                f.FiltreFicheBloque = False
+                f.FiltreFicheCache = False
+                f.FiltreFicheSupprime = False
+                f.selMode.ValeurDisabled = CStr(1)
+                AddHandler f.Shown, Sub()
+                                        f.Controls.OfType(Of TextBox).First().Text = "ZZSEL"
+                                        Dim grd As DataGridView = f.Controls.OfType(Of DataGridView).First()
+                                        Assert.Equal(1, grd.Rows.Count)
+                                        Assert.Equal("Anne", grd.Rows(0).Cells("Prénom").Value)
+                                        grd.Rows(0).Cells("Selection").Value = True
+                                        f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                    End Sub
+                Assert.Equal(DialogResult.OK, f.ShowDialog())
+                Assert.Equal("990011", f.Valeur)
+            End Using
+        Finally
+            Variables.BDD.ExecuteDelete("DELETE FROM TSF_Hote WHERE Hote_Id BETWEEN 990011 AND 990014")
+        End Try
+    End Sub
+
+    ' Répond aux boîtes que PropagerProfil ouvre : tous les hôtes « ZZPROP » cochés, puis Oui.
+    Private Shared Sub RepondrePropagation()
+        Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+                                   If TypeOf f Is frmHoteSelect AndAlso f.Visible Then
+                                       f.Controls.OfType(Of TextBox).First().Text = "ZZPROP"
+                                       f.Controls.OfType(Of Button).First(Function(b) b.Text = "Tout cocher").PerformClick()
+                                       f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                   ElseIf TypeOf f Is frmPropager AndAlso f.Visible Then
+                                       t.Stop()
+                                       CType(f, frmPropager).AcceptButton.PerformClick()
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    Private Shared Function ProfilSelf() As String
+        Dim ds As DataSet = Nothing
+        Assert.True(Variables.BDD.ExecuteSelect("SELECT HoteProfil_Self FROM TSF_HoteProfil WHERE Hote_Id IN (990021, 990022) ORDER BY Hote_Id", "P", ds), Variables.BDD.ErrorMessage)
+        Return String.Join(",", ds.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString))
+    End Function
+
+    ' Comme TS_HoteSelf (078) : une case du profil Self, cochée puis décochée, est propagée aux
+    ' hôtes choisis sans toucher leurs autres cases.
+    <Fact>
+    Public Sub PropagationDUneCaseDuProfil()
+        ConnecterBase()
+        Assert.True(Variables.BDD.ExecuteInsert("INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre) VALUES " & _
+            "(990021, 1, 0, 0, 'ZZPROP', 'Un'), (990022, 1, 0, 0, 'ZZPROP', 'Deux')"), Variables.BDD.ErrorMessage)
+        Assert.True(Variables.BDD.ExecuteInsert("INSERT INTO TSF_HoteProfil (HoteProfil_Id, Hote_Id, HoteProfil_Self) VALUES (990021, 990021, 1), (990022, 990022, 33)"), Variables.BDD.ErrorMessage)
+        Try
+            Dim p As New frmPropager.structProfil
+            p.AllProfil = False
+            p.Check = True
+            p.Value = frmPropager.EnumProfil.Bilan
+            p.Profil = frmPropager.structProfil.TypeProfil.Self
+            RepondrePropagation()
+            Using f As New frmPropager
+                f.PropagerProfil(1, Appli.Self, p)
+            End Using
+            Assert.Equal("3,35", ProfilSelf())
+
+            p.Check = False
+            p.Value = frmPropager.EnumProfil.Analyse
+            RepondrePropagation()
+            Using f As New frmPropager
+                f.PropagerProfil(1, Appli.Self, p)
+            End Using
+            Assert.Equal("2,34", ProfilSelf())
+        Finally
+            Variables.BDD.ExecuteDelete("DELETE FROM TSF_HoteProfil WHERE Hote_Id IN (990021, 990022)")
+            Variables.BDD.ExecuteDelete("DELETE FROM TSF_Hote WHERE Hote_Id IN (990021, 990022)")
+        End Try
     End Sub
 
 End Class
