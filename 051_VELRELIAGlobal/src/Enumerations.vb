@@ -163,7 +163,7 @@ Public Enum Acte
     ChangementAnneeCivile = 1387
     ChangementTarif = 1388
     Cheque = 1389
-    ClicCafet = 1390
+    ClicCafet = Cafeteria
     Cloture = 1391
     Cloture_ELRETRA = 1392
     Compenser = 1393
