@@ -123,10 +123,11 @@ Public Enum Acte
     Synchro_ValraZo_RazTranche = 1311
     Kiosk_Monnayeur = 1350
     ' Noms employés par les autres parties (autre version de l'énumération)
+    ' Ceux qui désignent un acte ci-dessus (passage au self, à la cafétéria...) en prennent la valeur.
     _ChangerLaDate = 1351
     _Vir_depuisCollectivite = 1352
     AccepterHote = 1353
-    AccesSelf = 1354
+    AccesSelf = Self
     Achat = 1355
     AcompReglement = 1356
     ACTE_MISEAJOUR = 1357
@@ -154,7 +155,7 @@ Public Enum Acte
     AvantEntree = 1379
     BDRCM = 1380
     BonDesert = 1381
-    BorneMeteor = 1382
+    BorneMeteor = Self
     Cafeteria_Debit = 1383
     Cafeteria_DeletePassage = 1384
     CarteParrainage = 1385
@@ -162,7 +163,7 @@ Public Enum Acte
     ChangementAnneeCivile = 1387
     ChangementTarif = 1388
     Cheque = 1389
-    ClicCafet = 1390
+    ClicCafet = Cafeteria
     Cloture = 1391
     Cloture_ELRETRA = 1392
     Compenser = 1393
@@ -193,7 +194,7 @@ Public Enum Acte
     DecisionOuvCDDHote = 1418
     DecisionOuverture = 1419
     DecisionUEHA = 1420
-    DEJ = 1421
+    DEJ = Self
     DelEtablissement = 1422
     DeletePassage = 1423
     DemEncaiss = 1424
@@ -210,10 +211,11 @@ Public Enum Acte
     ELRETRA_Encaiss_Suppr = 1435
     ELRETRA_Encaissement = 1436
     ELRETRA_SoftCheckCrea = 1437
-    Encaiss = 1438
+    Encaiss = Encaissement
     Encaisser = 1439
     EncaisseSubvention = 1440
     EncaissRestoVente = 1441
+    Entree = Self
     EntreeHebergement = 1442
     Evaluation = 1443
     EvenStarted = 1444
@@ -233,7 +235,7 @@ Public Enum Acte
     Insertion = 1458
     JournalResto = 1459
     LecteurCarte = 1460
-    LUSSIApp = 1461
+    LUSSIApp = Cafeteria
     Maintenance_Usage = 1462
     Maj = 1463
     maj_carteregion = 1464
@@ -267,16 +269,16 @@ Public Enum Acte
     PAIMENT_AVANCE_COMPTE = 1492
     ParamELRETRA = 1493
     Parrainage = 1494
-    Passage = 1495
-    Passage_Cafeteria = 1496
+    Passage = Self
+    Passage_Cafeteria = Cafeteria
     Passage_RS_Self = 1497
-    Passage_Self = 1498
-    PassageAcces = 1499
+    Passage_Self = Self
+    PassageAcces = Acces
     PassageBon = 1500
-    PassageCafet = 1501
-    PassageHote = 1502
-    PassagePhotocop = 1503
-    PassageSelf = 1504
+    PassageCafet = Cafeteria
+    PassageHote = Self
+    PassagePhotocop = Photocopie
+    PassageSelf = Self
     PC_Photocopie = 1505
     Personne_BasculerCatFiche = 1506
     PhotocopieAutomatique = 1507
@@ -284,7 +286,7 @@ Public Enum Acte
     PrelevementAutomatique = 1509
     PRELEVT = 1510
     PresenceRepas = 1511
-    PRESENTATION_CARTE = 1512
+    PRESENTATION_CARTE = Self
     RecalculModeTarifPassage = 1513
     Rechargement = 1514
     RecoursFondHote = 1515
@@ -296,7 +298,7 @@ Public Enum Acte
     Repas = 1521
     RepriseMontantDu = 1522
     RESER_IMPOS_SAISIE_INTERNET = 1523
-    ResRepasPris = 1524
+    ResRepasPris = Self
     RestaurationFiche = 1525
     Restaurer = 1526
     Resto_Dejeuner = 1527
@@ -306,7 +308,7 @@ Public Enum Acte
     SaisieMultipleConsoArticle = 1531
     Sanction = 1532
     Self_Majoration = 1533
-    SELFPAS = 1534
+    SELFPAS = Self
     Service_Suppression = 1535
     SOLDE_INITIAL_CREDIT = 1536
     SOLDE_INITIAL_DEBIT = 1537
@@ -342,9 +344,9 @@ Public Enum Acte
     Validation = 1567
     ValidationBe = 1568
     ValidationFQE = 1569
-    Vente = 1570
+    Vente = Majoration
     VenteArticle = 1571
-    VenteDirecte = 1572
+    VenteDirecte = ArticleAVendre
     Verrou = 1573
     WARNING = 1574
 End Enum
