@@ -152,6 +152,7 @@ Public Enum Acte
     ATO_CHANGE_DATE_PC = 1376
     AuthentificationSortieDefinitive = 1377
     AutoRgtIamDom = 1378
+    Autre_Conso = Cafeteria
     AvantEntree = 1379
     BDRCM = 1380
     BonDesert = 1381
@@ -2199,6 +2200,11 @@ Public Enum TypeHote
     TVAPaiement = 78
     TVARemboursement = 79
     Vide = 80
+End Enum
+
+''' <summary>Type d'utilisation d'une fiche, tel que frmPronote le lit dans Hote_Elecom (valeurs de TypeHote).</summary>
+Public Enum TypeUtilisation
+    Commensal = TypeHote.Commensal
 End Enum
 
 Public Enum TypeLecteur

@@ -15,6 +15,11 @@ Public Class FormTS
     Public Event Ferme()
     ''' <summary>Levé quand l'utilisateur annule le traitement en cours.</summary>
     Public Event AnnuleTraitement()
+    ''' <summary>
+    ''' Annulation de la saisie en cours, donnée par la fenêtre (le clic sur son bouton Annuler) :
+    ''' appelée quand l'utilisateur ferme la fenêtre en cours de saisie.
+    ''' </summary>
+    Public AnnulationSaisie As MethodInvoker
 
     Private WithEvents _Traitement As New GestionTraitement
     Private _ModeSaisie As Boolean = False
@@ -140,6 +145,7 @@ Public Class FormTS
         If _EnFermeture Then Exit Sub
         _EnFermeture = True
         Try
+            If _ModeSaisie AndAlso Not AnnulationSaisie Is Nothing Then AnnulationSaisie()
             RaiseEvent Ferme()
             If Not Me.IsDisposed AndAlso Me.Visible Then Me.Close()
         Finally
