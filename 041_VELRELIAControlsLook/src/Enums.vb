@@ -117,14 +117,12 @@ End Enum
 Public Enum ModeExpand
     Natif = 0
     Simule = 1
-    ' Noms que les écrans emploient pour ces modes (autres versions de l'énumération) : ceux qui
-    ' demandent une seule ligne dépliée à la fois (TS_Grid replie la ligne quittée) valent Simule.
-    Mono = Simule
-    Reduire = Simule
-    SeulementPremier = Simule
-    SeulementUneLigneExpand = Simule
-    Un = Simule
-    UnSeul = Simule
+    ' Noms que les écrans emploient pour ces modes (autres versions de l'énumération) : ceux des
+    ' grilles dont la ligne dépliée montre un panneau dans l'espace ouvert sous elle (frmUser,
+    ' frmPlageHoraire, frmRetard, frmKiosk : TS_Grid la replie au Valider) valent Simule.
+    ChargeALaDemande = Simule
+    Detail = Simule
+    Variable = Simule
     Active = Natif
     AfficheNSC = Natif
     Affiliation = Natif
@@ -137,15 +135,14 @@ Public Enum ModeExpand
     Automatique = Natif
     Bande = Natif
     Basic = Natif
-    ChargeALaDemande = Natif
     ChargeIntegrale = Natif
     Colonne = Natif
     CurseurOnly = Natif
+    [Default] = Natif
     default_row = Natif
     Defaut = Natif
     DerniereColonne = Natif
     Desactive = Natif
-    Detail = Natif
     Developper = Natif
     DoubleClick = Natif
     EnBloc = Natif
@@ -177,6 +174,7 @@ Public Enum ModeExpand
     Masquable = Natif
     MasterDetail = Natif
     mePlusMoins = Natif
+    Mono = Natif
     MULTI = Natif
     MultiExtend = Natif
     Multiple = Natif
@@ -185,12 +183,15 @@ Public Enum ModeExpand
     None = Natif
     Normal = Natif
     Pyjama = Natif
+    Reduire = Natif
     RowSelect = Natif
     SansDetail = Natif
     SansExpandtion = Natif
     SansMar = Natif
     SansZoomLigne = Natif
     Selection = Natif
+    SeulementPremier = Natif
+    SeulementUneLigneExpand = Natif
     Simple = Natif
     SimpleDetail = Natif
     SimpleLigneSimple = Natif
@@ -199,8 +200,8 @@ Public Enum ModeExpand
     Tous = Natif
     Toutes = Natif
     TypeNormal = Natif
-    Variable = Natif
+    Un = Natif
+    UnSeul = Natif
     Voir = Natif
     Vuex = Natif
-    [Default] = Natif
 End Enum

@@ -6,6 +6,7 @@ Imports Infragistics.Win.UltraWinSchedule
 Imports VELRELIA.Forms
 Imports VELRELIA.ControlsLook
 
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmNote
     Inherits FormTS
 

@@ -664,7 +664,7 @@ Namespace Infragistics.Win.UltraWinSchedule
 
         Public Property CalendarInfo As UltraCalendarInfo
             Get
-                If _info Is Nothing Then CalendarInfo = New UltraCalendarInfo()
+                If _info Is Nothing Then Me.CalendarInfo = New UltraCalendarInfo()
                 Return _info
             End Get
             Set(ByVal value As UltraCalendarInfo)
