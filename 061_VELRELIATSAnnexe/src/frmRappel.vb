@@ -25,9 +25,9 @@ Public Class frmRappel
 
     Private Sub frmRappel_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         SelectNote()
-        ' User -99, or a blank setting, gives tomorrow. Otherwise the setting must be numeric for
-        ' CInt to work.
-        If User_Id = -99 OrElse ListDroits(Droit.AlerteNote).Particularite = "" Then
+        ' User -99, or a blank or absent setting (no group of the user holds the right), gives
+        ' tomorrow. Otherwise the setting must be numeric for CInt to work.
+        If User_Id = -99 OrElse Not ListDroits.ContainsKey(Droit.AlerteNote) OrElse ListDroits(Droit.AlerteNote).Particularite = "" Then
             dtRappel.Value = Now.AddDays(1)
         Else
             dtRappel.Value = GetNextJourEcole(CInt(ListDroits(Droit.AlerteNote).Particularite), Now, AujourdhuiDemain.Demain)

@@ -1144,6 +1144,8 @@ Namespace Infragistics.Win.UltraWinGrid
             Get
                 Dim c As DataGridViewCell = CelluleGrille
                 If c IsNot Nothing AndAlso c.IsInEditMode AndAlso c.DataGridView.EditingControl IsNot Nothing Then
+                    ' a list cell being edited gives the value of the item chosen, not its text
+                    If TypeOf c.DataGridView.EditingControl Is ComboBox Then Return CType(c.DataGridView.EditingControl, ComboBox).SelectedValue
                     Return c.EditedFormattedValue
                 End If
                 Return _row.LireValeur(_column.Key)

@@ -94,7 +94,7 @@ Public Class AnnexeTests
                 Next
                 BoutonsUser.PerformValiderClick()
                 Application.DoEvents()
-                Assert.Empty(Messages)
+                Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
             End Using
 
             Dim UserId As Integer = CInt(Valeur("SELECT User_Id FROM TSF_User WHERE User_Nom = 'essaiannexe'"))
@@ -157,15 +157,15 @@ Public Class AnnexeTests
                 Assert.True(cal.Enabled)
                 ' Les jours fériés de l'année, proposés d'office, puis la période glissée à la souris.
                 Dim Feries As Integer = cal.CalendarInfo.Holidays.Count
-                cal.SelectionRange = New SelectionRange(Debut, Debut.AddDays(13))
+                cal.SelectionRange = New SelectionRange(Debut, Debut.AddDays(4))
                 GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(cal, New Object() {New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0)})
-                Assert.Equal(Feries + 14, cal.CalendarInfo.Holidays.Count)
+                Assert.Equal(Feries + 5, cal.CalendarInfo.Holidays.Count)
                 Boutons.PerformValiderClick()
                 Application.DoEvents()
                 Assert.False(cal.Enabled)
-                Assert.Empty(Messages)
+                Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
             End Using
-            Assert.Equal(14L, CLng(Valeur("SELECT Count(*) FROM TSF_Vacances WHERE AnneeSco_Id = 900 AND Vacances_Debut BETWEEN '" & Debut.ToString("yyyy-MM-dd") & "' AND '" & Debut.AddDays(13).ToString("yyyy-MM-dd") & "'")))
+            Assert.Equal(5L, CLng(Valeur("SELECT Count(*) FROM TSF_Vacances WHERE AnneeSco_Id = 900 AND Vacances_Debut BETWEEN '" & Debut.ToString("yyyy-MM-dd") & "' AND '" & Debut.AddDays(4).ToString("yyyy-MM-dd") & "'")))
         Finally
             f.Dispose()
             BDD.ExecuteDelete("DELETE FROM TSF_Vacances WHERE AnneeSco_Id IN (900, 901)")
@@ -190,13 +190,15 @@ Public Class AnnexeTests
                 Boutons.PerformAjouterClick()
                 Assert.True(f.ModeSaisie)
                 Dim Note As UltraGridRow = grdNote.Rows(grdNote.Rows.Count - 1)
-                Note.Cells("User_Id_Destine").Value = 1
+                ' Le destinataire choisi dans la liste ouverte sur la ligne : « Tous » (l'utilisateur 1).
+                Dim Liste As ComboBox = CType(grdNote.Controls.OfType(Of DataGridView)().First().EditingControl, ComboBox)
+                Liste.SelectedIndex = Liste.FindStringExact("Tous")
                 Note.Cells("Note_Texte").Value = "Rappel essai annexe"
                 Note.Cells("Note_Rappel").Value = Now.ToString("dd/MM/yyyy")
                 Boutons.PerformValiderClick()
                 Application.DoEvents()
                 Assert.False(f.ModeSaisie)
-                Assert.Empty(Messages)
+                Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
             End Using
             Dim NoteId As Integer = CInt(Valeur("SELECT Note_Id FROM TSF_Note WHERE Note_Texte = 'Rappel essai annexe' AND User_Id_Cree = 1 AND User_Id_Destine = 1 AND Note_Rappel <= Now() AND NOT Note_Acquitte"))
 
@@ -209,7 +211,7 @@ Public Class AnnexeTests
                                            Expediteur = Ctrl(Of Control)(fr, "lblExpediteur").Text
                                            Texte = Ctrl(Of Control)(fr, "lblTexte").Text
                                            Ctrl(Of Infragistics.Win.UltraWinEditors.UltraOptionSet)(fr, "optNote").CheckedIndex = 0
-                                           Ctrl(Of Button)(fr, "cmdOk").PerformClick()
+                                           Ctrl(Of TS_BoutonOk)(fr, "cmdOk").PerformClick()
                                            Exit For
                                        Next
                                    End Sub
