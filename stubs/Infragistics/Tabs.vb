@@ -157,6 +157,8 @@ Namespace Infragistics.Win.UltraWinTabControl
                 If value Is Nothing OrElse value.TabPage Is Nothing Then Return
                 If Not value.Visible Then Return
                 MyBase.SelectedTab = value.TabPage
+                ' the TabControl does not signal a selection made before its handle exists
+                If Not _enConstruction Then SignalerChangement()
             End Set
         End Property
 

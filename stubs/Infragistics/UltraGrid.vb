@@ -416,6 +416,17 @@ Namespace Infragistics.Win.UltraWinGrid
             RaiseEvent AfterRowInsert(Me, New RowEventArgs(row))
         End Sub
 
+        ''' <summary>Before a row opens or closes: False when a handler cancels.</summary>
+        Friend Function SignalerAvantExpansion(ByVal row As UltraGridRow, ByVal ouvrir As Boolean) As Boolean
+            Dim a As New CancelableRowEventArgs(row)
+            If ouvrir Then RaiseEvent BeforeRowExpanded(Me, a) Else RaiseEvent BeforeRowCollapsed(Me, a)
+            Return Not a.Cancel
+        End Function
+
+        Friend Sub SignalerRepli(ByVal row As UltraGridRow)
+            RaiseEvent AfterRowCollapsed(Me, New RowEventArgs(row))
+        End Sub
+
         Protected Overrides Sub OnRowHeightChanged(ByVal e As DataGridViewRowEventArgs)
             MyBase.OnRowHeightChanged(e)
             If e.Row.Index >= 0 Then RaiseEvent AfterRowResize(Me, New RowEventArgs(Ligne(e.Row)))
@@ -660,6 +671,7 @@ Namespace Infragistics.Win.UltraWinGrid
         Private ReadOnly _listObject As Object
         Private ReadOnly _index As Integer
         Private ReadOnly _combo As UltraComboBase
+        Private ReadOnly _bande As UltraGridBand
         Private _cells As CellsCollection
 
         Friend Sub New(ByVal grid As UltraGrid, ByVal ligne As DataGridViewRow)
@@ -669,6 +681,13 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Friend Sub New(ByVal combo As UltraComboBase, ByVal listObject As Object, ByVal index As Integer)
             _combo = combo
+            _listObject = listObject
+            _index = index
+        End Sub
+
+        ''' <summary>A row of a child band: a row of the relation's child table.</summary>
+        Friend Sub New(ByVal band As UltraGridBand, ByVal listObject As Object, ByVal index As Integer)
+            _bande = band
             _listObject = listObject
             _index = index
         End Sub
@@ -719,6 +738,7 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public ReadOnly Property Band As UltraGridBand
             Get
+                If _bande IsNot Nothing Then Return _bande
                 If _grid IsNot Nothing Then Return _grid.DisplayLayout.Bands(0)
                 Return _combo.DisplayLayout.Bands(0)
             End Get
@@ -803,13 +823,47 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
         End Property
 
+        ''' <summary>For each child relation of the row's table (band 1, 2...), the rows of the child table
+        ''' whose keys hold the row's values as the grid shows them.</summary>
         Public ReadOnly Property ChildBands As ChildBandsCollection
             Get
-                Return New ChildBandsCollection()
+                Dim c As New ChildBandsCollection()
+                Dim drv As DataRowView = TryCast(ListObject, DataRowView)
+                If drv Is Nothing OrElse _grid Is Nothing Then Return c
+                Dim i As Integer = 1
+                For Each rel As DataRelation In drv.Row.Table.ChildRelations
+                    Dim b As UltraGridBand = If(_grid.DisplayLayout.Bands.Count > i, _grid.DisplayLayout.Bands(i), Nothing)
+                    Dim lignes As New List(Of UltraGridRow)
+                    For Each dr As DataRow In rel.ChildTable.Rows
+                        If dr.RowState = DataRowState.Deleted Then Continue For
+                        Dim lie As Boolean = True
+                        For k As Integer = 0 To rel.ParentColumns.Length - 1
+                            If Convert.ToString(dr(rel.ChildColumns(k))) <> Convert.ToString(LireValeur(rel.ParentColumns(k).ColumnName)) Then lie = False
+                        Next
+                        If lie Then lignes.Add(New UltraGridRow(b, dr, lignes.Count))
+                    Next
+                    c.Add(New UltraGridChildBand With {.Band = b, .Lignes = lignes})
+                    i += 1
+                Next
+                Return c
             End Get
         End Property
 
+        Private _expanded As Boolean
+
+        ''' <summary>Opening or closing the row raises the grid's events (a handler can cancel).</summary>
         Public Property Expanded As Boolean
+            Get
+                Return _expanded
+            End Get
+            Set(ByVal value As Boolean)
+                If value = _expanded Then Return
+                If _grid IsNot Nothing AndAlso Not _grid.SignalerAvantExpansion(Me, value) Then Return
+                _expanded = value
+                If _grid IsNot Nothing AndAlso Not value Then _grid.SignalerRepli(Me)
+            End Set
+        End Property
+
         Public Property Tag As Object
         Public Property Description As String
         Public Property ToolTipText As String
@@ -979,6 +1033,10 @@ Namespace Infragistics.Win.UltraWinGrid
                 CType(o, DataRowView)(key) = If(value, DBNull.Value)
                 Return
             End If
+            If TypeOf o Is DataRow Then
+                CType(o, DataRow)(key) = If(value, DBNull.Value)
+                Return
+            End If
             Dim p As PropertyDescriptor = TypeDescriptor.GetProperties(o).Find(key, True)
             If p IsNot Nothing Then p.SetValue(o, value)
         End Sub
@@ -997,10 +1055,11 @@ Namespace Infragistics.Win.UltraWinGrid
 
     Public Class UltraGridChildBand
         Public Property Band As UltraGridBand
+        Friend Property Lignes As List(Of UltraGridRow)
 
         Public ReadOnly Property Rows As RowsCollection
             Get
-                Return New RowsCollection(New List(Of UltraGridRow)(), Band)
+                Return New RowsCollection(If(Lignes, New List(Of UltraGridRow)()), Band)
             End Get
         End Property
     End Class

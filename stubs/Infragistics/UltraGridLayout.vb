@@ -426,6 +426,16 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Function AddNew() As UltraGridRow
             Dim g As UltraGrid = Grille
             If g Is Nothing Then Return Nothing
+            If Index > 0 Then
+                ' a child band: a new row of its relation's child table
+                Dim src As Object = CType(g, DataGridView).DataSource
+                Dim ds As DataSet = If(TryCast(src, DataSet), If(TryCast(src, DataTable)?.DataSet, TryCast(src, DataView)?.Table?.DataSet))
+                If ds Is Nothing OrElse Not ds.Relations.Contains(Key) Then Return Nothing
+                Dim t As DataTable = ds.Relations(Key).ChildTable
+                Dim dr As DataRow = t.NewRow()
+                t.Rows.Add(dr)
+                Return New UltraGridRow(Me, dr, t.Rows.Count - 1)
+            End If
             Dim cm As CurrencyManager = TryCast(g.BindingContext(CType(g, DataGridView).DataSource, CType(g, DataGridView).DataMember), CurrencyManager)
             If cm Is Nothing Then Return Nothing
             cm.AddNew()

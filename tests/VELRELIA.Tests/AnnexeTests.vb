@@ -40,6 +40,25 @@ Public Class AnnexeTests
         Return t
     End Function
 
+    ''' <summary>Comme AfficherForm (072) : fille MDI de la fenêtre principale, ChargeFeuille, à sa taille.</summary>
+    Private Shared Sub Ouvrir(ByVal fMain As Form, ByVal frm As VELRELIA.Forms.FormTS)
+        fMain.IsMdiContainer = True
+        fMain.Size = New Size(1024, 768)
+        fMain.Show()
+        frm.Size = New Size(1, 1)
+        frm.MdiParent = fMain
+        frm.ChargeFeuille()
+        frm.WindowState = FormWindowState.Normal
+        frm.Location = New Point(0, 0)
+        frm.Size = If(frm.MaximumSize.IsEmpty, New Size(1000, 700), frm.MaximumSize)
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Tape le texte dans la cellule que la grille a ouverte en saisie.</summary>
+    Private Shared Sub Taper(ByVal grd As TS_Grid, ByVal Texte As String)
+        grd.Controls.OfType(Of DataGridView)().First().EditingControl.Text = Texte
+    End Sub
+
     Private Shared Function Ctrl(Of T As Control)(ByVal f As Control, ByVal Nom As String) As T
         Return CType(f.Controls.Find(Nom, True)(0), T)
     End Function
@@ -57,10 +76,11 @@ Public Class AnnexeTests
     Public Sub UtilisateurCreeDansUnGroupeAvecSesDroits()
         Demarrer()
         Dim Messages As New List(Of String)
+        Dim fMain As New Form
         Dim f As New frmUser
         Try
             Using t As Timer = FermerMessages(Messages)
-                f.ChargeFeuille()
+                Ouvrir(fMain, f)
                 Application.DoEvents()
 
                 ' Onglet Groupes : Ajouter, le nom, la ligne dépliée montre les droits, Valider.
@@ -68,7 +88,7 @@ Public Class AnnexeTests
                 Dim BoutonsGroupe As TS_BoutonsEditDetail = Ctrl(Of TS_BoutonsEditDetail)(f, "BoutonsGroupeUser")
                 BoutonsGroupe.PerformAjouterClick()
                 Dim Groupe As UltraGridRow = grdGroupe.Rows(grdGroupe.Rows.Count - 1)
-                Groupe.Cells("GroupeUser_Lib").Value = "Essai annexe"
+                Taper(grdGroupe, "Essai annexe")
                 Groupe.Expanded = True
                 Application.DoEvents()
                 Assert.True(Ctrl(Of Control)(f, "tabDroits").Visible)
@@ -76,7 +96,7 @@ Public Class AnnexeTests
                 BoutonsGroupe.PerformValiderClick()
                 Application.DoEvents()
                 Dim GroupeId As Object = Valeur("SELECT GroupeUser_Id FROM TSF_GroupeUser WHERE GroupeUser_Lib = 'Essai annexe'")
-                Assert.NotNull(GroupeId)
+                Assert.True(GroupeId IsNot Nothing, String.Join(" | ", Messages))
                 Assert.Equal(2, CInt(Valeur("SELECT DroitGroupe_Type_Acces FROM TSF_DroitGroupe WHERE GroupeUser_Id = " & GroupeId & " AND DroitGroupe_Droit_Soft = " & CInt(Droit.SelfVisualation))))
 
                 ' Onglet Utilisateurs : Ajouter, nom et mot de passe, le groupe coché, Valider.
@@ -87,7 +107,7 @@ Public Class AnnexeTests
                 Dim BoutonsUser As TS_BoutonsEditDetail = Ctrl(Of TS_BoutonsEditDetail)(f, "BoutonsUser")
                 BoutonsUser.PerformAjouterClick()
                 Dim User As UltraGridRow = grdUser.Rows(grdUser.Rows.Count - 1)
-                User.Cells("User_Nom").Value = "essaiannexe"
+                Taper(grdUser, "essaiannexe")
                 User.Cells("User_Pwd").Value = "secret"
                 For Each Lien As UltraGridRow In User.ChildBands(0).Rows
                     If Lien.Cells("GroupeUser_Lib").Text = "Essai annexe" Then Lien.Cells("Selection").Value = True
@@ -125,6 +145,7 @@ Public Class AnnexeTests
             Assert.Equal(UserId, Id)
         Finally
             f.Dispose()
+            fMain.Dispose()
             Variables.User_Id = 1
             Variables.User_Nom = "admin"
             Dim BDD = Variables.BDD
@@ -143,12 +164,13 @@ Public Class AnnexeTests
         Demarrer()
         Dim BDD = Variables.BDD
         Dim Messages As New List(Of String)
+        Dim fMain As New Form
         Dim f As New frmVacances
         Try
             Assert.True(BDD.ExecuteInsert("INSERT INTO TSC_AnneeSco (AnneeSco_Id, AnneeSco_Annee_Sco) VALUES (900, " & VELRELIA.Conversion.Convert.ToTxtBDD(Data.GetAnneeScolaire(Now)) & "), (901, " & VELRELIA.Conversion.Convert.ToTxtBDD(Data.GetAnneeScolaire(Now.AddYears(1))) & ")"), BDD.ErrorMessage)
             Dim Debut As Date = CDate(Data.GetAnneeScolaire(Now).Substring(0, 4) & "-10-19")
             Using t As Timer = FermerMessages(Messages)
-                f.ChargeFeuille()
+                Ouvrir(fMain, f)
                 Application.DoEvents()
                 Dim Boutons As TS_BoutonsEditDetail = Ctrl(Of TS_BoutonsEditDetail)(f, "BoutonsVacances")
                 Dim cal As Infragistics.Win.UltraWinSchedule.UltraMonthViewMulti = Ctrl(Of Infragistics.Win.UltraWinSchedule.UltraMonthViewMulti)(f, "calVacances")
@@ -168,6 +190,7 @@ Public Class AnnexeTests
             Assert.Equal(5L, CLng(Valeur("SELECT Count(*) FROM TSF_Vacances WHERE AnneeSco_Id = 900 AND Vacances_Debut BETWEEN '" & Debut.ToString("yyyy-MM-dd") & "' AND '" & Debut.AddDays(4).ToString("yyyy-MM-dd") & "'")))
         Finally
             f.Dispose()
+            fMain.Dispose()
             BDD.ExecuteDelete("DELETE FROM TSF_Vacances WHERE AnneeSco_Id IN (900, 901)")
             BDD.ExecuteDelete("DELETE FROM TSC_AnneeSco WHERE AnneeSco_Id IN (900, 901)")
         End Try
@@ -180,10 +203,11 @@ Public Class AnnexeTests
         Demarrer()
         Dim BDD = Variables.BDD
         Dim Messages As New List(Of String)
+        Dim fMain As New Form
         Dim f As New frmNote
         Try
             Using t As Timer = FermerMessages(Messages)
-                f.ChargeFeuille()
+                Ouvrir(fMain, f)
                 Application.DoEvents()
                 Dim grdNote As TS_Grid = Ctrl(Of TS_Grid)(f, "grdNote")
                 Dim Boutons As TS_BoutonsEditDetail = Ctrl(Of TS_BoutonsEditDetail)(f, "BoutonsNote")
@@ -226,6 +250,7 @@ Public Class AnnexeTests
             Assert.True(CBool(Valeur("SELECT Note_Acquitte FROM TSF_Note WHERE Note_Id = " & NoteId)))
         Finally
             f.Dispose()
+            fMain.Dispose()
             BDD.ExecuteDelete("DELETE FROM TSF_Note WHERE Note_Texte = 'Rappel essai annexe'")
         End Try
     End Sub
