@@ -2,9 +2,16 @@ Imports System.Threading
 
 Public Class CommunicationInterProcessus
 
-    Private Declare Auto Function RegisterWindowMessage Lib "user32.dll" (ByVal lpString As String) As UInt32
-    Declare Function FindWindow Lib "user32.dll" Alias "FindWindowA" (ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
-    Private Declare Function PostMessage Lib "user32" Alias "PostMessageA" (ByVal hwnd As Integer, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
+    ' user32.dll through its stand-in (User32.vb)
+    Private Shared Function RegisterWindowMessage(ByVal lpString As String) As UInt32
+        Return User32.RegisterWindowMessage(lpString)
+    End Function
+    Public Shared Function FindWindow(ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
+        Return User32.FindWindow(lpClassName, lpWindowName)
+    End Function
+    Private Shared Function PostMessage(ByVal hwnd As Integer, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
+        Return User32.PostMessage(hwnd, wMsg, wParam, lParam)
+    End Function
     Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As Integer, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
 
     'Spécifique aux lecteurs chèques

@@ -1,7 +1,9 @@
 ' Stand-in for the user32.dll calls of the on-screen keyboards (TS_ClavierAlpha, TS_ClavierNum),
 ' which Mono has no copy of. Windows and threads are those of this program's Windows Forms: a
 ' "thread id" is the handle of the top-level form, the focus is that form's active control, and a
-' message is handed to the target control's WndProc, as SendMessage does.
+' message is handed to the target control's WndProc, as SendMessage does. The window messages of
+' CommunicationInterProcessus reach the windows of this program only: FindWindow looks among its
+' forms, PostMessage hands the message over on the target's thread, in the order posted.
 Imports System.Reflection
 
 Public Class User32
@@ -27,6 +29,29 @@ Public Class User32
         Dim args() As Object = {Message.Create(c.Handle, wMsg, New IntPtr(wParam), New IntPtr(lParam))}
         GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, args)
         Return CType(args(0), Message).Result.ToInt32()
+    End Function
+
+    Private Shared messages As New List(Of String)
+
+    Public Shared Function RegisterWindowMessage(ByVal lpString As String) As UInt32
+        SyncLock messages
+            If Not messages.Contains(lpString) Then messages.Add(lpString)
+            Return CUInt(&HC000 + messages.IndexOf(lpString))
+        End SyncLock
+    End Function
+
+    Public Shared Function FindWindow(ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
+        For Each f As Form In Application.OpenForms
+            If lpWindowName Is Nothing OrElse f.Text = lpWindowName Then Return f.Handle.ToInt32()
+        Next
+        Return 0
+    End Function
+
+    Public Shared Function PostMessage(ByVal hwnd As Integer, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
+        Dim c As Control = GetControl(hwnd)
+        If c Is Nothing Then Return 0
+        c.BeginInvoke(New Func(Of Integer, Integer, Integer, Integer, Integer)(AddressOf SendMessage), hwnd, wMsg, wParam, lParam)
+        Return 1
     End Function
 
     Public Shared Function GetForegroundWindow() As Integer
