@@ -92,7 +92,7 @@ Module modMain
             End If
         Next
 
-        If System.IO.File.Exists("C:\velrelia.maj") AndAlso bModeSilencieux Then
+        If System.IO.File.Exists(Config.CheminMachine("C:\velrelia.maj")) AndAlso bModeSilencieux Then
             End
         End If
 
@@ -820,12 +820,12 @@ Module modMain
     End Sub
 
     Private Sub CreateDir(ByVal repertoire As String)
-        Dim TimeOut As DateTime = DateTime.Now.AddSeconds(5)
+        Dim TimeOut As Date = Date.Now.AddSeconds(5)
 
         While Not System.IO.Directory.Exists(repertoire)
             Thread.Sleep(200)
             System.IO.Directory.CreateDirectory(repertoire)
-            If DateTime.Now >= TimeOut Then
+            If Date.Now >= TimeOut Then
                 EcritLog("Création du répertoire " & repertoire, False, True)
                 Throw New Exception("Erreur lors de la création du répertoire " & repertoire)
             End If
@@ -938,10 +938,10 @@ Module modMain
             EcritLog("Récupération du ICSharpCode.SharpZipLib.dll distant: ", True, True)
             fAvancement.SetText2("Récupération de l'outil d'extraction")
             Select Case ftpProgress.TelechargerFichier(sRepertoireTemporaire & "\ICSharpCode.SharpZipLib.dll", sWebPatchDir & "/ICSharpCode.SharpZipLib.dll", VELRELIA.Passe.Secret.FTP_ADMIN_USER, VELRELIA.Passe.Secret.FTP_ADMIN_PWD, fAvancement.ctrlProgressBar, 0, 50)
-                Case FTP_Progress.RETOUR_FTP.TELECHARGEMENT_OK
+                Case FTP_Progress.RETOUR_FTP.OK
                     iNbFichiersTelecharges += 1
                     EcritLog("Ok", False, True)
-                Case FTP_Progress.RETOUR_FTP.TELECHARGEMENT_ECHEC
+                Case FTP_Progress.RETOUR_FTP.Erreur
                     EcritLog("Echec", False, True)
                     Throw New Exception("Le site internet propose une mise à jour de LorbeVo v" & sVersionPlusRecente & " mais ne dispose pas du fichier nécessaire : ICSharpCode.SharpZipLib.dll")
             End Select
@@ -955,10 +955,10 @@ Module modMain
             fAvancement.SetText2("Récupération de la liste des modifications contenues dans le patch")
             Select Case ftpProgress.TelechargerFichier(sRepertoireTemporaire & "\LisezMoi.txt", sWebPatchDir & "/LisezMoi.txt", VELRELIA.Passe.Secret.FTP_ADMIN_USER, VELRELIA.Passe.Secret.FTP_ADMIN_PWD, fAvancement.ctrlProgressBar, fAvancement.ctrlProgressBar.Value, 80)
 
-                Case FTP_Progress.RETOUR_FTP.TELECHARGEMENT_OK
+                Case FTP_Progress.RETOUR_FTP.OK
                     iNbFichiersTelecharges += 1
                     EcritLog("Ok", False, True)
-                Case FTP_Progress.RETOUR_FTP.TELECHARGEMENT_ECHEC
+                Case FTP_Progress.RETOUR_FTP.Erreur
                     EcritLog("Echec", False, True)
             End Select
 
@@ -970,10 +970,10 @@ Module modMain
             EcritLog("Récupération du Patch.exe distant: ", True, True)
             fAvancement.SetText2("Récupération de l'outil de déploiement du patch")
             Select Case ftpProgress.TelechargerFichier(sRepertoireTemporaire & "\Patch.exe", sWebPatchDir & "/Patch.exe", VELRELIA.Passe.Secret.FTP_ADMIN_USER, VELRELIA.Passe.Secret.FTP_ADMIN_PWD, fAvancement.ctrlProgressBar, fAvancement.ctrlProgressBar.Value, 120)
-                Case FTP_Progress.RETOUR_FTP.TELECHARGEMENT_OK
+                Case FTP_Progress.RETOUR_FTP.OK
                     iNbFichiersTelecharges += 1
                     EcritLog("Ok", False, True)
-                Case FTP_Progress.RETOUR_FTP.TELECHARGEMENT_ECHEC
+                Case FTP_Progress.RETOUR_FTP.Erreur
                     EcritLog("Echec", False, True)
                     Throw New Exception("Le site internet propose une mise à jour de LorbeVo v" & sVersionPlusRecente & " mais ne dispose pas du fichier nécessaire : Patch.exe")
             End Select
@@ -986,10 +986,10 @@ Module modMain
             EcritLog("Récupération du PatchVersion.txt distant: ", True, True)
             fAvancement.SetText2("Récupération des informations de version du patch")
             Select Case ftpProgress.TelechargerFichier(sRepertoireTemporaire & "\PatchVersion.txt", sWebPatchDir & "/PatchVersion.txt", VELRELIA.Passe.Secret.FTP_ADMIN_USER, VELRELIA.Passe.Secret.FTP_ADMIN_PWD, fAvancement.ctrlProgressBar, fAvancement.ctrlProgressBar.Value, 140)
-                Case FTP_Progress.RETOUR_FTP.TELECHARGEMENT_OK
+                Case FTP_Progress.RETOUR_FTP.OK
                     iNbFichiersTelecharges += 1
                     EcritLog("Ok", False, True)
-                Case FTP_Progress.RETOUR_FTP.TELECHARGEMENT_ECHEC
+                Case FTP_Progress.RETOUR_FTP.Erreur
                     EcritLog("Echec", False, True)
                     Throw New Exception("Le site internet propose une mise à jour de LorbeVo v" & sVersionPlusRecente & " mais ne dispose pas du fichier nécessaire : PatchVersion.txt")
             End Select
@@ -1002,10 +1002,10 @@ Module modMain
             EcritLog("Récupération du Patch.zip distant: ", True, True)
             fAvancement.SetText2("Récupération du paquet d'installation du patch")
             Select Case ftpProgress.TelechargerFichier(sRepertoireTemporaire & "\Patch.zip", sWebPatchDir & "/Patch.zip", VELRELIA.Passe.Secret.FTP_ADMIN_USER, VELRELIA.Passe.Secret.FTP_ADMIN_PWD, fAvancement.ctrlProgressBar, fAvancement.ctrlProgressBar.Value, fAvancement.ctrlProgressBar.Maximum)
-                Case FTP_Progress.RETOUR_FTP.TELECHARGEMENT_OK
+                Case FTP_Progress.RETOUR_FTP.OK
                     iNbFichiersTelecharges += 1
                     EcritLog("Ok", False, True)
-                Case FTP_Progress.RETOUR_FTP.TELECHARGEMENT_ECHEC
+                Case FTP_Progress.RETOUR_FTP.Erreur
                     EcritLog("Echec", False, True)
                     Throw New Exception("Le site internet propose une mise à jour de LorbeVo v" & sVersionPlusRecente & " mais ne dispose pas du fichier nécessaire : Patch.zip")
             End Select
@@ -1168,10 +1168,10 @@ Module modMain
             EcritLog("Récupération du Install_V3.zip distant: ", True, True)
             fAvancement.SetText2("Récupération du paquet d'installation de la nouvelle version")
             Select Case ftpProgress.TelechargerFichier(sRepertoireTemporaire & "\Install_V3.zip", sWebInstallDir & "/Install_V3.zip", VELRELIA.Passe.Secret.FTP_ADMIN_USER, VELRELIA.Passe.Secret.FTP_ADMIN_PWD, fAvancement.ctrlProgressBar, fAvancement.ctrlProgressBar.Value, fAvancement.ctrlProgressBar.Maximum)
-                Case FTP_Progress.RETOUR_FTP.TELECHARGEMENT_OK
+                Case FTP_Progress.RETOUR_FTP.OK
                     iNbFichiersTelecharges += 1
                     EcritLog("Ok", False, True)
-                Case FTP_Progress.RETOUR_FTP.TELECHARGEMENT_ECHEC
+                Case FTP_Progress.RETOUR_FTP.Erreur
                     EcritLog("Echec", False, True)
                     Throw New Exception("Le site internet propose une nouvelle version de LorbeVo (v" & sVersionPlusRecente & ") mais ne dispose pas du fichier nécessaire : Install_V3.zip")
             End Select
@@ -1310,7 +1310,7 @@ EndWhile:
         Dim lTempLogFIle As StreamWriter
         Dim dtDate As New Date
 
-        dtDate = DateTime.Now
+        dtDate = Date.Now
 
         lTempLogFIle = New StreamWriter(sLogFile, append)
         If bSautLigneAvant Then
