@@ -74,13 +74,29 @@ Namespace Infragistics.Win.UltraWinGrid
         Public ReadOnly Property GroupByBox As New GroupByBox()
         Public ReadOnly Property UIElement As New UltraGridUIElement()
 
+        Friend Property Combo As UltraComboBase
+
         Public Sub RefreshFilters()
+            Filtrer()
+        End Sub
+
+        ''' <summary>Shows the rows (or the list items) that meet the filters of band 0.</summary>
+        Friend Sub Filtrer()
+            If _grid IsNot Nothing Then _grid.AppliquerFiltres()
+            If Combo IsNot Nothing Then Combo.AppliquerFiltres()
         End Sub
 
         ''' <summary>Gives band 0 the columns of the table (and the other bands those of its child relations).</summary>
         Friend Sub Synchroniser(ByVal table As DataTable)
             Dim b As UltraGridBand = Bands(0)
             If _grid IsNot Nothing Then
+                ' columns of a former source are no longer on the grid
+                For Each col As UltraGridColumn In b.Columns.ToArray()
+                    If col.ColonneGrille Is Nothing OrElse Not _grid.Columns.Contains(col.ColonneGrille) Then
+                        col.Attacher(Nothing)
+                        If Not col.AjouteeParCode AndAlso Not col.DeConception Then b.Columns.Remove(col)
+                    End If
+                Next
                 For Each dc As DataGridViewColumn In _grid.Columns.Cast(Of DataGridViewColumn)().ToList()
                     If String.IsNullOrEmpty(dc.Name) Then dc.Name = dc.DataPropertyName
                     Dim col As UltraGridColumn = Nothing
@@ -88,13 +104,14 @@ Namespace Infragistics.Win.UltraWinGrid
                         col = b.Columns(dc.Name)
                     Else
                         col = b.Columns.Add(dc.Name)
+                        col.AjouteeParCode = False
                     End If
                     If table IsNot Nothing AndAlso table.Columns.Contains(dc.Name) Then col.DataType = table.Columns(dc.Name).DataType
                     col.Attacher(dc)
                 Next
-                ' the columns of the layout that the source does not hold are unbound columns of the grid
+                ' the columns that the code added and the source does not hold are unbound columns of the grid
                 For Each col As UltraGridColumn In b.Columns.ToArray()
-                    If col.ColonneGrille Is Nothing Then col.CreerColonne()
+                    If col.ColonneGrille Is Nothing AndAlso col.AjouteeParCode Then col.CreerColonne()
                 Next
             End If
             If table IsNot Nothing AndAlso table.DataSet IsNot Nothing Then
@@ -131,7 +148,6 @@ Namespace Infragistics.Win.UltraWinGrid
     Public Class UltraGridUIElement
         Inherits UIElement
         Public Property LastElementEntered As UIElement
-        Public Property DirtyChildElements As Boolean
     End Class
 
     Public Class RowUIElement
@@ -145,13 +161,11 @@ Namespace Infragistics.Win.UltraWinGrid
     Public Class HeaderUIElement
         Inherits UIElement
 
-
         Public Property Header As HeaderBase
 
     End Class
 
     Public Class ColScrollRegion
-
 
         Public Property Left As Integer
 
@@ -300,13 +314,9 @@ Namespace Infragistics.Win.UltraWinGrid
     Public Class BandsCollection
         Inherits System.Collections.ObjectModel.Collection(Of UltraGridBand)
 
-
         Public Shadows Function GetEnumerator() As BandEnumerator
-
             Return New BandEnumerator(Me.ToList())
-
         End Function
-
 
         Private ReadOnly _layout As UltraGridLayout
 
@@ -345,7 +355,6 @@ Namespace Infragistics.Win.UltraWinGrid
 
     Public Class UltraGridBand
 
-
         Public Property HeaderVisible As Boolean
 
         Private _override As UltraGridOverride
@@ -356,6 +365,7 @@ Namespace Infragistics.Win.UltraWinGrid
             Me.ParentBandIndex = parentBandIndex
             Columns = New ColumnsCollection(Me)
             SortedColumns = New SortedColumnsCollection(Me)
+            AddHandler ColumnFilters.Changement, Sub(s, e) If Layout IsNot Nothing AndAlso Index = 0 Then Layout.Filtrer()
         End Sub
 
         Public Property Key As String
@@ -419,9 +429,11 @@ Namespace Infragistics.Win.UltraWinGrid
             Dim cm As CurrencyManager = TryCast(g.BindingContext(CType(g, DataGridView).DataSource, CType(g, DataGridView).DataMember), CurrencyManager)
             If cm Is Nothing Then Return Nothing
             cm.AddNew()
-            cm.EndCurrentEdit()
             Dim r As UltraGridRow = g.Ligne(g.Rows.Lignes(cm.Position))
-            If r IsNot Nothing Then r.Activate()
+            If r IsNot Nothing Then
+                r.Activate()
+                g.SignalerInsertion(r)
+            End If
             Return r
         End Function
 
@@ -440,8 +452,6 @@ Namespace Infragistics.Win.UltraWinGrid
     End Class
 
     Public Class BandHeader
-
-
 
         Public Property Caption As String
         Public Property Height As Integer
@@ -503,17 +513,11 @@ Namespace Infragistics.Win.UltraWinGrid
     Public Class ColumnsCollection
         Implements IEnumerable
 
-
         Public ReadOnly Property BoundColumnsCount As Integer
-
             Get
-
                 Return _liste.Where(Function(c) c.IsBound).Count()
-
             End Get
-
         End Property
-
 
         Private ReadOnly _band As UltraGridBand
         Private ReadOnly _liste As New List(Of UltraGridColumn)
@@ -567,9 +571,18 @@ Namespace Infragistics.Win.UltraWinGrid
             Return -1
         End Function
 
+        Public Function Add() As UltraGridColumn
+            Dim n As Integer = _liste.Count
+            While Exists("Column " & n)
+                n += 1
+            End While
+            Return Add("Column " & n)
+        End Function
+
         ''' <summary>Adds a column (unbound when the source does not hold it).</summary>
         Public Function Add(ByVal key As String) As UltraGridColumn
             Dim c As New UltraGridColumn(key)
+            c.AjouteeParCode = True
             Ajouter(c)
             Return c
         End Function
@@ -582,7 +595,10 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public Sub AddRange(ByVal columns As Object())
             For Each c As Object In columns
-                If TypeOf c Is UltraGridColumn Then Ajouter(CType(c, UltraGridColumn))
+                If TypeOf c Is UltraGridColumn Then
+                    CType(c, UltraGridColumn).DeConception = True
+                    Ajouter(CType(c, UltraGridColumn))
+                End If
             Next
         End Sub
 
@@ -695,6 +711,9 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
         End Property
 
+        Friend Property AjouteeParCode As Boolean
+        Friend Property DeConception As Boolean
+
         Friend ReadOnly Property ColonneGrille As DataGridViewColumn
             Get
                 Return _dc
@@ -754,7 +773,6 @@ Namespace Infragistics.Win.UltraWinGrid
                 Appliquer()
             End Set
         End Property
-
 
         Public Property CellActivation As Activation
             Get
@@ -839,6 +857,10 @@ Namespace Infragistics.Win.UltraWinGrid
             PerformAutoResize()
         End Sub
 
+        Public Sub PerformAutoResize(ByVal autoSizeType As PerformAutoSizeType, ByVal includeHeader As Boolean)
+            PerformAutoResize()
+        End Sub
+
         Public Function CalculateAutoResizeWidth(ByVal autoSizeType As PerformAutoSizeType, ByVal includeHeader As Boolean) As Integer
             If _dc Is Nothing Then Return _width
             Return _dc.GetPreferredWidth(DataGridViewAutoSizeColumnMode.AllCells, True)
@@ -906,6 +928,7 @@ Namespace Infragistics.Win.UltraWinGrid
                 Dim cb As New DataGridViewComboBoxColumn()
                 cb.DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing
                 cb.FlatStyle = FlatStyle.Flat
+                cb.ValueType = ancien.ValueType
                 _valueList.RemplirColonne(cb)
                 nouveau = cb
             End If
@@ -934,18 +957,12 @@ Namespace Infragistics.Win.UltraWinGrid
 
     Public Class HeaderBase
 
-
         Public Property Height As Integer = 20
 
-
         Public Overridable ReadOnly Property Column As UltraGridColumn
-
             Get
-
                 Return Nothing
-
             End Get
-
         End Property
 
         Public Property Caption As String
@@ -1004,12 +1021,17 @@ Namespace Infragistics.Win.UltraWinGrid
             Return _liste.Any(Function(c) String.Equals(c.Key, key, StringComparison.OrdinalIgnoreCase))
         End Function
 
-
         Private ReadOnly _band As UltraGridBand
         Private ReadOnly _liste As New List(Of UltraGridColumn)
 
         Friend Sub New(ByVal band As UltraGridBand)
             _band = band
+        End Sub
+
+        ''' <summary>The columns of a sort to come (the header that a click is about to sort on).</summary>
+        Friend Sub New(ByVal band As UltraGridBand, ByVal column As UltraGridColumn)
+            _band = band
+            _liste.Add(column)
         End Sub
 
         Public ReadOnly Property Count As Integer
@@ -1064,16 +1086,20 @@ Namespace Infragistics.Win.UltraWinGrid
         End Function
     End Class
 
+    ''' <summary>The filters of a band's columns: a row shows when it meets those of every column.</summary>
     Public Class ColumnFiltersCollection
         Implements IEnumerable
 
         Private ReadOnly _filtres As New Dictionary(Of String, ColumnFilter)(StringComparer.OrdinalIgnoreCase)
 
+        Friend Event Changement As EventHandler
+
         Default Public ReadOnly Property Item(ByVal key As String) As ColumnFilter
             Get
                 Dim f As ColumnFilter = Nothing
                 If Not _filtres.TryGetValue(key, f) Then
-                    f = New ColumnFilter()
+                    f = New ColumnFilter(key)
+                    AddHandler f.Changement, Sub(s, e) RaiseEvent Changement(Me, EventArgs.Empty)
                     _filtres(key) = f
                 End If
                 Return f
@@ -1092,27 +1118,96 @@ Namespace Infragistics.Win.UltraWinGrid
             Next
         End Sub
 
+        Friend ReadOnly Property Actifs As IEnumerable(Of ColumnFilter)
+            Get
+                Return _filtres.Values.Where(Function(f) f.FilterConditions.Count > 0)
+            End Get
+        End Property
+
+        Friend Function Accepte(ByVal row As UltraGridRow) As Boolean
+            For Each f As ColumnFilter In Actifs
+                If row.Band.Columns.Exists(f.Cle) AndAlso Not f.Accepte(row.Cells(f.Cle).Value) Then Return False
+            Next
+            Return True
+        End Function
+
+        ''' <summary>The filters as a DataView row filter expression (Nothing when there is none).</summary>
+        Friend Function Expression(ByVal table As DataTable) As String
+            Dim parties As New List(Of String)
+            For Each f As ColumnFilter In Actifs
+                If table.Columns.Contains(f.Cle) Then parties.Add("(" & f.Expression() & ")")
+            Next
+            Return If(parties.Count = 0, Nothing, String.Join(" AND ", parties))
+        End Function
+
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return _filtres.Values.GetEnumerator()
         End Function
     End Class
 
     Public Class ColumnFilter
-        Public ReadOnly Property FilterConditions As New FilterConditionsCollection()
-        Public Property LogicalOperator As FilterLogicalOperator
+        Private _logicalOperator As FilterLogicalOperator
 
+        Friend Event Changement As EventHandler
+
+        Friend Sub New(ByVal cle As String)
+            Me.Cle = cle
+            AddHandler FilterConditions.Changement, Sub(s, e) RaiseEvent Changement(Me, EventArgs.Empty)
+        End Sub
+
+        Friend ReadOnly Property Cle As String
+        Public ReadOnly Property FilterConditions As New FilterConditionsCollection()
+
+        Public Property LogicalOperator As FilterLogicalOperator
+            Get
+                Return _logicalOperator
+            End Get
+            Set(ByVal value As FilterLogicalOperator)
+                _logicalOperator = value
+                RaiseEvent Changement(Me, EventArgs.Empty)
+            End Set
+        End Property
+
+        Friend Function Accepte(ByVal valeur As Object) As Boolean
+            If _logicalOperator = FilterLogicalOperator.Or Then Return FilterConditions.Any(Function(c) c.Accepte(valeur))
+            Return FilterConditions.All(Function(c) c.Accepte(valeur))
+        End Function
+
+        Friend Function Expression() As String
+            Dim lien As String = If(_logicalOperator = FilterLogicalOperator.Or, " OR ", " AND ")
+            Dim colonne As String = "[" & Cle.Replace("]", "\]") & "]"
+            Return String.Join(lien, FilterConditions.Select(Function(c) c.Expression(colonne)))
+        End Function
     End Class
 
     Public Class FilterConditionsCollection
         Inherits System.Collections.ObjectModel.Collection(Of FilterCondition)
+
+        Friend Event Changement As EventHandler
 
         Public Overloads Function Add(ByVal comparisionOperator As FilterComparisionOperator, ByVal compareValue As Object) As FilterCondition
             Dim f As New FilterCondition(comparisionOperator, compareValue)
             Add(f)
             Return f
         End Function
+
+        Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As FilterCondition)
+            MyBase.InsertItem(index, item)
+            RaiseEvent Changement(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub RemoveItem(ByVal index As Integer)
+            MyBase.RemoveItem(index)
+            RaiseEvent Changement(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub ClearItems()
+            MyBase.ClearItems()
+            RaiseEvent Changement(Me, EventArgs.Empty)
+        End Sub
     End Class
 
+    ''' <summary>A comparison of a cell's value with a value (numbers as numbers, dates as dates, else as text).</summary>
     Public Class FilterCondition
         Public Sub New(ByVal comparisionOperator As FilterComparisionOperator, ByVal compareValue As Object)
             Me.ComparisionOperator = comparisionOperator
@@ -1121,6 +1216,56 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public Property ComparisionOperator As FilterComparisionOperator
         Public Property CompareValue As Object
+
+        Friend Function Accepte(ByVal valeur As Object) As Boolean
+            Dim vide As Boolean = valeur Is Nothing OrElse valeur Is DBNull.Value
+            Dim videC As Boolean = CompareValue Is Nothing OrElse CompareValue Is DBNull.Value
+            Select Case ComparisionOperator
+                Case FilterComparisionOperator.Equals
+                    Return ValueListItemsCollection.Egales(valeur, CompareValue)
+                Case FilterComparisionOperator.NotEquals
+                    Return Not ValueListItemsCollection.Egales(valeur, CompareValue)
+            End Select
+            If vide OrElse videC Then Return False
+            Dim c As Integer
+            If IsNumeric(valeur) AndAlso IsNumeric(CompareValue) AndAlso Not TypeOf valeur Is String Then
+                c = CDec(valeur).CompareTo(CDec(CompareValue))
+            ElseIf TypeOf valeur Is DateTime AndAlso IsDate(CompareValue) Then
+                c = CDate(valeur).CompareTo(CDate(CompareValue))
+            Else
+                c = String.Compare(valeur.ToString(), CompareValue.ToString(), StringComparison.CurrentCultureIgnoreCase)
+            End If
+            Select Case ComparisionOperator
+                Case FilterComparisionOperator.GreaterThan : Return c > 0
+                Case FilterComparisionOperator.GreaterThanOrEqualTo : Return c >= 0
+                Case FilterComparisionOperator.LessThan : Return c < 0
+                Case FilterComparisionOperator.LessThanOrEqualTo : Return c <= 0
+            End Select
+            Return True
+        End Function
+
+        Friend Function Expression(ByVal colonne As String) As String
+            Dim videC As Boolean = CompareValue Is Nothing OrElse CompareValue Is DBNull.Value
+            If videC Then Return colonne & If(ComparisionOperator = FilterComparisionOperator.NotEquals, " IS NOT NULL", " IS NULL")
+            Dim litteral As String
+            If TypeOf CompareValue Is String Then
+                litteral = "'" & CStr(CompareValue).Replace("'", "''") & "'"
+            ElseIf TypeOf CompareValue Is Boolean Then
+                litteral = If(CBool(CompareValue), "true", "false")
+            ElseIf TypeOf CompareValue Is DateTime Then
+                litteral = "#" & CDate(CompareValue).ToString("MM/dd/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "#"
+            Else
+                litteral = Convert.ToString(CompareValue, Globalization.CultureInfo.InvariantCulture)
+            End If
+            Select Case ComparisionOperator
+                Case FilterComparisionOperator.NotEquals : Return colonne & " <> " & litteral
+                Case FilterComparisionOperator.GreaterThan : Return colonne & " > " & litteral
+                Case FilterComparisionOperator.GreaterThanOrEqualTo : Return colonne & " >= " & litteral
+                Case FilterComparisionOperator.LessThan : Return colonne & " < " & litteral
+                Case FilterComparisionOperator.LessThanOrEqualTo : Return colonne & " <= " & litteral
+            End Select
+            Return colonne & " = " & litteral
+        End Function
     End Class
 
     ''' <summary>The rows of a grid in their order on screen (or the rows of a combo's list).</summary>
@@ -1249,16 +1394,23 @@ Namespace Infragistics.Win.UltraWinGrid
     End Class
 
     ''' <summary>What is selected in a grid.</summary>
-    Public Class SelectedRows
+    Public Class Selected
         Private ReadOnly _grid As UltraGrid
+        Private ReadOnly _lignes As List(Of UltraGridRow)
 
         Friend Sub New(ByVal grid As UltraGrid)
             _grid = grid
         End Sub
 
+        ''' <summary>A selection to come (the rows that a click is about to select).</summary>
+        Friend Sub New(ByVal grid As UltraGrid, ByVal lignes As List(Of UltraGridRow))
+            _grid = grid
+            _lignes = lignes
+        End Sub
+
         Public ReadOnly Property Rows As SelectedRowsCollection
             Get
-                Return New SelectedRowsCollection(_grid)
+                Return New SelectedRowsCollection(_grid, _lignes)
             End Get
         End Property
 
@@ -1270,13 +1422,16 @@ Namespace Infragistics.Win.UltraWinGrid
         Implements IEnumerable
 
         Private ReadOnly _grid As UltraGrid
+        Private ReadOnly _lignes As List(Of UltraGridRow)
 
-        Friend Sub New(ByVal grid As UltraGrid)
+        Friend Sub New(ByVal grid As UltraGrid, ByVal lignes As List(Of UltraGridRow))
             _grid = grid
+            _lignes = lignes
         End Sub
 
         ''' <summary>The selected rows in their order in the grid.</summary>
         Private Function Liste() As List(Of UltraGridRow)
+            If _lignes IsNot Nothing Then Return _lignes
             Dim l As New List(Of UltraGridRow)
             For Each r As DataGridViewRow In CType(_grid, DataGridView).Rows
                 If r.Selected AndAlso Not r.IsNewRow Then l.Add(_grid.Ligne(r))
@@ -1286,6 +1441,7 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public ReadOnly Property Count As Integer
             Get
+                If _lignes IsNot Nothing Then Return _lignes.Count
                 Return CType(_grid, DataGridView).SelectedRows.Count
             End Get
         End Property
