@@ -168,7 +168,7 @@ Public Class GlobalInit
         FilterDir = AppDir & "\Filtres"
 
         'Trace du logiciel
-        Trace = New FileRW(AppDir & "\Trace.txt")
+        Variables.Trace = New FileRW(AppDir & "\Trace.txt")
         'Trace des Enregistrement
         Memoire = New FileRW(AppDir & "\Memoire.txt")
         'Fichier panier
@@ -240,7 +240,7 @@ Public Class GlobalInit
         FilterDir = AppDir & "\Editions\Fitres"
 
         'Trace du logiciel
-        Trace = New FileRW(AppDir & "\Trace.txt")
+        Variables.Trace = New FileRW(AppDir & "\Trace.txt")
         'Trace des Enregistrement
         Memoire = New FileRW(AppDir & "\Memoire.txt")
         'Creation du dossier local s'il n'existe pas
@@ -605,7 +605,8 @@ Public Class GlobalInit
         Dim MsgError As String
         Dim _TSF_Appli As TSF_Appli
         For Each enumItem In [Enum].GetValues(GetType(Appli))
-            If enumItem <> 0 Then
+            ' Appli gives some ids under several names: each id is loaded once.
+            If enumItem <> 0 AndAlso Not ListAppli.ContainsKey(enumItem) Then
                 'Chargement de la config établissement
                 _TSF_Appli = New TSF_Appli(BDD)
                 _TSF_Appli.Charger(enumItem)
@@ -652,7 +653,8 @@ Public Class GlobalInit
         Dim MsgError As String
         Dim _TSF_Appli As TSF_Appli
         For Each enumItem In [Enum].GetValues(GetType(Appli))
-            If enumItem <> 0 Then
+            ' Appli gives some ids under several names: each id is loaded once.
+            If enumItem <> 0 AndAlso Not ListAppli.ContainsKey(enumItem) Then
                 'Chargement de la config établissement
                 _TSF_Appli = New TSF_Appli(BDD)
                 _TSF_Appli.Charger(enumItem)
@@ -1139,7 +1141,7 @@ Public Class GlobalInit
         Catch ex As Exception
             Try
                 Evenement.SetEvenSoft(Acte.Maintenance_base_de_donnees, "Erreur lors de la mise à jour BDD, patch V" & PatchBddVersion & ": " & ex.Message)
-                Trace.AddToLogFile("Erreur mise à jour BDD patch V" & PatchBddVersion & ": " & ex.Message)
+                Variables.Trace.AddToLogFile("Erreur mise à jour BDD patch V" & PatchBddVersion & ": " & ex.Message)
             Catch
             End Try
             Return False
