@@ -39,9 +39,9 @@ Partial Public Class frmRetard
         sRequete &= "CASE TSF_Hote.Hote_Mode "
         ' Mode labels are read from the resources when the query is built. A Hote_Mode outside
         ' these three values yields a null label.
-        sRequete &= "WHEN " & eModeGestion.eDemiPension & " THEN '" & rmMode.GetString(CType(eModeGestion.eDemiPension, String)) & "' "
-        sRequete &= "WHEN " & eModeGestion.eExterne & " THEN '" & rmMode.GetString(CType(eModeGestion.eExterne, String)) & "' "
-        sRequete &= "WHEN " & eModeGestion.eInterne & " THEN '" & rmMode.GetString(CType(eModeGestion.eInterne, String)) & "' "
+        sRequete &= "WHEN " & Mode.Demipension & " THEN '" & rmMode.GetString(CType(Mode.Demipension, String)) & "' "
+        sRequete &= "WHEN " & Mode.Externe & " THEN '" & rmMode.GetString(CType(Mode.Externe, String)) & "' "
+        sRequete &= "WHEN " & Mode.Interne & " THEN '" & rmMode.GetString(CType(Mode.Interne, String)) & "' "
         sRequete &= "END AS Hote_Mode, "
         sRequete &= "TSF_Division.Division_DivCod, "
         sRequete &= "TSF_Regime.Regime_Lib "
@@ -84,7 +84,7 @@ Partial Public Class frmRetard
 
             ' Trainees are excluded unless the UseStagiaire parameter is true.
             If Not CType(ListParametre("UseStagiaire").Parametre_Valeur, Boolean) Then
-                sRequete &= "AND TSF_Hote.Hote_Elecom <> " & eHoteElecom.eStagiaire & " "
+                sRequete &= "AND TSF_Hote.Hote_Elecom <> " & TypeHote.Stagiaire & " "
             End If
 
             'Utilisation des divisions sortantes
