@@ -248,7 +248,7 @@ Partial Public Class TS_HoteAcces
         ' This is a case-sensitive string test. The account link is checked only when this
         ' parameter is exactly "True".
         If Variables.ListParametre("UseAccesPeage").Parametre_Valeur = "True" Then
-            If VerifConfig.VerifLiaisonCompte = VerifConfig.Result.NonOK Then
+            If VerifConfig.VerifLiaisonCompte = VerifConfig.Result.Erreur Then
                 MessageBox.Show(rmMessage.GetString("TS_HoteAcces.MsgBoxLiaisonCompteHS"), Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Exit Sub
             End If

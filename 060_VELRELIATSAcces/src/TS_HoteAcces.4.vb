@@ -51,7 +51,7 @@ Partial Public Class TS_HoteAcces
             ' Every manual passage is flagged with the single anomaly Anomalie_Inconnue. It is
             ' encoded to a bit field once, before the loop, and reused for each passage.
             Anomalie = New ArrayList
-            Anomalie.Add(VELRELIA.Global.Anomalie.Anomalie_Inconnue)
+            Anomalie.Add(VELRELIA.Global.Anomalie.Inconnue)
             Erreur = Conversion.Convert.EncodeToBit(Anomalie)
 
             ' The account balance and the serial number are fetched again on every pass. With

@@ -25,7 +25,7 @@ Partial Public Class TS_HoteAcces
             If CBool(row.Cells("Select_Lecteur").Value) AndAlso _
                Not IsDBNull(row.Cells("Date_Debut").Value) AndAlso Not IsDBNull(row.Cells("Date_Fin").Value) AndAlso _
                IsDate(row.Cells("Date_Debut").Value) AndAlso IsDate(row.Cells("Date_Fin").Value) AndAlso _
-               DateTime.Compare(CDate(row.Cells("Date_Debut").Value), CDate(row.Cells("Date_Fin").Value)) > 0 Then
+               Date.Compare(CDate(row.Cells("Date_Debut").Value), CDate(row.Cells("Date_Fin").Value)) > 0 Then
                 grdAccesLecteur.CellFocus(row.Cells("Date_Debut"), "La date de début ne peut être supérieure à la date de fin de période.")
                 Return False
             End If

@@ -33,7 +33,7 @@ Partial Public Class frmAcces
   'Drop d'un hote sur la liste des lecteurs de sa page
   'pour qu'il soit autorise a passer sur le lecteur
   Public Function InsertAccesPassage(ByVal _Hote_Id As Integer, _
-                                     ByVal _Date_Action As DateTime, _
+                                     ByVal _Date_Action As Date, _
                                      ByVal _Lecteur_Id As Integer, _
                                      ByVal _Nombre As Integer, _
                                      ByVal _Detail As String, _
