@@ -375,7 +375,7 @@ FinValidation:
         Dim profilReserve As Integer
         Dim nomImage As String
         Dim IdentiteRapport As String
-        Dim DateReserv As DateTime
+        Dim DateReserv As Date
         Dim Reservation As Boolean = False
 
         '----- Lecture de l'identité de l'hote pour le rapport -----

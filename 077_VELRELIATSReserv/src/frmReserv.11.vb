@@ -71,7 +71,7 @@ Partial Public Class frmReserv
         ''' <summary>
         ''' InfosHotes
         ''' </summary>
-        Dim InfosHotes As Data.DataSet
+        Dim InfosHotes As System.Data.DataSet
     End Structure
 
 #End Region ' TYPES

@@ -676,7 +676,7 @@ fin:
     Private Sub ChargeTabPageEdition()
         Dim xmledit As XMLEdit
 
-        AccesTab(TSR_Edition, tabReserv.Tabs("Edition"))
+        AccesTab(VELRELIA.Global.Droit.Reservation_Edition, tabReserv.Tabs("Edition"))
 
         tsPeriode.InitPeriode(VELRELIA.ControlsLook.TS_Periode.InitDate.JOURACTIF)
 

@@ -29,9 +29,9 @@ Partial Public Class frmReserv
         Dim triTentativesReservations As TS_ComboTri = Nothing
         Dim i As Integer
         Dim semaine As Integer
-        Dim jour As DateTime
-        Dim dateDebut As DateTime
-        Dim dateFin As DateTime
+        Dim jour As Date
+        Dim dateDebut As Date
+        Dim dateFin As Date
         Dim drsList As DataRow()
 
 
