@@ -19,6 +19,7 @@ Partial Public Class TS_ClavierNum
 
     Public Sub New()
         InitializeComponent()
+        InitKeys()
         AddHandler Me.cmdMove.MouseMove, AddressOf cmdMove_MouseMove
         AddHandler Me.cmdMove.MouseDown, AddressOf cmdMove_MouseDown
     End Sub
@@ -262,6 +263,21 @@ Partial Public Class TS_ClavierNum
 
     Private Sub cmdMove_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdMove.MouseLeave
         Me._MoveControl = False
+    End Sub
+
+    ''' <summary>
+    ''' Dragging the move handle moves the keyboard by the pointer's travel from where it was
+    ''' pressed, and raises ControlMove.
+    ''' </summary>
+    Private Sub cmdMove_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        Me._Drag = (e.Button = MouseButtons.Left)
+        Me._StartPoint = e.Location
+    End Sub
+
+    Private Sub cmdMove_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        If Not Me._Drag Then Exit Sub
+        Me.Location = New Point(Me.Left + e.X - Me._StartPoint.X, Me.Top + e.Y - Me._StartPoint.Y)
+        RaiseEvent ControlMove(Me, e)
     End Sub
 
 #End Region
