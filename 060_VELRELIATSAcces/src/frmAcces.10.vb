@@ -326,6 +326,8 @@ Partial Public Class frmAcces
             Filtres(i, 0).Appli = Appli.Acces
             Filtres(i, 0).Fichier = Variables.FilterDir & "\" & CInt(Filtres(i, 1))
         Next
+        Dim xml As New Edition.XMLEdit(Variables.FilterDir & "\" & CInt(Edition.Acces.LieeAuxAcces))
+        xml.ReadSelect(tabPageEdition)
         ModeEdition()
     End Sub
 
@@ -521,12 +523,13 @@ Partial Public Class frmAcces
         grdLecteur.EndUpdate()
 
         AfficheInfoAccesLibre()
-        If grdLecteur.Rows.Count > 0 Then
-            grdLecteur.ActiveRow = grdLecteur.Rows(0)
-            AffectLecteur(grdLecteur.Rows(0))
-            AffichePhoto(grdLecteur.Rows(0))
-        End If
+        ActiveLecteurRow = Nothing
+        If grdLecteur.Rows.Count > 0 Then grdLecteur.ActiveRow = grdLecteur.Rows(0)
     End Sub
+
+    ' La ligne dont les grilles Grille, Pouss et Timer montrent les valeurs : en saisie, elles lui
+    ' reviennent quand on change de ligne.
+    Private ActiveLecteurRow As UltraGridRow
 
     Private Sub AfficheInfoAccesLibre()
         Dim Nb As Integer = 0
@@ -546,9 +549,11 @@ Partial Public Class frmAcces
     End Sub
 
     Private Sub grdLecteur_AfterRowActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdLecteur.AfterRowActivate
-        If grdLecteur.ActiveRow Is Nothing OrElse grdLecteur.ModeEdit <> ControlsLook.ModeEdit.Consultation Then Exit Sub
-        AffectLecteur(grdLecteur.ActiveRow)
-        AffichePhoto(grdLecteur.ActiveRow)
+        If grdLecteur.ActiveRow Is Nothing Then Exit Sub
+        If grdLecteur.ModeEdit <> ControlsLook.ModeEdit.Consultation AndAlso ActiveLecteurRow IsNot Nothing Then RecupLecteur(ActiveLecteurRow)
+        ActiveLecteurRow = grdLecteur.ActiveRow
+        AffectLecteur(ActiveLecteurRow)
+        AffichePhoto(ActiveLecteurRow)
     End Sub
 
     Private Sub grdLecteur_BeforeCellActivate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.CancelableCellEventArgs) Handles grdLecteur.BeforeCellActivate
@@ -579,6 +584,8 @@ Partial Public Class frmAcces
         GrilleVersLigne(Row, "Lecteur_Grille_", New String() {C_Tout, C_Tout, C_Tout, C_Tout, C_Tout, C_Tout, C_Tout})
         GrilleVersLigne(Row, "Lecteur_Pouss_", New String() {C_Aucun, C_Aucun, C_Aucun, C_Aucun, C_Aucun, C_Aucun, C_Aucun})
         GrilleVersLigne(Row, "Lecteur_Timer_", New String() {C_Aucun, C_Aucun, C_Aucun, C_Aucun, C_Aucun, C_Aucun, C_Aucun})
+        If ActiveLecteurRow IsNot Nothing Then RecupLecteur(ActiveLecteurRow)
+        ActiveLecteurRow = Row
         AffectLecteur(Row)
         grdLecteur.PerformAction(UltraGridAction.ExitEditMode, False, False)
         grdLecteur.CellFocus(grdLecteur.Rows.Count - 1, "Lecteur_Lib")
@@ -609,7 +616,7 @@ Partial Public Class frmAcces
     End Sub
 
     Private Sub BoutonsLecteur_ValiderClick() Handles BoutonsLecteur.ValiderClick
-        If grdLecteur.ActiveRow IsNot Nothing Then RecupLecteur(grdLecteur.ActiveRow)
+        If ActiveLecteurRow IsNot Nothing Then RecupLecteur(ActiveLecteurRow)
         grdLecteur.UpdateData()
         For Each Row As UltraGridRow In grdLecteur.Rows
             If Row.Cells("Lecteur_Lib").Text.Trim = "" Then
@@ -754,18 +761,20 @@ Partial Public Class frmAcces
         End With
         MasqueGrilles(grdAutorisationHote, "Grille_")
         grdAutorisationHote.EndUpdate()
-        If grdAutorisationHote.Rows.Count > 0 Then
-            grdAutorisationHote.ActiveRow = grdAutorisationHote.Rows(0)
-            GrilleHote.Valeur = GrilleDeLigne(grdAutorisationHote.Rows(0), "Grille_")
-        Else
-            SelectLecteur(C_Aucun, GrilleHote)
-        End If
+        ActiveHoteRow = Nothing
+        SelectLecteur(C_Aucun, GrilleHote)
+        If grdAutorisationHote.Rows.Count > 0 Then grdAutorisationHote.ActiveRow = grdAutorisationHote.Rows(0)
     End Sub
 
     Private Sub grdAutorisationHote_AfterRowActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdAutorisationHote.AfterRowActivate
-        If grdAutorisationHote.ActiveRow Is Nothing OrElse grdAutorisationHote.ModeEdit <> ControlsLook.ModeEdit.Consultation Then Exit Sub
-        GrilleHote.Valeur = GrilleDeLigne(grdAutorisationHote.ActiveRow, "Grille_")
+        If grdAutorisationHote.ActiveRow Is Nothing Then Exit Sub
+        If grdAutorisationHote.ModeEdit <> ControlsLook.ModeEdit.Consultation AndAlso ActiveHoteRow IsNot Nothing Then GrilleVersLigne(ActiveHoteRow, "Grille_", GrilleHote.Valeur)
+        ActiveHoteRow = grdAutorisationHote.ActiveRow
+        GrilleHote.Valeur = GrilleDeLigne(ActiveHoteRow, "Grille_")
     End Sub
+
+    ' La ligne dont GrilleHote montre la grille : en saisie, sa grille lui revient quand on en change.
+    Private ActiveHoteRow As UltraGridRow
 
     Private Sub grdAutorisationHote_BeforeCellActivate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.CancelableCellEventArgs) Handles grdAutorisationHote.BeforeCellActivate
         ' En modification, seuls le tarif et les dates de validité se saisissent.
@@ -830,7 +839,7 @@ Partial Public Class frmAcces
     End Sub
 
     Private Sub BoutonsAutorisationHote_ValiderClick() Handles BoutonsAutorisationHote.ValiderClick
-        If grdAutorisationHote.ActiveRow IsNot Nothing Then GrilleVersLigne(grdAutorisationHote.ActiveRow, "Grille_", GrilleHote.Valeur)
+        If ActiveHoteRow IsNot Nothing Then GrilleVersLigne(ActiveHoteRow, "Grille_", GrilleHote.Valeur)
         grdAutorisationHote.UpdateData()
         Dim sSql As String = "UPDATE ACC_HoteLecteur SET Tarif_Id = @p2, HoteLecteur_Debut = @p3, HoteLecteur_Fin = @p4, HoteLecteur_Modifie = True"
         For i As Integer = 0 To 6
@@ -934,10 +943,8 @@ Partial Public Class frmAcces
         End With
         MasqueGrilles(grdGroupe, "Grille_")
         grdGroupe.EndUpdate()
-        If grdGroupe.Rows.Count > 0 Then
-            grdGroupe.ActiveRow = grdGroupe.Rows(0)
-            GrilleGroupe.Valeur = GrilleDeLigne(grdGroupe.Rows(0), "Grille_")
-        End If
+        Me.ActiveGroupeRow = Nothing
+        If grdGroupe.Rows.Count > 0 Then grdGroupe.ActiveRow = grdGroupe.Rows(0)
     End Sub
 
     Private Sub grdGroupe_AfterRowActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdGroupe.AfterRowActivate
@@ -976,7 +983,6 @@ Partial Public Class frmAcces
             Exit Sub
         End If
         grdGroupe.ModeEdit = ControlsLook.ModeEdit.Modification
-        Me.ActiveGroupeRow = grdGroupe.ActiveRow
         ModeControlAcces(True)
     End Sub
 
@@ -1070,22 +1076,28 @@ Partial Public Class frmAcces
         grdGrilleType.Bands(0).Columns("GrilleType_Id").Hidden = True
         MasqueGrilles(grdGrilleType, "GrilleType_Grille_")
         grdGrilleType.EndUpdate()
-        If grdGrilleType.Rows.Count > 0 Then
-            grdGrilleType.ActiveRow = grdGrilleType.Rows(0)
-            GrilleType.Valeur = GrilleDeLigne(grdGrilleType.Rows(0), "GrilleType_Grille_")
-        End If
+        ActiveGrilleTypeRow = Nothing
+        SelectLecteur(C_Aucun, GrilleType)
+        If grdGrilleType.Rows.Count > 0 Then grdGrilleType.ActiveRow = grdGrilleType.Rows(0)
     End Sub
 
+    ' La ligne dont GrilleType montre la grille : en saisie, sa grille lui revient quand on en change.
+    Private ActiveGrilleTypeRow As UltraGridRow
+
     Private Sub grdGrilleType_AfterRowActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdGrilleType.AfterRowActivate
-        If grdGrilleType.ActiveRow Is Nothing OrElse grdGrilleType.ModeEdit <> ControlsLook.ModeEdit.Consultation Then Exit Sub
-        GrilleType.Valeur = GrilleDeLigne(grdGrilleType.ActiveRow, "GrilleType_Grille_")
+        If grdGrilleType.ActiveRow Is Nothing Then Exit Sub
+        If grdGrilleType.ModeEdit <> ControlsLook.ModeEdit.Consultation AndAlso ActiveGrilleTypeRow IsNot Nothing Then GrilleVersLigne(ActiveGrilleTypeRow, "GrilleType_Grille_", GrilleType.Valeur)
+        ActiveGrilleTypeRow = grdGrilleType.ActiveRow
+        GrilleType.Valeur = GrilleDeLigne(ActiveGrilleTypeRow, "GrilleType_Grille_")
     End Sub
 
     Private Sub BoutonsGrilleType_AjouterClick() Handles BoutonsGrilleType.AjouterClick
         grdGrilleType.ModeEdit = ControlsLook.ModeEdit.Ajout
         ModeControlAcces(True)
-        grdGrilleType.Bands(0).AddNew()
-        SelectLecteur(C_Aucun, GrilleType)
+        If ActiveGrilleTypeRow IsNot Nothing Then GrilleVersLigne(ActiveGrilleTypeRow, "GrilleType_Grille_", GrilleType.Valeur)
+        ActiveGrilleTypeRow = grdGrilleType.Bands(0).AddNew()
+        GrilleVersLigne(ActiveGrilleTypeRow, "GrilleType_Grille_", New String() {C_Aucun, C_Aucun, C_Aucun, C_Aucun, C_Aucun, C_Aucun, C_Aucun})
+        GrilleType.Valeur = GrilleDeLigne(ActiveGrilleTypeRow, "GrilleType_Grille_")
         grdGrilleType.PerformAction(UltraGridAction.ExitEditMode, False, False)
         grdGrilleType.CellFocus(grdGrilleType.Rows.Count - 1, "GrilleType_Lib")
     End Sub
@@ -1109,26 +1121,31 @@ Partial Public Class frmAcces
     End Sub
 
     Private Sub BoutonsGrilleType_ValiderClick() Handles BoutonsGrilleType.ValiderClick
-        Dim Row As UltraGridRow = grdGrilleType.ActiveRow
-        If Row Is Nothing Then Exit Sub
+        If ActiveGrilleTypeRow IsNot Nothing Then GrilleVersLigne(ActiveGrilleTypeRow, "GrilleType_Grille_", GrilleType.Valeur)
         grdGrilleType.UpdateData()
-        If Row.Cells("GrilleType_Lib").Text.Trim = "" Then
-            grdGrilleType.CellFocus(Row.Index, "GrilleType_Lib")
-            BoutonsGrilleType.Cancel = True
-            Exit Sub
-        End If
-        Dim Valeurs As New List(Of Object)
-        If grdGrilleType.ModeEdit = ControlsLook.ModeEdit.Ajout Then
-            Valeurs.Add("INSERT INTO ACC_GrilleType (GrilleType_Lib, GrilleType_Grille_Lun, GrilleType_Grille_Mar, GrilleType_Grille_Mer, GrilleType_Grille_Jeu, GrilleType_Grille_Ven, GrilleType_Grille_Sam, GrilleType_Grille_Dim, GrilleType_Id) " & _
-                        "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, NextId('ACC_GrilleType'))")
-        Else
-            Valeurs.Add("UPDATE ACC_GrilleType SET GrilleType_Lib = @p0, GrilleType_Grille_Lun = @p1, GrilleType_Grille_Mar = @p2, GrilleType_Grille_Mer = @p3, GrilleType_Grille_Jeu = @p4, " & _
-                        "GrilleType_Grille_Ven = @p5, GrilleType_Grille_Sam = @p6, GrilleType_Grille_Dim = @p7 WHERE GrilleType_Id = @p8")
-        End If
-        Valeurs.Add(Row.Cells("GrilleType_Lib").Text.Trim)
-        Valeurs.AddRange(GrilleType.Valeur)
-        If grdGrilleType.ModeEdit <> ControlsLook.ModeEdit.Ajout Then Valeurs.Add(CInt(Row.Cells("GrilleType_Id").Value))
-        If ExecuteTransaction(New List(Of Object()) From {Valeurs.ToArray}) Then
+        Dim Commandes As New List(Of Object())
+        For Each Row As UltraGridRow In grdGrilleType.Rows
+            Dim Nouveau As Boolean = IsDBNull(Row.Cells("GrilleType_Id").Value) OrElse Row.Cells("GrilleType_Id").Value Is Nothing
+            If Not Nouveau AndAlso Not Row.DataChanged Then Continue For
+            If Row.Cells("GrilleType_Lib").Text.Trim = "" Then
+                grdGrilleType.CellFocus(Row.Index, "GrilleType_Lib")
+                BoutonsGrilleType.Cancel = True
+                Exit Sub
+            End If
+            Dim Valeurs As New List(Of Object)
+            If Nouveau Then
+                Valeurs.Add("INSERT INTO ACC_GrilleType (GrilleType_Lib, GrilleType_Grille_Lun, GrilleType_Grille_Mar, GrilleType_Grille_Mer, GrilleType_Grille_Jeu, GrilleType_Grille_Ven, GrilleType_Grille_Sam, GrilleType_Grille_Dim, GrilleType_Id) " & _
+                            "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8)")
+            Else
+                Valeurs.Add("UPDATE ACC_GrilleType SET GrilleType_Lib = @p0, GrilleType_Grille_Lun = @p1, GrilleType_Grille_Mar = @p2, GrilleType_Grille_Mer = @p3, GrilleType_Grille_Jeu = @p4, " & _
+                            "GrilleType_Grille_Ven = @p5, GrilleType_Grille_Sam = @p6, GrilleType_Grille_Dim = @p7 WHERE GrilleType_Id = @p8")
+            End If
+            Valeurs.Add(Row.Cells("GrilleType_Lib").Text.Trim)
+            Valeurs.AddRange(GrilleDeLigne(Row, "GrilleType_Grille_"))
+            Valeurs.Add(If(Nouveau, VELRELIA.Global.Data.GetNextIdTable("ACC_GrilleType"), CInt(Row.Cells("GrilleType_Id").Value)))
+            Commandes.Add(Valeurs.ToArray)
+        Next
+        If ExecuteTransaction(Commandes) Then
             grdGrilleType.ModeEdit = ControlsLook.ModeEdit.Consultation
             ModeControlAcces(False)
             SelectListeGrilleType()
