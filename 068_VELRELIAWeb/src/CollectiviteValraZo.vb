@@ -70,8 +70,8 @@ Public Class CollectiviteValraZo
 
                         AnonymiserDossiersEleves(dsDossier)
 
-                        sFichierDossiers = IO.Path.Combine(Variables.AppDir, "Temp\ValraZo")
-                        sFichierDossiers = IO.Path.Combine(sFichierDossiers, sNomFichierDossiers)
+                        sFichierDossiers = System.IO.Path.Combine(Variables.AppDir, "Temp\ValraZo")
+                        sFichierDossiers = System.IO.Path.Combine(sFichierDossiers, sNomFichierDossiers)
 
                         If Not Conversion.Convert.FromDataTableToCsv(dsDossier.Tables(0), sFichierDossiers, sError, True, "|", "", Nothing) Then
                             Throw New Exception(sError)
@@ -83,8 +83,8 @@ Public Class CollectiviteValraZo
                         sLog += "(Aucun repas pris à exporter. Seuls les dossiers d'inscription sont à exporter)"
                     Else
 
-                        sFichierRepasPris = IO.Path.Combine(Variables.AppDir, "Temp\ValraZo")
-                        sFichierRepasPris = IO.Path.Combine(sFichierRepasPris, sNomFichierRepasPris)
+                        sFichierRepasPris = System.IO.Path.Combine(Variables.AppDir, "Temp\ValraZo")
+                        sFichierRepasPris = System.IO.Path.Combine(sFichierRepasPris, sNomFichierRepasPris)
 
                         If Not Conversion.Convert.FromDataTableToCsv(dsRepasPris.Tables(0), sFichierRepasPris, sError, True, "|", "", Nothing) Then
                             Throw New Exception(sError)
@@ -111,12 +111,12 @@ Public Class CollectiviteValraZo
 
                                 Dim sDestination As String = theDialog.SelectedPath
 
-                                If sFichierDossiers.Length > 0 AndAlso IO.File.Exists(sFichierDossiers) Then
-                                    IO.File.Copy(sFichierDossiers, IO.Path.Combine(sDestination, IO.Path.GetFileName(sFichierDossiers)), True)
+                                If sFichierDossiers.Length > 0 AndAlso System.IO.File.Exists(sFichierDossiers) Then
+                                    System.IO.File.Copy(sFichierDossiers, System.IO.Path.Combine(sDestination, System.IO.Path.GetFileName(sFichierDossiers)), True)
                                 End If
 
-                                If sFichierRepasPris.Length > 0 AndAlso IO.File.Exists(sFichierRepasPris) Then
-                                    IO.File.Copy(sFichierRepasPris, IO.Path.Combine(sDestination, IO.Path.GetFileName(sFichierRepasPris)), True)
+                                If sFichierRepasPris.Length > 0 AndAlso System.IO.File.Exists(sFichierRepasPris) Then
+                                    System.IO.File.Copy(sFichierRepasPris, System.IO.Path.Combine(sDestination, System.IO.Path.GetFileName(sFichierRepasPris)), True)
                                 End If
 
                                 MessageBox.Show("Fichiers générés avec succès." & vbCrLf &
@@ -184,7 +184,7 @@ Public Class CollectiviteValraZo
 
     Public Function RecupererTableTrancheTarif(ByRef sError As String) As Boolean
 
-        Return RecupererTableTranscodage(TABLE_TRANSCODAGE.TRANCHE_TARIFS, sError)
+        Return RecupererTableTranscodage(TABLE_TRANSCODAGE.TRANCHE_TARIF, sError)
 
     End Function
 
@@ -198,7 +198,7 @@ Public Class CollectiviteValraZo
                 sChpPk = "COL_IdfRegimeEleve"
             Case TABLE_TRANSCODAGE.TYPE_JUST_QF
                 sChpPk = "COL_IdfTypeJustQf"
-            Case TABLE_TRANSCODAGE.TRANCHE_TARIFS
+            Case TABLE_TRANSCODAGE.TRANCHE_TARIF
                 sChpPk = "COL_IdfTrancheTarif"
         End Select
 
@@ -224,7 +224,7 @@ Public Class CollectiviteValraZo
             Dim iCrb As Integer = 0
             Dim iCrn As Integer = 0
 
-            If table = TABLE_TRANSCODAGE.TRANCHE_TARIFS Then
+            If table = TABLE_TRANSCODAGE.TRANCHE_TARIF Then
                 If IsNumeric(drNew("vqf")) AndAlso CDbl(drNew("vqf")) > 9999999 Then
                     drNew("vqf") = "9999999"
                 End If
@@ -241,7 +241,7 @@ Public Class CollectiviteValraZo
 
             For Each drOld As DataRow In ds.Tables("Old").Rows
 
-                If table = TABLE_TRANSCODAGE.TRANCHE_TARIFS Then
+                If table = TABLE_TRANSCODAGE.TRANCHE_TARIF Then
 
                     If drOld("Code").ToString().ToUpper().CompareTo(sCode.ToUpper()) = 0 AndAlso drOld("Annee") = iAnnee Then
 
@@ -302,7 +302,7 @@ Public Class CollectiviteValraZo
 
             If Not bInserer Then
 
-                If table = TABLE_TRANSCODAGE.TRANCHE_TARIFS Then
+                If table = TABLE_TRANSCODAGE.TRANCHE_TARIF Then
 
                     Dim sSQL = " INSERT INTO " & sChpPk & " (Code, Libelle, Annee, Vqf, Tft, Tff, Trt, Trf, Cse, Crb, Crn) VALUES ("
                     sSQL += Conversion.Convert.ToTxtBDD(sCode) & ", "
@@ -339,6 +339,41 @@ Public Class CollectiviteValraZo
 
     End Sub
 
+    ''' <summary>
+    ''' Retire des dossiers à transmettre les noms et prénoms de l'élève et de son responsable ;
+    ''' l'élève reste désigné par son établissement, son identifiant national et sa classe.
+    ''' </summary>
+    Private Shared Sub AnonymiserDossiersEleves(ByVal dsDossier As DataSet)
+        For Each oDataRow As DataRow In dsDossier.Tables("DOS_ELEVE").Rows
+            For Each sColonne As String In New String() {"NOM_ELEVE", "PRENOM_ELEVE", "NOM_UTILISATEUR", "PRENOM_UTILISATEUR"}
+                oDataRow(sColonne) = ""
+            Next
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Répertoire distant des dossiers élèves sur le serveur de la Région (COL_IdfConfig, saisi dans TSCollectivite).
+    ''' </summary>
+    Private Shared Function GetConfigRepDossiers() As String
+        Return GetConfigRep("IdfConfig_Rep_Dossiers")
+    End Function
+
+    ''' <summary>
+    ''' Répertoire distant des repas pris sur le serveur de la Région (COL_IdfConfig).
+    ''' </summary>
+    Private Shared Function GetConfigRepRepasPris() As String
+        Return GetConfigRep("IdfConfig_Rep_RepasPris")
+    End Function
+
+    Private Shared Function GetConfigRep(ByVal sColonne As String) As String
+        Dim ds As New DataSet
+        If Not Variables.BDD.ExecuteSelect("SELECT " & sColonne & " FROM COL_IdfConfig", "IdfConfig", ds, False) Then
+            Throw New Exception(Variables.BDD.ErrorMessage)
+        End If
+        If ds.Tables("IdfConfig").Rows.Count = 0 Then Return ""
+        Return ds.Tables("IdfConfig").Rows(0)(0).ToString()
+    End Function
+
     Private Function EnvoyerFichiers(ByVal sFichierDossiers As String, ByVal sFichierRepasPris As String, ByRef sError As String) As Boolean
 
         Dim bRetour As Boolean = False
@@ -348,9 +383,9 @@ Public Class CollectiviteValraZo
             Dim sDest As String
             Dim sUrlFtp As String
 
-            If sFichierDossiers.Length > 0 AndAlso IO.File.Exists(sFichierDossiers) Then
-                sDest = sUrl & "/" & GetConfigRepDossiers() & "/" & IO.Path.GetFileName(sFichierDossiers)
-                sUrlFtp = "ftp://ftp.editeur.example/DOWNLOADS_NE_JAMAIS_SUPPRIMER/RENMEMEX-IDF/dossiers/" & IO.Path.GetFileName(sFichierDossiers)
+            If sFichierDossiers.Length > 0 AndAlso System.IO.File.Exists(sFichierDossiers) Then
+                sDest = sUrl & "/" & GetConfigRepDossiers() & "/" & System.IO.Path.GetFileName(sFichierDossiers)
+                sUrlFtp = "ftp://ftp.editeur.example/DOWNLOADS_NE_JAMAIS_SUPPRIMER/RENMEMEX-IDF/dossiers/" & System.IO.Path.GetFileName(sFichierDossiers)
                 If Not SFTP.EnvoyerFichier(sFichierDossiers, sDest, sError, sLogin, sPwd, 22) Then
                     Throw New Exception(sError)
                 End If
@@ -360,9 +395,9 @@ Public Class CollectiviteValraZo
                 End Try
             End If
 
-            If sFichierRepasPris.Length > 0 AndAlso IO.File.Exists(sFichierRepasPris) Then
-                sDest = sUrl & "/" & GetConfigRepRepasPris() & "/" & IO.Path.GetFileName(sFichierRepasPris)
-                sUrlFtp = "ftp://ftp.editeur.example/DOWNLOADS_NE_JAMAIS_SUPPRIMER/RENMEMEX-IDF/repas/" & IO.Path.GetFileName(sFichierRepasPris)
+            If sFichierRepasPris.Length > 0 AndAlso System.IO.File.Exists(sFichierRepasPris) Then
+                sDest = sUrl & "/" & GetConfigRepRepasPris() & "/" & System.IO.Path.GetFileName(sFichierRepasPris)
+                sUrlFtp = "ftp://ftp.editeur.example/DOWNLOADS_NE_JAMAIS_SUPPRIMER/RENMEMEX-IDF/repas/" & System.IO.Path.GetFileName(sFichierRepasPris)
                 If Not SFTP.EnvoyerFichier(sFichierRepasPris, sDest, sError, sLogin, sPwd, 22) Then
                     Throw New Exception(sError)
                 End If
@@ -395,7 +430,7 @@ Public Class CollectiviteValraZo
             Dim sDir As String
             Dim sFichier As String
 
-            sDir = IO.Path.Combine(Variables.AppDir, "Temp\ValraZo")
+            sDir = System.IO.Path.Combine(Variables.AppDir, "Temp\ValraZo")
 
             Dim sFichierDistant As String = ""
 
@@ -404,18 +439,18 @@ Public Class CollectiviteValraZo
                     sFichierDistant = FICHIER_REGIME_ELEVE
                 Case TABLE_TRANSCODAGE.TYPE_JUST_QF
                     sFichierDistant = FICHIER_TYPE_JUST_QF
-                Case TABLE_TRANSCODAGE.TRANCHE_TARIFS
+                Case TABLE_TRANSCODAGE.TRANCHE_TARIF
                     sFichierDistant = FICHIER_TRANCHE_TARIF
             End Select
 
-            sFichier = IO.Path.Combine(sDir, sFichierDistant)
+            sFichier = System.IO.Path.Combine(sDir, sFichierDistant)
 
-            If Not IO.Directory.Exists(sDir) Then
-                IO.Directory.CreateDirectory(sDir)
+            If Not System.IO.Directory.Exists(sDir) Then
+                System.IO.Directory.CreateDirectory(sDir)
             End If
 
-            If IO.File.Exists(sFichier) Then
-                IO.File.Delete(sFichier)
+            If System.IO.File.Exists(sFichier) Then
+                System.IO.File.Delete(sFichier)
             End If
 
 
@@ -430,7 +465,7 @@ Public Class CollectiviteValraZo
                         "Détail:" & vbCrLf & monFTP.GetDerniereErreur)
             End Select
 
-            If Not IO.File.Exists(sFichier) Then
+            If Not System.IO.File.Exists(sFichier) Then
                 Throw New Exception("Fichier non téléchargé")
             End If
 
