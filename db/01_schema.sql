@@ -2204,13 +2204,13 @@ CREATE TABLE col_talsavohote (
 CREATE TABLE acc_grilletype (
   grilletype_id numeric PRIMARY KEY,
   grilletype_lib varchar,
-  grilletype_grille_lun numeric,
-  grilletype_grille_mar numeric,
-  grilletype_grille_mer numeric,
-  grilletype_grille_jeu numeric,
-  grilletype_grille_ven numeric,
-  grilletype_grille_sam numeric,
-  grilletype_grille_dim numeric
+  grilletype_grille_lun varchar(96),
+  grilletype_grille_mar varchar(96),
+  grilletype_grille_mer varchar(96),
+  grilletype_grille_jeu varchar(96),
+  grilletype_grille_ven varchar(96),
+  grilletype_grille_sam varchar(96),
+  grilletype_grille_dim varchar(96)
 );
 CREATE TABLE elretra_rmfixe (
   rmfixe_id numeric PRIMARY KEY,
