@@ -14,23 +14,6 @@ Imports VELRELIA.Ressources
 Partial Public Class frmCompte
     Inherits VELRELIA.Forms.FormTS
 
-    Private rmMessage As System.Resources.ResourceManager
-    Friend WithEvents BoutonsCompte4 As VELRELIA.ControlsLook.TS_BoutonsEditDetail
-    Friend WithEvents grdCompte4 As VELRELIA.ControlsLook.TS_Grid
-    Friend WithEvents lblTitreCompte4 As System.Windows.Forms.Label
-    Friend WithEvents grdCompte5 As VELRELIA.ControlsLook.TS_Grid
-    Friend WithEvents lblTitreCompte5 As System.Windows.Forms.Label
-    Friend WithEvents BoutonsCompte7 As VELRELIA.ControlsLook.TS_BoutonsEditDetail
-    Friend WithEvents grdCompte7 As VELRELIA.ControlsLook.TS_Grid
-    Friend WithEvents lblTitreCompte7 As System.Windows.Forms.Label
-    Friend WithEvents BoutonsCompte5 As VELRELIA.ControlsLook.TS_BoutonsEditDetail
-    Friend WithEvents lblTitreCptAffect As System.Windows.Forms.Label
-    Friend WithEvents BoutonsCptAffect As VELRELIA.ControlsLook.TS_BoutonsEditDetail
-    Friend WithEvents grdCptAffect As VELRELIA.ControlsLook.TS_Grid
-    Friend WithEvents cboEtab As VELRELIA.ControlsLook.TS_ComboEtab
-    Friend WithEvents tabCompte As VELRELIA.ControlsLook.TS_TabControl
-    Friend WithEvents BoutonsVisibilite As VELRELIA.ControlsLook.TS_BoutonsEditDetail
-    Friend WithEvents grdVisibilite As VELRELIA.ControlsLook.TS_Grid
 
     Private Sub frmCompte_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim dsNbEtabExercices As DataSet = New DataSet

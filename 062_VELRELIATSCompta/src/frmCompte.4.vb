@@ -14,11 +14,6 @@ Imports VELRELIA.Conversion
 Partial Public Class frmCompte
     Inherits FormTS
 
-    ''' <summary>
-    ''' rmMessage holds message texts and rmLibelle column captions, both looked up by the form Name
-    ''' plus a key.
-    ''' </summary>
-    Private rmLibelle As ResourceManager
 
     '******************
     '*** COMPTE 4 ****

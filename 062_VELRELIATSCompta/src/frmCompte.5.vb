@@ -577,12 +577,6 @@ Partial Public Class frmCompte
 
     End Function
 
-    ''' <summary>
-    ''' Filled by SelectListeCptAffect4 and SelectListeCptAffect7. Each ends with a blank item whose
-    ''' value is Nothing.
-    ''' </summary>
-    Private ListCompte4 As ValueList
-    Private ListCompte7 As ValueList
     '------------------------------------------------
     ' Gestion de l'onglet n°8 : Comptes affectés
     '------------------------------------------------
@@ -661,7 +655,5 @@ Partial Public Class frmCompte
         Cursor.Current = Curseur(Curseurs.Normal)
 
     End Sub
-
-    Friend WithEvents cmdImporter As ControlsLook.TS_BoutonImporter
 
 End Class

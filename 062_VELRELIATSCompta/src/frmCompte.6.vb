@@ -7,12 +7,6 @@ Imports Infragistics.Win.UltraWinGrid
 Partial Public Class frmCompte
     Inherits Forms.FormTS
 
-    ''' <summary>
-    ''' Application to Compte_Id of the saved class 4 links, as read at load time; it serves as the
-    ''' baseline for change detection.
-    ''' </summary>
-    Private lstAffect4 As Hashtable
-    Private lstAffect7 As Hashtable
 
 #Region " Code généré par le Concepteur Windows Form "
 

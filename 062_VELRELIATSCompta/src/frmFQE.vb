@@ -59,7 +59,6 @@ Partial Public Class frmFQE
     Friend WithEvents ToolTip As Infragistics.Win.UltraWinToolTip.UltraToolTipManager
 
 #Region "Declaration des composants privés"
-    Private _ELRETRA As Boolean = False      ' WI143910
     ''' <summary>
     ''' The resource set is looked up only on the first string request, so a wrong base name
     ''' surfaces there as MissingManifestResourceException.

@@ -1,6 +1,5 @@
 Imports VELRELIA.Global
 Imports VELRELIA.ControlsLook
-Imports VELRELIA.ControlsLook.TS_ComboEtab.RowSelectedEventHandler
 Imports Infragistics.Win.UltraWinGrid
 Imports ConversionEx = VELRELIA.Conversion.Convert
 

@@ -17,8 +17,6 @@ Partial Public Class frmKiosk
 
 #Region "Declaration des variables"
 
-    Private Const C_TOUT As String = "111111111111111111111111111111111111111111111111" & _
-            "111111111111111111111111111111111111111111111111"
 
     'Pour la gestion des bornes
     '---------------------------

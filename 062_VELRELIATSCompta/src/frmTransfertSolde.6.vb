@@ -9,8 +9,6 @@ Partial Public Class frmTransfertSolde
 
 #Region " Données à communiquer "
 
-    Public Property Hote_Id() As Integer
-    Public Property Compte_Id() As Integer
 
 #End Region
 #Region " Données privés "
