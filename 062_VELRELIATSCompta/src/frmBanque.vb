@@ -1484,4 +1484,15 @@ Public Class frmBanque
 
 
 #End Region
+    ''' <summary>
+    ''' Passe la fenêtre en saisie ou en consultation ; le bouton du chemin n'existe que sur
+    ''' l'onglet des établissements payeurs.
+    ''' </summary>
+    Private Sub ModeControlBanque(ByVal Saisie As Boolean)
+        ModeSaisie = Saisie
+        If Me.tabBanque.SelectedTab IsNot Nothing AndAlso Me.tabBanque.SelectedTab.Key = "EtabPayeur" Then ActivateCellButon(Saisie)
+        cmdListeHoteEtabPayeur.Enabled = Not Saisie
+        cmdListeHoteLieuComp.Enabled = Not Saisie
+    End Sub
+
 End Class

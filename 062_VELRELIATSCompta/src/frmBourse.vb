@@ -1833,4 +1833,12 @@ Fin:
 
 #End Region
 
+    Private Sub ModeSaisieBourse(ByVal Saisie As Boolean)
+        ModeSaisie = Saisie
+        cboFiltrePeriode.Enabled = Not Saisie
+        cmdRappelPartPeriodePrecedente.Enabled = Not Saisie
+        cmdRappelTauxPeriodePrecedente.Enabled = Not Saisie
+        cmdImprimer.Enabled = Not Saisie
+    End Sub
+
 End Class

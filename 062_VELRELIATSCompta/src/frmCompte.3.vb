@@ -566,4 +566,14 @@ Partial Public Class frmCompte
 
 #End Region
 
+    Private Sub ChargeTabPageCompte4()
+        ' The tab opens in read mode with write rights on the buttons, then loads the list.
+        BoutonsCompte4.ModeEdit = ModeEdit.Read
+        grdCompte4.ModeEdit = ModeEdit.Read
+
+        BoutonsCompte4.AccesBoutons(Droit.Ecriture)
+
+        SelectListeCompte4()
+    End Sub
+
 End Class

@@ -656,4 +656,16 @@ Partial Public Class frmCompte
 
     End Sub
 
+    ''' <summary>
+    ''' Saisie ou consultation des comptes : l'impression est coupée pendant la saisie, et l'onglet
+    ''' des comptes affectés gère en plus l'établissement et l'import.
+    ''' </summary>
+    Private Sub ModeSaisieCompte(ByVal _Saisie As Boolean)
+        ModeSaisie = _Saisie
+        cmdImprimerClasse4.Enabled = Not _Saisie
+        cmdImprimerClasse5.Enabled = Not _Saisie
+        cmdImprimerClasse7.Enabled = Not _Saisie
+        If Me.tabCompte.SelectedTab IsNot Nothing AndAlso Me.tabCompte.SelectedTab.Key = "Affect" Then ModeSaisieCptAffect(_Saisie)
+    End Sub
+
 End Class

@@ -605,4 +605,9 @@ Partial Public Class frmKiosk
 
 #End Region
 
+    Private Sub ModeControlKiosk(ByVal Saisie As Boolean)
+        ModeSaisie = Saisie
+        ModeControlConfiguration(Saisie)
+    End Sub
+
 End Class

@@ -710,4 +710,10 @@ eh_Try:
 
 #End Region
 
+    Private Sub ModeControl(ByVal Saisie As Boolean)
+        ModeSaisie = Saisie
+        cmdAppliquerMajoration.Enabled = Not Saisie
+        cmdListeHote.Enabled = Not Saisie
+    End Sub
+
 End Class
