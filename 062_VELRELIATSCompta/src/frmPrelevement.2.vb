@@ -37,7 +37,7 @@ Partial Public Class frmPrelevement
 #Region " cmdRegenerer diskTG "
 
     ' Événement Click du bouton de regénération des DiskTG
-    Private Sub cmdRegenererDiskTG_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdRegenererDiskTG_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRegenererDiskTG.Click
         ' Nothing is asked when the list is empty. The list is reloaded only when regeneration
         ' returns True.
         If grdDiskTG.Rows.Count > 0 AndAlso MessageBox.Show(rmMessage.GetString(Me.Name & ".MsgBoxRegenererDiskTG"), Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes AndAlso RegenererDiskTG() Then
@@ -419,6 +419,168 @@ Partial Public Class frmPrelevement
                                 "tant que ces prélèvements n'auront pas été validés.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End If
+    End Sub
+
+#End Region
+
+#Region " Evènements "
+
+    Private Sub frmPrelevement_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Les onglets ne se chargent qu'à leur première visite, ou après ResetTab
+        AddHandler tabPrelevement.SelectedTabChanged, AddressOf tabPrelevement_SelectedTabChanged
+    End Sub
+
+    Private Sub frmPrelevement_Ferme() Handles MyBase.Ferme
+        Me.Close()
+    End Sub
+
+    Private Sub tabPrelevement_SelectedTabChanged(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinTabControl.SelectedTabChangedEventArgs)
+        If tabPrelevement.SelectedTab.Tag Is Nothing OrElse Not CBool(tabPrelevement.SelectedTab.Tag) Then
+            ChargeTabPrelevement()
+        End If
+    End Sub
+
+    ' Onglet prélèvement : la liste suit l'établissement et la période choisis
+    Private Sub cboPrelevEtab_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboPrelevEtab.ValueChanged
+        If _Etab_Id_Avant_ValueChanged = CInt(cboPrelevEtab.Value) Then Exit Sub
+        _Etab_Id_Avant_ValueChanged = CInt(cboPrelevEtab.Value)
+        SelectListeHote()
+        CalculTotal()
+    End Sub
+
+    Private Sub cboPrelevPeriode_RowSelected(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowSelectedEventArgs)
+        If _PrelevementAppli = PrelevAppli.ELRETRA AndAlso grdPrelevHote.Rows.Count > 0 Then
+            PropagePeriodePrelevELRETRAKiosk()
+            CalculTotal()
+        End If
+    End Sub
+
+    ' Ajout d'hôtes à prélever (KSK_Prelev), hors ceux déjà dans la liste
+    Private Sub BoutonsPrelev_AjouterClick() Handles BoutonsPrelev.AjouterClick
+        Dim fHoteSelect As New frmPrelevHoteSelect
+        fHoteSelect.Etab_Id = CInt(cboPrelevEtab.Value)
+        fHoteSelect.Hote_Id = GetHotePrelev()
+        fHoteSelect.PrelevAppli = _PrelevementAppli
+        If _PrelevementAppli = PrelevAppli.ELRETRA Then fHoteSelect.Periode_Id = CInt(cboPrelevPeriode.Value)
+        BoutonsPrelev.Cancel = True
+        If fHoteSelect.ShowDialog() = DialogResult.OK AndAlso fHoteSelect.DataTableHote IsNot Nothing Then
+            For Each row As DataRow In fHoteSelect.DataTableHote.Rows
+                InsertKiosk(row)
+            Next
+            SelectListeHote()
+            CalculTotal()
+        End If
+        fHoteSelect.Dispose()
+    End Sub
+
+    ' Retire de la liste (KSK_Prelev) les hôtes cochés
+    Private Sub BoutonsPrelev_SupprimerClick() Handles BoutonsPrelev.SupprimerClick
+        If grdPrelevHote.NbSelect <= 0 Then
+            MessageBox.Show(rmMessage.GetString(Me.Name & ".MsgBoxSelectHote"), Application.ProductName, MessageBoxButtons.OK)
+        ElseIf MessageBox.Show(rmMessage.GetString(Me.Name & ".MsgBoxSupprHote"), Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = DialogResult.Yes Then
+            PurgeKiosk()
+            CalculTotal()
+        End If
+    End Sub
+
+    Private Sub grdPrelevHote_CellChange(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.CellEventArgs) Handles grdPrelevHote.CellChange
+        grdPrelevHote.UpdateData()
+        ' Le montant saisi est gardé dans KSK_Prelev pour le prochain prélèvement
+        If e.Cell.Column.Key = "MntAPrelever_Num" Then
+            Dim dt As New DataTable
+            dt.Columns.Add("Hote_Id") : dt.Columns.Add("MntAPrelever_Num") : dt.Columns.Add("Compte_Id")
+            With e.Cell.Row.Cells
+                UpdateKiosk(dt.Rows.Add(.Item("Hote_Id").Value, .Item("MntAPrelever_Num").Value, .Item("Compte_Id").Value))
+            End With
+        End If
+        CalculTotal()
+    End Sub
+
+    Private Sub grdPrelevHote_SelectChange() Handles grdPrelevHote.SelectChange
+        CalculTotal()
+    End Sub
+
+    Private Sub cmdPrelevExecuter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrelevExecuter.Click
+        If grdPrelevHote.NbSelect <= 0 Then
+            MessageBox.Show(rmMessage.GetString(Me.Name & ".MsgBoxSelectHote"), Application.ProductName, MessageBoxButtons.OK)
+        ElseIf IsSaisieValideMntPrelev() AndAlso GenererDiskTG() Then
+            ' Les autres onglets (historique, disquettes en attente) sont à relire
+            ResetTab()
+            SelectListeHote()
+            CalculTotal()
+        End If
+    End Sub
+
+    Private Sub cmdPrelevImprimer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrelevImprimer.Click
+        ImpressionPrelev()
+    End Sub
+
+    Private Sub optPrelevEdition_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles optPrelevEdition.ValueChanged
+        ' Seul l'échéancier a un texte RTF à éditer
+        cmdEditerRTFEcheancier.Enabled = (CStr(optPrelevEdition.Value) = "PrelevementEcheancier")
+    End Sub
+
+    Private Sub cmdEditerRTFEcheancier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEditerRTFEcheancier.Click
+        Try
+            Dim m_Fichier As String = Variables.ConfigTS.Value("sCheminLocal", "C:\VELRELIA") & "\Bin\EditeurRTF.exe"
+            VELRELIA.IO.File.OpenRTF(m_Fichier, Variables.EditionDir & "\2033.rtf")
+        Catch Err As Exception
+            MessageBox.Show(Err.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    ' Onglet historique
+    Private Sub cboEtabHisto_RowSelected(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowSelectedEventArgs) Handles cboEtabHisto.RowSelected
+        If _PrelevementAppli = PrelevAppli.TS Then grdCompteHisto.Etab = cboEtabHisto.Value
+        InitGridHistorique()
+    End Sub
+
+    Private Sub grdCompteHisto_SelectChange() Handles grdCompteHisto.SelectChange
+        InitGridHistorique()
+    End Sub
+
+    Private Sub tsPeriode_ValueChanged() Handles tsPeriode.ValueChanged
+        InitGridHistorique()
+    End Sub
+
+    Private Sub cmdAppliquerHistorique_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAppliquerHistorique.Click
+        SelectListePrelevement()
+        ' Le bouton revient quand la grille est vidée
+        cmdAppliquerHistorique.Visible = False
+    End Sub
+
+    Private Sub grdHoteHisto_Cleared() Handles grdHoteHisto.Cleared
+        cmdAppliquerHistorique.Visible = True
+    End Sub
+
+    Private Sub cmdImprimerHisto_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdImprimerHisto.Click
+        If grdHoteHisto.DataSource Is Nothing Then Exit Sub
+        Dim Titre As String = "HISTORIQUE DES PRÉLÈVEMENTS" & ControlChars.CrLf
+        If tsPeriode.DateDebut.ToShortDateString = tsPeriode.DateFin.ToShortDateString Then
+            Titre &= " Du " & tsPeriode.DateDebut.ToShortDateString
+        Else
+            Titre &= " Du " & tsPeriode.DateDebut.ToShortDateString & " Au " & tsPeriode.DateFin.ToShortDateString
+        End If
+        EditionPrelevementHisto(CType(grdHoteHisto.DataSource, System.Data.DataSet), Titre)
+    End Sub
+
+    Private Sub BoutonsSupprimerPrelev_SupprimerClick() Handles BoutonsSupprimerPrelev.SupprimerClick
+        If grdHoteHisto.Selected.Rows.Count <= 0 Then
+            MessageBox.Show(rmMessage.GetString(Me.Name & ".MsgBoxSelectHistoPrelev"), Application.ProductName, MessageBoxButtons.OK)
+        ElseIf IsSupprimableHistoPrelev() AndAlso MessageBox.Show(rmMessage.GetString(Me.Name & ".MsgBoxSupprHistoPrelev"), Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = DialogResult.Yes Then
+            DeleteHistoPrelev()
+            ResetTab()
+        End If
+    End Sub
+
+    ' Onglet éditions
+    Private Sub cmdEditionImprimer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEditionImprimer.Click
+        ImpressionEdition()
+    End Sub
+
+    ' Onglet prélèvements en attente
+    Private Sub cboEtabDiskTG_RowSelected(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowSelectedEventArgs) Handles cboEtabDiskTG.RowSelected
+        SelectListeDiskTG()
     End Sub
 
 #End Region
