@@ -429,7 +429,6 @@ Namespace Infragistics.Win.UltraWinEditors
         Public Property ButtonStyle As UIElementButtonStyle
         Public Property HorizontalAlignment As HAlign
         Public Property Style As Object
-        Public Shadows Property BorderStyle As UIElementBorderStyle
 
         Public Property CheckedIndex As Integer
             Get

@@ -1,6 +1,6 @@
 ' Stand-in for the Infragistics controls (no registry serves them): the toolbars manager of
 ' Infragistics.Win.UltraWinToolbars, which builds a MenuStrip / ToolStrips from its tools and raises
-' ToolClick with the clicked tool, or with the tool whose shortcut is pressed.
+' ToolClick with the clicked tool.
 Namespace Infragistics.Win.UltraWinToolbars
 
     Public Class UltraToolbarsManager
@@ -109,20 +109,6 @@ Namespace Infragistics.Win.UltraWinToolbars
             If zone IsNot _container Then
                 zone.Height = _strips.Sum(Function(s) s.Height)
             End If
-            If TypeOf _container Is Form Then AddHandler CType(_container, Form).KeyDown, AddressOf Form_KeyDown
-        End Sub
-
-        ''' <summary>The shortcut of a tool that no menu item carries (a toolbar button) clicks it from the
-        ''' keys of the form, which previews them (KeyPreview).</summary>
-        Private Sub Form_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
-            If Not _enabled OrElse e.Handled Then Return
-            For Each t As ToolBase In Tools
-                Dim p As SharedProps = t.SharedProps
-                If p.Shortcut = Shortcut.None OrElse CType(p.Shortcut, Keys) <> e.KeyData OrElse Not p.Enabled OrElse p.SurMenu OrElse TypeOf t Is PopupMenuTool Then Continue For
-                e.Handled = True
-                OnToolClick(t)
-                Return
-            Next
         End Sub
 
         ''' <summary>The menu items (a separator first if the tool begins a group) of a tool instance.</summary>
@@ -344,13 +330,6 @@ Namespace Infragistics.Win.UltraWinToolbars
         Public Property DisplayStyle As ToolDisplayStyle
         Public Property Spring As Boolean
         Public Property Width As Integer
-        ''' <summary>A menu item carries the shortcut (the form's menus click it themselves).</summary>
-        Friend ReadOnly Property SurMenu As Boolean
-            Get
-                Return _items.Any(Function(i) TypeOf i Is ToolStripMenuItem)
-            End Get
-        End Property
-
         Friend Sub Lier(ByVal item As ToolStripItem)
             _items.Add(item)
             Appliquer()

@@ -1,6 +1,5 @@
 ' Stand-in for the Infragistics controls (no registry serves them): the combos whose list is a data
-' source (UltraCombo, UltraDropDown: a table, a view or a list of objects), shown by a ComboBox with
-' ValueMember / DisplayMember.
+' source (UltraCombo, UltraDropDown), shown by a ComboBox with ValueMember / DisplayMember.
 Namespace Infragistics.Win.UltraWinGrid
 
     Public Class UltraComboBase
@@ -136,11 +135,6 @@ Namespace Infragistics.Win.UltraWinGrid
             If t IsNot Nothing Then
                 For Each dc As DataColumn In t.Columns
                     If Not b.Columns.Exists(dc.ColumnName) Then b.Columns.Add(dc.ColumnName).DataType = dc.DataType
-                Next
-            ElseIf TypeOf src Is IList AndAlso CType(src, IList).Count > 0 Then
-                ' a list of objects: one column per public property of its items, as a bound list shows them
-                For Each p As PropertyDescriptor In TypeDescriptor.GetProperties(CType(src, IList)(0))
-                    If Not b.Columns.Exists(p.Name) Then b.Columns.Add(p.Name).DataType = p.PropertyType
                 Next
             End If
             RaiseEvent InitializeLayout(Me, New InitializeLayoutEventArgs(DisplayLayout))
