@@ -79,7 +79,7 @@ Redo:
             ' digits are added to 2000 for the year, and the last three give the day of that
             ' year. The time is the current clock time. For 12345 this gives year 2012, day
             ' 345, which is January 1 plus 344 days.
-            Dim dtCreDtTm As DateTime = New DateTime(2000 + CInt(iNumDisk.ToString("00000").Substring(0, 2)), 1, 1, Now.Hour, Now.Minute, Now.Second).AddDays(CInt(iNumDisk.ToString("00000").Substring(2, 3)) - 1)
+            Dim dtCreDtTm As Date = New Date(2000 + CInt(iNumDisk.ToString("00000").Substring(0, 2)), 1, 1, Now.Hour, Now.Minute, Now.Second).AddDays(CInt(iNumDisk.ToString("00000").Substring(2, 3)) - 1)
 
             'Compte de recette
             If TypeCompteEtab = TypeCompteEtab.Recette Then

@@ -652,7 +652,7 @@ Partial Public Class TS_Encaissement
             End If
 
             ' The end of the current day is the upper limit, so future days cannot be chosen.
-            Dim MaxDate As DateTime = New DateTime(Now.Year, Now.Month, Now.Day, 23, 59, 59)
+            Dim MaxDate As Date = New Date(Now.Year, Now.Month, Now.Day, 23, 59, 59)
             dtDateHeureAction.CalendarInfo.MaxDate = MaxDate
         Catch
             'on laisse faire

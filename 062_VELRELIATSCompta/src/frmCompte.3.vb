@@ -568,8 +568,8 @@ Partial Public Class frmCompte
 
     Private Sub ChargeTabPageCompte4()
         ' The tab opens in read mode with write rights on the buttons, then loads the list.
-        BoutonsCompte4.ModeEdit = ModeEdit.Read
-        grdCompte4.ModeEdit = ModeEdit.Read
+        BoutonsCompte4.ModeEdit = ControlsLook.ModeEdit.Read
+        grdCompte4.ModeEdit = ControlsLook.ModeEdit.Read
 
         BoutonsCompte4.AccesBoutons(Droit.Ecriture)
 

@@ -326,7 +326,7 @@ Partial Public Class frmEncaiss
 			If MessageBox.Show(strMessage, Application.ProductName, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question) = DialogResult.Yes Then
 				Try
 					If bPurge Then
-						PurgerImpaye(MaLigne.Cells("Impaye_Id").Value)
+						Impaye.AnnulerImpaye(MaLigne.Cells("Impaye_Id").Value)
 					Else
 						Impaye.AjouterImpaye(MaLigne.Cells("Journal_Piece").Value, _TypeEncaissement)
 

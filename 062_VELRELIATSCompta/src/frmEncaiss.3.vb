@@ -342,7 +342,7 @@ Partial Public Class frmEncaiss
             If MessageBox.Show(rmMessage.GetObject(Me.Name & ".MsgBoxConfirmePurgerImpaye"), Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                 Try
                     ' Only the first selected row is purged, even when several are selected.
-                    PurgerImpaye(Me.grdImpaye.Selected.Rows(0).Cells("Impaye_Id").Value)
+                    Impaye.AnnulerImpaye(Me.grdImpaye.Selected.Rows(0).Cells("Impaye_Id").Value)
                     ' The active row is saved around the reload so the user keeps their place in
                     ' the list.
                     Me.grdImpaye.ActiveRowSave()

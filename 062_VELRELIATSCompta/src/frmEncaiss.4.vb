@@ -203,7 +203,8 @@ Fin:
     ''' transferring and closing the form are all blocked. Print and unpaid management also need
     ''' at least one row.
     ''' </summary>
-    Private Sub ModeSimple(ByVal Saisie As Boolean)
+    Private Sub ModeControlEncaiss(ByVal Saisie As Boolean)
+        ModeSaisie = Saisie
         IdentiteHote.Enabled = Not Saisie
         grdEncaissSimple.Enabled = Not Saisie
         cmdGestionImpaye.Enabled = Not Saisie AndAlso grdEncaissSimple.Rows IsNot Nothing AndAlso grdEncaissSimple.Rows.Count > 0

@@ -28,8 +28,8 @@ Public Class frmFactureCharlemagne
         cmdExecuter.Enabled = False
         ' The default period is the previous calendar month. For any day of a month M, it runs
         ' from the 1st of M-1 to the last day of M-1.
-        tsPeriode.DateDebut = (New DateTime(Now.Year, Now.Month, 1, 0, 0, 0)).AddMonths(-1)
-        tsPeriode.DateFin = (New DateTime(Now.Year, Now.Month, 1, 0, 0, 0)).AddDays(-1)
+        tsPeriode.DateDebut = (New Date(Now.Year, Now.Month, 1, 0, 0, 0)).AddMonths(-1)
+        tsPeriode.DateFin = (New Date(Now.Year, Now.Month, 1, 0, 0, 0)).AddDays(-1)
 
         filterHote.Fichier = VELRELIA.Global.Variables.FilterDir & "\" & CType(VELRELIA.Global.FichierFiltre.Compta_HoteCharlemagne, [String])
 
@@ -144,7 +144,7 @@ Public Class frmFactureCharlemagne
             'Vérification qu'on a bien un id Charlemagne pour chacun des élèves sélectionnés 
             'et qu'on ne facture pas des périodes déjà cloturées (à cause de l'utilisation d'une nouvelle période)
             Dim listeLiaisonComptaPourVerifCloture As [String] = ""
-            Dim premierDateFinClotureBloquante As DateTime = Nothing
+            Dim premierDateFinClotureBloquante As Date = Nothing
             Dim lig As Infragistics.Win.UltraWinGrid.UltraGridRow
             Dim le_grid_enumerator As Infragistics.Win.UltraWinGrid.RowEnumerator
             le_grid_enumerator = grdHote.Rows.GetEnumerator()
@@ -161,7 +161,7 @@ Public Class frmFactureCharlemagne
                     'Stocke la liste des liaisons comptas+établissement pour se renseigner ensuite auprès de la base la date de cloture (annuelle ou trimestrielle,...) la précédent chaque début pour être informé sur la date la plus tardive de cloture
                     'et ainsi pouvoir vérifier avant l'export qu'on est bien avant cette période là pour toutes les liaisons comptas+établissement
                     If Not listeLiaisonComptaPourVerifCloture.Contains("*" & lig.Cells("Etab_Id").Value & "*") Then
-                        Dim dateDebutNouvellePeriode As DateTime = VELRELIA.Global.Data.GetLastDateBFM(CType(lig.Cells("Etab_Id").Value, Integer))
+                        Dim dateDebutNouvellePeriode As Date = VELRELIA.Global.Data.GetLastDateBFM(CType(lig.Cells("Etab_Id").Value, Integer))
 
                         ' Nothing for a DateTime is DateTime.MinValue, used here as "no date seen
                         ' yet". The loop keeps the latest date over all ticked establishments.
@@ -595,7 +595,7 @@ Public Class frmFactureCharlemagne
                 Dim idComptePaiement As Integer = configCharlemagne.ConfigCharlemagne_ExportComptePaiement_Id
                 ' Entries are dated 23:59:59 on the last day so they fall inside the period as the
                 ' query computes it. The balance at the end of the period then comes out as zero.
-                Dim dateEncaissement As DateTime = New DateTime(tsPeriode.DateFin.Year, tsPeriode.DateFin.Month, tsPeriode.DateFin.Day, 23, 59, 59)
+                Dim dateEncaissement As Date = New Date(tsPeriode.DateFin.Year, tsPeriode.DateFin.Month, tsPeriode.DateFin.Day, 23, 59, 59)
                 Dim detailVente As [String] = "Facturation Charlemagne : " & tsPeriode.DateDebut.ToShortDateString & " - " & tsPeriode.DateFin.ToShortDateString
 
                 Dim encaissDetail As New VELRELIA.Global.Journal.DetailEncaiss()

@@ -293,7 +293,7 @@ Public Class frmOR
         Dim sSQL As String
         ' January 1 of the current year. AddMonths(i - 1) then yields the current-culture name of
         ' month i. For example, '03' maps to the name of March followed by the year of Or_Date.
-        Dim today = New DateTime(Date.Today.Year, 1, 1, 0, 0, 0)
+        Dim today = New Date(Date.Today.Year, 1, 1, 0, 0, 0)
 
         Try
             sSQL = "SELECT H1.Hote_Id, "

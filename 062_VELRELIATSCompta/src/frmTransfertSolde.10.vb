@@ -364,7 +364,7 @@ Partial Public Class frmTransfertSolde
 
         ' Taken once, so every entry of the batch carries the same date and time, even if the loop
         ' runs long.
-        Dim cDateDuJour As DateTime = Now
+        Dim cDateDuJour As Date = Now
 
         Dim DsDernierNumero As System.Data.DataSet
         Dim MyRow As Infragistics.Win.UltraWinGrid.UltraGridRow

@@ -32,7 +32,7 @@ Partial Public Class frmTransfertSolde
         Dim IdCredit As Integer
         Dim lRet As Integer
         Dim lNumPiece As Integer = 0
-        Dim dDate As DateTime
+        Dim dDate As Date
 
 
         IdCredit = 0
@@ -59,7 +59,7 @@ Partial Public Class frmTransfertSolde
         ' transfer, donor or beneficiary, carries it.
         lNumPiece = CType(Resultat.Tables(0).Rows(0).Item(0), Integer)
 
-        dDate = New DateTime
+        dDate = New Date
         ' The date is taken once so that all lines of the piece share the same timestamp.
         dDate = Now
         lRet = 0
