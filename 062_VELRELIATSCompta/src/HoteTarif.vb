@@ -412,7 +412,7 @@ Avorte:
 
         For Each Row In grd.Rows
 
-            Aide = GetTotalAide(_Hote_Id, Row.Cells("Prix_Usage").Value)
+            Aide = [Global].Data.GetTotalAide(_Hote_Id, Row.Cells("Prix_Usage").Value)
             Row.Cells("Mnt_Aide").Value = AmountToDecimal(Aide)
             ' The after-aid amount is the price minus the aid, both integers: a price of 1500 with
             ' aid 300 gives 1200 before AmountToDecimal.

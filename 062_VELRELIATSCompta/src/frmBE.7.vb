@@ -187,8 +187,8 @@ Partial Public Class frmBE
         Try
             ' The old file is removed first so the File.Exists check below only sees a file
             ' written by this call. With no rows or a failed write, nothing is printed.
-            If File.Exists(sNomFichierXml) = True Then
-                File.Delete(sNomFichierXml)
+            If System.IO.File.Exists(sNomFichierXml) = True Then
+                System.IO.File.Delete(sNomFichierXml)
             End If
 
             dsDonneeEdit = New DataSet
@@ -207,7 +207,7 @@ Partial Public Class frmBE
             MessageBox.Show(exception.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
-        If File.Exists(sNomFichierXml) = True Then
+        If System.IO.File.Exists(sNomFichierXml) = True Then
             Dim Crystal As New frmCrystal
             Dim hDico As New Hashtable
             Dim bRegroper As Boolean

@@ -324,8 +324,8 @@ Partial Public Class frmBourse
 
     Private Sub ChargeTabPageBourse()
         'Autorisation et Gestion des accès
-        BoutonsBoursePart.AccesBoutons(Droit.Configuration)
-        BoutonsBourseTaux.AccesBoutons(Droit.Configuration)
+        BoutonsBoursePart.AccesBoutons([Global].Droit.Configuration)
+        BoutonsBourseTaux.AccesBoutons([Global].Droit.Configuration)
 
         'Remplissage du Grid des Bourses
         SelectListeBourse(True)
@@ -1032,10 +1032,10 @@ Fin:
         ' Without a main form the report runs on this thread. Otherwise it runs through
         ' StartTraitement with the main progress bar, so EditionImpression calls StopTraitement on
         ' each of its exit paths.
-        If fMain Is Nothing Then
+        If Variables.fMain Is Nothing Then
             EditionImpression()
         Else
-            StartTraitement(New Threading.ThreadStart(AddressOf EditionImpression), fMain.ProgressBar)
+            StartTraitement(New Threading.ThreadStart(AddressOf EditionImpression), Variables.fMain.ProgressBar)
         End If
     End Sub
 
@@ -1043,10 +1043,10 @@ Fin:
 
     Private Sub ChargeTabPageBoursePeriode()
         'Autorisation et Gestion des accès
-        BoutonsBoursePartPeriode.AccesBoutons(Droit.Configuration)
-        BoutonsBourseTauxPeriode.AccesBoutons(Droit.Configuration)
-        AccesControl(Droit.Configuration, Me.cmdRappelPartPeriodePrecedente)
-        AccesControl(Droit.Configuration, Me.cmdRappelTauxPeriodePrecedente)
+        BoutonsBoursePartPeriode.AccesBoutons([Global].Droit.Configuration)
+        BoutonsBourseTauxPeriode.AccesBoutons([Global].Droit.Configuration)
+        AccesControl([Global].Droit.Configuration, Me.cmdRappelPartPeriodePrecedente)
+        AccesControl([Global].Droit.Configuration, Me.cmdRappelTauxPeriodePrecedente)
 
         cboFiltrePeriode.Init(Appli.Configuration)
 
@@ -1815,7 +1815,7 @@ Fin:
         Me.Focus()
 
         'Vérification des accès autorisés
-        If Autorisation.TypeAcces(Droit.Configuration, True) = TypeAcces.Aucun Then
+        If Autorisation.TypeAcces([Global].Droit.Configuration, True) = [Global].TypeAcces.Aucun Then
             Me.Close()
         End If
     End Sub

@@ -219,7 +219,7 @@ Partial Public Class frmPrelevement
             strPieceList &= rw.Cells("Journal_Piece").Value
         Next
         'Récupération des journaux_piece touchées par créance
-        IdPieceToucheCreance = ELRETRA.GetCreancesToucheesParJournalPiece(strPieceList)
+        IdPieceToucheCreance = [Global].ELRETRA.GetCreancesToucheesParJournalPiece(strPieceList)
         ' Nothing aborts before anything is blocked or opened. An empty string means no receivable
         ' is touched, so there is no blocking and no rebalancing.
         If IdPieceToucheCreance Is Nothing Then Exit Sub
@@ -227,7 +227,7 @@ Partial Public Class frmPrelevement
         'Ajoute le blocage des créances
         CreanceRes = 0
         If IdPieceToucheCreance.Length > 0 Then
-            CreanceRes = ELRETRA.GererBlocageCreances(IdPieceToucheCreance, "Annulation de prélèvements", True)
+            CreanceRes = [Global].ELRETRA.GererBlocageCreances(IdPieceToucheCreance, "Annulation de prélèvements", True)
             ' -1 means the block was refused. A positive value identifies the block that Fin
             ' releases.
             If CreanceRes = -1 Then Exit Sub
@@ -263,7 +263,7 @@ Partial Public Class frmPrelevement
             For Each sCreanceId As String In CreanceListId
                 ' Rebalancing runs inside the same transaction, so a failure here also rolls back
                 ' the journal deletions.
-                If ELRETRA.ReequilibrerCreance(CInt(sCreanceId.Trim)) = False Then GoTo Fin
+                If [Global].ELRETRA.ReequilibrerCreance(CInt(sCreanceId.Trim)) = False Then GoTo Fin
             Next
         End If
         If Variables.BDD.CommitTransaction(False) = False Then
@@ -310,7 +310,7 @@ Fin:
 
         ' This runs after both success and failure, so a block taken above is not left in place.
         If CreanceRes > 0 Then
-            If ELRETRA.DebloquerCreance(CreanceRes, True) = False Then
+            If [Global].ELRETRA.DebloquerCreance(CreanceRes, True) = False Then
                 Exit Sub
             End If
         End If
