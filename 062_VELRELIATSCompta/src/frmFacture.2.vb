@@ -251,7 +251,7 @@ FinValidation:
         cboEtabHisto.Init()
 
         ' The host filter file is kept per current year.
-        filterHoteHisto.Fichier = Variables.FilterDir & "\" & Annee.Current
+        filterHoteHisto.Fichier = Variables.FilterDir & "\" & Date.Today.Year
 
         ' ------------------------
         ' Boutons
