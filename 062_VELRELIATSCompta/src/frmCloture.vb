@@ -982,4 +982,27 @@ FinCloture:
         Me.Focus()
     End Sub
 
+    ''' <summary>
+    ''' Duplicata de la clôture choisie dans l'historique : la balance affichée (totaux par compte
+    ''' et détail par contrepartie) est imprimée sur l'édition de la balance cumulée.
+    ''' </summary>
+    Private Sub cmdDuplicata_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDuplicata.Click
+        If grdBFM.Selected.Rows.Count = 0 OrElse grdBalanceHisto.DataSource Is Nothing Then
+            MessageBox.Show(rmMessage.GetString(Name & ".MsgBoxAucuneDonnee"), Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        End If
+        Try
+            Dim nIdEdition As Integer = Edition.TS_Compta.BFM_CUMUL
+            Dim nomFichier As String = Variables.EditionDir & "\" & nIdEdition & ".xml"
+            If System.IO.File.Exists(nomFichier) Then System.IO.File.Delete(nomFichier)
+            CType(grdBalanceHisto.DataSource, DataSet).WriteXml(nomFichier, XmlWriteMode.WriteSchema)
+            Dim fCrystal As New Crystal.frmCrystal
+            fCrystal.PrintEtat(nIdEdition, 1, "DUPLICATA" & vbNewLine & grdBalanceHisto.Text)
+            fCrystal.ShowDialog()
+            fCrystal.Dispose()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
 End Class

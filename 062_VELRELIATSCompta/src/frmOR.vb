@@ -870,4 +870,38 @@ fin:
 
 #End Region
 
+    ''' <summary>
+    ''' Supprime les clôtures de mois données (TSC_Bfm) dans une transaction : leurs ordres de
+    ''' recettes, les soldes de fin de mois qu'elles ont écrits dans TSC_HoteCompte, et le lien des
+    ''' écritures du journal. Lève une exception en cas d'échec, rien n'étant alors supprimé.
+    ''' </summary>
+    Private Sub DeleteCloture(ByVal listBfm As List(Of String))
+        Dim ds As New DataSet
+        If Not BDD.Open() OrElse Not BDD.BeginTransaction(False) Then Throw New Exception(BDD.ErrorMessage)
+        Try
+            For Each sBfm As String In listBfm
+                Dim Bfm_Id As Integer = CInt(sBfm)
+                ds.Clear()
+                If Not BDD.ExecuteSelectParam("SELECT Etab_Id, Bfm_Date FROM TSC_Bfm WHERE Bfm_Id = @p0", "Bfm", ds, Bfm_Id) Then Throw New Exception(BDD.ErrorMessage)
+                If ds.Tables("Bfm").Rows.Count = 0 Then Continue For
+                Dim Etab_Id As Integer = CInt(ds.Tables("Bfm").Rows(0)("Etab_Id"))
+                Dim Bfm_Date As Date = CDate(ds.Tables("Bfm").Rows(0)("Bfm_Date"))
+
+                If Not BDD.ExecuteCommandParam("DELETE FROM TSC_HoteCompte WHERE HoteCompte_Date = @p0 AND Hote_Id IN (SELECT Hote_Id FROM TSF_Hote WHERE Etab_Id = @p1)", Bfm_Date, Etab_Id) _
+                   OrElse Not BDD.ExecuteCommandParam("UPDATE TSC_Journal SET Bfm_Id = Null WHERE Bfm_Id = @p0", Bfm_Id) _
+                   OrElse Not BDD.ExecuteCommandParam("DELETE FROM TSC_Or WHERE Bfm_Id = @p0", Bfm_Id) _
+                   OrElse Not BDD.ExecuteCommandParam("DELETE FROM TSC_Bfm WHERE Bfm_Id = @p0", Bfm_Id) Then
+                    Throw New Exception(BDD.ErrorMessage)
+                End If
+                Evenement.SetEvenSoft(Acte.Cloture, "Suppression de la clôture de " & Bfm_Date.ToString("MMMM yyyy"))
+            Next
+            If Not BDD.CommitTransaction(False) Then Throw New Exception(BDD.ErrorMessage)
+            BDD.Close()
+        Catch
+            BDD.ExecuteCommand("ROLLBACK", False)
+            BDD.Close()
+            Throw
+        End Try
+    End Sub
+
 End Class

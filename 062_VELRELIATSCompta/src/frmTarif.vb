@@ -1498,4 +1498,14 @@ FinFunction:
     End Sub
 #End Region 'Feuille
 
+    Private Sub ChargeTabTarif()
+        ' L'onglet est marqué chargé avant son chargement
+        tabTarif.SelectedTab.Tag = True
+        Select Case tabTarif.SelectedTab.Key
+            Case "Tarif" : ChargeTabPageTarif()
+            Case "Tva" : ChargeTabPageTva()
+        End Select
+        ModeControlTarif(False)
+    End Sub
+
 End Class
