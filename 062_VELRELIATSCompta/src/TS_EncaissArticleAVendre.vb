@@ -81,7 +81,7 @@ Public Class TS_EncaissArticleAVendre
 #End Region
 #End Region
 
-    Private Sub TS_EncaissArticleAVendre_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TS_EncaissArticleAVendre_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
         If Me.Visible Then
             ' The parent is moved to LocationSouhaitee only while its X is 0, so a later position
             ' is kept. Parent must not be Nothing.

@@ -78,7 +78,7 @@ Public Class TS_EncaissQuantite
 
 #Region "Evènement du controle"
 
-    Private Sub TS_EncaissQuantite_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TS_EncaissQuantite_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
 
         If Me.Visible Then                                          ' Si c'est à l'affichage, 
             ' An X of 0 is taken to mean the drop-down has not been placed yet.
