@@ -321,7 +321,7 @@ Partial Public Class DiskTG
 
                     If MntDCP > 0 Then
 
-                        LastIdJournal = Journal.InsertCreditJournal(DataRowTsMvt.Item("Hote_Id"), LastNum, MntDCP, -1, 1002, ResManager.GetString(1002) & " ELRETRA", Me._DateCompens, MntCreditDC1, 31683, 0)
+                        LastIdJournal = Journal.InsertCreditJournal(DataRowTsMvt.Item("Hote_Id"), LastNum, MntDCP, -1, CType(1002, Acte), ResManager.GetString(1002) & " ELRETRA", Me._DateCompens, MntCreditDC1, 31683, 0)
 
                         If LastIdJournal < 1 Then GoTo ERR_SUB
 
@@ -331,7 +331,7 @@ Partial Public Class DiskTG
 
                     If MntDC1 > 0 Then
 
-                        LastIdJournal = Journal.InsertCreditJournal(DataRowTsMvt.Item("Hote_Id"), LastNum, MntDC1, -1, 1002, ResManager.GetString(1002) & " ELRETRA", Me._DateCompens, SrcIdDC1, 31683, 0)
+                        LastIdJournal = Journal.InsertCreditJournal(DataRowTsMvt.Item("Hote_Id"), LastNum, MntDC1, -1, CType(1002, Acte), ResManager.GetString(1002) & " ELRETRA", Me._DateCompens, SrcIdDC1, 31683, 0)
 
                         If LastIdJournal < 1 Then GoTo ERR_SUB
 

@@ -342,9 +342,8 @@ reecriture:
                     cond.Add("DateSeance", _DateCompens)
                     cond.Add("bPrelevement", False)
                 End If
-            Case FormatDiskTG.Etranger
         End Select
-        ' CFONB160 and Etranger leave numEtat at 0, so nothing is printed for them.
+        ' CFONB160 leaves numEtat at 0, so nothing is printed for it.
         If numEtat = 0 Then Return
 
         System.Windows.Forms.Cursor.Current = Curseur(Curseurs.Attente)

@@ -46,7 +46,7 @@ Public Class frmHoteEdit
         editXML.WriteSelect(grpEdition, False)
 
         ' Récupération de la DataTable
-        Dim ds As Data.DataSet = Nothing
+        Dim ds As System.Data.DataSet = Nothing
 
         Dim sInfoTri As String = String.Empty
         Dim numEtat As Integer

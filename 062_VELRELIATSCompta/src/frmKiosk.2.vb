@@ -139,7 +139,7 @@ Partial Public Class frmKiosk
                     ' Backspace (code 8) always passes. Other keys go through
                     ' Validate.IsValidKey.
                     If Asc(e.KeyChar) <> 8 Then
-                        If Not Validate.IsValidKey(Asc(e.KeyChar), Validate.TypeSaise.NB1) Then
+                        If Not VELRELIA.Validation.Validate.IsValidKey(Asc(e.KeyChar), VELRELIA.Validation.Validate.TypeSaise.NB1) Then
                             e.Handled = True
                         End If
                     End If

@@ -118,7 +118,7 @@ Public Class frmMajoration
                     e.Handled = True
                 End If
             ElseIf Asc(e.KeyChar) <> 8 Then
-                If Validate.IsValidKey(CShort(Asc(e.KeyChar)), Validate.TypeSaise.TousNumerique) = False Then e.Handled = True
+                If VELRELIA.Validation.Validate.IsValidKey(CShort(Asc(e.KeyChar)), VELRELIA.Validation.Validate.TypeSaise.TousNumerique) = False Then e.Handled = True
             End If
         End If
     End Sub

@@ -182,7 +182,7 @@ SelectLigne:
             requete &= " AND Etab_Id IN (" & Autorisation.GetListEtab & ") "
         End If
         If _HoteId > 0 Then requete &= " AND Hote_Id = " & _HoteId
-        Dim _data As New Data.DataSet()
+        Dim _data As New System.Data.DataSet()
         If Not BDD.ExecuteSelect(requete, "Creance", _data) Then
             MessageBox.Show(BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return -1
