@@ -485,8 +485,9 @@ Partial Public Class frmPrelevement
 
     Private Sub grdPrelevHote_CellChange(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.CellEventArgs) Handles grdPrelevHote.CellChange
         grdPrelevHote.UpdateData()
-        ' Le montant saisi est gardé dans KSK_Prelev pour le prochain prélèvement
-        If e.Cell.Column.Key = "MntAPrelever_Num" Then
+        ' Le montant saisi (en euros) est reporté en centimes et gardé dans KSK_Prelev
+        If e.Cell.Column.Key = "MntAPrelever" Then
+            e.Cell.Row.Cells("MntAPrelever_Num").Value = Conversion.Convert.AmountToInteger(e.Cell.Text)
             Dim dt As New DataTable
             dt.Columns.Add("Hote_Id") : dt.Columns.Add("MntAPrelever_Num") : dt.Columns.Add("Compte_Id")
             With e.Cell.Row.Cells
@@ -578,7 +579,34 @@ Partial Public Class frmPrelevement
         ImpressionEdition()
     End Sub
 
+    ' Montant à prélever de chaque hôte : ce qui comble son solde débiteur
+    Private Sub cmdComblerTout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdComblerTout.Click
+        For Each row As UltraGridRow In grdPrelevHote.Rows
+            Dim iSolde As Integer = Conversion.Convert.AmountToInteger(row.Cells("Solde").Text)
+            row.Cells("MntAPrelever_Num").Value = IIf(iSolde < 0, -iSolde, 0)
+            row.Cells("MntAPrelever").Value = CInt(row.Cells("MntAPrelever_Num").Value) / 100
+        Next
+        grdPrelevHote.UpdateData()
+        CalculTotal()
+    End Sub
+
+    Private Sub cmdCodesErreur_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCodesErreur.Click
+        Dim f As New frmPrelevementCodesErreurSepa
+        f.ShowDialog()
+        f.Dispose()
+    End Sub
+
     ' Onglet prélèvements en attente
+    Private Sub cmdValiderDiskTG_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdValiderDiskTG.Click
+        If grdDiskTG.Rows.Count > 0 AndAlso MessageBox.Show(rmMessage.GetString(Me.Name & ".MsgBoxValidePrelev"), Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
+            _diskTG.Etab_Id = cboEtabDiskTG.Value
+            _diskTG.DateCompens = CType(lblDiskTGDateComp.Text, Date)
+            _diskTG.ValideVirementEnAttente()
+            SelectListeDiskTG()
+            ResetTab()
+        End If
+    End Sub
+
     Private Sub cboEtabDiskTG_RowSelected(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowSelectedEventArgs) Handles cboEtabDiskTG.RowSelected
         SelectListeDiskTG()
     End Sub
