@@ -2175,7 +2175,8 @@ CREATE TABLE tsc_or (
   or_num int4,
   or_date date,
   or_visa varchar,
-  or_user varchar
+  or_user varchar,
+  bfm_id numeric
 );
 CREATE TABLE tsc_journalreservation (
   journalreservation_id numeric PRIMARY KEY,
