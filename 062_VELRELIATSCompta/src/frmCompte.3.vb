@@ -14,23 +14,6 @@ Imports VELRELIA.Ressources
 Partial Public Class frmCompte
     Inherits VELRELIA.Forms.FormTS
 
-    Private rmMessage As System.Resources.ResourceManager
-    Friend WithEvents BoutonsCompte4 As VELRELIA.ControlsLook.TS_BoutonsEditDetail
-    Friend WithEvents grdCompte4 As VELRELIA.ControlsLook.TS_Grid
-    Friend WithEvents lblTitreCompte4 As System.Windows.Forms.Label
-    Friend WithEvents grdCompte5 As VELRELIA.ControlsLook.TS_Grid
-    Friend WithEvents lblTitreCompte5 As System.Windows.Forms.Label
-    Friend WithEvents BoutonsCompte7 As VELRELIA.ControlsLook.TS_BoutonsEditDetail
-    Friend WithEvents grdCompte7 As VELRELIA.ControlsLook.TS_Grid
-    Friend WithEvents lblTitreCompte7 As System.Windows.Forms.Label
-    Friend WithEvents BoutonsCompte5 As VELRELIA.ControlsLook.TS_BoutonsEditDetail
-    Friend WithEvents lblTitreCptAffect As System.Windows.Forms.Label
-    Friend WithEvents BoutonsCptAffect As VELRELIA.ControlsLook.TS_BoutonsEditDetail
-    Friend WithEvents grdCptAffect As VELRELIA.ControlsLook.TS_Grid
-    Friend WithEvents cboEtab As VELRELIA.ControlsLook.TS_ComboEtab
-    Friend WithEvents tabCompte As VELRELIA.ControlsLook.TS_TabControl
-    Friend WithEvents BoutonsVisibilite As VELRELIA.ControlsLook.TS_BoutonsEditDetail
-    Friend WithEvents grdVisibilite As VELRELIA.ControlsLook.TS_Grid
 
     Private Sub frmCompte_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim dsNbEtabExercices As DataSet = New DataSet
@@ -582,5 +565,15 @@ Partial Public Class frmCompte
     End Sub
 
 #End Region
+
+    Private Sub ChargeTabPageCompte4()
+        ' The tab opens in read mode with write rights on the buttons, then loads the list.
+        BoutonsCompte4.ModeEdit = ControlsLook.ModeEdit.Read
+        grdCompte4.ModeEdit = ControlsLook.ModeEdit.Read
+
+        BoutonsCompte4.AccesBoutons(Droit.Ecriture)
+
+        SelectListeCompte4()
+    End Sub
 
 End Class
