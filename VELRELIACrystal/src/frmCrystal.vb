@@ -67,10 +67,6 @@ Public Class frmCrystal
     ' La dernière édition ouverte, que RePrintLastEdition reprend.
     Private Shared _DerniereEdition As Edition
 
-    ' Dossier des éditions : Variables.EditionDir de VELRELIA.Global, lu par son nom ; s'il est
-    ' renseigné, ce dossier-ci le remplace.
-    Friend Shared DossierEditions As String
-
     Private _Imprimante As String = String.Empty
     Private _Edition As Edition
     Private _Pages As New List(Of List(Of Ligne))
@@ -173,17 +169,10 @@ Public Class frmCrystal
         Imprimer()
     End Sub
 
-    Private Shared Function EditionDir() As String
-        If Not String.IsNullOrEmpty(DossierEditions) Then Return DossierEditions
-        Dim Variables As Type = Type.GetType("VELRELIA.Global.Variables, VELRELIAGlobal", False)
-        If Variables Is Nothing Then Return String.Empty
-        Return CStr(Variables.GetField("EditionDir").GetValue(Nothing))
-    End Function
-
     ' Lit EditionDir\<n>.xml (avec ou sans schéma) et met l'édition en page.
     Private Sub Charger(ByVal ed As Edition)
         Dim ds As New DataSet
-        ds.ReadXml(Path.Combine(EditionDir(), ed.Etat.ToString & ".xml"))
+        ds.ReadXml(Path.Combine([Global].Variables.EditionDir, ed.Etat.ToString & ".xml"))
 
         _Edition = ed
         _DerniereEdition = ed

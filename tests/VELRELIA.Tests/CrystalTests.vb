@@ -13,7 +13,7 @@ Public Class CrystalTests
 
     Public Sub New()
         Directory.CreateDirectory(EditionDir)
-        frmCrystal.DossierEditions = EditionDir
+        VELRELIA.Global.Variables.EditionDir = EditionDir
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
