@@ -245,8 +245,8 @@ End Namespace
 Namespace Infragistics.Win.Misc.CommonControls
 
     Public Enum AnimationType
-        CircleRadar
-        CounterSpin
+        CircleRadar = 150
+        CounterSpin = 161
     End Enum
 
 End Namespace
