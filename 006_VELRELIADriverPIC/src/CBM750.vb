@@ -11,11 +11,11 @@ Imports VELRELIA.DriverPic.CartePIC
 ''' width, style and colour codes are put in front, and the line ends with CR LF.
 ''' </summary>
 Public Class CBM750
-    Inherits VELRELIA.Printer.Printer
+    Inherits Printer
 
     Private Const NB_CHAR_LINE As Integer = 36
 
-    Public Overrides Function PreparerLigne(Ligne As String, Style As FontStyle, Taille As FontTaille, Couleur As FontCouleur, Optional AlignementLigne As Alignement = Alignement.Gauche) As String
+    Public Overrides Function PreparerLigne(Ligne As String, Optional Style As FontStyle = FontStyle.Normal, Optional Taille As FontTaille = FontTaille.Normal, Optional Couleur As FontCouleur = FontCouleur.Noir, Optional AlignementLigne As Alignement = Alignement.Gauche) As String
         Dim NbCarCenter As Integer
         Dim RepeterEspace As Integer
         Dim LigneSansAccent As String

@@ -52,6 +52,20 @@ Public Class CartePIC
         HS
     End Enum
 
+    ''' <summary>
+    ''' Applications d'une carte afficheur (Application de la carte), qui choisissent le message de
+    ''' veille (SetMessageVeille).
+    ''' </summary>
+    Public Class TypeApplication
+        Public Enum Afficheur
+            Standard = Appli.Self
+            Reservation = Appli.Reservation
+            Photocopieur = Appli.Photocopie
+            Photocopieur_ScanOpaque = Appli.Copie
+            ConsultationSolde = Appli.Consultation
+        End Enum
+    End Class
+
     Public Property Active() As Boolean
         Get
             Return _Active

@@ -242,7 +242,7 @@ Public Class EtatPrinterEventArgs
     Private Function GetEtatPrinter(ByVal command() As Byte) As Byte()
 
         Dim data() As Byte
-        Dim dtStart As DateTime = DateTime.Now
+        Dim dtStart As Date = Date.Now
 
         _COMPrinter.Write(command)
         Do

@@ -5,7 +5,7 @@ Public Class ODP200
     ''' Pads the text to the paper width for the chosen size, then puts the print-mode and
     ''' character-table commands in front and ends with CRLF. Gauche adds no padding at all.
     ''' </summary>
-    Public Overrides Function PreparerLigne(ByVal Ligne As String, ByVal Style As FontStyle, ByVal Taille As FontTaille, ByVal Couleur As FontCouleur, Optional ByVal AlignementLigne As Alignement = Alignement.Gauche) As String
+    Public Overrides Function PreparerLigne(ByVal Ligne As String, Optional ByVal Style As FontStyle = FontStyle.Normal, Optional ByVal Taille As FontTaille = FontTaille.Normal, Optional ByVal Couleur As FontCouleur = FontCouleur.Noir, Optional ByVal AlignementLigne As Alignement = Alignement.Gauche) As String
 
         Dim nbc As Integer
         Dim prxcpt As String

@@ -77,7 +77,7 @@ Public MustInherit Class Printer
         Return resultat
     End Function
 
-    Public Overridable Function PreparerLigne(ByVal Ligne As String, ByVal Style As FontStyle, ByVal Taille As FontTaille, ByVal Couleur As FontCouleur, Optional ByVal AlignementLigne As Alignement = Alignement.Gauche) As String
+    Public Overridable Function PreparerLigne(ByVal Ligne As String, Optional ByVal Style As FontStyle = FontStyle.Normal, Optional ByVal Taille As FontTaille = FontTaille.Normal, Optional ByVal Couleur As FontCouleur = FontCouleur.Noir, Optional ByVal AlignementLigne As Alignement = Alignement.Gauche) As String
         Return ""
     End Function
 

@@ -44,7 +44,7 @@ Public Class TG2460
     End Function
 
     '------------------------------------------------------------------
-    Public Overrides Function PreparerLigne(ByVal Ligne As String, ByVal Style As FontStyle, ByVal Taille As FontTaille, ByVal Couleur As FontCouleur, Optional ByVal AlignementLigne As Alignement = Alignement.Gauche) As String
+    Public Overrides Function PreparerLigne(ByVal Ligne As String, Optional ByVal Style As FontStyle = FontStyle.Normal, Optional ByVal Taille As FontTaille = FontTaille.Normal, Optional ByVal Couleur As FontCouleur = FontCouleur.Noir, Optional ByVal AlignementLigne As Alignement = Alignement.Gauche) As String
         Dim nbc As Integer
         Dim prxcpt As String
         Dim prxtail As String

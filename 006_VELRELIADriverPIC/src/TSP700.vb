@@ -12,7 +12,7 @@ Public Class TSP700
     ''' Pads to the paper width for the size, then adds the style, size and table commands and ends
     ''' with CRLF. Gauche adds no padding.
     ''' </summary>
-    Public Overrides Function PreparerLigne(ByVal Ligne As String, ByVal Style As FontStyle, ByVal Taille As FontTaille, ByVal Couleur As FontCouleur, Optional ByVal AlignementLigne As Alignement = Alignement.Gauche) As String
+    Public Overrides Function PreparerLigne(ByVal Ligne As String, Optional ByVal Style As FontStyle = FontStyle.Normal, Optional ByVal Taille As FontTaille = FontTaille.Normal, Optional ByVal Couleur As FontCouleur = FontCouleur.Noir, Optional ByVal AlignementLigne As Alignement = Alignement.Gauche) As String
 
         Dim nbc As Integer
         Dim prxcpt As String

@@ -41,7 +41,7 @@ Partial Public Class frmTransPIC
         ' PreparerLigne is called through Object, so it is bound at run time and a wrong argument
         ' list fails only when printing.
         stock(0) = CType(Printers(Appli.IKSK), Printer).Init & CType(Printers(Appli.IKSK), Object).PreparerLigne(ligne, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
-        stock(1) = CType(Printers(Appli.IKSK), Object).PreparerLigne(DateTime.Now.ToShortDateString & " " & DateTime.Now.ToShortTimeString, Printer.FontStyle.Normal, Printer.FontTaille.Double, Printer.FontCouleur.Noir)
+        stock(1) = CType(Printers(Appli.IKSK), Object).PreparerLigne(Date.Now.ToShortDateString & " " & Date.Now.ToShortTimeString, Printer.FontStyle.Normal, Printer.FontTaille.Double, Printer.FontCouleur.Noir)
         ligne = CType((champs(ChampsUtilsTicket.Etablissement)), String)
         stock(2) = CType(Printers(Appli.IKSK), Object).PreparerLigne(ligne, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
         ligne = ""
@@ -96,7 +96,7 @@ Partial Public Class frmTransPIC
 
         ligne = ""
         stock(0) = CType(Printers(Appli.IKSK), Printer).Init & CType(Printers(Appli.IKSK), Object).PreparerLigne(ligne, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
-        stock(1) = CType(Printers(Appli.IKSK), Object).PreparerLigne(DateTime.Now.ToShortDateString & " " & DateTime.Now.ToShortTimeString, Printer.FontStyle.Normal, Printer.FontTaille.Double, Printer.FontCouleur.Noir)
+        stock(1) = CType(Printers(Appli.IKSK), Object).PreparerLigne(Date.Now.ToShortDateString & " " & Date.Now.ToShortTimeString, Printer.FontStyle.Normal, Printer.FontTaille.Double, Printer.FontCouleur.Noir)
         ligne = CType((champs(ChampsUtilsTicket.Etablissement)), String)
         stock(2) = CType(Printers(Appli.IKSK), Object).PreparerLigne(ligne, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
         ligne = ""

@@ -41,7 +41,7 @@ Partial Public Class frmTransPIC
 
             Line.Append(CType(Printers(AppliChoisie), Printer).Init())
             Line.Append(CType(Printers(AppliChoisie), Printer).PreparerLigne(s, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir))
-            s = CStr(DateTime.Now())
+            s = CStr(Date.Now())
             Line.Append(CType(Printers(AppliChoisie), Printer).PreparerLigne(s, Printer.FontStyle.Normal, Printer.FontTaille.Double, Printer.FontCouleur.Rouge))
             s = "COUPE PARTIELLE"
             Line.Append(CType(Printers(AppliChoisie), Printer).PreparerLigne(s, Printer.FontStyle.Normal, Printer.FontTaille.Double, Printer.FontCouleur.Rouge))
@@ -223,7 +223,7 @@ Partial Public Class frmTransPIC
                 Case Afficheur.Clear_Lines
                     ComAfficheurClient.Write(ControlChars.FormFeed)
                 Case Afficheur.Init_Date
-                    DisplayClient(DateTime.Now.ToString("ddd dd MMM yyyy"), "Passez votre carte..")
+                    DisplayClient(Date.Now.ToString("ddd dd MMM yyyy"), "Passez votre carte..")
                 Case Afficheur.Cafet_Fermee
                     DisplayClient("     CAFÉTÉRIA      ", "       FERMÉE       ")
                 Case Afficheur.Test

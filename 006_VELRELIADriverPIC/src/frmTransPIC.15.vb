@@ -511,7 +511,7 @@ Partial Public Class frmTransPIC
             Try
 
                 ' Frame layout is STX, address in hex, function code, payload, ETX.
-                _DataEmis = ControlChars.Stx & ADR_str & CF & msg & ControlChars.Etx
+                _DataEmis = Constantes.STX & ADR_str & CF & msg & Constantes.ETX
                 ComPIC.Write(_DataEmis)
                 If optAfficheAscii.Checked Then
                     TraceDataTX(CStr(adr) & "," & _DataEmis)
@@ -676,8 +676,8 @@ Partial Public Class frmTransPIC
                 '--test While then S(to)Y
                 While (cle <> 0)
 
-                    cle = InStr(chaine, CStr(ControlChars.Stx))
-                    ETX_Pos1 = InStr(chaine, CStr(ControlChars.Etx))
+                    cle = InStr(chaine, CStr(Constantes.STX))
+                    ETX_Pos1 = InStr(chaine, CStr(Constantes.ETX))
 
                     If cle <> 0 Then
                         ' cle is the 1-based position of STX, so 0-based index cle + 2 is the
@@ -694,8 +694,8 @@ Partial Public Class frmTransPIC
                                 If trame.Substring(0, 2) <> ADR_str Then
                                     'we found a Resend frame now we look for the next frame
                                     chaine = chaine.Substring(cle)
-                                    cle = InStr(chaine, CStr(ControlChars.Stx))
-                                    ETX_Pos1 = InStr(chaine, CStr(ControlChars.Etx))
+                                    cle = InStr(chaine, CStr(Constantes.STX))
+                                    ETX_Pos1 = InStr(chaine, CStr(Constantes.ETX))
                                 End If
                                 ' Each Y or S frame replaces trame rather than adding to it, so
                                 ' only the last such frame in the buffer is kept.

@@ -139,8 +139,8 @@ Partial Public Class frmTransPIC
                 User = RsCafet.Tables("User").Rows(Cpt).Item("Journal_User")
                 ' The user name is text, so it goes through ToTxtBDD before entering the filter
                 ' expression. The service number above is an Integer and is concatenated as is.
-                TarifRows = RsCafet.Tables("Tarif").Select("Journal_User = " & User.ToTxtBDD)
-                ElecomRows = RsCafet.Tables("Elecom").Select("Journal_User = " & User.ToTxtBDD)
+                TarifRows = RsCafet.Tables("Tarif").Select("Journal_User = " & VELRELIA.Conversion.Convert.ToTxtBDD(User))
+                ElecomRows = RsCafet.Tables("Elecom").Select("Journal_User = " & VELRELIA.Conversion.Convert.ToTxtBDD(User))
                 Ligne = "Utilisateur '" & User.ToString & "'"
 
                 TicketCafet.Append(MyPrinter.PreparerLigne(Ligne, Printer.FontStyle.Gras, Printer.FontTaille.Normal, Printer.FontCouleur.Noir, Printer.Alignement.Gauche))
@@ -219,8 +219,8 @@ Partial Public Class frmTransPIC
 
     Private Function ImprimerSyntheseCafet(ByVal Champs As Hashtable) As String
 
-        Dim RsCafet As Data.DataSet
-        Dim RowArt As Data.DataRow
+        Dim RsCafet As System.Data.DataSet
+        Dim RowArt As System.Data.DataRow
         Dim ligne As String
 
         Dim TicketSynth As New System.Text.StringBuilder
@@ -351,8 +351,8 @@ Partial Public Class frmTransPIC
 
     Private Function ImprimerSyntheseEncaissCafet(ByVal Champs As Hashtable) As String
 
-        Dim RsCafet As Data.DataTable
-        Dim RowArt As Data.DataRow
+        Dim RsCafet As System.Data.DataTable
+        Dim RowArt As System.Data.DataRow
         Dim ligne As String
 
         Dim TicketEncais As New System.Text.StringBuilder
@@ -360,7 +360,7 @@ Partial Public Class frmTransPIC
 
         Dim Montant As Integer
         Dim totalMontant As Integer
-        Dim DateEncaiss As DateTime
+        Dim DateEncaiss As Date
         Dim IndexRow As Integer
         Dim DateCourte As Boolean
 
@@ -376,7 +376,7 @@ Partial Public Class frmTransPIC
 
 
         ' Contenu - records - de la requete :
-        RsCafet = CType(Champs(ChampsUtilsTicket.ArticleCafet), Data.DataSet).Tables(0)
+        RsCafet = CType(Champs(ChampsUtilsTicket.ArticleCafet), System.Data.DataSet).Tables(0)
 
         ' A date text containing "au" is treated as a period, so each line shows date and time.
         ' Otherwise a single day is assumed and only the time is printed.
@@ -387,7 +387,7 @@ Partial Public Class frmTransPIC
             Montant = SiDbNull(RowArt("Mnt"), VELRELIA.Conversion.Convert.RetourDbNull.Zero)
             ' DateEncaiss is cast without a null check, so a row with a null date throws
             ' InvalidCastException.
-            DateEncaiss = CType(RowArt("DateEncaiss"), DateTime)
+            DateEncaiss = CType(RowArt("DateEncaiss"), Date)
 
             totalMontant = (totalMontant + Montant)
 
@@ -423,8 +423,8 @@ Partial Public Class frmTransPIC
 
     Private Function ImprimerCoutDeRevientCafet(ByVal Champs As Hashtable) As String
 
-        Dim RsCafet As Data.DataTable
-        Dim RowArt As Data.DataRow
+        Dim RsCafet As System.Data.DataTable
+        Dim RowArt As System.Data.DataRow
         Dim ligne As String
 
         Dim TicketCout As New System.Text.StringBuilder

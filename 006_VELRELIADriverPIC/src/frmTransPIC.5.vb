@@ -166,10 +166,10 @@ Partial Public Class frmTransPIC
 
     Public Sub SynchroDateTime___Obsolete___Utiliser___Trans_SynchroDateTime(ByVal adr As Integer)
         If adr = 0 Then Exit Sub
-        Dim sToday As DateTime
+        Dim sToday As Date
         Dim sSemaine As String
 
-        sToday = DateTime.Now
+        sToday = Date.Now
 
         Dim JourHex As String = Convert.ToHex(sToday.Day)
         ' Month is sent zero-based and the year as an offset from 1900, so a year of 2000 is sent

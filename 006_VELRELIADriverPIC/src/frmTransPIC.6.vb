@@ -44,7 +44,7 @@ Partial Public Class frmTransPIC
 
         ' With no establishment, header still holds the TG2460 line feeds, so they come before the
         ' date line instead.
-        header = header & DateTime.Now.ToShortDateString & " " & DateTime.Now.ToShortTimeString & vbLf
+        header = header & Date.Now.ToShortDateString & " " & Date.Now.ToShortTimeString & vbLf
 
         TicketBuilder.Append(p.PreparerLigne(header, Printer.FontStyle.Normal, Printer.FontTaille.Double, _
                          Printer.FontCouleur.Noir, Printer.Alignement.Gauche))
@@ -167,7 +167,7 @@ Partial Public Class frmTransPIC
             TextTicket(0) = CType(Printers(VELRELIA.Global.Appli.Self), Printer).Init() & CType(Printers(VELRELIA.Global.Appli.Self), Printer).PreparerLigne(Champ, _
                          Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)  'Reset Imprimante
 
-            Champ = DateTime.Now.ToShortDateString & " " & DateTime.Now.ToShortTimeString & "  " & champs(ChampsUtilsTicket.NumeroSerie)
+            Champ = Date.Now.ToShortDateString & " " & Date.Now.ToShortTimeString & "  " & champs(ChampsUtilsTicket.NumeroSerie)
 
             'Numero Serie Lecteur
             TextTicket(1) = CType(Printers(VELRELIA.Global.Appli.Self), Printer).PreparerLigne(Champ, _
@@ -178,7 +178,7 @@ Partial Public Class frmTransPIC
             TextTicket(2) = CType(Printers(VELRELIA.Global.Appli.Self), Printer).PreparerLigne(Champ, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
 
             'Usage
-            Champ = champs(ChampsUtilsTicket.Usage) & "  " & DateTime.Now.ToLongTimeString & "        BORNE " & champs(ChampsUtilsTicket.BornePassage)
+            Champ = champs(ChampsUtilsTicket.Usage) & "  " & Date.Now.ToLongTimeString & "        BORNE " & champs(ChampsUtilsTicket.BornePassage)
             TextTicket(3) = CType(Printers(VELRELIA.Global.Appli.Self), Printer).PreparerLigne(Champ, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
 
             Champ = ""

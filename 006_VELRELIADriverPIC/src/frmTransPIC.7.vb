@@ -142,7 +142,7 @@ Partial Public Class frmTransPIC
                 borne = Data.GetBorneSelf(enr.Item("Passage_Borne_Self"), "")
 
                 If IsNumeric(borne) Then
-                    defaillance = Variables.ListLibBorne.GetLibBorne(Appli.Self, borne, LibBorne.TypeAffichage.Libellé)
+                    defaillance = Variables.ListLibBorne.GetLibBorne(Appli.Self, borne, LibBorne.TypeAffichage.LibSeul)
                     If defaillance.Trim.Length > 0 Then
                         ' A label starting with "Borne" is replaced by the terminal number alone.
                         If defaillance.StartsWith("Borne") Then

@@ -54,42 +54,42 @@ Partial Public Class frmTransPIC
         ' The printer init code is put in front of the first line so it reaches the printer before
         ' any text.
         lignes(0) = DirectCast(printers(Appli.Acces), Printer).Init & _
-                    printers(Appli.Acces).PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
+                    printers(Appli.Acces).PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
 
         ' Date and time use the current culture's short formats.
         contenu = Date.Now.ToShortDateString & " " & Date.Now.ToShortTimeString & "  " & champs.Item(ChampsUtilsTicket.NumeroSerie)
-        lignes(1) = printers(Appli.Acces).PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
+        lignes(1) = printers(Appli.Acces).PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
 
         contenu = champs.Item(ChampsUtilsTicket.Etablissement)
-        lignes(2) = printers(Appli.Acces).PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
+        lignes(2) = printers(Appli.Acces).PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
 
         contenu = ""
-        lignes(3) = printers(Appli.Acces).PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
+        lignes(3) = printers(Appli.Acces).PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
 
         contenu = champs.Item(ChampsUtilsTicket.Nom) & " " & champs.Item(ChampsUtilsTicket.Prenom)
-        lignes(4) = printers(Appli.Acces).PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Rouge)
+        lignes(4) = printers(Appli.Acces).PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Rouge)
 
         contenu = "Carte " & champs.Item(ChampsUtilsTicket.Carte1) & "    " & champs.Item(ChampsUtilsTicket.Carte2)
-        lignes(5) = printers(Appli.Acces).PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
+        lignes(5) = printers(Appli.Acces).PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
 
         contenu = champs.Item(ChampsUtilsTicket.Regime) & " " & champs.Item(ChampsUtilsTicket.Division)
-        lignes(6) = printers(Appli.Acces).PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
+        lignes(6) = printers(Appli.Acces).PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
 
         contenu = ""
-        lignes(7) = printers(Appli.Acces).PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
+        lignes(7) = printers(Appli.Acces).PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
 
         ' LibelleBorne must be present: a missing key gives Nothing, and ToString then throws.
         ' Fields joined with & only print as empty text.
         contenu = champs.Item(ChampsUtilsTicket.LibelleBorne).ToString
-        lignes(8) = printers(Appli.Acces).PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
+        lignes(8) = printers(Appli.Acces).PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
 
         ' NumeroTicket must be present for the same reason. The number is printed in double size,
         ' in red.
         contenu = "TICKET N° " & champs.Item(ChampsUtilsTicket.NumeroTicket).ToString
-        lignes(9) = printers(Appli.Acces).PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Printer.FontTaille.Double, Printer.FontCouleur.Rouge)
+        lignes(9) = printers(Appli.Acces).PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Double, Printer.FontCouleur.Rouge)
 
         contenu = ""
-        lignes(10) = printers(Appli.Acces).PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Printer.FontTaille.Double, Printer.FontCouleur.Noir)
+        lignes(10) = printers(Appli.Acces).PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Double, Printer.FontCouleur.Noir)
 
         ' The full cut must follow every text line, or the printer cuts before the ticket is
         ' finished.
@@ -173,16 +173,16 @@ Partial Public Class frmTransPIC
 
             'le reçut de somme...
             Dim contenu As String = CStr(champs(ChampsUtilsTicket.Titre))
-            ticket.Append(.PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Global.Printer.FontTaille.Normal, Global.Printer.FontCouleur.Noir, Global.Printer.Alignement.Gauche))
+            ticket.Append(.PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir, Printer.Alignement.Gauche))
 
             contenu = "la somme de " & champs(ChampsUtilsTicket.MontantTotal) & " " & champs(ChampsUtilsTicket.Monnaie)
-            ticket.Append(.PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Global.Printer.FontTaille.Normal, Global.Printer.FontCouleur.Noir, Global.Printer.Alignement.Gauche))
+            ticket.Append(.PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir, Printer.Alignement.Gauche))
 
             'le moyen de paiement
             contenu = "par " & infoEncaiss.MoyPaiement_Lib
             ' InfoEncaiss must hold a Journal.DetailEncaiss. When it is missing, reading
             ' MoyPaiement_Lib throws before anything is printed.
-            ticket.Append(.PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Global.Printer.FontTaille.Normal, Global.Printer.FontCouleur.Noir, Global.Printer.Alignement.Gauche))
+            ticket.Append(.PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir, Printer.Alignement.Gauche))
 
 
             'la cible (nom prénom)
@@ -194,24 +194,24 @@ Partial Public Class frmTransPIC
             ' When both are empty, the "pour" line is left out.
             If test.Trim <> "" Then
                 contenu = ("pour " & champs(ChampsUtilsTicket.Nom) & " " & champs(ChampsUtilsTicket.Prenom))
-                ticket.Append(.PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Global.Printer.FontTaille.Normal, Global.Printer.FontCouleur.Noir, Global.Printer.Alignement.Gauche))
+                ticket.Append(.PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir, Printer.Alignement.Gauche))
             End If
 
             contenu = ""
-            ticket.Append(.PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Global.Printer.FontTaille.Normal, Global.Printer.FontCouleur.Noir, Global.Printer.Alignement.Gauche))
+            ticket.Append(.PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir, Printer.Alignement.Gauche))
 
             'date
             contenu = ""
-            ticket.Append(.PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Global.Printer.FontTaille.Normal, Global.Printer.FontCouleur.Noir, Global.Printer.Alignement.Gauche))
+            ticket.Append(.PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir, Printer.Alignement.Gauche))
 
             ' Gives the abbreviated day name in the current culture, a two-digit year and 24-hour
             ' time to the second.
             contenu = "Le " & Date.Now.ToString("ddd dd/MM/yy HH:mm:ss")
-            ticket.Append(.PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Global.Printer.FontTaille.Normal, Global.Printer.FontCouleur.Noir, Global.Printer.Alignement.Gauche))
+            ticket.Append(.PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir, Printer.Alignement.Gauche))
 
 
             'coupe papier
-            ticket.Append(.PreparerCoupure(Global.Printer.CoupurePapier.Total))
+            ticket.Append(.PreparerCoupure(Printer.CoupurePapier.Total))
 
             'lancement de l'impression
             Select Case _AppliConteneur
@@ -279,16 +279,16 @@ Partial Public Class frmTransPIC
             ' line. Each part is printed centred on its own line.
             Dim etablissement As String() = contenu.Split(New Char() {ControlChars.Lf, ControlChars.Cr}, StringSplitOptions.RemoveEmptyEntries)
             For Each comp As String In etablissement
-                ticket.Append(.PreparerLigne(comp, Global.Printer.FontStyle.Normal, Global.Printer.FontTaille.Normal, Global.Printer.FontCouleur.Noir, Global.Printer.Alignement.Centrer))
+                ticket.Append(.PreparerLigne(comp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir, Printer.Alignement.Centrer))
             Next
 
             'le titre
             contenu = CStr(champs(ChampsUtilsTicket.Titre))
-            ticket.Append(.PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Global.Printer.FontTaille.Normal, Global.Printer.FontCouleur.Noir, Global.Printer.Alignement.Gauche))
+            ticket.Append(.PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir, Printer.Alignement.Gauche))
 
             'detail des achats
             contenu = ""
-            ticket.Append(.PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Global.Printer.FontTaille.Normal, Global.Printer.FontCouleur.Noir, Global.Printer.Alignement.Gauche))
+            ticket.Append(.PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir, Printer.Alignement.Gauche))
 
             ' ArticleCafet must hold a Hashtable with the keys UsageLib, NbRepas and PrixRepas. A
             ' missing key prints as empty text.
@@ -301,27 +301,27 @@ Partial Public Class frmTransPIC
 
             ' This line and the TOTAL line both put "||" between label and amount and use
             ' Justifier. Keep the marker and that alignment together.
-            ticket.Append(.PreparerLigne(CStr(contenu), Global.Printer.FontStyle.Normal, Global.Printer.FontTaille.Normal, Global.Printer.FontCouleur.Noir, Global.Printer.Alignement.Justifier))
+            ticket.Append(.PreparerLigne(CStr(contenu), Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir, Printer.Alignement.Justifier))
 
             ' Fifteen dashes, right-aligned so they sit under the amount.
             contenu = StrDup(15, "-")
-            ticket.Append(.PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Global.Printer.FontTaille.Normal, Global.Printer.FontCouleur.Noir, Global.Printer.Alignement.Droite))
+            ticket.Append(.PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir, Printer.Alignement.Droite))
 
             'le total
             contenu = "TOTAL (" & champs(ChampsUtilsTicket.Monnaie) & ")" & "||" & champs(ChampsUtilsTicket.MontantTotal)
             ' The total is printed in double size.
-            ticket.Append(.PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Global.Printer.FontTaille.Double, Global.Printer.FontCouleur.Noir, Global.Printer.Alignement.Justifier))
+            ticket.Append(.PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Double, Printer.FontCouleur.Noir, Printer.Alignement.Justifier))
 
             contenu = ""
-            ticket.Append(.PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Global.Printer.FontTaille.Normal, Global.Printer.FontCouleur.Noir, Global.Printer.Alignement.Gauche))
+            ticket.Append(.PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir, Printer.Alignement.Gauche))
 
             'le moyen de paiement
             contenu = "payé par " & infoEncaiss.MoyPaiement_Lib
             ' Same requirement on InfoEncaiss as for the receipt.
-            ticket.Append(.PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Global.Printer.FontTaille.Normal, Global.Printer.FontCouleur.Noir, Global.Printer.Alignement.Gauche))
+            ticket.Append(.PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir, Printer.Alignement.Gauche))
 
             contenu = ""
-            ticket.Append(.PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Global.Printer.FontTaille.Normal, Global.Printer.FontCouleur.Noir, Global.Printer.Alignement.Gauche))
+            ticket.Append(.PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir, Printer.Alignement.Gauche))
 
             'Test si les deux champs sont null
             Dim test As String = champs(ChampsUtilsTicket.Nom) & " " & champs(ChampsUtilsTicket.Prenom)
@@ -331,25 +331,25 @@ Partial Public Class frmTransPIC
             ' text. Division is dropped too when both are empty.
             If test.Trim <> "" Then
                 contenu = StrDup(20, "-")
-                ticket.Append(.PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Global.Printer.FontTaille.Normal, Global.Printer.FontCouleur.Noir, Global.Printer.Alignement.Centrer))
+                ticket.Append(.PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir, Printer.Alignement.Centrer))
                 contenu = "Nom : " & champs(ChampsUtilsTicket.Nom)
-                ticket.Append(.PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Global.Printer.FontTaille.Normal, Global.Printer.FontCouleur.Noir, Global.Printer.Alignement.Gauche))
+                ticket.Append(.PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir, Printer.Alignement.Gauche))
                 contenu = "Prénom : " & champs(ChampsUtilsTicket.Prenom)
-                ticket.Append(.PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Global.Printer.FontTaille.Normal, Global.Printer.FontCouleur.Noir, Global.Printer.Alignement.Gauche))
+                ticket.Append(.PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir, Printer.Alignement.Gauche))
                 contenu = "Division : " & champs(ChampsUtilsTicket.Division)
-                ticket.Append(.PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Global.Printer.FontTaille.Normal, Global.Printer.FontCouleur.Noir, Global.Printer.Alignement.Gauche))
+                ticket.Append(.PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir, Printer.Alignement.Gauche))
             End If
 
             'date
             contenu = ""
-            ticket.Append(.PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Global.Printer.FontTaille.Normal, Global.Printer.FontCouleur.Noir, Global.Printer.Alignement.Gauche))
+            ticket.Append(.PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir, Printer.Alignement.Gauche))
 
             ' Same date format as the receipt.
             contenu = "Le " & Date.Now.ToString("ddd dd/MM/yy HH:mm:ss")
-            ticket.Append(.PreparerLigne(contenu, Global.Printer.FontStyle.Normal, Global.Printer.FontTaille.Normal, Global.Printer.FontCouleur.Noir, Global.Printer.Alignement.Gauche))
+            ticket.Append(.PreparerLigne(contenu, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir, Printer.Alignement.Gauche))
 
             'coupe papier
-            ticket.Append(.PreparerCoupure(Global.Printer.CoupurePapier.Total))
+            ticket.Append(.PreparerCoupure(Printer.CoupurePapier.Total))
 
             'lancement de l'impression
             Select Case _AppliConteneur

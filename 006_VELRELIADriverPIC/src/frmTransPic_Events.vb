@@ -530,7 +530,7 @@ Sortie:
         Next
     End Sub
 
-    Private Sub cmdFermer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdFermer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFermer.Click
         Me.Hide()
     End Sub
 
