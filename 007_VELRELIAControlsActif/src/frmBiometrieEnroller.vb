@@ -208,7 +208,7 @@ Public Class frmBiometrieEnroller
                 ' sLecteursBiometrie is a comma-separated list of "pic|borne" pairs. For example
                 ' "12|3,14|5" gives two entries: borne 3 on PIC 12 and borne 5 on PIC 14. The
                 ' whole pair is kept as the value so the PIC and borne can be read back later.
-                drLecteur.Item("Libelle") = Global.VELRELIA.Global.Variables.ListLibBorne.GetLibBorne(Global.VELRELIA.Global.Appli.Condamne, CInt(sFoo2(1)), Global.VELRELIA.Global.LibBorne.TypeAffichage.Affichage) & " (PIC " & sFoo2(0) & ")"
+                drLecteur.Item("Libelle") = Global.VELRELIA.Global.Variables.ListLibBorne.GetLibBorne(Global.VELRELIA.Global.Appli.Condamne, CInt(sFoo2(1)), Global.VELRELIA.Global.LibBorne.TypeAffichage.BorneLib) & " (PIC " & sFoo2(0) & ")"
                 drLecteur.Item("Pic_Borne") = sLecteurBiometrie
                 dtLecteur.Rows.Add(drLecteur)
             Next
