@@ -117,7 +117,7 @@ Partial Public Class frmTransPIC
         ' command, after the time line.
         Ticket.Append(Printer.PreparerCoupure(Printer.CoupurePapier.Total))
         Select Case _AppliConteneur
-            Case [Global].Appli.Billetterie
+            Case [Global].Appli.Kiosk
                 iKSKImpPortCom = [Global].Variables.ConfigEVROTEC.Value("iKSKImpPortCom", 0)
         End Select
 
@@ -241,7 +241,7 @@ Partial Public Class frmTransPIC
         ' iKSKImpPortCom stays 0 outside Billetterie, so those applications always print through
         ' the port tied to reader adr.
         Select Case _AppliConteneur
-            Case [Global].Appli.Billetterie
+            Case [Global].Appli.Kiosk
                 iKSKImpPortCom = [Global].Variables.ConfigEVROTEC.Value("iKSKImpPortCom", 0)
         End Select
 

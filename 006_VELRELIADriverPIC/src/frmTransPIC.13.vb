@@ -35,10 +35,10 @@ Partial Public Class frmTransPIC
     ' IMPRIMER TICKET 
     '************************************************************************************
     Public Sub ImprimerTicketCB(ByVal adr As Integer, ByVal champs As Hashtable)
-        ' Both receipts print only through the printer stored under Appli.Automate. With no
+        ' Both receipts print only through the printer stored under Appli.Kiosk. With no
         ' printers, or no entry under that key, the call returns silently and nothing is printed.
         If Printers.Count = 0 Then Exit Sub
-        If Printers.Item([Global].Appli.Automate) Is Nothing Then Exit Sub
+        If Printers.Item([Global].Appli.Kiosk) Is Nothing Then Exit Sub
 
         Dim nbLignes As Integer = 0
         ' Indices 0 to 20 give 21 slots. The receipt fills 0 to 17, ending with the paper cut in
@@ -50,14 +50,14 @@ Partial Public Class frmTransPIC
         ' Printers is a Hashtable, so its items are Object. Only this first call is cast; the
         ' later PreparerLigne calls are late-bound. Slot 0 joins the printer's Init output with
         ' one empty line.
-        sText(nbLignes) = CType(Printers([Global].Appli.Automate), Printer).Init() & Printers([Global].Appli.Automate).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
+        sText(nbLignes) = CType(Printers([Global].Appli.Kiosk), Printer).Init() & Printers([Global].Appli.Kiosk).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
         nbLignes += 1
 
 #Region "Titre"
         '-----Titre
         sTextImp = champs(ChampsUtilsTicketCB.Titre)
         ' Unlike the lines after it, the title gets no two-space prefix.
-        sText(nbLignes) = Printers([Global].Appli.Automate).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Espace, Printer.FontCouleur.Noir)
+        sText(nbLignes) = Printers([Global].Appli.Kiosk).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Espace, Printer.FontCouleur.Noir)
         nbLignes += 1
 #End Region
 
@@ -65,108 +65,108 @@ Partial Public Class frmTransPIC
 #Region "Date et Heure"
         '-----Date et Heure
         sTextImp = champs(ChampsUtilsTicketCB.DateHeure)
-        sText(nbLignes) = "  " & Printers([Global].Appli.Automate).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
+        sText(nbLignes) = "  " & Printers([Global].Appli.Kiosk).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
         nbLignes += 1
 #End Region
 
 #Region "Espace"
         sTextImp = ""
-        sText(nbLignes) = "  " & Printers([Global].Appli.Automate).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
+        sText(nbLignes) = "  " & Printers([Global].Appli.Kiosk).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
         nbLignes += 1
 #End Region
 
 #Region "Enseigne Ligne 1"
         '-----Enseigne Ligne 1
         sTextImp = champs(ChampsUtilsTicketCB.EnseigneL1)
-        sText(nbLignes) = "  " & Printers([Global].Appli.Automate).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Double, Printer.FontCouleur.Noir)
+        sText(nbLignes) = "  " & Printers([Global].Appli.Kiosk).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Double, Printer.FontCouleur.Noir)
         nbLignes += 1
 #End Region
 
 #Region "Enseigne Ligne 2"
         '-----Enseigne Ligne 2
         sTextImp = champs(ChampsUtilsTicketCB.EnseigneL2)
-        sText(nbLignes) = "  " & Printers([Global].Appli.Automate).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Double, Printer.FontCouleur.Noir)
+        sText(nbLignes) = "  " & Printers([Global].Appli.Kiosk).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Double, Printer.FontCouleur.Noir)
         nbLignes += 1
 #End Region
 
 #Region "Type de terminal"
         '-----Type de terminal
         sTextImp = "Transaction CB sur Kiosk LORBEVO"
-        sText(nbLignes) = "  " & Printers([Global].Appli.Automate).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
+        sText(nbLignes) = "  " & Printers([Global].Appli.Kiosk).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
         nbLignes += 1
 #End Region
 
 #Region "Numéro de contrat"
         '-----Numéro de contrat
         sTextImp = champs(ChampsUtilsTicketCB.NumContrat)
-        sText(nbLignes) = "  " & Printers([Global].Appli.Automate).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Rouge)
+        sText(nbLignes) = "  " & Printers([Global].Appli.Kiosk).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Rouge)
         nbLignes += 1
 #End Region
 
 #Region "N° carte bleue"
         '-----N° carte bleue
         sTextImp = champs(ChampsUtilsTicketCB.NumCarteCB)
-        sText(nbLignes) = "  " & Printers([Global].Appli.Automate).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
+        sText(nbLignes) = "  " & Printers([Global].Appli.Kiosk).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
         nbLignes += 1
 #End Region
 
 #Region "Cryptogramme"
         '-----Cryptogramme
         sTextImp = champs(ChampsUtilsTicketCB.Cryptogramme)
-        sText(nbLignes) = "  " & Printers([Global].Appli.Automate).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
+        sText(nbLignes) = "  " & Printers([Global].Appli.Kiosk).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
         nbLignes += 1
 #End Region
 
 #Region "N° de la transaction"
         '-----N° de la transaction
         sTextImp = champs(ChampsUtilsTicketCB.NumTransaction)
-        sText(nbLignes) = "  " & Printers([Global].Appli.Automate).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
+        sText(nbLignes) = "  " & Printers([Global].Appli.Kiosk).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
         nbLignes += 1
 #End Region
 
 #Region "Espace"
         sTextImp = ""
-        sText(nbLignes) = "  " & Printers([Global].Appli.Automate).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
+        sText(nbLignes) = "  " & Printers([Global].Appli.Kiosk).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
         nbLignes += 1
 #End Region
 
 #Region "Montant débité"
         '-----Montant débité
         sTextImp = "MONTANT : " & champs(ChampsUtilsTicketCB.Montant)
-        sText(nbLignes) = "  " & Printers([Global].Appli.Automate).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Double, Printer.FontCouleur.Noir)
+        sText(nbLignes) = "  " & Printers([Global].Appli.Kiosk).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Double, Printer.FontCouleur.Noir)
         nbLignes += 1
 #End Region
 
 #Region "SOUS TOTAL"
         '-----SOUS TOTAL
         sTextImp = "DEBIT"
-        sText(nbLignes) = "  " & Printers([Global].Appli.Automate).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
+        sText(nbLignes) = "  " & Printers([Global].Appli.Kiosk).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
         nbLignes += 1
 #End Region
 
 #Region "Espace"
         sTextImp = ""
-        sText(nbLignes) = "  " & Printers([Global].Appli.Automate).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
+        sText(nbLignes) = "  " & Printers([Global].Appli.Kiosk).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
         nbLignes += 1
 #End Region
 
 #Region "Carte Prélevée"
         '-----Référence carte prélevée
         sTextImp = "TICKET CLIENT A CONSERVER   " & champs(ChampsUtilsTicketCB.CarteTS)
-        sText(nbLignes) = "  " & Printers([Global].Appli.Automate).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
+        sText(nbLignes) = "  " & Printers([Global].Appli.Kiosk).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
         nbLignes += 1
 #End Region
 
 #Region "Message Fin"
         '-----Message Fin
         sTextImp = "Merci et à bientôt"
-        sText(nbLignes) = "  " & Printers([Global].Appli.Automate).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
+        sText(nbLignes) = "  " & Printers([Global].Appli.Kiosk).PreparerLigne(sTextImp, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
 
         nbLignes += 1
 #End Region
 
 #Region "Coupure Papier "
-        sText(nbLignes) = Printers([Global].Appli.Automate).PreparerCoupure(Printer.CoupurePapier.Total)
+        sText(nbLignes) = Printers([Global].Appli.Kiosk).PreparerCoupure(Printer.CoupurePapier.Total)
         ' Slots 18 to 20 stay Nothing, and adding Nothing to a String adds nothing. TStr therefore
         ' ends with the cut, and unused slots add no output.
         nbLignes = 0
@@ -178,14 +178,14 @@ Partial Public Class frmTransPIC
         ' The default of 0 means a missing setting routes the ticket to the printer of the card at
         ' adr. Only an Automate container with a port number above 0 prints through the port, and
         ' that call does not use adr.
-        If _AppliConteneur = [Global].Appli.Automate Then
+        If _AppliConteneur = [Global].Appli.Kiosk Then
             If ConfigEVROTEC.Value("iKSKImpPortCom", 0) > 0 Then
                 ImprimerTicket(TStr)
             Else
-                ImprimerTicket(adr, Printers.Item([Global].Appli.Automate), TStr)
+                ImprimerTicket(adr, Printers.Item([Global].Appli.Kiosk), TStr)
             End If
         Else
-            ImprimerTicket(adr, Printers.Item([Global].Appli.Automate), TStr)
+            ImprimerTicket(adr, Printers.Item([Global].Appli.Kiosk), TStr)
         End If
     End Sub
 
@@ -195,14 +195,14 @@ Partial Public Class frmTransPIC
     Public Sub ImprimeTicketCJNonDelivre(ByVal adr As Integer, ByVal champs As Hashtable)
 
         If Printers.Count = 0 Then Exit Sub
-        If Printers.Item([Global].Appli.Automate) Is Nothing Then Exit Sub
+        If Printers.Item([Global].Appli.Kiosk) Is Nothing Then Exit Sub
 
         Dim res As New Text.StringBuilder
         Dim pri As Printer
 
         ' The Hashtable item is converted implicitly. An entry that is not a Printer throws
         ' InvalidCastException here.
-        pri = Printers.Item([Global].Appli.Automate)
+        pri = Printers.Item([Global].Appli.Kiosk)
         Dim sFont As String = ""
 
         '-----Init
@@ -279,7 +279,7 @@ Partial Public Class frmTransPIC
 
         ' Same routing as the card receipt: the port only for an Automate container with a port
         ' number above 0, otherwise the printer of the card at adr.
-        If _AppliConteneur = [Global].Appli.Automate Then
+        If _AppliConteneur = [Global].Appli.Kiosk Then
             If ConfigEVROTEC.Value("iKSKImpPortCom", 0) > 0 Then
                 ImprimerTicket(res.ToString)
             Else

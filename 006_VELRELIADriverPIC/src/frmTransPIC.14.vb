@@ -19,20 +19,20 @@ Partial Public Class frmTransPIC
             Dim AppliChoisie As Appli
             Dim Line As New StringBuilder
 
-            If Printers(Appli.Cuisine) IsNot Nothing Then
-                AppliChoisie = Appli.Cuisine
-            ElseIf Printers(Appli.Validation) IsNot Nothing Then
-                AppliChoisie = Appli.Validation
-            ElseIf Printers(Appli.Administration) IsNot Nothing Then
-                AppliChoisie = Appli.Administration
-            ElseIf Printers(Appli.Controles) IsNot Nothing Then
-                AppliChoisie = Appli.Controles
-            ElseIf Printers(Appli.Clients) IsNot Nothing Then
-                AppliChoisie = Appli.Clients
-            ElseIf Printers(Appli.Depileur) IsNot Nothing Then
-                AppliChoisie = Appli.Depileur
-            ElseIf Printers(Appli.AETicket) IsNot Nothing Then
-                AppliChoisie = Appli.AETicket
+            If Printers(Appli.Self) IsNot Nothing Then
+                AppliChoisie = Appli.Self
+            ElseIf Printers(Appli.Reservation) IsNot Nothing Then
+                AppliChoisie = Appli.Reservation
+            ElseIf Printers(Appli.Cafeteria) IsNot Nothing Then
+                AppliChoisie = Appli.Cafeteria
+            ElseIf Printers(Appli.Acces) IsNot Nothing Then
+                AppliChoisie = Appli.Acces
+            ElseIf Printers(Appli.Retard) IsNot Nothing Then
+                AppliChoisie = Appli.Retard
+            ElseIf Printers(Appli.Consultation) IsNot Nothing Then
+                AppliChoisie = Appli.Consultation
+            ElseIf Printers(Appli.Photocopie) IsNot Nothing Then
+                AppliChoisie = Appli.Photocopie
             End If
 
             If Printers(AppliChoisie) Is Nothing Then Exit Sub
@@ -242,7 +242,7 @@ Partial Public Class frmTransPIC
         Dim Ligne As String
         Dim Imprimante As Printer
 
-        Imprimante = CType(Printers(Appli.Administration), Printer)
+        Imprimante = CType(Printers(Appli.Cafeteria), Printer)
         Ligne = Imprimante.OuvrirTiroirCaisse()
 
         Select Case CInt(ConfigEVROTEC.Value("iCFTImpPortCom", 0))
@@ -250,7 +250,7 @@ Partial Public Class frmTransPIC
                 ImprimerTicket(Ligne)
 
             Case 0 'Via le Pic Imprimante
-                ImprimerTicket(adr, CType(Printers(Appli.Administration), Printer), Ligne)
+                ImprimerTicket(adr, CType(Printers(Appli.Cafeteria), Printer), Ligne)
 
             Case Else 'Via le port com interne
                 ImprimerTicket(Ligne)

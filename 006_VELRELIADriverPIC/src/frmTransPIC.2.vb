@@ -358,34 +358,34 @@ Partial Public Class frmTransPIC
         '---------------------------------------------------
         Select Case ConfigEVROTEC.Value("iSelfImpModel", CInt(0))
             Case TicketPrinter.CBM_750
-                Printers.Add(VELRELIA.Global.Appli.OP_SELFCARE, New CBM750)
+                Printers.Add(VELRELIA.Global.Appli.Self, New CBM750)
             Case TicketPrinter.Epson_TSP700
-                Printers.Add(VELRELIA.Global.Appli.OP_SELFCARE, New TSP700)
+                Printers.Add(VELRELIA.Global.Appli.Self, New TSP700)
             Case TicketPrinter.ODP200, TicketPrinter.Samsung_KR3
-                Printers.Add(VELRELIA.Global.Appli.OP_SELFCARE, New ODP200)
+                Printers.Add(VELRELIA.Global.Appli.Self, New ODP200)
             Case TicketPrinter.PMU230
-                Printers.Add(VELRELIA.Global.Appli.OP_SELFCARE, New PMU23XX)
+                Printers.Add(VELRELIA.Global.Appli.Self, New PMU23XX)
             Case TicketPrinter.THERMOG_MONO
-                Printers.Add(VELRELIA.Global.Appli.OP_SELFCARE, New TG2460)
+                Printers.Add(VELRELIA.Global.Appli.Self, New TG2460)
             Case TicketPrinter.THERMOG_HORIZON
-                Printers.Add(VELRELIA.Global.Appli.OP_SELFCARE, New TG2460("H"))
+                Printers.Add(VELRELIA.Global.Appli.Self, New TG2460("H"))
         End Select
         '---------------------------------------------------
         ' IMPRIMANTE RESERVATION = RESA
         '---------------------------------------------------
         Select Case ConfigEVROTEC.Value("iRSVImpModel", CInt(0))
             Case TicketPrinter.CBM_750
-                Printers.Add(VELRELIA.Global.Appli.OP_RESA, New CBM750)
+                Printers.Add(VELRELIA.Global.Appli.Reservation, New CBM750)
             Case TicketPrinter.Epson_TSP700
-                Printers.Add(VELRELIA.Global.Appli.OP_RESA, New TSP700)
+                Printers.Add(VELRELIA.Global.Appli.Reservation, New TSP700)
             Case TicketPrinter.ODP200, TicketPrinter.Samsung_KR3
-                Printers.Add(VELRELIA.Global.Appli.OP_RESA, New ODP200)
+                Printers.Add(VELRELIA.Global.Appli.Reservation, New ODP200)
             Case TicketPrinter.PMU230
-                Printers.Add(VELRELIA.Global.Appli.OP_RESA, New PMU23XX)
+                Printers.Add(VELRELIA.Global.Appli.Reservation, New PMU23XX)
             Case TicketPrinter.THERMOG_MONO
-                Printers.Add(VELRELIA.Global.Appli.OP_RESA, New TG2460)
+                Printers.Add(VELRELIA.Global.Appli.Reservation, New TG2460)
             Case TicketPrinter.THERMOG_HORIZON
-                Printers.Add(VELRELIA.Global.Appli.OP_RESA, New TG2460("H"))
+                Printers.Add(VELRELIA.Global.Appli.Reservation, New TG2460("H"))
         End Select
         'REV437 : CFT Compilation, TSP 700
         '---------------------------------------------------
@@ -393,85 +393,85 @@ Partial Public Class frmTransPIC
         '---------------------------------------------------
         Select Case ConfigEVROTEC.Value("iCFTImpModel", CInt(0))
             Case TicketPrinter.CBM_750
-                Printers.Add(VELRELIA.Global.Appli.OP_CFT, New CBM750)
+                Printers.Add(VELRELIA.Global.Appli.Cafeteria, New CBM750)
             Case TicketPrinter.Epson_TSP700
-                Printers.Add(VELRELIA.Global.Appli.OP_CFT, New TSP700)
+                Printers.Add(VELRELIA.Global.Appli.Cafeteria, New TSP700)
             Case TicketPrinter.ODP200, TicketPrinter.Samsung_KR3
-                Printers.Add(VELRELIA.Global.Appli.OP_CFT, New ODP200)
+                Printers.Add(VELRELIA.Global.Appli.Cafeteria, New ODP200)
             Case TicketPrinter.PMU230
-                Printers.Add(VELRELIA.Global.Appli.OP_CFT, New PMU23XX)
+                Printers.Add(VELRELIA.Global.Appli.Cafeteria, New PMU23XX)
             Case TicketPrinter.THERMOG_MONO
-                Printers.Add(VELRELIA.Global.Appli.OP_CFT, New TG2460)
+                Printers.Add(VELRELIA.Global.Appli.Cafeteria, New TG2460)
             Case TicketPrinter.THERMOG_HORIZON
-                Printers.Add(VELRELIA.Global.Appli.OP_CFT, New TG2460("H"))
+                Printers.Add(VELRELIA.Global.Appli.Cafeteria, New TG2460("H"))
         End Select
         '---------------------------------------------------
         ' IMPRIMANTE TICKET CENTRE = ACC
         '---------------------------------------------------
         Select Case ConfigEVROTEC.Value("iACCImpModel", CInt(0))
             Case TicketPrinter.CBM_750
-                Printers.Add(VELRELIA.Global.Appli.OP_ACC, New CBM750)
+                Printers.Add(VELRELIA.Global.Appli.Acces, New CBM750)
             Case TicketPrinter.Epson_TSP700
-                Printers.Add(VELRELIA.Global.Appli.OP_ACC, New TSP700)
+                Printers.Add(VELRELIA.Global.Appli.Acces, New TSP700)
             Case TicketPrinter.ODP200, TicketPrinter.Samsung_KR3
-                Printers.Add(VELRELIA.Global.Appli.OP_ACC, New ODP200)
+                Printers.Add(VELRELIA.Global.Appli.Acces, New ODP200)
             Case TicketPrinter.PMU230
-                Printers.Add(VELRELIA.Global.Appli.OP_ACC, New PMU23XX)
+                Printers.Add(VELRELIA.Global.Appli.Acces, New PMU23XX)
             Case TicketPrinter.THERMOG_MONO
-                Printers.Add(VELRELIA.Global.Appli.OP_ACC, New TG2460)
+                Printers.Add(VELRELIA.Global.Appli.Acces, New TG2460)
             Case TicketPrinter.THERMOG_HORIZON
-                Printers.Add(VELRELIA.Global.Appli.OP_ACC, New TG2460("H"))
+                Printers.Add(VELRELIA.Global.Appli.Acces, New TG2460("H"))
         End Select
         '---------------------------------------------------
         ' IMPRIMANTE ABUS = RTD
         '---------------------------------------------------
         Select Case ConfigEVROTEC.Value("iRTDImpModel", CInt(0))
             Case TicketPrinter.CBM_750
-                Printers.Add(VELRELIA.Global.Appli.OP_RTD, New CBM750)
+                Printers.Add(VELRELIA.Global.Appli.Retard, New CBM750)
             Case TicketPrinter.Epson_TSP700
-                Printers.Add(VELRELIA.Global.Appli.OP_RTD, New TSP700)
+                Printers.Add(VELRELIA.Global.Appli.Retard, New TSP700)
             Case TicketPrinter.ODP200, TicketPrinter.Samsung_KR3
-                Printers.Add(VELRELIA.Global.Appli.OP_RTD, New ODP200)
+                Printers.Add(VELRELIA.Global.Appli.Retard, New ODP200)
             Case TicketPrinter.PMU230
-                Printers.Add(VELRELIA.Global.Appli.OP_RTD, New PMU23XX)
+                Printers.Add(VELRELIA.Global.Appli.Retard, New PMU23XX)
             Case TicketPrinter.THERMOG_MONO
-                Printers.Add(VELRELIA.Global.Appli.OP_RTD, New TG2460)
+                Printers.Add(VELRELIA.Global.Appli.Retard, New TG2460)
             Case TicketPrinter.THERMOG_HORIZON
-                Printers.Add(VELRELIA.Global.Appli.OP_RTD, New TG2460("H"))
+                Printers.Add(VELRELIA.Global.Appli.Retard, New TG2460("H"))
         End Select
         '---------------------------------------------------
         ' IMPRIMANTE CLIENT SPECIAL = OP_CLT
         '---------------------------------------------------
         Select Case ConfigEVROTEC.Value("iCLTImpModel", CInt(0))
             Case TicketPrinter.CBM_750
-                Printers.Add(VELRELIA.Global.Appli.OP_CLT, New CBM750)
+                Printers.Add(VELRELIA.Global.Appli.Consultation, New CBM750)
             Case TicketPrinter.Epson_TSP700
-                Printers.Add(VELRELIA.Global.Appli.OP_CLT, New TSP700)
+                Printers.Add(VELRELIA.Global.Appli.Consultation, New TSP700)
             Case TicketPrinter.ODP200, TicketPrinter.Samsung_KR3
-                Printers.Add(VELRELIA.Global.Appli.OP_CLT, New ODP200)
+                Printers.Add(VELRELIA.Global.Appli.Consultation, New ODP200)
             Case TicketPrinter.PMU230
-                Printers.Add(VELRELIA.Global.Appli.OP_CLT, New PMU23XX)
+                Printers.Add(VELRELIA.Global.Appli.Consultation, New PMU23XX)
             Case TicketPrinter.THERMOG_MONO
-                Printers.Add(VELRELIA.Global.Appli.OP_CLT, New TG2460)
+                Printers.Add(VELRELIA.Global.Appli.Consultation, New TG2460)
             Case TicketPrinter.THERMOG_HORIZON
-                Printers.Add(VELRELIA.Global.Appli.OP_CLT, New TG2460("H"))
+                Printers.Add(VELRELIA.Global.Appli.Consultation, New TG2460("H"))
         End Select
         '---------------------------------------------------
         ' IMPRIMANTE COPY = OP_CPY
         '---------------------------------------------------
         Select Case ConfigEVROTEC.Value("iCPYImpModel", CInt(0))
             Case TicketPrinter.CBM_750
-                Printers.Add(VELRELIA.Global.Appli.OP_CPY, New CBM750)
+                Printers.Add(VELRELIA.Global.Appli.Photocopie, New CBM750)
             Case TicketPrinter.Epson_TSP700
-                Printers.Add(VELRELIA.Global.Appli.OP_CPY, New TSP700)
+                Printers.Add(VELRELIA.Global.Appli.Photocopie, New TSP700)
             Case TicketPrinter.ODP200, TicketPrinter.Samsung_KR3
-                Printers.Add(VELRELIA.Global.Appli.OP_CPY, New ODP200)
+                Printers.Add(VELRELIA.Global.Appli.Photocopie, New ODP200)
             Case TicketPrinter.PMU230
-                Printers.Add(VELRELIA.Global.Appli.OP_CPY, New PMU23XX)
+                Printers.Add(VELRELIA.Global.Appli.Photocopie, New PMU23XX)
             Case TicketPrinter.THERMOG_MONO
-                Printers.Add(VELRELIA.Global.Appli.OP_CPY, New TG2460)
+                Printers.Add(VELRELIA.Global.Appli.Photocopie, New TG2460)
             Case TicketPrinter.THERMOG_HORIZON
-                Printers.Add(VELRELIA.Global.Appli.OP_CPY, New TG2460("H"))
+                Printers.Add(VELRELIA.Global.Appli.Photocopie, New TG2460("H"))
         End Select
         Dim KSKPrint As Object = Nothing
         '-----------------------------------------
@@ -492,16 +492,16 @@ Partial Public Class frmTransPIC
                 KSKPrint = New TG2460("H")
         End Select
         'REV2 , Connexion Evrotec/VXT Centralisée
-        If _AppliConteneur = VELRELIA.Global.Appli.OP_KSK Then
-            Printers.Remove(VELRELIA.Global.Appli.OP_ACC)
-            Printers.Add(VELRELIA.Global.Appli.OP_ACC, KSKPrint)
-            Printers.Remove(VELRELIA.Global.Appli.OP_CLT)
-            Printers.Add(VELRELIA.Global.Appli.OP_CLT, KSKPrint)
-            Printers.Remove(VELRELIA.Global.Appli.OP_RTD)
-            Printers.Add(VELRELIA.Global.Appli.OP_RTD, KSKPrint)
-            Printers.Remove(VELRELIA.Global.Appli.OP_RESA)
-            Printers.Add(VELRELIA.Global.Appli.OP_RESA, KSKPrint)
-            Printers.Add(VELRELIA.Global.Appli.OP_KSK, KSKPrint)
+        If _AppliConteneur = VELRELIA.Global.Appli.Kiosk Then
+            Printers.Remove(VELRELIA.Global.Appli.Acces)
+            Printers.Add(VELRELIA.Global.Appli.Acces, KSKPrint)
+            Printers.Remove(VELRELIA.Global.Appli.Consultation)
+            Printers.Add(VELRELIA.Global.Appli.Consultation, KSKPrint)
+            Printers.Remove(VELRELIA.Global.Appli.Retard)
+            Printers.Add(VELRELIA.Global.Appli.Retard, KSKPrint)
+            Printers.Remove(VELRELIA.Global.Appli.Reservation)
+            Printers.Add(VELRELIA.Global.Appli.Reservation, KSKPrint)
+            Printers.Add(VELRELIA.Global.Appli.Kiosk, KSKPrint)
         End If
     End Sub
 #End Region 'GetPrinters

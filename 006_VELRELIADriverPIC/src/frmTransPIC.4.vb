@@ -30,7 +30,7 @@ Partial Public Class frmTransPIC
 
         ' The printer is looked up by key. A missing entry leaves MyPrinter as Nothing, and the
         ' Init call then throws NullReferenceException.
-        MyPrinter = Printers(Appli.TransTicketSA)
+        MyPrinter = Printers(Appli.Cafeteria)
 
 
         TicketCafet.Append(MyPrinter.Init)
@@ -239,7 +239,7 @@ Partial Public Class frmTransPIC
         Dim myRowIndex As Integer
         Dim Arti As String
 
-        MyPrinter = Printers(Appli.TransTicketSA)
+        MyPrinter = Printers(Appli.Cafeteria)
 
         TicketSynth.Append(MyPrinter.Init)
         ligne = EnteteTicketCafet(Champs, "CONSOMMATIONS", Champs(ChampsUtilsTicket.Date), Champs(ChampsUtilsTicket.Usage), _
@@ -364,7 +364,7 @@ Partial Public Class frmTransPIC
         Dim IndexRow As Integer
         Dim DateCourte As Boolean
 
-        MyPrinter = Printers(Appli.TransTicketSA)
+        MyPrinter = Printers(Appli.Cafeteria)
         TicketEncais.Append(MyPrinter.Init)
 
         ligne = EnteteTicketCafet(Champs, "ENCAISSEMENTS", Champs(ChampsUtilsTicket.Date), "", _
@@ -434,7 +434,7 @@ Partial Public Class frmTransPIC
         Dim MontantTotal As Integer
         Dim IndexRow As Integer
 
-        MyPrinter = Printers(Appli.TransTicketSA)
+        MyPrinter = Printers(Appli.Cafeteria)
         TicketCout.Append(MyPrinter.Init)
 
         ligne = EnteteTicketCafet(Champs, "COUT DE REVIENT", Champs(ChampsUtilsTicket.Date), Champs(ChampsUtilsTicket.Usage), _

@@ -26,9 +26,9 @@ Partial Public Class frmTransPIC
         End If
         ' The printer Init sequence is prepended here, so text passed straight to the one-argument
         ' overload must already carry it.
-        TextToPrint = DirectCast(Me.Printers([Global].Appli.control), Printer).Init() & TextToPrint
+        TextToPrint = DirectCast(Me.Printers([Global].Appli.Kiosk), Printer).Init() & TextToPrint
         If CoupePapier Then
-            TextToPrint = TextToPrint & DirectCast(Me.Printers([Global].Appli.control), Printer).PreparerCoupure(Printer.CoupurePapier.Total)
+            TextToPrint = TextToPrint & DirectCast(Me.Printers([Global].Appli.Kiosk), Printer).PreparerCoupure(Printer.CoupurePapier.Total)
         End If
         Me.ImprimerTicket(TextToPrint)
     End Sub
@@ -70,7 +70,7 @@ Partial Public Class frmTransPIC
 
     Private Function EnteteTicketCafet(ByVal Champs As Hashtable, ByVal TitreLine1 As String, Optional ByVal TitreLine2 As String = "", Optional ByVal TitreLine3 As String = "", Optional ByVal TitreLine4 As String = "") As String
         Dim sLine As New StringBuilder
-        Dim _CurrentPrinter As Printer = DirectCast(Me.Printers([Global].Appli.caisse), Printer)
+        Dim _CurrentPrinter As Printer = DirectCast(Me.Printers([Global].Appli.Cafeteria), Printer)
         sLine.Append(_CurrentPrinter.Init())
         Dim Message As String = ""
         sLine.Append(_CurrentPrinter.PreparerLigne(Message, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir, Printer.Alignement.Gauche))
@@ -423,28 +423,28 @@ Partial Public Class frmTransPIC
             Exit Sub
         End If
         ' A meteo printer entry is required even when the ticket is not printed locally.
-        If Printers([Global].Appli.meteo) Is Nothing Then
+        If Printers([Global].Appli.Self) Is Nothing Then
             Exit Sub
         End If
         Dim ligne As String
         Dim TicketLine(20) As String
         ligne = Now.ToShortDateString & " " & Date.Now.ToShortTimeString
-        TicketLine(0) = (DirectCast(Me.Printers([Global].Appli.meteo), Printer).Init() & DirectCast(Me.Printers([Global].Appli.meteo), Printer).PreparerLigne(ligne, Printer.FontStyle.Normal, Printer.FontTaille.Double, Printer.FontCouleur.Rouge))
+        TicketLine(0) = (DirectCast(Me.Printers([Global].Appli.Self), Printer).Init() & DirectCast(Me.Printers([Global].Appli.Self), Printer).PreparerLigne(ligne, Printer.FontStyle.Normal, Printer.FontTaille.Double, Printer.FontCouleur.Rouge))
         ' A missing champs entry concatenates as empty text.
         ligne = champs(ChampsUtilsTicket.Usage) & "  " & Now.ToLongTimeString & "        BORNE " & champs(ChampsUtilsTicket.BornePassage)
-        TicketLine(1) = (DirectCast(Me.Printers([Global].Appli.meteo), Printer).PreparerLigne(ligne, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir))
+        TicketLine(1) = (DirectCast(Me.Printers([Global].Appli.Self), Printer).PreparerLigne(ligne, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir))
         ligne = ""
-        TicketLine(2) = (DirectCast(Me.Printers([Global].Appli.meteo), Printer).PreparerLigne(ligne, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir))
+        TicketLine(2) = (DirectCast(Me.Printers([Global].Appli.Self), Printer).PreparerLigne(ligne, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir))
         ligne = "CARTE INCONNUE : " & champs(ChampsUtilsTicket.Carte1)
-        TicketLine(3) = (DirectCast(Me.Printers([Global].Appli.meteo), Printer).PreparerLigne(ligne, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Rouge))
-        TicketLine(4) = (DirectCast(Me.Printers([Global].Appli.meteo), Printer).PreparerCoupure(Printer.CoupurePapier.Total))
+        TicketLine(3) = (DirectCast(Me.Printers([Global].Appli.Self), Printer).PreparerLigne(ligne, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Rouge))
+        TicketLine(4) = (DirectCast(Me.Printers([Global].Appli.Self), Printer).PreparerCoupure(Printer.CoupurePapier.Total))
         Dim strTicket As String = TicketLine(0) & TicketLine(1) & TicketLine(2) & TicketLine(3) & TicketLine(4)
         ' The local serial printer is used only inside the meteo container with iSelfImpPortCom
         ' above 0; otherwise the ticket goes through the address overload with the meteo printer.
-        If _AppliConteneur = [Global].Appli.meteo AndAlso Variables.ConfigEVROTEC.Value("iSelfImpPortCom", 0) > 0 Then
+        If _AppliConteneur = [Global].Appli.Self AndAlso Variables.ConfigEVROTEC.Value("iSelfImpPortCom", 0) > 0 Then
             Me.ImprimerTicket(strTicket)
         Else
-            Me.ImprimerTicket(adr, DirectCast(Me.Printers([Global].Appli.meteo), Printer), strTicket)
+            Me.ImprimerTicket(adr, DirectCast(Me.Printers([Global].Appli.Self), Printer), strTicket)
         End If
     End Sub
 

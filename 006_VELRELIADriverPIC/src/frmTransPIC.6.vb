@@ -92,7 +92,7 @@ Partial Public Class frmTransPIC
         If _AppliConteneur = 20 AndAlso ConfigEVROTEC.Value("iKSKImpPortCom", 0) > 0 Then
             ImprimerTicket(TicketBuilder.ToString)
         Else
-            ImprimerTicket(adr, Printers(VELRELIA.Global.Appli.AutomateCaisse), TicketBuilder.ToString)
+            ImprimerTicket(adr, Printers(VELRELIA.Global.Appli.Kiosk), TicketBuilder.ToString)
         End If
     End Sub
 #End Region

@@ -17,7 +17,7 @@ Partial Public Class frmTransPIC
 		' With no printers, or none for this application, nothing is printed and no error is
 		' raised.
 		If Printers.Count = 0 Then Exit Sub
-		If Printers.Item(Appli.Conteneur) Is Nothing Then Exit Sub
+		If Printers.Item(Appli.Reservation) Is Nothing Then Exit Sub
 
 		Dim i As Integer
 		' The array has 21 slots, 0 to 20. Each slot holds one prepared printer line in a fixed
@@ -26,36 +26,36 @@ Partial Public Class frmTransPIC
 		Dim [lib] As String = ""
         ' The printer's Init sequence goes in front of the first, blank line, so it is sent before
         ' any text.
-        Ligne(0) = CType(Printers.Item(Appli.Conteneur), Printer).Init + CType(Printers.Item(Appli.Conteneur), Printer).PreparerLigne([lib])
+        Ligne(0) = CType(Printers.Item(Appli.Reservation), Printer).Init + CType(Printers.Item(Appli.Reservation), Printer).PreparerLigne([lib])
 
         [lib] = System.DateTime.Now.ToShortDateString & " " & System.DateTime.Now.ToShortTimeString & "  " & champs(ChampsUtilsTicket.NumeroSerie) & "  Borne réserv : " & champs(ChampsUtilsTicket.BornePassage)
-        Ligne(1) = CType(Printers.Item(Appli.Conteneur), Printer).PreparerLigne([lib])
+        Ligne(1) = CType(Printers.Item(Appli.Reservation), Printer).PreparerLigne([lib])
 
 		[lib] = CType(champs(ChampsUtilsTicket.Etablissement), String)
-        Ligne(2) = CType(Printers.Item(Appli.Conteneur), Printer).PreparerLigne([lib])
+        Ligne(2) = CType(Printers.Item(Appli.Reservation), Printer).PreparerLigne([lib])
 		[lib] = ""
-        Ligne(3) = CType(Printers.Item(Appli.Conteneur), Printer).PreparerLigne([lib])
+        Ligne(3) = CType(Printers.Item(Appli.Reservation), Printer).PreparerLigne([lib])
         [lib] = champs(ChampsUtilsTicket.Nom) & " " & champs(ChampsUtilsTicket.Prenom)
-        Ligne(4) = CType(Printers.Item(Appli.Conteneur), Printer).PreparerLigne([lib], , , Printer.FontCouleur.Rouge)
+        Ligne(4) = CType(Printers.Item(Appli.Reservation), Printer).PreparerLigne([lib], , , Printer.FontCouleur.Rouge)
 		[lib] = "Carte N° : " & champs(ChampsUtilsTicket.Carte1) & "      " & champs(ChampsUtilsTicket.Carte2)
-		Ligne(5) = CType(Printers.Item(Appli.Conteneur), Printer).PreparerLigne([lib], Printer.FontStyle.Gras)
+		Ligne(5) = CType(Printers.Item(Appli.Reservation), Printer).PreparerLigne([lib], Printer.FontStyle.Gras)
 		[lib] = champs(ChampsUtilsTicket.Regime) & " " & champs(ChampsUtilsTicket.Division)
-		Ligne(6) = CType(Printers.Item(Appli.Conteneur), Printer).PreparerLigne([lib])
+		Ligne(6) = CType(Printers.Item(Appli.Reservation), Printer).PreparerLigne([lib])
 		[lib] = "Solde : " & champs(ChampsUtilsTicket.SoldeArgent) & "   soit " & champs(ChampsUtilsTicket.SoldeRepas) & " " & champs(ChampsUtilsTicket.UsageAbrev)
-		Ligne(7) = CType(Printers.Item(Appli.Conteneur), Printer).PreparerLigne([lib])
+		Ligne(7) = CType(Printers.Item(Appli.Reservation), Printer).PreparerLigne([lib])
         [lib] = "BON POUR LE " & champs(ChampsUtilsTicket.Usage).ToString.ToUpper
-        Ligne(8) = CType(Printers.Item(Appli.Conteneur), Printer).PreparerLigne([lib], , Printer.FontTaille.Double, Printer.FontCouleur.Rouge)
+        Ligne(8) = CType(Printers.Item(Appli.Reservation), Printer).PreparerLigne([lib], , Printer.FontTaille.Double, Printer.FontCouleur.Rouge)
         [lib] = "du " & champs(ChampsUtilsTicket.DateRepasReserve)
-        Ligne(9) = CType(Printers.Item(Appli.Conteneur), Printer).PreparerLigne([lib], , Printer.FontTaille.Double, Printer.FontCouleur.Rouge)
+        Ligne(9) = CType(Printers.Item(Appli.Reservation), Printer).PreparerLigne([lib], , Printer.FontTaille.Double, Printer.FontCouleur.Rouge)
         [lib] = "Borne Self : " & champs(ChampsUtilsTicket.BorneAutoriseSelf)
-        Ligne(10) = CType(Printers.Item(Appli.Conteneur), Printer).PreparerLigne([lib], Printer.FontStyle.Gras, , Printer.FontCouleur.Rouge)
+        Ligne(10) = CType(Printers.Item(Appli.Reservation), Printer).PreparerLigne([lib], Printer.FontStyle.Gras, , Printer.FontCouleur.Rouge)
         ' IsNumeric runs first, and AndAlso stops there, so a non-numeric quantity never reaches
         ' the "> 1" comparison.
         If IsNumeric(champs(ChampsUtilsTicket.NbReservationsSelf)) AndAlso champs(ChampsUtilsTicket.NbReservationsSelf) > 1 Then
             [lib] = " *** Quantité : " & champs(ChampsUtilsTicket.NbReservationsSelf) & " ***"
-            Ligne(11) = CType(Printers.Item(Appli.Conteneur), Printer).PreparerLigne([lib], Printer.FontStyle.Gras, Printer.FontTaille.Double, Printer.FontCouleur.Rouge)
+            Ligne(11) = CType(Printers.Item(Appli.Reservation), Printer).PreparerLigne([lib], Printer.FontStyle.Gras, Printer.FontTaille.Double, Printer.FontCouleur.Rouge)
         End If
-        Ligne(12) = CType(Printers.Item(Appli.Conteneur), Printer).PreparerCoupure(Printer.CoupurePapier.Total)
+        Ligne(12) = CType(Printers.Item(Appli.Reservation), Printer).PreparerCoupure(Printer.CoupurePapier.Total)
         [lib] = Nothing
         ' Joins all 21 slots in order. Unset slots add nothing, so the paper cut in slot 12 always
         ' comes last, and slot 11 is empty unless several meals were booked.
@@ -63,12 +63,12 @@ Partial Public Class frmTransPIC
             [lib] = ([lib] + Ligne(i))
         Next
         ' For the kiosk, a positive iKSKImpPortCom sends the ticket through the overload that
-        ' takes no printer. Otherwise it goes to the printer registered for Appli.Conteneur at
+        ' takes no printer. Otherwise it goes to the printer registered for Appli.Reservation at
         ' adr.
         If _AppliConteneur = Appli.Kiosk AndAlso Variables.ConfigEVROTEC.Value("iKSKImpPortCom", 0) > 0 Then
             ImprimerTicket([lib])
         Else
-            ImprimerTicket(adr, CType(Printers.Item(Appli.Conteneur), Printer), [lib])
+            ImprimerTicket(adr, CType(Printers.Item(Appli.Reservation), Printer), [lib])
         End If
 
     End Sub
@@ -82,10 +82,10 @@ Partial Public Class frmTransPIC
     Public Sub ImprimerTicketReservRecap(ByVal adr As Integer, ByVal champs As Hashtable)
 
 		If Printers.Count = 0 Then Exit Sub
-		If Printers.Item(Appli.Conteneur) Is Nothing Then Exit Sub
+		If Printers.Item(Appli.Reservation) Is Nothing Then Exit Sub
 
 		Dim sb As New StringBuilder
-		Dim imprimante As Printer = CType(Printers.Item(Appli.Conteneur), Printer)
+		Dim imprimante As Printer = CType(Printers.Item(Appli.Reservation), Printer)
         Dim dt As DataTable
         Dim defaillance As String
         Dim [lib], borne As String
@@ -192,8 +192,8 @@ Partial Public Class frmTransPIC
     Public Sub ImprimerTicketCafet(ByVal adr As Integer, ByVal Champs As Hashtable, ByVal Type As TypeTicketCafet)
 
         If Printers.Count = 0 Then Exit Sub
-        ' Cafeteria tickets always look up the Poscaf printer, whatever Appli.Conteneur is.
-        If Printers.Item(Appli.Poscaf) Is Nothing Then Exit Sub
+        ' Cafeteria tickets always look up the Poscaf printer, whatever Appli.Reservation is.
+        If Printers.Item(Appli.Cafeteria) Is Nothing Then Exit Sub
 
         Dim s As String = ""
 
@@ -220,7 +220,7 @@ Partial Public Class frmTransPIC
             Case -1
                 ImprimerTicket(s)
             Case 0
-                ImprimerTicket(adr, CType(Printers.Item(Appli.Poscaf), Printer), s)
+                ImprimerTicket(adr, CType(Printers.Item(Appli.Cafeteria), Printer), s)
             Case Else
                 ImprimerTicket(s)
         End Select

@@ -215,11 +215,11 @@ Partial Public Class frmTransPIC
 
             'lancement de l'impression
             Select Case _AppliConteneur
-                Case Appli.CFT
+                Case Appli.Cafeteria
                     ' A missing config key falls back to 0, which routes the receipt to the
                     ' controller.
                     portImpression = Variables.ConfigEVROTEC.Value("iCFTImpPortCom", 0)
-                Case Appli.KSK
+                Case Appli.Kiosk
                     portImpression = Variables.ConfigEVROTEC.Value("iKSKImpPortCom", 0)
             End Select
 
@@ -353,11 +353,11 @@ Partial Public Class frmTransPIC
 
             'lancement de l'impression
             Select Case _AppliConteneur
-                Case Appli.CFT
+                Case Appli.Cafeteria
                     ' A missing config key falls back to 0, which routes the invoice to the
                     ' controller.
                     portImpression = Variables.ConfigEVROTEC.Value("iCFTImpPortCom", 0)
-                Case Appli.KSK
+                Case Appli.Kiosk
                     portImpression = Variables.ConfigEVROTEC.Value("iKSKImpPortCom", 0)
             End Select
 

@@ -324,7 +324,7 @@ Partial Public Class frmTransPIC
     Private Sub Init(ByVal NumPort As Int32, ByVal Application As [Global].Appli, ByVal bIgnorerAutoConf As Boolean)
         ' When the RS232 reader flag is set for this application, the reader uses the direct
         ' ComRS232 port and ComPIC is not configured. Otherwise the PIC cards go through ComPIC.
-        If (ConfigEVROTEC.Value("bSelfLecteurRS232", False) AndAlso Application = [Global].Appli.Selfservice) OrElse _
+        If (ConfigEVROTEC.Value("bSelfLecteurRS232", False) AndAlso Application = [Global].Appli.Self) OrElse _
         (ConfigEVROTEC.Value("bCFTLecteurRS232", False) AndAlso Application = [Global].Appli.Cafeteria) OrElse _
         (ConfigEVROTEC.Value("bKSKLecteurRS232", False) AndAlso Application = [Global].Appli.Kiosk) Then
             If NumPort > 0 Then
@@ -362,7 +362,7 @@ Partial Public Class frmTransPIC
         ElseIf Application = [Global].Appli.Kiosk Then
             InitComImprimanteKiosk()
 
-        ElseIf Application = [Global].Appli.Selfservice Then
+        ElseIf Application = [Global].Appli.Self Then
             InitComImprimanteSelf()
         End If
         ' This is assigned only after the printer and display init above, so their catch blocks
@@ -375,7 +375,7 @@ Partial Public Class frmTransPIC
             ' AndAlso binds tighter than OrElse, so this reads as (Kiosk and model 5 or 6) or
             ' (Selfservice and model 5 or 6). A Cafeteria printer never gets EtatTG2460 here.
             If _AppliConteneur = [Global].Appli.Kiosk AndAlso (ConfigEVROTEC.Value("iKSKImpModel", 0) = 5 OrElse ConfigEVROTEC.Value("iKSKImpModel", 0) = 6) OrElse _
-            _AppliConteneur = [Global].Appli.Selfservice AndAlso (ConfigEVROTEC.Value("iSelfImpModel", 0) = 5 OrElse ConfigEVROTEC.Value("iSelfImpModel", 0) = 6) Then
+            _AppliConteneur = [Global].Appli.Self AndAlso (ConfigEVROTEC.Value("iSelfImpModel", 0) = 5 OrElse ConfigEVROTEC.Value("iSelfImpModel", 0) = 6) Then
                 EtatTG2460 = New EtatPrinterEventArgs(ComImprimante)
 
             End If
@@ -441,19 +441,19 @@ Partial Public Class frmTransPIC
         If adr = 0 Then Return ""
         Dim parametre As String = ""
         Select Case CInt(CartesPIC.Item(adr).Application)
-            Case [Global].Appli.Selfservice
+            Case [Global].Appli.Self
                 parametre = "iSelfAffDuree"
-            Case [Global].Appli.RSACCompact
+            Case [Global].Appli.Reservation
                 parametre = "iRSVAffDuree"
-            Case [Global].Appli.AccesSite
+            Case [Global].Appli.Acces
                 parametre = "iACCAffDuree"
             Case [Global].Appli.Cafeteria
                 parametre = "iCFTAffDuree"
-            Case [Global].Appli.Client
+            Case [Global].Appli.Consultation
                 parametre = "iCLTAffDuree"
-            Case [Global].Appli.Copie
+            Case [Global].Appli.Photocopie
                 parametre = "iCPYAffDuree"
-            Case [Global].Appli.RouteurTicket
+            Case [Global].Appli.Retard
                 parametre = "iRTDAffDuree"
         End Select
         ' The integer default 1 comes back as the string "1", since the function returns String.
@@ -464,19 +464,19 @@ Partial Public Class frmTransPIC
         If adr = 0 Then Return ""
         Dim parametre As String = ""
         Select Case CInt(CartesPIC.Item(adr).Application)
-            Case [Global].Appli.Selfservice
+            Case [Global].Appli.Self
                 parametre = "iSelfAffBrillance"
-            Case [Global].Appli.RSACCompact
+            Case [Global].Appli.Reservation
                 parametre = "iRSVAffBrillance"
-            Case [Global].Appli.AccesSite
+            Case [Global].Appli.Acces
                 parametre = "iACCAffBrillance"
             Case [Global].Appli.Cafeteria
                 parametre = "iCFTAffBrillance"
-            Case [Global].Appli.Client
+            Case [Global].Appli.Consultation
                 parametre = "iCLTAffBrillance"
-            Case [Global].Appli.Copie
+            Case [Global].Appli.Photocopie
                 parametre = "iCPYAffBrillance"
-            Case [Global].Appli.RouteurTicket
+            Case [Global].Appli.Retard
                 parametre = "iRTDAffBrillance"
         End Select
         ' The default is the three-character string "001", unlike the numeric defaults of the
@@ -489,13 +489,13 @@ Partial Public Class frmTransPIC
         If adr = 0 Then Return 2
         Dim parametre As String = ""
         Select Case CInt(CartesPIC.Item(adr).Application)
-            Case [Global].Appli.Selfservice
+            Case [Global].Appli.Self
                 parametre = "iSelfDureeOuverture"
             Case [Global].Appli.Cafeteria
                 ' Cafeteria reads the Selfservice key, so both share one door-opening time.
                 ' Applications not listed here have no key of their own.
                 parametre = "iSelfDureeOuverture"
-            Case [Global].Appli.AccesSite
+            Case [Global].Appli.Acces
                 parametre = "iACCDureeOuverture"
         End Select
         Return ConfigEVROTEC.Value(parametre, 2)
@@ -506,19 +506,19 @@ Partial Public Class frmTransPIC
         If adr = 0 Then Return 0
         Dim parametre As String = ""
         Select Case CInt(CartesPIC.Item(adr).Application)
-            Case [Global].Appli.Selfservice
+            Case [Global].Appli.Self
                 parametre = "iSelfBuzDuree"
-            Case [Global].Appli.RSACCompact
+            Case [Global].Appli.Reservation
                 parametre = "iRSVBuzDuree"
-            Case [Global].Appli.AccesSite
+            Case [Global].Appli.Acces
                 parametre = "iACCBuzDuree"
             Case [Global].Appli.Cafeteria
                 parametre = "iCFTBuzDuree"
-            Case [Global].Appli.Client
+            Case [Global].Appli.Consultation
                 parametre = "iCLTBuzDuree"
-            Case [Global].Appli.Copie
+            Case [Global].Appli.Photocopie
                 parametre = "iCPYBuzDuree"
-            Case [Global].Appli.RouteurTicket
+            Case [Global].Appli.Retard
                 parametre = "iRTDBuzDuree"
         End Select
         Return ConfigEVROTEC.Value(parametre, 500)

@@ -207,11 +207,11 @@ Partial Public Class frmTransPIC
                 Select Case True
                     ' Only boards whose application code belongs to the host application are
                     ' polled. Diffusion and DelestageLivraison poll every board.
-                    Case _AppliConteneur = VELRELIA.Global.Appli.KiosqueSelf And (PIC.Application = 1 OrElse PIC.Application = 19 OrElse PIC.Application = 22)
+                    Case _AppliConteneur = VELRELIA.Global.Appli.Self And (PIC.Application = 1 OrElse PIC.Application = 19 OrElse PIC.Application = 22)
                         CheckApp = True
-                    Case _AppliConteneur = VELRELIA.Global.Appli.KiosqueRetard And (PIC.Application = 6 OrElse PIC.Application = 2 OrElse PIC.Application = 5 OrElse PIC.Application = 8 OrElse PIC.Application = 16)
+                    Case _AppliConteneur = VELRELIA.Global.Appli.Centrale And (PIC.Application = 6 OrElse PIC.Application = 2 OrElse PIC.Application = 5 OrElse PIC.Application = 8 OrElse PIC.Application = 16)
                         CheckApp = True
-                    Case (_AppliConteneur = VELRELIA.Global.Appli.PointDePayement) And PIC.Application = 3
+                    Case (_AppliConteneur = VELRELIA.Global.Appli.Cafeteria) And PIC.Application = 3
                         CheckApp = True
                     Case _AppliConteneur = VELRELIA.Global.Appli.Diffusion
                         CheckApp = True
@@ -443,7 +443,7 @@ Sortie:
         If Not ComImprimante Is Nothing Then
             ' Status polling applies only to printer models 5 and 6. The model comes from
             ' iKSKImpModel for KiosqueRetard and from iSelfImpModel for KiosqueSelf.
-            If (_AppliConteneur = VELRELIA.Global.Appli.KiosqueRetard AndAlso (ConfigEVROTEC.Value("iKSKImpModel", 0) = 5 OrElse ConfigEVROTEC.Value("iKSKImpModel", 0) = 6)) OrElse (_AppliConteneur = VELRELIA.Global.Appli.KiosqueSelf AndAlso (ConfigEVROTEC.Value("iSelfImpModel", 0) = 5 OrElse ConfigEVROTEC.Value("iSelfImpModel", 0) = 6)) Then
+            If (_AppliConteneur = VELRELIA.Global.Appli.Centrale AndAlso (ConfigEVROTEC.Value("iKSKImpModel", 0) = 5 OrElse ConfigEVROTEC.Value("iKSKImpModel", 0) = 6)) OrElse (_AppliConteneur = VELRELIA.Global.Appli.Self AndAlso (ConfigEVROTEC.Value("iSelfImpModel", 0) = 5 OrElse ConfigEVROTEC.Value("iSelfImpModel", 0) = 6)) Then
                 Try
                     ' Guarded so that a second call does not reset the state of a timer that
                     ' is already running.
