@@ -127,7 +127,7 @@ Public Class RS232
         Write(_Encodage.GetBytes(Data))
     End Sub
 
-    Public Sub Write(ByVal Data() As Byte)
+    Public Overridable Sub Write(ByVal Data() As Byte)
         _Com.Write(Data, 0, Data.Length)
     End Sub
 
@@ -135,7 +135,7 @@ Public Class RS232
     ''' Lit au plus NbOctets, en attendant le premier au plus Timeout ms. Rend le nombre d'octets lus
     ''' (dans InputStream), ou -1 si rien n'est arrivé.
     ''' </summary>
-    Public Function Read(ByVal NbOctets As Integer) As Integer
+    Public Overridable Function Read(ByVal NbOctets As Integer) As Integer
         Dim Data(NbOctets - 1) As Byte
         Dim n As Integer
         _InputStream = New Byte() {}
@@ -154,7 +154,7 @@ Public Class RS232
     ''' <summary>
     ''' Octets du dernier Read.
     ''' </summary>
-    Public ReadOnly Property InputStream() As Byte()
+    Public Overridable ReadOnly Property InputStream() As Byte()
         Get
             Return _InputStream
         End Get
@@ -162,7 +162,7 @@ Public Class RS232
 
     Public ReadOnly Property InputStreamString() As String
         Get
-            Return _Encodage.GetString(_InputStream)
+            Return _Encodage.GetString(InputStream)
         End Get
     End Property
 
