@@ -118,7 +118,7 @@ Public Class frmMajoration
                     e.Handled = True
                 End If
             ElseIf Asc(e.KeyChar) <> 8 Then
-                If Validate.IsValidKey(CShort(Asc(e.KeyChar)), Validate.TypeSaise.TousNumerique) = False Then e.Handled = True
+                If VELRELIA.Validation.Validate.IsValidKey(CShort(Asc(e.KeyChar)), VELRELIA.Validation.Validate.TypeSaise.TousNumerique) = False Then e.Handled = True
             End If
         End If
     End Sub
@@ -709,5 +709,11 @@ eh_Try:
     End Sub
 
 #End Region
+
+    Private Sub ModeControl(ByVal Saisie As Boolean)
+        ModeSaisie = Saisie
+        cmdAppliquerMajoration.Enabled = Not Saisie
+        cmdListeHote.Enabled = Not Saisie
+    End Sub
 
 End Class

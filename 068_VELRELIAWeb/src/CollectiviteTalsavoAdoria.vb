@@ -1,6 +1,8 @@
 Imports VELRELIA.Global
 Imports VELRELIA.Global.Variables
-Imports VELRELIA.AdoriaClientWS
+Imports Hote = VELRELIA.AdoriaClientWS.Hote
+Imports Conso = VELRELIA.AdoriaClientWS.Conso
+Imports Reserv = VELRELIA.AdoriaClientWS.Reserv
 
 Public Class CollectiviteTalsavoAdoria
     Inherits VELRELIA.Global.CollectiviteTalsavoAdoria
@@ -639,6 +641,13 @@ Public Class CollectiviteTalsavoAdoria
         Catch ex As Exception
             Call LogTalsavoAdoria("[" & name & "]" & "3" & ex.Message)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Ajoute le message, daté, au journal LogTalsavoAdoria.txt du dossier de l'application.
+    ''' </summary>
+    Private Shared Sub LogTalsavoAdoria(ByVal sMessage As String)
+        VELRELIA.IO.FileRW.AddToLogFile(AppDir & "\LogTalsavoAdoria.txt", sMessage)
     End Sub
 
 End Class
