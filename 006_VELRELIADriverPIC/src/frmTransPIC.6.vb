@@ -127,7 +127,7 @@ Partial Public Class frmTransPIC
             Case 0 'Eleve Format Preformate ou Argent
 
                 'Parametrage Format Preformate si le bit mode vaut 1
-                If champs(ChampsUtilsTicket.Mode) = VELRELIA.Global.Mode.Preformate Then
+                If champs(ChampsUtilsTicket.Mode) = VELRELIA.Global.Mode.Forfait Then
                     'Flag pour imprimer le ticket
                     bImprimerTicket = ConfigEVROTEC.Value("bSelfTicketElvFor", False)
                     'Flag pour imprimer la souche
@@ -193,7 +193,7 @@ Partial Public Class frmTransPIC
             TextTicket(6) = CType(Printers(VELRELIA.Global.Appli.Self), Printer).PreparerLigne(Champ, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
 
             'Solde antecedant 
-            If champs(ChampsUtilsTicket.Mode) <> VELRELIA.Global.Mode.Preformate Then
+            If champs(ChampsUtilsTicket.Mode) <> VELRELIA.Global.Mode.Forfait Then
 
                 ' When bSelfSuppPassageBorne is set, the balance lines are left out of both the
                 ' ticket and the stub.
@@ -238,7 +238,7 @@ Partial Public Class frmTransPIC
             TextTicket(11) = CType(Printers(VELRELIA.Global.Appli.Self), Printer).PreparerLigne(Champ, VELRELIA.DriverPIC.Printer.FontStyle.Normal, VELRELIA.DriverPIC.Printer.FontTaille.Normal, VELRELIA.DriverPIC.Printer.FontCouleur.Noir)
 
             'Solde Nouveau 
-            If champs(ChampsUtilsTicket.Mode) <> VELRELIA.Global.Mode.Preformate Then
+            If champs(ChampsUtilsTicket.Mode) <> VELRELIA.Global.Mode.Forfait Then
                 If bImprimerCoupure Then
                     Champ = "Nouveau Solde : " & champs(ChampsUtilsTicket.NewSoldeArgent) & "     " & champs(ChampsUtilsTicket.NewSoldeRepas)
                     TextTicket(12) = CType(Printers(VELRELIA.Global.Appli.Self), Printer).PreparerLigne(Champ, VELRELIA.DriverPIC.Printer.FontStyle.Normal, VELRELIA.DriverPIC.Printer.FontTaille.Normal, VELRELIA.DriverPIC.Printer.FontCouleur.Rouge)

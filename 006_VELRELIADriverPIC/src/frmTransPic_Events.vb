@@ -206,16 +206,16 @@ Partial Public Class frmTransPIC
                 Dim CheckApp As Boolean = False
                 Select Case True
                     ' Only boards whose application code belongs to the host application are
-                    ' polled. Diffusion and DelestageLivraison poll every board.
+                    ' polled. Verif and Toutes (no application given) poll every board.
                     Case _AppliConteneur = VELRELIA.Global.Appli.Self And (PIC.Application = 1 OrElse PIC.Application = 19 OrElse PIC.Application = 22)
                         CheckApp = True
                     Case _AppliConteneur = VELRELIA.Global.Appli.Centrale And (PIC.Application = 6 OrElse PIC.Application = 2 OrElse PIC.Application = 5 OrElse PIC.Application = 8 OrElse PIC.Application = 16)
                         CheckApp = True
                     Case (_AppliConteneur = VELRELIA.Global.Appli.Cafeteria) And PIC.Application = 3
                         CheckApp = True
-                    Case _AppliConteneur = VELRELIA.Global.Appli.Diffusion
+                    Case _AppliConteneur = VELRELIA.Global.Appli.Verif
                         CheckApp = True
-                    Case _AppliConteneur = VELRELIA.Global.Appli.DelestageLivraison
+                    Case _AppliConteneur = VELRELIA.Global.Appli.Toutes
                         CheckApp = True
                 End Select
 
