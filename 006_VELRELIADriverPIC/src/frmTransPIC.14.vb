@@ -19,20 +19,20 @@ Partial Public Class frmTransPIC
             Dim AppliChoisie As Appli
             Dim Line As New StringBuilder
 
-            If Printers(Appli.Cuisine) IsNot Nothing Then
-                AppliChoisie = Appli.Cuisine
-            ElseIf Printers(Appli.Validation) IsNot Nothing Then
-                AppliChoisie = Appli.Validation
-            ElseIf Printers(Appli.Administration) IsNot Nothing Then
-                AppliChoisie = Appli.Administration
-            ElseIf Printers(Appli.Controles) IsNot Nothing Then
-                AppliChoisie = Appli.Controles
-            ElseIf Printers(Appli.Clients) IsNot Nothing Then
-                AppliChoisie = Appli.Clients
-            ElseIf Printers(Appli.Depileur) IsNot Nothing Then
-                AppliChoisie = Appli.Depileur
-            ElseIf Printers(Appli.AETicket) IsNot Nothing Then
-                AppliChoisie = Appli.AETicket
+            If Printers(Appli.Self) IsNot Nothing Then
+                AppliChoisie = Appli.Self
+            ElseIf Printers(Appli.Reservation) IsNot Nothing Then
+                AppliChoisie = Appli.Reservation
+            ElseIf Printers(Appli.Cafeteria) IsNot Nothing Then
+                AppliChoisie = Appli.Cafeteria
+            ElseIf Printers(Appli.Acces) IsNot Nothing Then
+                AppliChoisie = Appli.Acces
+            ElseIf Printers(Appli.Retard) IsNot Nothing Then
+                AppliChoisie = Appli.Retard
+            ElseIf Printers(Appli.Consultation) IsNot Nothing Then
+                AppliChoisie = Appli.Consultation
+            ElseIf Printers(Appli.Photocopie) IsNot Nothing Then
+                AppliChoisie = Appli.Photocopie
             End If
 
             If Printers(AppliChoisie) Is Nothing Then Exit Sub
@@ -41,7 +41,7 @@ Partial Public Class frmTransPIC
 
             Line.Append(CType(Printers(AppliChoisie), Printer).Init())
             Line.Append(CType(Printers(AppliChoisie), Printer).PreparerLigne(s, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir))
-            s = CStr(DateTime.Now())
+            s = CStr(Date.Now())
             Line.Append(CType(Printers(AppliChoisie), Printer).PreparerLigne(s, Printer.FontStyle.Normal, Printer.FontTaille.Double, Printer.FontCouleur.Rouge))
             s = "COUPE PARTIELLE"
             Line.Append(CType(Printers(AppliChoisie), Printer).PreparerLigne(s, Printer.FontStyle.Normal, Printer.FontTaille.Double, Printer.FontCouleur.Rouge))
@@ -223,7 +223,7 @@ Partial Public Class frmTransPIC
                 Case Afficheur.Clear_Lines
                     ComAfficheurClient.Write(ControlChars.FormFeed)
                 Case Afficheur.Init_Date
-                    DisplayClient(DateTime.Now.ToString("ddd dd MMM yyyy"), "Passez votre carte..")
+                    DisplayClient(Date.Now.ToString("ddd dd MMM yyyy"), "Passez votre carte..")
                 Case Afficheur.Cafet_Fermee
                     DisplayClient("     CAFÉTÉRIA      ", "       FERMÉE       ")
                 Case Afficheur.Test
@@ -242,7 +242,7 @@ Partial Public Class frmTransPIC
         Dim Ligne As String
         Dim Imprimante As Printer
 
-        Imprimante = CType(Printers(Appli.Administration), Printer)
+        Imprimante = CType(Printers(Appli.Cafeteria), Printer)
         Ligne = Imprimante.OuvrirTiroirCaisse()
 
         Select Case CInt(ConfigEVROTEC.Value("iCFTImpPortCom", 0))
@@ -250,7 +250,7 @@ Partial Public Class frmTransPIC
                 ImprimerTicket(Ligne)
 
             Case 0 'Via le Pic Imprimante
-                ImprimerTicket(adr, CType(Printers(Appli.Administration), Printer), Ligne)
+                ImprimerTicket(adr, CType(Printers(Appli.Cafeteria), Printer), Ligne)
 
             Case Else 'Via le port com interne
                 ImprimerTicket(Ligne)
