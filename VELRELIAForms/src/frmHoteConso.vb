@@ -227,7 +227,9 @@ Public Class frmHoteConso
             Next
         End If
         cboMoyPaiement.DisplayMember = "Value"
-        cboMoyPaiement.DataSource = Liste
+        For Each p As KeyValuePair(Of Integer, String) In Liste
+            cboMoyPaiement.Items.Add(p)
+        Next
     End Sub
 
     ' Place une ligne (libellé, contrôles) sous les précédentes.
@@ -249,8 +251,6 @@ Public Class frmHoteConso
     ' La boîte est construite pour la saisie de l'appelant avant que le bandeau ne soit placé.
     Protected Overrides Sub OnLoad(ByVal e As EventArgs)
         Me.SuspendLayout()
-        ChargerArticles()
-        ChargerMoyPaiement()
         dtpDate.Value = _Date_Action
         Dim Haut As Integer = 12
         Haut = AjouterLigne(Haut, "Date", dtpDate)
@@ -271,6 +271,9 @@ Public Class frmHoteConso
         Me.Controls.AddRange(New Control() {cmdOk, cmdAnnuler})
         Me.ClientSize = New Size(Largeur, cmdOk.Bottom + 12)
         Me.ResumeLayout(True)
+        ' La liste se lie aux articles une fois sur la boîte.
+        ChargerArticles()
+        ChargerMoyPaiement()
         MyBase.OnLoad(e)
     End Sub
 

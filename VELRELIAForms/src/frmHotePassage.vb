@@ -308,7 +308,10 @@ Public Class frmHotePassage
     ' Choix est choisi, sinon le premier.
     Private Shared Sub RemplirListe(ByVal cbo As ComboBox, ByVal Liste As List(Of KeyValuePair(Of Integer, String)), ByVal Choix As Integer)
         cbo.DisplayMember = "Value"
-        cbo.DataSource = Liste
+        cbo.Items.Clear()
+        For Each p As KeyValuePair(Of Integer, String) In Liste
+            cbo.Items.Add(p)
+        Next
         If Liste.Count > 0 Then cbo.SelectedIndex = Math.Max(0, Liste.FindIndex(Function(p) p.Key = Choix))
     End Sub
 
@@ -457,8 +460,8 @@ Public Class frmHotePassage
                 If Not (AuSelf AndAlso _DebitMultiple) Then AjouterLigne("", chkAide)
                 AjouterLigne("Détail", txtDetail)
                 If Not AuSelf Then
-                    ChargerArticles()
                     AjouterLigne("Articles", grdArticle)
+                    ChargerArticles()
                 End If
         End Select
         If _SelectHoteVisible Then AjouterLigne("Hôtes", cmdHotes, lblHotes)

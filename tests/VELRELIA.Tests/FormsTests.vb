@@ -442,4 +442,265 @@ Public Class FormsTests
         End Try
     End Sub
 
+    ' Un contrôle d'une boîte, par son nom.
+    Private Shared Function Ctl(Of T As Control)(ByVal f As Form, ByVal Nom As String) As T
+        Return DirectCast(f.Controls.Find(Nom, True)(0), T)
+    End Function
+
+    Private Shared Function Cle(ByVal cbo As ComboBox) As Integer
+        Return CType(cbo.SelectedItem, KeyValuePair(Of Integer, String)).Key
+    End Function
+
+    Private Shared Sub Executer(ByVal ParamArray Commandes() As String)
+        For Each c As String In Commandes
+            Assert.True(Variables.BDD.ExecuteInsert(c), Variables.BDD.ErrorMessage)
+        Next
+    End Sub
+
+    Private Shared Sub Supprimer(ByVal ParamArray Commandes() As String)
+        For Each c As String In Commandes
+            Variables.BDD.ExecuteDelete(c)
+        Next
+    End Sub
+
+    ' Remplit la boîte de saisie une fois ouverte : choisit d'abord les hôtes « Nom » (frmHoteSelect,
+    ' tous cochés, répondue par une seconde minuterie) quand la boîte les demande, puis Remplir, puis OK.
+    Private Shared Sub RepondreSaisie(Of T As Form)(ByVal Nom As String, ByVal Remplir As Action(Of T))
+        Dim tmHotes As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler tmHotes.Tick, Sub()
+                                     For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+                                         If TypeOf f Is frmHoteSelect AndAlso f.Visible Then
+                                             tmHotes.Stop()
+                                             f.Controls.OfType(Of TextBox).First().Text = Nom
+                                             f.Controls.OfType(Of Button).First(Function(b) b.Text = "Tout cocher").PerformClick()
+                                             f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                         End If
+                                     Next
+                                 End Sub
+        Dim tm As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler tm.Tick, Sub()
+                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+                                    If TypeOf f Is T AndAlso f.Visible Then
+                                        tm.Stop()
+                                        If Nom <> "" Then
+                                            tmHotes.Start()
+                                            Ctl(Of Button)(f, "cmdHotes").PerformClick()
+                                        End If
+                                        Remplir(DirectCast(f, T))
+                                        Ctl(Of Button)(f, "cmdOk").PerformClick()
+                                    End If
+                                Next
+                            End Sub
+        tm.Start()
+    End Sub
+
+    ' Comme TS_HoteSelf (078) : un passage au self de l'hôte, à la date de la ligne active, sur
+    ' une borne du self, au tarif de l'hôte.
+    <Fact>
+    Public Sub HotePassageSelfRendLePassageSaisi()
+        ConnecterBase()
+        Executer("INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre) VALUES (990031, 1, 0, 0, 'ZZPASSAGE', 'Self')", _
+                 "INSERT INTO TSF_Borne (Borne_Id, Borne_Lib, Borne_Num, Appli_Id) VALUES (990031, 'Entrée', 1, 1), (990032, 'Sortie', 2, 1), (990033, 'Caisse', 5, 3)", _
+                 "INSERT INTO TSC_Tarif (Tarif_Id, Appli_Id, Tarif_Num_Tarif, Tarif_Lib) VALUES (990031, 1, 1, 'ZZ Tarif A'), (990032, 1, 2, 'ZZ Tarif B')", _
+                 "INSERT INTO TSC_HoteTarif (Tarif_Id, Hote_Id) VALUES (990032, 990031)")
+        Try
+            Using fSP As New frmHotePassage
+                fSP.Hote_Id = 990031
+                fSP.Hote_Mode = Mode.Argent
+                fSP.Appli_Id = Appli.Self
+                fSP.Etab_Id = 1
+                fSP.SelectHoteVisible = False
+                fSP.Date_Action = New Date(2026, 12, 10)
+                RepondreSaisie(Of frmHotePassage)("", Sub(f)
+                                                          Dim cboBorne As ComboBox = Ctl(Of ComboBox)(f, "cboBorne")
+                                                          Assert.DoesNotContain("5 - Caisse", cboBorne.Items.Cast(Of KeyValuePair(Of Integer, String)).Select(Function(p) p.Value))
+                                                          cboBorne.SelectedIndex = cboBorne.Items.Cast(Of KeyValuePair(Of Integer, String)).ToList.FindIndex(Function(p) p.Key = 2)
+                                                          Assert.Equal(990032, Cle(Ctl(Of ComboBox)(f, "cboTarif")))
+                                                          Ctl(Of NumericUpDown)(f, "numNombre").Value = 2
+                                                          Ctl(Of NumericUpDown)(f, "numMontant").Value = 3.5D
+                                                          Ctl(Of TextBox)(f, "txtDetail").Text = "Oubli de carte"
+                                                          Ctl(Of CheckBox)(f, "chkAide").Checked = True
+                                                          Assert.Empty(f.Controls.Find("grdArticle", True))
+                                                      End Sub)
+                Assert.Equal(DialogResult.OK, fSP.ShowDialog())
+                Assert.Equal(New Date(2026, 12, 10), fSP.Date_Action)
+                Assert.Equal(Usage.Dejeuner, fSP.Usage)
+                Assert.Equal(2, fSP.Borne)
+                Assert.Equal(990032, fSP.Tarif_Id)
+                Assert.Equal(350, fSP.Montant)
+                Assert.Equal(2, fSP.Nombre)
+                Assert.Equal("Oubli de carte", fSP.Detail)
+                Assert.True(fSP.Aide)
+            End Using
+        Finally
+            Supprimer("DELETE FROM TSC_HoteTarif WHERE Hote_Id = 990031", "DELETE FROM TSC_Tarif WHERE Tarif_Id IN (990031, 990032)", _
+                      "DELETE FROM TSF_Borne WHERE Borne_Id BETWEEN 990031 AND 990033", "DELETE FROM TSF_Hote WHERE Hote_Id = 990031")
+        End Try
+    End Sub
+
+    ' Comme TS_HoteCafet (078) : un passage à la cafétéria avec ses articles, rendus comme
+    ' Resto.SavePassageCafet les lit ; les articles sans quantité n'y sont pas.
+    <Fact>
+    Public Sub HotePassageCafetRendLesArticles()
+        ConnecterBase()
+        Executer("INSERT INTO TSF_Borne (Borne_Id, Borne_Lib, Borne_Num, Appli_Id) VALUES (990041, 'Caisse', 3, 3)", _
+                 "INSERT INTO CFT_Article (Article_Id, Famille_Id, Tva_Id, Article_Lib, Article_Nb_Points, Article_Prix_Revient) VALUES " & _
+                 "(990041, -1, 2, 'ZZ Plateau', 250, 100), (990042, NULL, NULL, 'ZZ Remise', -50, 0)")
+        Try
+            Using frmHPass As New frmHotePassage
+                frmHPass.Hote_Id = 990040
+                frmHPass.Appli_Id = Appli.Hote
+                frmHPass.Etab_Id = 1
+                frmHPass.SelectHoteVisible = False
+                RepondreSaisie(Of frmHotePassage)("", Sub(f)
+                                                          Dim cboBorne As ComboBox = Ctl(Of ComboBox)(f, "cboBorne")
+                                                          cboBorne.SelectedIndex = cboBorne.Items.Cast(Of KeyValuePair(Of Integer, String)).ToList.FindIndex(Function(p) p.Key = 3)
+                                                          Dim grd As DataGridView = Ctl(Of DataGridView)(f, "grdArticle")
+                                                          grd.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Article_Lib").Value) = "ZZ Plateau").Cells("Nb_Article").Value = 2
+                                                          Ctl(Of CheckBox)(f, "chkPltStd").Checked = True
+                                                      End Sub)
+                Assert.Equal(DialogResult.OK, frmHPass.ShowDialog())
+                Assert.Equal(3, frmHPass.Borne)
+                Assert.True(frmHPass.PltStd)
+                Dim Liste As DataTable = frmHPass.ListeArticlesCafet
+                Assert.Equal(1, Liste.Rows.Count)
+                Dim Article As DataRow = Liste.Select("Article_Nb_Points >= 0 Or Remise")(0)
+                Assert.Equal(990041, CInt(Article("Article_Id")))
+                Assert.Equal(2, CInt(Article("Nb_Article")))
+                Assert.True(CBool(Article("Article_Plateau")))
+                Assert.Equal(550, CInt(Article("Tva_Taux")))
+                Assert.Equal(100, CInt(Article("Article_Prix_Revient")))
+                Assert.Equal(0, CInt(Article("Id")))
+            End Using
+        Finally
+            Supprimer("DELETE FROM CFT_Article WHERE Article_Id IN (990041, 990042)", "DELETE FROM TSF_Borne WHERE Borne_Id = 990041")
+        End Try
+    End Sub
+
+    ' Comme TS_HoteAcces (060) : un passage à un lecteur d'accès.
+    <Fact>
+    Public Sub HotePassageAccesRendLeLecteur()
+        ConnecterBase()
+        Executer("INSERT INTO ACC_Lecteur (Lecteur_Id, Lecteur_Lib) VALUES (990051, 'ZZ Portail'), (990052, 'ZZ Parking')")
+        Try
+            Using AccesPass As New frmHotePassage
+                AccesPass.Hote_Id = 990050
+                AccesPass.Appli_Id = Appli.TSCantine
+                AccesPass.Etab_Id = 1
+                AccesPass.SelectHoteVisible = False
+                RepondreSaisie(Of frmHotePassage)("", Sub(f)
+                                                          Dim cbo As ComboBox = Ctl(Of ComboBox)(f, "cboLecteur")
+                                                          cbo.SelectedIndex = cbo.Items.Cast(Of KeyValuePair(Of Integer, String)).ToList.FindIndex(Function(p) p.Value = "ZZ Portail")
+                                                          Ctl(Of TextBox)(f, "txtDetail").Text = "Badge oublié"
+                                                          Assert.Empty(f.Controls.Find("cboUsage", True))
+                                                      End Sub)
+                Assert.Equal(DialogResult.OK, AccesPass.ShowDialog())
+                Assert.Equal(990051, AccesPass.Lecteur)
+                Assert.Equal(1, AccesPass.Nombre)
+                Assert.Equal(0, AccesPass.Montant)
+                Assert.Equal("Badge oublié", AccesPass.Detail)
+            End Using
+        Finally
+            Supprimer("DELETE FROM ACC_Lecteur WHERE Lecteur_Id IN (990051, 990052)")
+        End Try
+    End Sub
+
+    ' Comme frmCafet (078) : le débit collectif des hôtes choisis, sans article.
+    <Fact>
+    Public Sub HotePassageDebitMultipleRendLesHotes()
+        ConnecterBase()
+        Executer("INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre) VALUES (990061, 1, 0, 0, 'ZZDEBIT', 'Un'), (990062, 1, 0, 0, 'ZZDEBIT', 'Deux')")
+        Try
+            Using _fDHote As New frmHotePassage
+                _fDHote.DebitMultiple = True
+                _fDHote.Appli_Id = 3
+                _fDHote.Etab_Id = 1
+                _fDHote.SelectHoteVisible = True
+                RepondreSaisie(Of frmHotePassage)("ZZDEBIT", Sub(f) Ctl(Of NumericUpDown)(f, "numMontant").Value = 1.2D)
+                Assert.Equal(DialogResult.OK, _fDHote.ShowDialog())
+                Assert.Equal(New String() {"990061", "990062"}, _fDHote.Valeur.Split(","c).OrderBy(Function(s) s).ToArray)
+                Assert.Equal(Usage.Dejeuner, _fDHote.Usage)
+                Assert.Equal(120, _fDHote.Montant)
+                Assert.Equal(1, _fDHote.Nombre)
+                Assert.Null(_fDHote.ListeArticlesCafet)
+            End Using
+        Finally
+            Supprimer("DELETE FROM TSF_Hote WHERE Hote_Id IN (990061, 990062)")
+        End Try
+    End Sub
+
+    ' Comme frmReserv (077) : la réservation collective des hôtes choisis, du lundi au vendredi
+    ' sauf le mercredi, deux par jour.
+    <Fact>
+    Public Sub HotePassageReservationRendLaPeriode()
+        ConnecterBase()
+        Executer("INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre) VALUES (990063, 1, 0, 0, 'ZZRESA', 'Un')")
+        Try
+            Using fFormHote As New frmHotePassage
+                fFormHote.Appli_Id = Appli.Self
+                fFormHote.Etab_Id = 1
+                RepondreSaisie(Of frmHotePassage)("ZZRESA", Sub(f)
+                                                                Ctl(Of DateTimePicker)(f, "dtpDateRepas").Value = New Date(2026, 12, 14)
+                                                                Dim Fin As DateTimePicker = Ctl(Of DateTimePicker)(f, "dtpDateFin")
+                                                                Fin.Value = New Date(2026, 12, 18)
+                                                                Fin.Checked = True
+                                                                Ctl(Of CheckBox)(f, "chkJour4").Checked = False
+                                                                Ctl(Of NumericUpDown)(f, "numNbReservations").Value = 2
+                                                                Ctl(Of CheckBox)(f, "chkRepasNonPrevu").Checked = True
+                                                            End Sub)
+                Assert.Equal(DialogResult.OK, fFormHote.ShowDialog())
+                Assert.Equal("990063", fFormHote.Valeur)
+                Assert.Equal(Appli.Self, fFormHote.Appli_Id)
+                Assert.Equal(Usage.Dejeuner, fFormHote.Usage)
+                Assert.Equal(New Date(2026, 12, 14), fFormHote.Date_Repas)
+                Assert.Equal(New Date(2026, 12, 18), fFormHote.DateFin)
+                ' Bit 4 (le mercredi) ôté des sept jours.
+                Assert.Equal(127 - 8, fFormHote.JoursAReserver)
+                Assert.Equal(2, fFormHote.NbReservations)
+                Assert.True(fFormHote.ReserverSurRepasNonPrevu)
+            End Using
+        Finally
+            Supprimer("DELETE FROM TSF_Hote WHERE Hote_Id = 990063")
+        End Try
+    End Sub
+
+    ' Comme TS_HoteArticleAVendre (011) : une vente d'articles encaissée en même temps.
+    <Fact>
+    Public Sub HoteConsoRendLaVenteEtLEncaissement()
+        ConnecterBase()
+        Executer("INSERT INTO ART_Article (Article_Id, Article_Code, Article_Nom, Article_Prix_Vente, Article_Prix_Revient, Tva_Id) VALUES " & _
+                 "(990071, 'ZZ01', 'Cahier', 250, 100, 2), (990072, 'ZZ02', 'Stylo', 120, NULL, NULL)", _
+                 "INSERT INTO TSC_Compte (Compte_Id, Compte_Cpt_Affect, Compte_Lib) VALUES (990071, '5300', 'Caisse')", _
+                 "INSERT INTO TSC_MoyPaiement (MoyPaiement_Id, MoyPaiement_Lib, MoyPaiement_Abreviation, Compte_Id) VALUES (990071, 'Espèces', 'ESP', 990071)", _
+                 "INSERT INTO TSC_CompteEtab (Compte_Id, Etab_Id) VALUES (990071, 1)")
+        Try
+            Using frmArticleAVendre As New frmHoteConso(Nothing)
+                frmArticleAVendre.Hote_Id = 990070
+                frmArticleAVendre.Etab_Id = 1
+                RepondreSaisie(Of frmHoteConso)("", Sub(f)
+                                                        Dim grd As DataGridView = Ctl(Of DataGridView)(f, "grdArticle")
+                                                        grd.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Article_Code").Value) = "ZZ01").Cells("Nb_Article").Value = 2
+                                                        grd.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Article_Code").Value) = "ZZ02").Cells("Nb_Article").Value = 1
+                                                        Ctl(Of CheckBox)(f, "chkEncaisser").Checked = True
+                                                        Dim cbo As ComboBox = Ctl(Of ComboBox)(f, "cboMoyPaiement")
+                                                        cbo.SelectedIndex = cbo.Items.Cast(Of KeyValuePair(Of Integer, String)).ToList.FindIndex(Function(p) p.Key = 990071)
+                                                    End Sub)
+                Assert.Equal(DialogResult.OK, frmArticleAVendre.ShowDialog())
+                Assert.Equal(620, frmArticleAVendre.Montant)
+                Assert.Equal(1, frmArticleAVendre.Nombre)
+                Dim Liste As DataTable = frmArticleAVendre.ListeArticles
+                Assert.Equal(2, Liste.Rows.Count)
+                Dim Cahier As DataRow = Liste.Select("Article_Id = 990071")(0)
+                Assert.Equal(2, CInt(Cahier("Nb_Article")))
+                Assert.Equal(250, CInt(VELRELIA.Conversion.Convert.AmountToInteger(Cahier("Article_Prix_Vente"))))
+                Assert.True(frmArticleAVendre.EncaisserEnMemeTemps)
+                Assert.Equal(990071, frmArticleAVendre.CompteDebit_Id)
+                Assert.Equal("Caisse - 5300", frmArticleAVendre.InfoEncaiss.MoyPaiement_Lib)
+            End Using
+        Finally
+            Supprimer("DELETE FROM TSC_CompteEtab WHERE Compte_Id = 990071", "DELETE FROM TSC_MoyPaiement WHERE MoyPaiement_Id = 990071", _
+                      "DELETE FROM TSC_Compte WHERE Compte_Id = 990071", "DELETE FROM ART_Article WHERE Article_Id IN (990071, 990072)")
+        End Try
+    End Sub
+
 End Class
