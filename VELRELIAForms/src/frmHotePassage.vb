@@ -304,8 +304,8 @@ Public Class frmHotePassage
         _Haut += Controles.Max(Function(c) c.Height) + 8
     End Sub
 
-    ' Remplit une liste (identifiant, libellé) d'une requête ; le premier identifiant égal à
-    ' Choix est choisi, sinon le premier.
+    ' Remplit une liste déroulante de paires (identifiant, libellé) ; l'identifiant Choix est
+    ' choisi, sinon le premier.
     Private Shared Sub RemplirListe(ByVal cbo As ComboBox, ByVal Liste As List(Of KeyValuePair(Of Integer, String)), ByVal Choix As Integer)
         cbo.DisplayMember = "Value"
         cbo.Items.Clear()
@@ -315,6 +315,7 @@ Public Class frmHotePassage
         If Liste.Count > 0 Then cbo.SelectedIndex = Math.Max(0, Liste.FindIndex(Function(p) p.Key = Choix))
     End Sub
 
+    ' Les paires (identifiant, libellé) que rend une requête.
     Private Shared Function Lire(ByVal Requete As String, ByVal ParamArray Valeurs() As Object) As List(Of KeyValuePair(Of Integer, String))
         Dim Liste As New List(Of KeyValuePair(Of Integer, String))
         Dim ds As New DataSet
