@@ -247,6 +247,11 @@ Namespace Infragistics.Win.UltraWinGrid
             If Not _liaisonFaite Then
                 FinirLiaison()
             ElseIf e.ListChangedType = ListChangedType.Reset Then
+                ' the grid made its columns again (a new binding context, as when its window is shown):
+                ' the layout's columns, with their settings, go on the new ones
+                For Each col As UltraGridColumn In DisplayLayout.Bands(0).Columns.ToArray()
+                    If col.ColonneGrille IsNot Nothing AndAlso Not Columns.Contains(col.ColonneGrille) AndAlso Columns.Contains(col.Key) Then col.Attacher(Columns(col.Key))
+                Next
                 InitialiserLignes(True)
             End If
         End Sub
