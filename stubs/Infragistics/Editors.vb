@@ -482,22 +482,39 @@ Namespace Infragistics.Win.UltraWinEditors
             _enConstruction = True
             SuspendLayout()
             Controls.Clear()
-            Dim y As Integer = ItemOrigin.Y
-            Dim x As Integer = ItemOrigin.X
             For i As Integer = 0 To Items.Count - 1
                 Dim rb As New RadioButton()
                 rb.Text = Items(i).DisplayText
                 rb.AutoSize = True
-                rb.Location = New Point(x, y)
                 rb.Checked = (i = _checkedIndex)
                 rb.Enabled = Items(i).Enabled
                 rb.Tag = i
                 AddHandler rb.CheckedChanged, AddressOf Option_CheckedChanged
                 Controls.Add(rb)
-                y += rb.PreferredSize.Height + ItemSpacingVertical
             Next
+            Placer()
             ResumeLayout()
             _enConstruction = False
+        End Sub
+
+        ''' <summary>The items go down a column and, when the next one would pass the bottom, on to the
+        ''' next column (ItemSpacingHorizontal further), as in a set one line high with three levels.</summary>
+        Private Sub Placer()
+            Dim y As Integer = ItemOrigin.Y
+            Dim x As Integer = ItemOrigin.X
+            For Each rb As RadioButton In Controls.OfType(Of RadioButton)()
+                If y > ItemOrigin.Y AndAlso y + rb.PreferredSize.Height > Height Then
+                    x += rb.PreferredSize.Width + ItemSpacingHorizontal
+                    y = ItemOrigin.Y
+                End If
+                rb.Bounds = New Rectangle(New Point(x, y), rb.PreferredSize)
+                y += rb.PreferredSize.Height + ItemSpacingVertical
+            Next
+        End Sub
+
+        Protected Overrides Sub OnResize(ByVal e As EventArgs)
+            MyBase.OnResize(e)
+            Placer()
         End Sub
 
         Private Sub Option_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
