@@ -784,6 +784,12 @@ Public Enum Appli
     VIP = 264
     Vision = 265
     VoucherVie = 266
+    ' Noms lus par 042 EspaceNum : paiement en ligne (TSC_Compte -2 et Appli 33, comme 062 frmEncaiss),
+    ' prix du déjeuner et compte du self, forfait sur la créance ELRETRA
+    EmailPaiement = EspaceNum
+    EspacePaiementLigneSelf = Self
+    FORFAIT_Creance = Elretra
+    RepasAnnuel = Self
 End Enum
 
 ''' <summary>
@@ -2199,6 +2205,7 @@ Public Enum TypeHote
     TVAPaiement = 78
     TVARemboursement = 79
     Vide = 80
+    ENFANT_DU_PERSONNEL = Stagiaire
 End Enum
 
 Public Enum TypeLecteur
@@ -2317,4 +2324,23 @@ Public Enum Usage
     UsageEXTRA = 98
     Visible = 99
     Visiteur = 100
+End Enum
+
+''' <summary>
+''' Position du bit de ZZZ_Parametre MailSortant (IsBitTrue) : adresses où partent les factures et
+''' l'espace numérique (1 HoteInfos_Mail1, 2 HoteInfos_Mail2, 4 HoteInfos_Mail2_Bis, comme
+''' DataBase les écrit).
+''' </summary>
+Public Enum TypeMail
+    Facture_Mail_Principal = 1
+    Facture_Mail_Secondaire = 2
+    Facture_Mail_Secondaire_bis = 3
+End Enum
+
+''' <summary>
+''' Comptes fixes de TSC_Compte : -2 est le compte 51150 du paiement en ligne, débité par les
+''' paiements de l'espace numérique.
+''' </summary>
+Public Enum Compte
+    SOLDE_REPORTE = -2
 End Enum

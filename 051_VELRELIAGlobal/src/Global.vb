@@ -281,6 +281,13 @@ End Class
 
 Public Class Variables
 
+	''' <summary>
+	''' Numéros des états (Crystal et modèle RTF EditionDir\<numéro>.rtf) que les parties nomment.
+	''' </summary>
+	Public Enum ETATS
+		Paiement_Internet = 2010
+	End Enum
+
 	Public Shared fMain As Object
 
 	'--Configuration de la variable AppDir, qui représente le répertoire d'installation de l'application

@@ -10,6 +10,18 @@ Public Class IdentifiantDto
     Public identifiantDateDernConn As Date
     Public identifiantSso As String
 
+    Public Sub New()
+    End Sub
+
+    ''' <summary>
+    ''' Identifiant d'accès direct à l'espace numérique (042 Traitement, AccessToken des courriers) :
+    ''' l'adresse e-mail du compte et l'empreinte SHA1 de son mot de passe (en hexadécimal).
+    ''' </summary>
+    Public Sub New(ByVal emailService As String, ByVal pwdSha1 As Byte())
+        identifiantEmailService = emailService
+        identifiantToken = BitConverter.ToString(pwdSha1).Replace("-", "").ToLower
+    End Sub
+
 
 End Class
 End Namespace
