@@ -303,10 +303,10 @@ Friend Class ConfigEtab
 
     Private Function GetComptesApplis() As Dictionary(Of Integer, ArrayList)
         Dim DataSet As New DataSet
-        Dim Appli As APPLI
-        Dim Compte As COMPTE
-        Dim listCompte As New List(Of COMPTE)()
-        Dim listAppli As New List(Of APPLI)()
+        Dim Appli As ServiceClient.APPLI
+        Dim Compte As ServiceClient.COMPTE
+        Dim listCompte As New List(Of ServiceClient.COMPTE)()
+        Dim listAppli As New List(Of ServiceClient.APPLI)()
         Dim data As New ArrayList()
         Dim ListComptesAppli_Etab As New Dictionary(Of Integer, ArrayList)()
         Dim Etab_Id As Integer = 0
@@ -350,14 +350,14 @@ Friend Class ConfigEtab
             ' current group is dropped.
             If IsDBNull(dr("Compte_Id")) AndAlso Not IsDBNull(dr("Appli_Id")) Then
                 'Il s'agit d'une appli
-                Appli = New APPLI()
+                Appli = New ServiceClient.APPLI()
                 Appli.AppliIdOrig = dr("Appli_Id")
                 Appli.AppliIdOrigSpecified = True
                 Appli.AppliLib = dr("CompteSynchro_Lib")
                 listAppli.Add(Appli)
             ElseIf Not IsDBNull(dr("Compte_Id")) AndAlso IsDBNull(dr("Appli_Id")) Then
                 'Il s'agit d'un compte
-                Compte = New COMPTE()
+                Compte = New ServiceClient.COMPTE()
                 Compte.CompteIdOrig = dr("Compte_Id")
                 Compte.CompteIdOrigSpecified = True
                 Compte.CompteLib = dr("CompteSynchro_Lib")

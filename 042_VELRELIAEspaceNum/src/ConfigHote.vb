@@ -32,7 +32,7 @@ Friend Class ConfigHote
     ''' Date of the last closing for each establishment. InsererEncaiss moves earlier payment dates
     ''' up to it.
     ''' </summary>
-    Private _dtLastBFM As Dictionary(Of Integer, DateTime)
+    Private _dtLastBFM As Dictionary(Of Integer, Date)
     Private _dsHotes As DataSet
     Private _dsHotesAutresEtab As DataSet
     ''' <summary>
@@ -134,7 +134,7 @@ Friend Class ConfigHote
         SQL &= " , '') As Moypaiement_Abreviation, "
         SQL &= " CASE J1.Journal_Acte"
         For Each acte As String In lstActes
-            SQL &= " WHEN " & acte & " THEN " & rmActe.GetString(acte).ToTxtBDD
+            SQL &= " WHEN " & acte & " THEN " & Convert.ToTxtBDD(rmActe.GetString(acte))
         Next
         SQL &= vbTab & "END AS Journal_Acte_Lib, Journal_Acte "
         SQL &= " FROM TSC_Journal AS J1 "
@@ -153,7 +153,7 @@ Friend Class ConfigHote
         SQL &= " AND J1.Journal_Acte IN (" & String.Join(",", lstActes.ToArray) & ")"
         ' Filters on Journal_Date_Heure but sorts on Journal_Date_Heure_Action, so the date sent
         ' as HistoDate is not the one used by the filter.
-        SQL &= " AND J1.Journal_Date_Heure >= " & CStr(DateDernSynchro).ToDateBDD
+        SQL &= " AND J1.Journal_Date_Heure >= " & Convert.ToDateBDD(CStr(DateDernSynchro))
         SQL &= " AND J1.Aide_Id IS NULL"
         SQL &= " ORDER BY Journal_Date_Heure_Action, J1.Hote_Id, Journal_Id, Journal_Piece "
         If Not BDD.ExecuteSelect(SQL, "ExtraitCompte", ds) Then
@@ -215,18 +215,18 @@ Friend Class ConfigHote
         Return lstHisto.ToArray
     End Function
 
-    Private Function GetHoteIdHs(Hote As HOTE) As Integer
+    Private Function GetHoteIdHs(Hote As ServiceClient.HOTE) As Integer
         Return Hote.HoteIdOrig
     End Function
 
     'Retourne les informations de l'hôte passé en paramètre
-    Public Function GetHoteInfos(ByVal Hote_Id As Integer, ByVal SoldeParHote As Dictionary(Of Integer, List(Of COMPTESOLDE))) As HOTE
+    Public Function GetHoteInfos(ByVal Hote_Id As Integer, ByVal SoldeParHote As Dictionary(Of Integer, List(Of COMPTESOLDE))) As ServiceClient.HOTE
         Dim isReservEtabSoldeNeg As Boolean
         Dim isReservSoldeInsuffisant As Boolean
         If Not _dsHotes Is Nothing Then
             Dim rows As DataRow() = _dsHotes.Tables(0).Select("Hote_Id = " & Hote_Id)
             If rows.Length > 0 Then
-                Dim hote As New HOTE
+                Dim hote As New ServiceClient.HOTE
                 Dim mode As [Global].Mode
                 Dim HoteCasParticulier As Boolean
                 isReservEtabSoldeNeg = False
@@ -283,7 +283,7 @@ Friend Class ConfigHote
                 HoteCasParticulier = CBool(rows(0)("Hote_Cas_Particulier"))
 
                 isReservEtabSoldeNeg = IsReservEtabSoldeNegatif(hote.EtabId, hote.HoteEleCom)
-                isReservSoldeInsuffisant = IsReservSoldeInsuffisant(ToInt(rows(0)("hoteprofil_reserve")))
+                isReservSoldeInsuffisant = Reserv.IsReservSoldeInsuffisant(ToInt(rows(0)("hoteprofil_reserve")))
 
                 ' Reservation with an insufficient balance is allowed in three cases: a
                 ' special-case host, an establishment rule for negative balances, or a reservation
@@ -594,7 +594,7 @@ Friend Class ConfigHote
                                      PaiementAccept,
                                      AlwaysInsert)
             IO.FileRW.AddToLogFile(AppDir & "\" & "LogTransactionService.txt", _
-                                   Detail & " (Hote_Id=" & p.HoteIdOrig & " Montant= " & p.PaiementMontant.Value.AmountToDecimal & " TransactionId=" & p.PaiementIdTransaction & ")")
+                                   Detail & " (Hote_Id=" & p.HoteIdOrig & " Montant= " & Convert.AmountToDecimal(p.PaiementMontant.Value) & " TransactionId=" & p.PaiementIdTransaction & ")")
         Catch ex As Exception
             Log.LogSynchroOnLine(ex.Message, True, MessageBoxIcon.Error)
         End Try
@@ -859,11 +859,11 @@ Friend Class ConfigHote
             SQL &= " ) VALUES ( "
             SQL &= c.CreationCompte_Id & ","
             SQL &= c.EtabIdOrig & ","
-            SQL &= c.HoteNom.ToTxtBDD & ","
-            SQL &= c.HotePrenom.ToTxtBDD & ","
-            SQL &= c.HoteCarte.ToTxtBDD & ","
-            SQL &= c.HoteEmail.ToTxtBDD & ","
-            SQL &= CStr(c.CreationCompte_DateHeure).ToDateBDD & ")"
+            SQL &= Convert.ToTxtBDD(c.HoteNom) & ","
+            SQL &= Convert.ToTxtBDD(c.HotePrenom) & ","
+            SQL &= Convert.ToTxtBDD(c.HoteCarte) & ","
+            SQL &= Convert.ToTxtBDD(c.HoteEmail) & ","
+            SQL &= Convert.ToDateBDD(CStr(c.CreationCompte_DateHeure)) & ")"
             If Not BDD.ExecuteInsert(SQL) Then
                 Return False
             End If
@@ -914,7 +914,7 @@ Friend Class ConfigHote
                 If EtatEncaiss = EtatEncaissement.DejaInsere Then
                     Dim SQL As String
                     SQL = "UPDATE TSF_EventService SET "
-                    SQL &= " EventService_DateHeure_Synchro=" & CStr(Date.Now).ToDateBDD & ","
+                    SQL &= " EventService_DateHeure_Synchro=" & Convert.ToDateBDD(CStr(Date.Now)) & ","
                     SQL &= " EventService_PaiementOk = True"
                     SQL &= " WHERE Paiement_Id = " & p.PaiementId
                     BDD.ExecuteUpdate(SQL)
@@ -946,7 +946,7 @@ Friend Class ConfigHote
                     EtabId = Hote.Etab_Id
                     TypeHote = Hote.Hote_Elecom
                     AlllLibCompte = Hote.Hote_Elenom & " " & Hote.Hote_Elepre
-                    Dim messageErr As String = "Un paiement en ligne a été encaissé sur un hôte en division sortante (" & Hote.Hote_Elepre & " " & Hote.Hote_Elenom & ", " & p.PaiementMontant.Value.AmountToDecimal & " €)"
+                    Dim messageErr As String = "Un paiement en ligne a été encaissé sur un hôte en division sortante (" & Hote.Hote_Elepre & " " & Hote.Hote_Elenom & ", " & Convert.AmountToDecimal(p.PaiementMontant.Value) & " €)"
                     Evenement.SetNote(messageErr)
                 Else
                     'l'hote n'existe pas
@@ -965,7 +965,7 @@ Friend Class ConfigHote
                 End Try
                 If Creance_Id > 0 Then
                     ' CREDIT SUR LA CREANCE EN COURS
-                    TypeJournal = Journal.TypeEncaiss.CREANCE
+                    TypeJournal = Journal.TypeEncaiss.ELRETRA
                     ' pour ELRETRA on renseigne le compte self, mais c'est modifié avant insertion
                     Compte_Credit_Id = -1
                 Else
@@ -1049,7 +1049,7 @@ Friend Class ConfigHote
                     ' Si SELF BLOQUE pas de créance valide --> message de log et COMMENTAIRE dans le journal
                     msgerr = "Paiement inséré sur le compte Self. Aucune créance valide n'a été trouvée."
                     LogTransaction(msgerr, p, True, appliEspaceNum, False, 0)
-                ElseIf TypeJournal = Journal.TypeEncaiss.CREANCE Then
+                ElseIf TypeJournal = Journal.TypeEncaiss.ELRETRA Then
                     msgerr = "Paiement inséré sur la créance en cours ELRETRA"
                     LogTransaction(msgerr, p, True, appliEspaceNum, False, 0)
                 Else
