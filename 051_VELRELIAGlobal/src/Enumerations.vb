@@ -2284,7 +2284,7 @@ Public Enum Usage
     Invalide = 64
     Invite = 65
     Libre = 66
-    MANGER = 67
+    MANGER = Dejeuner
     Midi = 68
     Nimporte = 69
     NoirEtBlancA3 = A3
@@ -2310,7 +2310,7 @@ Public Enum Usage
     Regulier_Semaine = 85
     RERD = 86
     Reservation = 87
-    Restaurant = 88
+    Restaurant = Dejeuner
     Resto = 89
     Resto_Cfr = 90
     Self = 91
