@@ -59,6 +59,10 @@ Public Class ReservUtils
         ' forward to the next Monday.
         _DateDebut = Date.Now.AddDays(-CInt(Date.Today.DayOfWeek) + 1)
         Variables.User_Id = +User.Administration
+        ' Les modifications du portail sont faites dans une transaction, validée plus bas
+        If Not (Variables.BDD.Open() AndAlso Variables.BDD.BeginTransaction(False)) Then
+            Throw New Exception(Variables.BDD.ErrorMessage)
+        End If
         Dim dHotes As New HotesAutorisesReserv(_DateDebut)
         If dHotes.Count > 0 Then
             Dim ConfigReservGlobal As New ReservConfigGlobal(_DateDebut)
