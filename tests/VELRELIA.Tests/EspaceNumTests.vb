@@ -135,4 +135,36 @@ Public Class EspaceNumTests
         End Try
     End Sub
 
+    ' Synchronisation (072 frmEspaceNum, 028) quand le service du portail ne répond pas : le
+    ' réglage du service vise cette machine, où rien n'écoute ; la synchro s'arrête sur l'erreur
+    ' de connexion, la garde dans Message et marque l'établissement non synchronisé.
+    <Fact>
+    Public Sub SynchroEchoueProprementSansLePortail()
+        Demarrer()
+        Dim BDD = Variables.BDD
+        Assert.True(BDD.Open() AndAlso BDD.BeginTransaction(False), BDD.ErrorMessage)
+        Try
+            Executer("INSERT INTO INT_EtabEspaceNum (EtabEspaceNum_Id, Etab_Id, EtabEspaceNum_Login, EtabEspaceNum_Pwd, EtabEspaceNum_SynchroOk) VALUES (900, 1, 'E001', 'secret', True)")
+            Assert.True(GlobalInit.InitGlobalData("TS", True))
+
+            Using Synchro As New VELRELIA.EspaceNum.Synchro(1, False)
+                Dim Url As New Uri(Synchro.GetURL())
+                Assert.True(Url.IsLoopback, Url.ToString)
+                Assert.Throws(Of System.Net.WebException)(Function() Synchro.IsConnexionOK())
+
+                Synchro.Start()
+                Assert.False(String.IsNullOrEmpty(Synchro.Message))
+            End Using
+
+            Dim ds As New DataSet
+            Assert.True(BDD.ExecuteSelect("SELECT EtabEspaceNum_SynchroOk, EtabEspaceNum_DateLastSynchro FROM INT_EtabEspaceNum WHERE Etab_Id = 1", "E", ds, False), BDD.ErrorMessage)
+            Assert.False(CBool(ds.Tables(0).Rows(0)("EtabEspaceNum_SynchroOk")))
+            Assert.False(IsDBNull(ds.Tables(0).Rows(0)("EtabEspaceNum_DateLastSynchro")))
+        Finally
+            BDD.RollbackTransaction(False)
+            BDD.Close()
+            GlobalInit.InitGlobalData("TS", True)
+        End Try
+    End Sub
+
 End Class
