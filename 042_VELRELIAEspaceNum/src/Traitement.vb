@@ -8,7 +8,7 @@ Imports System.Text
 Imports System.Windows.Forms
 
 #Region "CompteAppli"
-Public Class CompteAppli
+Class CompteAppli
 
     Private _Appli As VELRELIA.Global.Appli
     Public Property Appli() As VELRELIA.Global.Appli
