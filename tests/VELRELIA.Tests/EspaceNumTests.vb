@@ -59,9 +59,16 @@ Public Class EspaceNumTests
             Assert.False(CBool(Row("HoteEspaceNum_AutorisePaiement")))
             Assert.False(CBool(Row("HoteEspaceNum_AutoriseReserv")))
             Assert.False(CBool(Row("HoteEspaceNum_DataEnvoye")))
+
+            ' Sans code VELRELIA sur un établissement, aucun identifiant n'est généré
+            Executer("UPDATE TSF_EtabInfos SET EtabInfos_Code_2p5 = NULL WHERE EtabInfos_Id = 1")
+            Assert.True(GlobalInit.InitGlobalData("TS", True))
+            Dim Refus = Assert.Throws(Of VELRELIA.EspaceNum.TraitementException)(Sub() Traitement.GenererLoginPwd())
+            Assert.Contains("code VELRELIA", Refus.Message)
         Finally
             BDD.RollbackTransaction(False)
             BDD.Close()
+            GlobalInit.InitGlobalData("TS", True)
         End Try
     End Sub
 
