@@ -183,8 +183,8 @@ Public Class clsSaveRestoreTS
                 Try
                     ' The old file is removed first, so a failed dump cannot leave a previous
                     ' backup under the same name.
-                    If File.Exists(_FileName) Then
-                        File.Delete(_FileName)
+                    If System.IO.File.Exists(_FileName) Then
+                        System.IO.File.Delete(_FileName)
                     End If
                 Catch ex As Exception
                     ' The file name is added so the user can see which file could not be deleted.
@@ -284,10 +284,10 @@ Public Class clsSaveRestoreTS
         Try
             ' Old save.bat and velrelia files are removed first, so nothing from an earlier call
             ' remains in them.
-            If File.Exists(pathBat) Then File.Delete(pathBat)
-            If File.Exists(pathBase & "\velrelia") Then File.Delete(pathBase & "\velrelia")
+            If System.IO.File.Exists(pathBat) Then System.IO.File.Delete(pathBat)
+            If System.IO.File.Exists(pathBase & "\velrelia") Then System.IO.File.Delete(pathBase & "\velrelia")
 
-            If Not File.Exists(pathBase & "\pg_dump.exe") Then
+            If Not System.IO.File.Exists(pathBase & "\pg_dump.exe") Then
                 Error_msg = pathBase & "\pg_dump.exe"
                 Throw New Exception(Error_msg, New IO.FileNotFoundException)
             End If
@@ -477,19 +477,19 @@ Public Class clsSaveRestoreTS
         Try
             ' The first missing tool wins. The bare Throw only jumps to the Catch, where
             ' fileNoFound names that tool.
-            If Not File.Exists(PathBase & "\dropdb.exe") Then
+            If Not System.IO.File.Exists(PathBase & "\dropdb.exe") Then
                 fileNoFound = PathBase & "\dropdb.exe"
                 Throw New Exception
             End If
-            If Not File.Exists(PathBase & "\createdb.exe") Then
+            If Not System.IO.File.Exists(PathBase & "\createdb.exe") Then
                 fileNoFound = PathBase & "\createdb.exe"
                 Throw New Exception
             End If
-            If Not File.Exists(PathBase & "\createlang.exe") Then
+            If Not System.IO.File.Exists(PathBase & "\createlang.exe") Then
                 fileNoFound = PathBase & "\createlang.exe"
                 Throw New Exception
             End If
-            If Not File.Exists(PathBase & "\pg_restore.exe") Then
+            If Not System.IO.File.Exists(PathBase & "\pg_restore.exe") Then
                 fileNoFound = PathBase & "\pg_restore.exe"
                 Throw New Exception
             End If
@@ -541,7 +541,7 @@ Public Class clsSaveRestoreTS
         ' Controle de la présence des .dll
         Try
             ' Controle de la présence du fichier pg_dump
-            If Not File.Exists(PathBase & "\pg_dump.exe") Then
+            If Not System.IO.File.Exists(PathBase & "\pg_dump.exe") Then
                 fileNoFound = PathBase & "\pg_dump.exe"
                 Throw New Exception(fileNoFound, New IO.FileNotFoundException)
             End If
@@ -604,26 +604,26 @@ Public Class clsSaveRestoreTS
         Try
             ' Controle de la présence du fichier restore.bat
             ' Controle de la présence des .dll
-            If File.Exists(PathBat) Then
-                File.Delete(PathBat)
+            If System.IO.File.Exists(PathBat) Then
+                System.IO.File.Delete(PathBat)
             End If
-            If File.Exists(PathBase & "\velrelia") Then
-                File.Delete(PathBase & "\velrelia")
+            If System.IO.File.Exists(PathBase & "\velrelia") Then
+                System.IO.File.Delete(PathBase & "\velrelia")
             End If
 
-            If Not File.Exists(PathBase & "\dropdb.exe") Then
+            If Not System.IO.File.Exists(PathBase & "\dropdb.exe") Then
                 fileNoFound = PathBase & "\dropdb.exe"
                 Throw New Exception
             End If
-            If Not File.Exists(PathBase & "\createdb.exe") Then
+            If Not System.IO.File.Exists(PathBase & "\createdb.exe") Then
                 fileNoFound = PathBase & "\createdb.exe"
                 Throw New Exception
             End If
-            If Not File.Exists(PathBase & "\createlang.exe") Then
+            If Not System.IO.File.Exists(PathBase & "\createlang.exe") Then
                 fileNoFound = PathBase & "\createlang.exe"
                 Throw New Exception
             End If
-            If Not File.Exists(PathBase & "\pg_restore.exe") Then
+            If Not System.IO.File.Exists(PathBase & "\pg_restore.exe") Then
                 fileNoFound = PathBase & "\pg_restore.exe"
                 Throw New Exception
             End If
@@ -674,8 +674,8 @@ Public Class clsSaveRestoreTS
                                     & Path.GetFileNameWithoutExtension(_FileName) & ".txt"
             End If
             ' Each run starts with a new log.
-            If File.Exists(_LogFile) Then
-                File.Delete(_LogFile)
+            If System.IO.File.Exists(_LogFile) Then
+                System.IO.File.Delete(_LogFile)
             End If
             saveError = New VELRELIA.IO.FileRW(_LogFile)
         Catch exp As Exception
@@ -696,7 +696,7 @@ Public Class clsSaveRestoreTS
         Try
 
             Dim myProcess As System.Diagnostics.Process
-            Dim saveStartInfos As System.Diagnostics.ProcessStartInfo = New System.Diagnostics.ProcessStartInfo(FileExe)
+            Dim saveStartInfos As System.Diagnostics.ProcessStartInfo = New System.Diagnostics.ProcessStartInfo(FileExe.Trim)
 
             saveStartInfos.Arguments = Args
 
