@@ -152,7 +152,7 @@ Public Class frmMain
 
                 ' Every subfolder of C:\VELRELIA is searched. An unreadable folder throws and ends
                 ' in the error message below.
-                Dim sListeFichier As String() = IO.Directory.GetFiles("C:\VELRELIA", "*.backup", IO.SearchOption.AllDirectories)
+                Dim sListeFichier As String() = IO.Directory.GetFiles(VELRELIA.Config.CheminMachine("C:\VELRELIA"), "*.backup", IO.SearchOption.AllDirectories)
 
                 Dim fiFichierSauvegarde As IO.FileInfo = Nothing
                 Dim fiFichierSauvegardeNouveau As IO.FileInfo
