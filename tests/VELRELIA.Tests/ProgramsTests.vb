@@ -61,4 +61,55 @@ Public Class ProgramsTests
         End Try
     End Sub
 
+    ' MaintenanceBase sans fenêtre (ipServeur et portServeur dans son .config) : le vacuumdb de
+    ' l'installation (sCheminLocal\PostgreSQL\bin) analyse la base locale.
+    <Fact(Skip:="L'UltraMaskedEdit de stubs/Infragistics rend « 127,001,   , » pour 127.0.0.1 (masque #99.#99.#99.#99)")>
+    Public Sub MaintenanceBaseAnalyseLaBase()
+        Dim sDossier As String = Path.Combine(Path.GetTempPath(), "velrelia_maint_" & Guid.NewGuid.ToString("N"))
+        Dim sBinTest As String = Path.Combine(sDossier, "BIN")
+        Directory.CreateDirectory(Path.Combine(sDossier, "VELRELIA", "Config"))
+        Directory.CreateDirectory(Path.Combine(sDossier, "VELRELIA", "PostgreSQL", "bin"))
+        Directory.CreateDirectory(sBinTest)
+        Try
+            Dim Cfg As New VELRELIA.Config.XMLConfig(Path.Combine(sDossier, "VELRELIA", "Config", "TS.cfg"))
+            Cfg.SetValue("sCheminLocal", Path.Combine(sDossier, "VELRELIA"))
+            File.Copy(Path.Combine(sBin, "vacuumdb.exe"), Path.Combine(sDossier, "VELRELIA", "PostgreSQL", "bin", "vacuumdb.exe"))
+            File.Copy(Path.Combine(sBin, "MaintenanceBase.exe"), Path.Combine(sBinTest, "MaintenanceBase.exe"))
+            File.WriteAllText(Path.Combine(sBinTest, "MaintenanceBase.exe.config"),
+                File.ReadAllText(Path.Combine(sBin, "MaintenanceBase.exe.config")).Replace("<configuration>",
+                "<configuration><appSettings><add key=""ipServeur"" value=""127.0.0.1"" /><add key=""portServeur"" value=""5432"" /></appSettings>"))
+
+            Dim dDebut As Date = Dernier("last_analyze")
+            ' La sortie détaillée de vacuumdb, qui hérite de celle du programme, ne va pas dans celle des tests.
+            Dim psi As New ProcessStartInfo("sh", "-c 'exec mono """ & Path.Combine(sBinTest, "MaintenanceBase.exe") & """ >/dev/null 2>&1'")
+            psi.UseShellExecute = False
+            psi.EnvironmentVariables("MONO_IOMAP") = "all"
+            psi.EnvironmentVariables("MONO_PATH") = sBin
+            psi.EnvironmentVariables("VELRELIA_LECTEUR") = sDossier
+            Using p As Process = Process.Start(psi)
+                If Not p.WaitForExit(60000) Then
+                    p.Kill()
+                    Throw New TimeoutException("MaintenanceBase ne s'est pas terminé")
+                End If
+            End Using
+            ' vacuumdb tourne à part : le programme n'attend pas sa fin.
+            Dim dFin As Date = Date.Now.AddSeconds(60)
+            While Dernier("last_analyze") <= dDebut AndAlso Date.Now < dFin
+                Threading.Thread.Sleep(500)
+            End While
+            Assert.True(Dernier("last_analyze") > dDebut)
+        Finally
+            Directory.Delete(sDossier, True)
+        End Try
+    End Sub
+
+    ' Dernière analyse des tables de la base locale.
+    Private Shared Function Dernier(ByVal sColonne As String) As Date
+        Assert.True(VELRELIA.Global.GlobalInit.InitConnexionBDD("127.0.0.1", "5432", False, "LorbeVo"))
+        Dim BDD = VELRELIA.Global.Variables.BDD
+        Dim ds As New DataSet
+        Assert.True(BDD.ExecuteSelect("SELECT COALESCE(MAX(" & sColonne & "), '2000-01-01') AS d FROM pg_stat_user_tables", "d", ds), BDD.ErrorMessage)
+        Return CDate(ds.Tables("d").Rows(0)("d"))
+    End Function
+
 End Class
