@@ -434,7 +434,7 @@ Friend Class frmMain
         sNgen = sNgen & Environment.Version.Build.ToString
         sNgen = sNgen & "\Ngen.exe"
 
-        If File.Exists(sNgen) Then
+        If System.IO.File.Exists(sNgen) Then
             ' Instantation de pProcessInfo
             pProcessInfo.FileName = sNgen
             pProcessInfo.WindowStyle = ProcessWindowStyle.Hidden
@@ -493,7 +493,7 @@ Friend Class frmMain
             Dim lWebFileSize As Long = Internet.GetWebFileSize(sUrlDistante)
             If lWebFileSize > 0 Then
                 ' Si le fichier existe déja y comparer la taille entre le local et le réseau
-                If File.Exists(sUrlLocale) Then
+                If System.IO.File.Exists(sUrlLocale) Then
                     Dim infFile As New FileInfo(sUrlLocale)
                     Dim lFileSize As Long = infFile.Length
 
@@ -512,12 +512,12 @@ Friend Class frmMain
             AfficherMessage("Téléchargement de la dernière version en cours." & vbCrLf & "Veuillez patienter ...")
             Try
                 ' Renomer l'ancien si besoin
-                If File.Exists(sUrlLocale) Then
-                    If File.Exists(sUrlLocale & ".old") Then
-                        File.Delete(sUrlLocale & ".old")
+                If System.IO.File.Exists(sUrlLocale) Then
+                    If System.IO.File.Exists(sUrlLocale & ".old") Then
+                        System.IO.File.Delete(sUrlLocale & ".old")
                     End If
 
-                    File.Move(sUrlLocale, sUrlLocale & ".old")
+                    System.IO.File.Move(sUrlLocale, sUrlLocale & ".old")
                 End If
 
                 ' Téléchargement du fichier
@@ -526,17 +526,17 @@ Friend Class frmMain
                 End If
 
                 ' Supprimer l'ancien si besoin
-                If File.Exists(sUrlLocale & ".old") Then
-                    File.Delete(sUrlLocale & ".old")
+                If System.IO.File.Exists(sUrlLocale & ".old") Then
+                    System.IO.File.Delete(sUrlLocale & ".old")
                 End If
             Catch
                 ' En cas d'erreur remettre l'ancien
-                If File.Exists(sUrlLocale & ".old") Then
-                    If File.Exists(sUrlLocale) Then
-                        File.Delete(sUrlLocale)
+                If System.IO.File.Exists(sUrlLocale & ".old") Then
+                    If System.IO.File.Exists(sUrlLocale) Then
+                        System.IO.File.Delete(sUrlLocale)
                     End If
 
-                    File.Move(sUrlLocale & ".old", sUrlLocale)
+                    System.IO.File.Move(sUrlLocale & ".old", sUrlLocale)
                 End If
             End Try
 

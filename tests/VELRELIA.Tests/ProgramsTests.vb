@@ -103,6 +103,40 @@ Public Class ProgramsTests
         End Try
     End Sub
 
+    ' La barre de lancement (018) lance le programme de l'installation (sCheminLocal\BIN) que l'on
+    ' clique : ici un SQLExecute.exe du test, qui laisse une trace à côté de lui.
+    <Fact>
+    Public Sub BarreLanceUnProgramme()
+        Dim sDossier As String = Path.Combine(Path.GetTempPath(), "velrelia_barre_" & Guid.NewGuid.ToString("N"))
+        Dim sBinInstall As String = Path.Combine(sDossier, "VELRELIA", "BIN")
+        Directory.CreateDirectory(sBinInstall)
+        Dim sAncienConfigDir As String = VELRELIA.Global.Variables._ConfigDir
+        Try
+            Dim Cfg As New VELRELIA.Config.XMLConfig(Path.Combine(sDossier, "TS.cfg"))
+            Cfg.SetValue("sCheminLocal", Path.Combine(sDossier, "VELRELIA"))
+            VELRELIA.Global.Variables._ConfigDir = sDossier
+            Dim sProgramme As String = Path.Combine(sBinInstall, "SQLExecute.exe")
+            File.WriteAllText(sProgramme, "#!/bin/sh" & vbLf & "touch """ & Path.Combine(sDossier, "lance") & """" & vbLf)
+            Process.Start("chmod", "+x """ & sProgramme & """").WaitForExit()
+
+            Dim Barre As Windows.Forms.Form = CType(Activator.CreateInstance(Reflection.Assembly.Load("BarreVELRELIA").GetType("BarreVELRELIA.frmMain")), Windows.Forms.Form)
+            Try
+                Barre.Show()
+                Barre.GetType().InvokeMember("lblSqlExecute_Click", Reflection.BindingFlags.InvokeMethod, Nothing, Barre, New Object() {Nothing, Nothing})
+                Dim dFin As Date = Date.Now.AddSeconds(10)
+                While Not File.Exists(Path.Combine(sDossier, "lance")) AndAlso Date.Now < dFin
+                    Threading.Thread.Sleep(200)
+                End While
+                Assert.True(File.Exists(Path.Combine(sDossier, "lance")))
+            Finally
+                Barre.Close()
+            End Try
+        Finally
+            VELRELIA.Global.Variables._ConfigDir = sAncienConfigDir
+            Directory.Delete(sDossier, True)
+        End Try
+    End Sub
+
     ' Dernière analyse des tables de la base locale.
     Private Shared Function Dernier(ByVal sColonne As String) As Date
         Assert.True(VELRELIA.Global.GlobalInit.InitConnexionBDD("127.0.0.1", "5432", False, "LorbeVo"))
