@@ -381,7 +381,7 @@ Public Class frmRecapInstall
         Else
 
             'récupérer la liste des services SUR L'ORDI LOCAL et chercher le service concerné
-            Dim ServicesArray As System.ServiceProcess.ServiceController() = System.ServiceProcess.ServiceController.GetServices()
+            Dim ServicesArray As System.ServiceProcess.ServiceController() = GetServices()
             Dim ServiceX As System.ServiceProcess.ServiceController
             For Each ServiceX In ServicesArray
                 If ServiceX.ServiceName = sService Then
@@ -459,7 +459,7 @@ Public Class frmRecapInstall
 
         'récupérer la liste des services SUR L'ORDI LOCAL et chercher le service concerné
         Dim ServiceX As System.ServiceProcess.ServiceController
-        Dim ServicesArray As System.ServiceProcess.ServiceController() = System.ServiceProcess.ServiceController.GetServices()
+        Dim ServicesArray As System.ServiceProcess.ServiceController() = GetServices()
         For Each ServiceX In ServicesArray
             If ServiceX.ServiceName = sService Then
                 bTrouve = True
@@ -515,6 +515,18 @@ Public Class frmRecapInstall
         Me.Update()
 
     End Sub
+
+    ''' <summary>
+    ''' Services of this PC. Outside Windows, Mono has no service manager and throws
+    ''' NotImplementedException: no service is listed, so each service shows as not found.
+    ''' </summary>
+    Private Shared Function GetServices() As System.ServiceProcess.ServiceController()
+        Try
+            Return System.ServiceProcess.ServiceController.GetServices()
+        Catch ex As NotImplementedException
+            Return New System.ServiceProcess.ServiceController() {}
+        End Try
+    End Function
 
 #End Region
 
