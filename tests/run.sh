@@ -13,7 +13,7 @@ total=$(sed -E 's/.*Total: ([0-9]+).*/\1/' <<<"$line")
 failed=$(sed -E 's/.*Failed: ([0-9]+).*/\1/' <<<"$line")
 errors=$(sed -E 's/.*Errors: ([0-9]+).*/\1/' <<<"$line")
 skipped=$(sed -E 's/.*Skipped: ([0-9]+).*/\1/' <<<"$line")
-if [ -z "$line" ]; then total=0; failed=0; errors=1; skipped=0; fi
+if [ -z "$line" ]; then total=1; failed=0; errors=1; skipped=0; echo "the test run ended without its summary"; fi
 rm -f "$out"
 echo "$((total - failed - errors - skipped)) passed, $((failed + errors)) failed"
 [ $((failed + errors)) -eq 0 ]
