@@ -70,7 +70,7 @@ Public Class PassageAcces
         'Contrôle que le lecteur n'est pas libre
         If _Lecteur_Libre Then
             AfficherMessage(_PicUsed.LibelleAdresse & "Passage libre")
-            Trans_Afficher(_PicUsed, "Passage Libre", sMsg_Acces_Permis, VELRELIA.DriverPIC.frmTransPIC.Voyant.VertPermantFixe)
+            Trans_Afficher(_PicUsed, "Passage Libre", sMsg_Acces_Permis, VELRELIA.DriverPIC.frmTransPIC.Voyant.Vert)
             Exit Sub
         End If
 
@@ -92,7 +92,7 @@ Public Class PassageAcces
             sAnomalie = rmAnomalie.GetString(CStr(lAnomalie))
             AfficherMessage(_PicUsed.LibelleAdresse & sAnomalie & ", " & sInfos)
             TraiterNotLaisserPasser(_PicUsed, _Hote_Id, sAnomalie, sMsg_Acces_Refuse, False, -1)
-            If VELRELIA.Global.Variables.ListEtabConfig.GetItem(_Etab_Id).EtabConfig_Save_Tentative Then
+            If VELRELIA.Global.Variables.ListEtabConfig(_Etab_Id).EtabConfig_Save_Tentative Then
                 SauveAnomalie()
             End If
             Exit Sub
@@ -103,7 +103,7 @@ Public Class PassageAcces
             sAnomalie = rmAnomalie.GetString(CStr(lAnomalie))
             AfficherMessage(_PicUsed.LibelleAdresse & sAnomalie & ", " & sInfos)
             TraiterNotLaisserPasser(_PicUsed, _Hote_Id, sAnomalie, sMsg_Acces_Refuse, False, -1)
-            If VELRELIA.Global.Variables.ListEtabConfig.GetItem(_Etab_Id).EtabConfig_Save_Tentative Then
+            If VELRELIA.Global.Variables.ListEtabConfig(_Etab_Id).EtabConfig_Save_Tentative Then
                 SauveAnomalie()
             End If
             Exit Sub
@@ -115,7 +115,7 @@ Public Class PassageAcces
             sAnomalie = rmAnomalie.GetString(CStr(lAnomalie))
             AfficherMessage(_PicUsed.LibelleAdresse & sAnomalie & ", " & sInfos)
             TraiterNotLaisserPasser(_PicUsed, _Hote_Id, sAnomalie, sMsg_Acces_Refuse, False, -1)
-            If VELRELIA.Global.Variables.ListEtabConfig.GetItem(_Etab_Id).EtabConfig_Save_Tentative Then
+            If VELRELIA.Global.Variables.ListEtabConfig(_Etab_Id).EtabConfig_Save_Tentative Then
                 SauveAnomalie()
             End If
             Exit Sub
@@ -131,7 +131,7 @@ Public Class PassageAcces
                 sAnomalie = rmAnomalie.GetString(CStr(lAnomalie))
                 AfficherMessage(_PicUsed.LibelleAdresse & sAnomalie & ", " & sInfos)
                 TraiterNotLaisserPasser(_PicUsed, _Hote_Id, sAnomalie, sMsg_Acces_Refuse, False, -1)
-                If VELRELIA.Global.Variables.ListEtabConfig.GetItem(_Etab_Id).EtabConfig_Save_Tentative Then
+                If VELRELIA.Global.Variables.ListEtabConfig(_Etab_Id).EtabConfig_Save_Tentative Then
                     SauveAnomalie()
                 End If
                 Exit Sub
@@ -143,7 +143,7 @@ Public Class PassageAcces
                 sAnomalie = rmAnomalie.GetString(CStr(lAnomalie))
                 AfficherMessage(_PicUsed.LibelleAdresse & sAnomalie & ", " & sInfos)
                 TraiterNotLaisserPasser(_PicUsed, _Hote_Id, sAnomalie, sMsg_Acces_Refuse, False, -1)
-                If VELRELIA.Global.Variables.ListEtabConfig.GetItem(_Etab_Id).EtabConfig_Save_Tentative Then
+                If VELRELIA.Global.Variables.ListEtabConfig(_Etab_Id).EtabConfig_Save_Tentative Then
                     SauveAnomalie()
                 End If
                 Exit Sub
@@ -154,7 +154,7 @@ Public Class PassageAcces
                 sAnomalie = rmAnomalie.GetString(CStr(lAnomalie))
                 AfficherMessage(_PicUsed.LibelleAdresse & sAnomalie & ", " & sInfos)
                 TraiterNotLaisserPasser(_PicUsed, _Hote_Id, sAnomalie, sMsg_Acces_Refuse, False, -1)
-                If VELRELIA.Global.Variables.ListEtabConfig.GetItem(_Etab_Id).EtabConfig_Save_Tentative Then
+                If VELRELIA.Global.Variables.ListEtabConfig(_Etab_Id).EtabConfig_Save_Tentative Then
                     SauveAnomalie()
                 End If
                 Exit Sub
@@ -165,20 +165,20 @@ Public Class PassageAcces
                 sAnomalie = rmAnomalie.GetString(CStr(lAnomalie))
                 AfficherMessage(_PicUsed.LibelleAdresse & sAnomalie & ", " & sInfos)
                 TraiterNotLaisserPasser(_PicUsed, _Hote_Id, sAnomalie, sMsg_Acces_Refuse, False, -1)
-                If VELRELIA.Global.Variables.ListEtabConfig.GetItem(_Etab_Id).EtabConfig_Save_Tentative Then
+                If VELRELIA.Global.Variables.ListEtabConfig(_Etab_Id).EtabConfig_Save_Tentative Then
                     SauveAnomalie()
                 End If
                 Exit Sub
             End If
 
             ' The balance is checked only when paid access is enabled and the reader has a tariff.
-            If CBool(VELRELIA.Global.Variables.ListParametre.GetItem("UseAccesPeage").Parametre_Valeur) Then
+            If CBool(VELRELIA.Global.Variables.ListParametre("UseAccesPeage").Parametre_Valeur) Then
                 If _Tarif_Num_Tarif <> -1 AndAlso Not IsSoldeSuffisant() Then ' solde insuffisant
                     lAnomalie = 12
                     sAnomalie = rmAnomalie.GetString(CStr(lAnomalie))
                     AfficherMessage(_PicUsed.LibelleAdresse & sAnomalie & ", " & sInfos)
                     TraiterNotLaisserPasser(_PicUsed, _Hote_Id, sAnomalie, sMsg_Acces_Refuse, False, -1)
-                    If VELRELIA.Global.Variables.ListEtabConfig.GetItem(_Etab_Id).EtabConfig_Save_Tentative Then
+                    If VELRELIA.Global.Variables.ListEtabConfig(_Etab_Id).EtabConfig_Save_Tentative Then
                         SauveAnomalie()
                     End If
                     Exit Sub
@@ -212,9 +212,9 @@ Public Class PassageAcces
                     ' is reached and closes otherwise.
                     If Not VELRELIA.Global.Acces.IsLecteurLibre(_PicUsed.Adresse) Then
                         If bIsMax Then
-                            Trans.RelaisRC3(iRC, frmTransPIC.CommandeRelais.RC3_Ouvert)
+                            Trans.RelaisRC3(iRC, frmTransPIC.CommandeRelais.Travail)
                         Else
-                            Trans.RelaisRC3(iRC, frmTransPIC.CommandeRelais.RC3_Ferme)
+                            Trans.RelaisRC3(iRC, frmTransPIC.CommandeRelais.Repos)
                         End If
                     End If
                 Case ActionPresentMax.NePasLaisserPasser
@@ -250,8 +250,8 @@ Public Class PassageAcces
         Trans.LaisserPasser(_PicUsed.LecteurAssocie2)
         Trans.LaisserPasser(_PicUsed.LecteurAssocie3)
         AfficherMessage(_PicUsed.LibelleAdresse & sMsg_Acces_Permis & " - " & sInfos)
-        Trans_Afficher(_PicUsed, sInfos, sMsg_Acces_Permis, VELRELIA.DriverPIC.frmTransPIC.Voyant.VertPermantFixe)
-        Trans.Bluetooth(_PicUsed, _Hote_Id, sMsg_Acces_Permis, VELRELIA.DriverPIC.frmTransPIC.Voyant.VertPermantFixe)
+        Trans_Afficher(_PicUsed, sInfos, sMsg_Acces_Permis, VELRELIA.DriverPIC.frmTransPIC.Voyant.Vert)
+        Trans.Bluetooth(_PicUsed, _Hote_Id, sMsg_Acces_Permis, VELRELIA.DriverPIC.frmTransPIC.Voyant.Vert)
 
         ' The ticket is printed after the gate has opened. Printing errors are swallowed, so they
         ' never affect an admitted passage.
@@ -466,19 +466,19 @@ Public Class PassageAcces
         ' Any exception while building or printing the ticket is discarded, and no ticket comes
         ' out.
         Try
-            ParamsImpr.Add(VELRELIA.DriverPIC.frmTransPIC.ChampsUtilsTicket.ELE_NOM, _Hote_EleNom)
-            ParamsImpr.Add(VELRELIA.DriverPIC.frmTransPIC.ChampsUtilsTicket.ELE_PRE, _Hote_ElePre)
-            ParamsImpr.Add(VELRELIA.DriverPIC.frmTransPIC.ChampsUtilsTicket.DIL_COD, _Division_Divcod)
+            ParamsImpr.Add(VELRELIA.DriverPIC.frmTransPIC.ChampsUtilsTicket.Nom, _Hote_EleNom)
+            ParamsImpr.Add(VELRELIA.DriverPIC.frmTransPIC.ChampsUtilsTicket.Prenom, _Hote_ElePre)
+            ParamsImpr.Add(VELRELIA.DriverPIC.frmTransPIC.ChampsUtilsTicket.Division, _Division_Divcod)
             ParamsImpr.Add(VELRELIA.DriverPIC.frmTransPIC.ChampsUtilsTicket.MODE, _Hote_Mode)
             ParamsImpr.Add(VELRELIA.DriverPIC.frmTransPIC.ChampsUtilsTicket.REGIME, _Regime_Lib)
-            ParamsImpr.Add(VELRELIA.DriverPIC.frmTransPIC.ChampsUtilsTicket.CARTE, _Hote_Carte)
+            ParamsImpr.Add(VELRELIA.DriverPIC.frmTransPIC.ChampsUtilsTicket.Carte1, _Hote_Carte)
             ParamsImpr.Add(VELRELIA.DriverPIC.frmTransPIC.ChampsUtilsTicket.CARTE2, _Hote_Carte2)
-            ParamsImpr.Add(VELRELIA.DriverPIC.frmTransPIC.ChampsUtilsTicket.ETABNOM, _Etab_Nom)
-            ParamsImpr.Add(VELRELIA.DriverPIC.frmTransPIC.ChampsUtilsTicket.BORNE, _PicUsed.Borne)
-            ParamsImpr.Add(VELRELIA.DriverPIC.frmTransPIC.ChampsUtilsTicket.BORNELIB, _PicUsed.Libelle)
+            ParamsImpr.Add(VELRELIA.DriverPIC.frmTransPIC.ChampsUtilsTicket.Etablissement, _Etab_Nom)
+            ParamsImpr.Add(VELRELIA.DriverPIC.frmTransPIC.ChampsUtilsTicket.BornePassage, _PicUsed.Borne)
+            ParamsImpr.Add(VELRELIA.DriverPIC.frmTransPIC.ChampsUtilsTicket.LibelleBorne, _PicUsed.Libelle)
 
             Dim iNbPassageToday As Integer = Acces.GetNbPassages(_PicUsed.Adresse)
-            ParamsImpr.Add(VELRELIA.DriverPIC.frmTransPIC.ChampsUtilsTicket.NBPASSAGE, iNbPassageToday)
+            ParamsImpr.Add(VELRELIA.DriverPIC.frmTransPIC.ChampsUtilsTicket.NumeroTicket, iNbPassageToday)
 
             Trans.ImprimerTicketAcces(_PicUsed.Imprimante, ParamsImpr)
         Catch ex As Exception

@@ -114,7 +114,7 @@ Public Class PassageConsult
         oInfos.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Division, _Division_Divcod)
         oInfos.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Mode, _Hote_Mode)
         oInfos.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Regime, _Regime_Lib)
-        oInfos.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Carte, _Hote_Carte)
+        oInfos.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Carte1, _Hote_Carte)
         oInfos.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Carte2, _Hote_Carte2)
         oInfos.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Tarif, _Tarif_Lib)
         oInfos.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Etablissement, _Etab_Nom)
@@ -136,7 +136,7 @@ Public Class PassageConsult
         If _Hote_Id = 0 Then
             Statut = rmMsg.GetString("carte_inconnue")
 
-            Trans_Afficher(_PicUsed, Statut, _Hote_Carte & "   " & _Hote_Carte2, DriverPIC.frmTransPIC.Voyant.Deux)
+            Trans_Afficher(_PicUsed, Statut, _Hote_Carte & "   " & _Hote_Carte2, DriverPIC.frmTransPIC.Voyant.Aucun)
             Trans.BeepBis(_PicUsed.Adresse)
             AfficherMessage(Statut & " : " & rmMsg.GetString("consultation_solde"))
 

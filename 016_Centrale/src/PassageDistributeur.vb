@@ -70,10 +70,10 @@ Public Class PassageDistributeur
     ''' </summary>
     Public Sub FermerSession(ByVal PIC As DriverPIC.CartePIC, ByVal Debiter As Boolean)
         ' Relays are stopped before saving, so dispensing ends even when the save fails.
-        Trans.Relais(_PicUsed.Adresse, DriverPIC.frmTransPIC.CommandeRelais.Stop_)
+        Trans.Relais(_PicUsed.Adresse, DriverPIC.frmTransPIC.CommandeRelais.Repos)
 
-        Trans.Relais(_PicUsed.LecteurAssocie2, DriverPIC.frmTransPIC.CommandeRelais.Stop_)
-        Trans.Relais(_PicUsed.LecteurAssocie3, DriverPIC.frmTransPIC.CommandeRelais.Stop_)
+        Trans.Relais(_PicUsed.LecteurAssocie2, DriverPIC.frmTransPIC.CommandeRelais.Repos)
+        Trans.Relais(_PicUsed.LecteurAssocie3, DriverPIC.frmTransPIC.CommandeRelais.Repos)
 
         ' Removal uses the address of the PIC argument, not _PicUsed.
         lstDistributeur.Remove(PIC.Adresse)
@@ -85,11 +85,11 @@ Public Class PassageDistributeur
             If SauvePassage() Then
                 ' The shown new balance is computed, not read back. With a balance of 500 and a
                 ' price of 120 it shows the conversion of 380.
-                Trans_Afficher(_PicUsed, "Prix: " & Conversion.Convert.AmountToDecimal(_Prix_Montant), "Nouv.Solde: " & Conversion.Convert.AmountToDecimal(_Solde - _Prix_Montant), DriverPIC.frmTransPIC.Voyant.Un)
+                Trans_Afficher(_PicUsed, "Prix: " & Conversion.Convert.AmountToDecimal(_Prix_Montant), "Nouv.Solde: " & Conversion.Convert.AmountToDecimal(_Solde - _Prix_Montant), DriverPIC.frmTransPIC.Voyant.Aucun)
 
                 AfficherMessage("Distribution - Session cloturée : " & _NomPrenom)
             Else
-                Trans_Afficher(_PicUsed, "Erreur data", "OPERATION ECHOUEE", DriverPIC.frmTransPIC.Voyant.Un)
+                Trans_Afficher(_PicUsed, "Erreur data", "OPERATION ECHOUEE", DriverPIC.frmTransPIC.Voyant.Aucun)
 
                 AfficherMessage("Sauvegarde distribution : Erreur data, OPERATION ECHOUEE")
 
@@ -98,7 +98,7 @@ Public Class PassageDistributeur
                 Exit Sub
             End If
         Else
-            Trans_Afficher(_PicUsed, "OPERATION ANNULEE", " ", DriverPIC.frmTransPIC.Voyant.Un)
+            Trans_Afficher(_PicUsed, "OPERATION ANNULEE", " ", DriverPIC.frmTransPIC.Voyant.Aucun)
 
             AfficherMessage("Distribution - TimeOut - Session cloturée : " & _NomPrenom)
         End If
@@ -135,7 +135,7 @@ Public Class PassageDistributeur
         ' An unknown card has no person, so no anomaly is recorded.
         If _Hote_Id = 0 Then 'Inconnue
             sMessage = rmMsg.GetString("carte_inconnue")
-            Trans_Afficher(_PicUsed, sMessage, _Hote_Carte & "   " & _Hote_Carte2, DriverPIC.frmTransPIC.Voyant.Un)
+            Trans_Afficher(_PicUsed, sMessage, _Hote_Carte & "   " & _Hote_Carte2, DriverPIC.frmTransPIC.Voyant.Aucun)
 
             Trans.BeepBis(_PicUsed.Adresse)
 
@@ -152,7 +152,7 @@ Public Class PassageDistributeur
 
             sMessage = rmAnomalie.GetString(CStr(Anomalie.Inconnue))
             AfficherMessage(sMessage & " : " & _NomPrenom)
-            Trans_Afficher(_PicUsed, sMessage, sRefuse, DriverPIC.frmTransPIC.Voyant.Un)
+            Trans_Afficher(_PicUsed, sMessage, sRefuse, DriverPIC.frmTransPIC.Voyant.Aucun)
             Trans.Buzzer(_PicUsed.Adresse)
 
             ' Failed attempts are stored only when the establishment's configuration asks for it.
@@ -166,7 +166,7 @@ Public Class PassageDistributeur
 
             sMessage = rmAnomalie.GetString(CStr(Anomalie.Interdit))
             AfficherMessage(sMessage & " : " & _NomPrenom)
-            Trans_Afficher(_PicUsed, sMessage, sRefuse, DriverPIC.frmTransPIC.Voyant.Un)
+            Trans_Afficher(_PicUsed, sMessage, sRefuse, DriverPIC.frmTransPIC.Voyant.Aucun)
             Trans.Buzzer(_PicUsed.Adresse)
 
             If ListEtabConfig(_Etab_Id).EtabConfig_Save_Tentative Then SauveAnomalie()
@@ -178,7 +178,7 @@ Public Class PassageDistributeur
         If _Hote_Carte_Pass Then
             sMessage = rmMsg.GetString("carte_passe")
             AfficherMessage(sMessage & " : " & sRefuse)
-            Trans_Afficher(_PicUsed, sMessage, sRefuse, DriverPIC.frmTransPIC.Voyant.Un)
+            Trans_Afficher(_PicUsed, sMessage, sRefuse, DriverPIC.frmTransPIC.Voyant.Aucun)
             Trans.Buzzer(_PicUsed.Adresse)
 
             Return False
@@ -248,7 +248,7 @@ Public Class PassageDistributeur
             sMessage = rmAnomalie.GetString(CStr(Anomalie.SoldeInsuffisant))
 
             AfficherMessage(sMessage & " (" & Conversion.Convert.AmountToDecimal(_Solde) & ") : " & _NomPrenom)
-            Trans_Afficher(_PicUsed, sMessage, "Solde: " & Conversion.Convert.AmountToDecimal(_Solde), DriverPIC.frmTransPIC.Voyant.Un)
+            Trans_Afficher(_PicUsed, sMessage, "Solde: " & Conversion.Convert.AmountToDecimal(_Solde), DriverPIC.frmTransPIC.Voyant.Aucun)
             Trans.Buzzer(_PicUsed.Adresse)
 
             If ListEtabConfig(_Etab_Id).EtabConfig_Save_Tentative Then SauveAnomalie()
@@ -266,7 +266,7 @@ Public Class PassageDistributeur
         Dim sSolde As String = " " & Conversion.Convert.AmountToDecimal(_Solde)
 
         AfficherMessage("Distribution - Session ouverte : " & _NomPrenom)
-        Trans_Afficher(_PicUsed, _NomPrenom, sAutorise & sSolde, DriverPIC.frmTransPIC.Voyant.Un)
+        Trans_Afficher(_PicUsed, _NomPrenom, sAutorise & sSolde, DriverPIC.frmTransPIC.Voyant.Aucun)
 
         ' Starts the 60-second window watched by TimeOut.
         _TimeOut = Date.Now

@@ -85,9 +85,9 @@ Public Class PassagePhotocop
         ' are switched off.
         modFonctions.lstPhotocopie.Remove(PIC.Borne)
 
-        Trans.Relais(_PicUsed.Adresse, frmTransPIC.CommandeRelais.Inactif)
-        Trans.Relais(_PicUsed.LecteurAssocie2, frmTransPIC.CommandeRelais.Inactif)
-        Trans.Relais(_PicUsed.LecteurAssocie3, frmTransPIC.CommandeRelais.Inactif)
+        Trans.Relais(_PicUsed.Adresse, frmTransPIC.CommandeRelais.Repos)
+        Trans.Relais(_PicUsed.LecteurAssocie2, frmTransPIC.CommandeRelais.Repos)
+        Trans.Relais(_PicUsed.LecteurAssocie3, frmTransPIC.CommandeRelais.Repos)
 
         Dim sValeur As String = ""
         ' Builds a summary such as "3 A4, 1 A3 Couleur" that lists only non-zero counts.
@@ -237,9 +237,9 @@ Public Class PassagePhotocop
         Else
             ' The copier and both associated readers are powered only after every check has
             ' passed.
-            Trans.Relais(_PicUsed.Adresse, frmTransPIC.CommandeRelais.Actif)
-            Trans.Relais(_PicUsed.LecteurAssocie2, frmTransPIC.CommandeRelais.Actif)
-            Trans.Relais(_PicUsed.LecteurAssocie3, frmTransPIC.CommandeRelais.Actif)
+            Trans.Relais(_PicUsed.Adresse, frmTransPIC.CommandeRelais.Travail)
+            Trans.Relais(_PicUsed.LecteurAssocie2, frmTransPIC.CommandeRelais.Travail)
+            Trans.Relais(_PicUsed.LecteurAssocie3, frmTransPIC.CommandeRelais.Travail)
             Dim sTmp As String
             ' iCPYAfficheSolde defaults to 1, which shows the raw balance. The other branches are
             ' used only when it is set otherwise.
@@ -265,7 +265,7 @@ Public Class PassagePhotocop
                 sTmp = " " & Int(_Solde / _Prix_MontantA4) & " A4"
             End If
             modFonctions.AfficherMessage("Photocop. Session ouverte (" & _PicUsed.LibelleAdresse.Trim & "): " & _NomPrenom)
-            Trans_Afficher(_PicUsed, _NomPrenom, sAff & sTmp, frmTransPIC.Voyant.Orange)
+            Trans_Afficher(_PicUsed, _NomPrenom, sAff & sTmp, frmTransPIC.Voyant.Aucun)
             Return True
         End If
     End Function
@@ -428,7 +428,7 @@ Public Class PassagePhotocop
 
 
         ' The usage is displayed by its enum name.
-        Trans_Afficher(_PicUsed, iNbCopieEnCours & " " & UsageCopie.ToString(), "Solde : " & sRestant, frmTransPIC.Voyant.Orange)
+        Trans_Afficher(_PicUsed, iNbCopieEnCours & " " & UsageCopie.ToString(), "Solde : " & sRestant, frmTransPIC.Voyant.Aucun)
 
         ' These are updated only after a batch is fully accepted, so any refusal above keeps the
         ' next call re-checking opposition.

@@ -102,7 +102,7 @@ Public Class PassageReserv
         ' The checks run in a fixed order and each failure exits, so the first failing rule
         ' decides the message and the anomaly saved.
         If Not IsFicheValide() Then
-            lAnomalie = Ressources.Anomalie.Fiche_Invalide
+            lAnomalie = Anomalie.Fiche_non_valide
             sLib = modeleResource.GetString(lAnomalie)
             AfficherMessage(sLib & " : " & sNom)
             Trans_Afficher(_PicUsed, sLib, sMessageKO, DriverPIC.frmTransPIC.Voyant.Rouge)
@@ -118,7 +118,7 @@ Public Class PassageReserv
         End If
 
         If Not IsCarteValide() Then
-            lAnomalie = Ressources.Anomalie.Carte_Invalide
+            lAnomalie = Anomalie.Carte_perimee
             sLib = modeleResource.GetString(lAnomalie)
             AfficherMessage(sLib & " : " & sNom)
             Trans_Afficher(_PicUsed, sLib, sMessageKO, DriverPIC.frmTransPIC.Voyant.Rouge)
@@ -165,7 +165,7 @@ Public Class PassageReserv
         End If
 
         If BorneReserv = 0 Then
-            lAnomalie = Ressources.Anomalie.Option_Inconnue
+            lAnomalie = Anomalie.Configuration_incomplete
             sLib = modeleResource.GetString(lAnomalie)
             AfficherMessage(sLib & " : " & sNom)
             Trans_Afficher(_PicUsed, sLib, sMessageKO, DriverPIC.frmTransPIC.Voyant.Rouge)
@@ -190,7 +190,7 @@ Public Class PassageReserv
         ' lAnomalie is set for SauveAnomalie, while the text comes from the message resources, not
         ' the anomaly ones.
         If Reserv.IsReservIntendance(_HoteProfil_Reserve) Then
-            lAnomalie = Ressources.Anomalie.Reserv_Interdit_Jour
+            lAnomalie = Anomalie.Reservation_Intendance
             sLib = rmMsg.GetString("reserv_veuillez")
             sMessageKO = rmMsg.GetString("reserv_intendance")
             AfficherMessage(sLib & " " & sMessageKO & " : " & sNom)
@@ -205,7 +205,7 @@ Public Class PassageReserv
 
         ' Vérifier la présence de hote à la date de reservation
         If Not Data.IsPresent(_Hote_Id, DateReserv) Then
-            lAnomalie = Ressources.Anomalie.Pas_Present
+            lAnomalie = Anomalie.Hors_planning
             sLib = modeleResource.GetString(lAnomalie)
             ' The second display line shows the booking date the host is absent on.
             sMessageKO = DateReserv.ToShortDateString
@@ -225,7 +225,7 @@ Public Class PassageReserv
             Dim sMotifOpposition As String = ""
             ' Verifiez le motif d'opposition 
             If Data.IsInOpposition(_Hote_Id, DateReserv, AppliReserv, UsageReserv, Data.GetFirstBorne(BorneReserv, AppliReserv), sMotifOpposition) Then
-                lAnomalie = Ressources.Anomalie.Passe_Interdit_Sur_Opposition
+                lAnomalie = Anomalie.Opposition
                 sLib = modeleResource.GetString(lAnomalie) & " - " & sMotifOpposition
                 AfficherMessage(sLib & " : " & sNom)
                 Trans_Afficher(_PicUsed, sLib, sMessageKO, DriverPIC.frmTransPIC.Voyant.Rouge)
@@ -257,7 +257,7 @@ Public Class PassageReserv
                     Next
                 End If
                 If Not bPrevu Then
-                    lAnomalie = Ressources.Anomalie.Repas_Pas_Prevu_Semaine
+                    lAnomalie = Anomalie.Repas_non_prevu
                     sLib = modeleResource.GetString(lAnomalie)
                     AfficherMessage(sLib & " : " & sNom)
                     Trans_Afficher(_PicUsed, sLib, sMessageKO, DriverPIC.frmTransPIC.Voyant.Rouge)
@@ -275,7 +275,7 @@ Public Class PassageReserv
         If Not Reserv.IsReservEtabMultiple(_Etab_Id, _Hote_TypeHote) AndAlso _
             ((Not Reserv.IsReservMultiple(_HoteProfil_Reserve) AndAlso Reserv.GetTotalReserv(_Hote_Id, _Etab_Id, DateReserv, AppliReserv, UsageReserv) > 0) _
             OrElse Reserv.GetTotalReserv(_Hote_Id, _Etab_Id, DateReserv, AppliReserv, UsageReserv) >= Resto.GetExploitSelf_NbPassageAutorise(_Hote_TypeHote, _Hote_Mode, _Etab_Id)) Then
-            lAnomalie = Ressources.Anomalie.Autre_Reservation
+            lAnomalie = Anomalie.Deja_reserve
             sLib = modeleResource.GetString(lAnomalie)
             AfficherMessage(sLib & " : " & sNom)
             Trans_Afficher(_PicUsed, sLib, sTexte, DriverPIC.frmTransPIC.Voyant.Rouge)
@@ -283,7 +283,7 @@ Public Class PassageReserv
         End If
 
         If Not Resto.IsTarifDefini(_Hote_Id, DateReserv, Appli.Restauration, UsageReserv, BorneReserv) Then
-            lAnomalie = Ressources.Anomalie.Tarif_Non_Defini
+            lAnomalie = Anomalie.Tarif_Non_Defini
             sLib = modeleResource.GetString(lAnomalie)
             AfficherMessage(sLib & " : " & sNom)
             Trans_Afficher(_PicUsed, sLib, sMessageKO, DriverPIC.frmTransPIC.Voyant.Rouge)
@@ -297,7 +297,7 @@ Public Class PassageReserv
 
         ' Vérifier si le quota de repas est généré, est suffisant
         If Not Reserv.IsQuotaOk(_Hote_Id, DateReserv, Appli.Restauration, UsageReserv, BorneReserv) Then
-            lAnomalie = Ressources.Anomalie.Quota_Insuffisant
+            lAnomalie = Anomalie.Quota_atteint
             sLib = modeleResource.GetString(lAnomalie)
             AfficherMessage(sLib & " : " & sNom)
             Trans_Afficher(_PicUsed, sLib, sMessageKO, DriverPIC.frmTransPIC.Voyant.Rouge)
@@ -313,7 +313,7 @@ Public Class PassageReserv
             ' Hosts flagged as a special case, or whose establishment or profile accepts a
             ' negative or insufficient balance, skip the test.
             If Not Reserv.IsReservEtabSoldeNegatif(_Etab_Id, _Hote_TypeHote) AndAlso Not Reserv.IsReservSoldeInsuffisant(_HoteProfil_Reserve) AndAlso Not IsSoldeSuffisant() Then
-                lAnomalie = Ressources.Anomalie.Solde_Insuffisant
+                lAnomalie = Anomalie.Solde_Insuffisant
                 sLib = modeleResource.GetString(lAnomalie)
                 AfficherMessage(sLib & " : " & sNom)
                 Trans_Afficher(_PicUsed, sLib, sTexte, DriverPIC.frmTransPIC.Voyant.Rouge)
@@ -555,22 +555,22 @@ Public Class PassageReserv
 
         InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Usage, rmUsage.GetString(UsageReserv))
         InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.UsageAbrev, rmUsageAbrev.GetString(Usage.Reservation))
-        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.HoteNom, _Hote_EleNom)
-        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.HotePrenom, _Hote_ElePre)
-        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.HoteDivision, _Division_Divcod)
-        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.HoteMode, _Hote_Mode)
-        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.HoteRegime, _Regime_Lib)
-        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.HoteCodeCarte, _Hote_Carte)
-        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.HoteCodeCarte2, _Hote_Carte2)
-        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.TarifLib, _Tarif_Lib)
-        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.EtabNom, _Etab_Nom)
-        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.DateReserv, DateReserv.ToShortDateString)
-        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.NumPoste, _PicUsed.Borne)
+        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Nom, _Hote_EleNom)
+        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Prenom, _Hote_ElePre)
+        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Division, _Division_Divcod)
+        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Mode, _Hote_Mode)
+        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Regime, _Regime_Lib)
+        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Carte1, _Hote_Carte)
+        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Carte2, _Hote_Carte2)
+        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Tarif, _Tarif_Lib)
+        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Etablissement, _Etab_Nom)
+        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.DateRepasReserve, DateReserv.ToShortDateString)
+        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.BornePassage, _PicUsed.Borne)
         ' The exit number is derived from the borne mask.
-        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.NumSortie, Data.GetBorneSelf(BorneReserv, ""))
-        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Quantite, 1)
-        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.NbRepasAJournee, IIf(iSolde = 9999, "...", iSolde))
-        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Solde, Convert.AmountToDecimal(SoldeArgent))
+        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.BorneAutoriseSelf, Data.GetBorneSelf(BorneReserv, ""))
+        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.NbReservationsSelf, 1)
+        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.SoldeRepas, IIf(iSolde = 9999, "...", iSolde))
+        InfoField.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.SoldeArgent, Convert.AmountToDecimal(SoldeArgent))
 
         Trans.ImprimerTicketReserv(_PicUsed.Imprimante, InfoField)
     End Sub

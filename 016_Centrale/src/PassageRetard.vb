@@ -71,7 +71,7 @@ Public Class PassageRetard
         Dim strTransRefus As String = rmMsg.GetString("retard_refuse")
         If _Hote_Id = 0 Then 'Carte Hote inconnue
             StrTransAnom = rmMsg.GetString("carte_inconnue")
-            Trans_Afficher(_PicUsed, StrTransAnom, _Hote_Carte + "   " + _Hote_Carte2, frmTransPIC.Voyant.Orange)
+            Trans_Afficher(_PicUsed, StrTransAnom, _Hote_Carte + "   " + _Hote_Carte2, frmTransPIC.Voyant.Aucun)
             Trans.BeepBis(_PicUsed.Adresse)
             ' The card read is appended in parentheses only when it is not empty.
             AfficherMessage(rmMsg.GetString("retard") + " : " + StrTransAnom & IIf(_CarteS.Length > 0, " (" + _CarteS + ")", ""))
@@ -79,7 +79,7 @@ Public Class PassageRetard
             Id_Anomalie = 8 'Carte passé
             StrTransAnom = rmMsg.GetString("carte_passe")
             AfficherMessage(strTransRefus)
-            Trans_Afficher(_PicUsed, StrTransAnom, strTransRefus, frmTransPIC.Voyant.Orange)
+            Trans_Afficher(_PicUsed, StrTransAnom, strTransRefus, frmTransPIC.Voyant.Aucun)
             Trans.Buzzer(_PicUsed.Adresse)
         Else
             strAffAnom = _Hote_EleNom + " " + _Hote_ElePre
@@ -89,14 +89,14 @@ Public Class PassageRetard
                 Id_Anomalie = 12 'Plus en Retard
                 StrTransAnom = rmMsg.GetString("retard_considere_absent")
                 AfficherMessage(strAffAnom + " " + StrTransAnom)
-                Trans_Afficher(_PicUsed, rmMsg.GetString("retard_considere_absent"), strTransRefus, frmTransPIC.Voyant.Orange)
+                Trans_Afficher(_PicUsed, rmMsg.GetString("retard_considere_absent"), strTransRefus, frmTransPIC.Voyant.Aucun)
                 Trans.Buzzer(_PicUsed.Adresse)
             Else
                 If VELRELIA.Global.Retard.IsRetardExiste(_Hote_Id, Date.Now) Then
                     Id_Anomalie = 11 ' Retard déjà enregistré
                     StrTransAnom = rmMsg.GetString("retard_deja_enregistre")
                     AfficherMessage(rmMsg.GetString("retard") & " " & StrTransAnom & " : " & strAffAnom)
-                    Trans_Afficher(_PicUsed, rmMsg.GetString("retard"), StrTransAnom, frmTransPIC.Voyant.Orange)
+                    Trans_Afficher(_PicUsed, rmMsg.GetString("retard"), StrTransAnom, frmTransPIC.Voyant.Aucun)
                     Trans.Buzzer(_PicUsed.Adresse)
                 ElseIf Not VELRELIA.Global.Journal.IsQuotaOK(_Hote_Id, _Date_Passage, VELRELIA.Global.Appli.Retard, VELRELIA.Global.Usage.InconnuRetard, _PicUsed.Borne) Then
                     Id_Anomalie = 10 ' Quota journalier atteint
@@ -104,14 +104,14 @@ Public Class PassageRetard
                     ' as text.
                     StrTransAnom = rmAnom.GetString(CStr(Id_Anomalie))
                     AfficherMessage(rmMsg.GetString("retard") & " " & StrTransAnom & " : " & strAffAnom)
-                    Trans_Afficher(_PicUsed, rmMsg.GetString("retard"), StrTransAnom, frmTransPIC.Voyant.Orange)
+                    Trans_Afficher(_PicUsed, rmMsg.GetString("retard"), StrTransAnom, frmTransPIC.Voyant.Aucun)
                     Trans.Buzzer(_PicUsed.Adresse)
                 Else
                     ' A failed save gives no buzzer and no ticket, only the error on screen and
                     ' terminal.
                     If Not SauvePassage() Then
                         AfficherMessage("Sauvegarde retard : Erreur data, OPERATION ECHOUEE")
-                        Trans_Afficher(_PicUsed, "Erreur data", "OPERATION ECHOUEE", frmTransPIC.Voyant.Orange)
+                        Trans_Afficher(_PicUsed, "Erreur data", "OPERATION ECHOUEE", frmTransPIC.Voyant.Aucun)
                     Else
                         AfficherMessage(strAffOK + " : " + strAffAnom)
                         Trans_Afficher(_PicUsed, strAffOK, strAffAnom)
@@ -134,18 +134,18 @@ Public Class PassageRetard
     Public Sub ImprimerTicket(ByVal _Imprimante As Integer)
         ' Each key is added once; Hashtable.Add throws if a key is added twice.
         Dim ht As New Hashtable
-        ht.Add(frmTransPIC.ChampsUtilsTicket.HoteNom, _Hote_EleNom)
-        ht.Add(frmTransPIC.ChampsUtilsTicket.HotePrenom, _Hote_ElePre)
-        ht.Add(frmTransPIC.ChampsUtilsTicket.Divcod, _Division_Divcod)
-        ht.Add(frmTransPIC.ChampsUtilsTicket.Regime_Lib, _Regime_Lib)
-        ht.Add(frmTransPIC.ChampsUtilsTicket.Carte, _Hote_Carte)
+        ht.Add(frmTransPIC.ChampsUtilsTicket.Nom, _Hote_EleNom)
+        ht.Add(frmTransPIC.ChampsUtilsTicket.Prenom, _Hote_ElePre)
+        ht.Add(frmTransPIC.ChampsUtilsTicket.Division, _Division_Divcod)
+        ht.Add(frmTransPIC.ChampsUtilsTicket.Regime, _Regime_Lib)
+        ht.Add(frmTransPIC.ChampsUtilsTicket.Carte1, _Hote_Carte)
         ht.Add(frmTransPIC.ChampsUtilsTicket.Carte2, _Hote_Carte2)
-        ht.Add(frmTransPIC.ChampsUtilsTicket.Etab_Nom, _Etab_Nom)
-        ht.Add(frmTransPIC.ChampsUtilsTicket.Message_Professeur, _Message_Professeur)
-        ht.Add(frmTransPIC.ChampsUtilsTicket.Message_Commensal, _Message_Eleve)
+        ht.Add(frmTransPIC.ChampsUtilsTicket.Etablissement, _Etab_Nom)
+        ht.Add(frmTransPIC.ChampsUtilsTicket.MsgProfeseur, _Message_Professeur)
+        ht.Add(frmTransPIC.ChampsUtilsTicket.MsgEleve, _Message_Eleve)
         ' Date and time use the short formats of the current culture.
-        ht.Add(frmTransPIC.ChampsUtilsTicket.DateCafeteria, _Date_Passage.ToShortDateString)
-        ht.Add(frmTransPIC.ChampsUtilsTicket.HeureSysteme, _Date_Passage.ToShortTimeString)
+        ht.Add(frmTransPIC.ChampsUtilsTicket.Jour, _Date_Passage.ToShortDateString)
+        ht.Add(frmTransPIC.ChampsUtilsTicket.Heure, _Date_Passage.ToShortTimeString)
         Trans.ImprimerTicketRetard(_Imprimante, ht)
     End Sub
 

@@ -119,7 +119,7 @@ Partial Class frmAjouter
         Me.grdListeConvive.Location = New System.Drawing.Point(12, 100)
         Me.grdListeConvive.MarqueeText = ""
         Me.grdListeConvive.ModeEdit = VELRELIA.ControlsLook.ModeEdit.Affichage
-        Me.grdListeConvive.ModeExpand = VELRELIA.ControlsLook.ModeExpand.Vuex
+        Me.grdListeConvive.ModeExpand = VELRELIA.ControlsLook.ModeExpand.Natif
         Me.grdListeConvive.Name = "grdListeConvive"
         Me.grdListeConvive.NbSelect = 0
         Me.grdListeConvive.RowSelectors = Infragistics.Win.DefaultableBoolean.Default

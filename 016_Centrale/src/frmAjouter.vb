@@ -91,7 +91,7 @@ Public Class frmAjouter
             _Num_Borne = CInt(cboBorne.Value)
         End If
         ' Si assiette manuelle et pas de réservation en cours
-        If _Appli = VELRELIA.[Global].Appli.Assiette And UsageReserv = VELRELIA.[Global].Usage.Aucun Then
+        If _Appli = VELRELIA.[Global].Appli.Reservation And UsageReserv = VELRELIA.[Global].Usage.Aucun Then
             MessageBox.Show("Opération impossible pour le moment car il n'y a pas de réservation en cours.")
             ' The OK button's own DialogResult is applied before this handler runs, so this
             ' assignment is what turns the click into a Cancel.

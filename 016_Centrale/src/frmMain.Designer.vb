@@ -226,7 +226,7 @@ Partial Class frmMain
         Me.GridPic.Location = New System.Drawing.Point(135, 39)
         Me.GridPic.MarqueeText = ""
         Me.GridPic.ModeEdit = VELRELIA.ControlsLook.ModeEdit.NonEditable
-        Me.GridPic.ModeExpand = VELRELIA.ControlsLook.ModeExpand.InGrid
+        Me.GridPic.ModeExpand = VELRELIA.ControlsLook.ModeExpand.Natif
         Me.GridPic.Name = "GridPic"
         Me.GridPic.NbSelect = 0
         Me.GridPic.RowSelectors = Infragistics.Win.DefaultableBoolean.[Default]

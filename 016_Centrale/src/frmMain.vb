@@ -552,7 +552,7 @@ Public Class frmMain
             If Variables.ListAppli(Appli.ACCUEIL).IsActivate() = True Then
 
                 For Each cpic As CartePIC In Trans.CartesPIC.Values
-                    If cpic.Application = Appli.ACCUEIL AndAlso cpic.Type = CartePIC.TypePIC.DO_ACC_SA_IO Then
+                    If cpic.Application = Appli.ACCUEIL AndAlso cpic.Type = CartePIC.TypePIC.Lecteur Then
                         ' Net effect per reader: not free and control active turns the lights on.
                         ' Not free and control inactive turns them off. Free and control inactive
                         ' turns them on. Free and control active sends nothing. The relays are
@@ -560,13 +560,13 @@ Public Class frmMain
                         If Acces.IsLecteurLibre(cpic.Adresse) = False Then
                             ' Les lumieres s'allume dès que le controle de l'email est actif ( 5 min avant l'heure prévue)
                             If Acces.IsControleAnnexeActif(Date.Now, cpic.Adresse) = True Then
-                                Trans.RelaisRC3(cpic.Adresse, frmTransPIC.CommandeRelais.Allumer)
-                                Trans.RelaisRC3(cpic.LecteurAssocie2, frmTransPIC.CommandeRelais.Allumer)
-                                Trans.RelaisRC3(cpic.LecteurAssocie3, frmTransPIC.CommandeRelais.Allumer)
+                                Trans.RelaisRC3(cpic.Adresse, frmTransPIC.CommandeRelais.Travail)
+                                Trans.RelaisRC3(cpic.LecteurAssocie2, frmTransPIC.CommandeRelais.Travail)
+                                Trans.RelaisRC3(cpic.LecteurAssocie3, frmTransPIC.CommandeRelais.Travail)
                             Else
-                                Trans.RelaisRC3(cpic.Adresse, frmTransPIC.CommandeRelais.Eteindre)
-                                Trans.RelaisRC3(cpic.LecteurAssocie2, frmTransPIC.CommandeRelais.Eteindre)
-                                Trans.RelaisRC3(cpic.LecteurAssocie3, frmTransPIC.CommandeRelais.Eteindre)
+                                Trans.RelaisRC3(cpic.Adresse, frmTransPIC.CommandeRelais.Repos)
+                                Trans.RelaisRC3(cpic.LecteurAssocie2, frmTransPIC.CommandeRelais.Repos)
+                                Trans.RelaisRC3(cpic.LecteurAssocie3, frmTransPIC.CommandeRelais.Repos)
                             End If
                         End If
 
@@ -574,13 +574,13 @@ Public Class frmMain
                         ' readers that are not free outside control time.
                         If Acces.IsControleAnnexeActif(Date.Now, cpic.Adresse) = False Then
                             If Acces.IsLecteurLibre(cpic.Adresse) = True Then
-                                Trans.RelaisRC3(cpic.Adresse, frmTransPIC.CommandeRelais.Allumer)
-                                Trans.RelaisRC3(cpic.LecteurAssocie2, frmTransPIC.CommandeRelais.Allumer)
-                                Trans.RelaisRC3(cpic.LecteurAssocie3, frmTransPIC.CommandeRelais.Allumer)
+                                Trans.RelaisRC3(cpic.Adresse, frmTransPIC.CommandeRelais.Travail)
+                                Trans.RelaisRC3(cpic.LecteurAssocie2, frmTransPIC.CommandeRelais.Travail)
+                                Trans.RelaisRC3(cpic.LecteurAssocie3, frmTransPIC.CommandeRelais.Travail)
                             Else
-                                Trans.RelaisRC3(cpic.Adresse, frmTransPIC.CommandeRelais.Eteindre)
-                                Trans.RelaisRC3(cpic.LecteurAssocie2, frmTransPIC.CommandeRelais.Eteindre)
-                                Trans.RelaisRC3(cpic.LecteurAssocie3, frmTransPIC.CommandeRelais.Eteindre)
+                                Trans.RelaisRC3(cpic.Adresse, frmTransPIC.CommandeRelais.Repos)
+                                Trans.RelaisRC3(cpic.LecteurAssocie2, frmTransPIC.CommandeRelais.Repos)
+                                Trans.RelaisRC3(cpic.LecteurAssocie3, frmTransPIC.CommandeRelais.Repos)
                             End If
                         End If
 
@@ -657,7 +657,7 @@ Public Class frmMain
                     Dim tempo As Integer = Variables.ConfigEVROTEC.Value("iACCAffDuree", 2)
                     If DateTime.Now >= (TagDistributeur.dtDate.AddSeconds(tempo)) Then
                         TagDistributeur.EnService = True
-                        Trans.Afficher___Obsolete___Utiliser___Trans_Afficher(cpic.Afficheur, "  EN SERVICE" & Space(29), Space(21) & "EN SERVICE" & Space(9), frmTransPIC.Voyant.Off, 0, frmTransPIC.Defilement.FixeCentre, 0, False)
+                        Trans.Afficher___Obsolete___Utiliser___Trans_Afficher(cpic.Afficheur, "  EN SERVICE" & Space(29), Space(21) & "EN SERVICE" & Space(9), frmTransPIC.Voyant.Aucun, 0, frmTransPIC.Defilement.Statique, 0, False)
                     End If
                 End If
             End If

@@ -134,7 +134,7 @@ Module modFonctions
         ' are never returned, even if the terminal and application match.
         Dim tmpCarte As CartePIC = Nothing
         For Each tmpCarte In Trans.CartesPIC.Values
-            If tmpCarte.Borne = NumBorne And tmpCarte.Application = IdAppli And tmpCarte.Type = CartePIC.TypePIC.PIC Then
+            If tmpCarte.Borne = NumBorne And tmpCarte.Application = IdAppli And tmpCarte.Type = CartePIC.TypePIC.Lecteur Then
                 Return tmpCarte
             End If
         Next
@@ -169,7 +169,7 @@ Module modFonctions
                             ResetTempoAfficheur()
 
                         Else
-                            Trans_Afficher(PIC, "  DISTRIBUTION" & Space(29), Space(21) & "EN COURS" & Space(9), frmTransPIC.Voyant.Aucun, 0, frmTransPIC.Defilement.BoucleRepos, 0, False)
+                            Trans_Afficher(PIC, "  DISTRIBUTION" & Space(29), Space(21) & "EN COURS" & Space(9), frmTransPIC.Voyant.Aucun, 0, frmTransPIC.Defilement.Defiler, 0, False)
                         End If
                     Else
                         'Session fermée

@@ -42,6 +42,12 @@ Module modMain
 
     Public Sub Demarrage()
 
+        ' Ressources
+        rmMsg = New Resources.ResourceManager("VELRELIA.Ressources.Message_Centrale", GetType(VELRELIA.Ressources.Ressources).Assembly)
+        rmUsage = New Resources.ResourceManager("VELRELIA.Ressources.Usage", GetType(VELRELIA.Ressources.Ressources).Assembly)
+        rmUsageAbrev = New Resources.ResourceManager("VELRELIA.Ressources.UsageAbreviation", GetType(VELRELIA.Ressources.Ressources).Assembly)
+        rmAppli = New Resources.ResourceManager("VELRELIA.Ressources.Appli", GetType(VELRELIA.Ressources.Ressources).Assembly)
+
         ' Analyse ligne de commande
         LigneDeCmd = New CommandLine
 
@@ -115,7 +121,7 @@ Module modMain
 
 
         '-- Vérif exercice changé
-        If VerifConfig.VerifCodeEtab = VerifConfig.Result.FrequencePasDefinie Then
+        If VerifConfig.VerifCodeEtab = VerifConfig.Result.Erreur Then
             MessageBox.Show(rmMsg.GetString("erreur_param4"))
             Application.Exit()
             End
@@ -123,7 +129,7 @@ Module modMain
 
 
         ' Analyse configuration LorbeVo ----------------------------
-        If Variables.ListAppli(Appli.Reservation).IsActivate AndAlso VerifConfig.VerifPlageHoraire() = VerifConfig.Result.FrequencePasDefinie Then
+        If Variables.ListAppli(Appli.Reservation).IsActivate AndAlso VerifConfig.VerifPlageHoraire() = VerifConfig.Result.Erreur Then
             MessageBox.Show(rmMsg.GetString("erreur_param2"))
             Application.Exit()
             End
@@ -145,7 +151,7 @@ Module modMain
             For Each Pic In Trans.CartesPIC.Values
                 If Pic.Application = CInt(Appli.Acces) AndAlso _
                    Pic.Type = CartePIC.TypePIC.Afficheur AndAlso _
-                   Pic.Etat = CartePIC.EtatPIC.Affecte Then
+                   Pic.Etat = CartePIC.EtatPIC.Actif Then
                     'rechercher si adresse de l'horodateur existe
                     Rows = tmpDS.Tables(0).Select("Lecteur_Adr_Pic = " & Pic.Adresse)
                     If Rows.Length = 0 Then
@@ -177,6 +183,11 @@ Module modMain
         Application.Run(fMain)
 
     End Sub
+
+    ' Touche Ctrl enfoncée (au démarrage : pas de synchro)
+    Private Function GetKeyState(ByVal Touche As Keys) As Boolean
+        Return Touche = Keys.ControlKey AndAlso (Control.ModifierKeys And Keys.Control) = Keys.Control
+    End Function
 
     Public Sub ErreurInconnue(ByVal sender As Object, ByVal e As ThreadExceptionEventArgs)
         Dim ds As New DataSet
@@ -255,7 +266,7 @@ Module modMain
 
     Public Function AfficherForm(ByVal frm As Form, ByVal typeFrm As Type) As Form
 
-        If frm.IsInstance Then
+        If Affichage.IsInstance(frm) Then
             frm.Visible = True
             frm.Focus()
         Else
@@ -559,17 +570,17 @@ Module modMain
         Try
             tmpComposants = sMessage.Split(VELRELIA.Global.Centrale.Separateur, StringSplitOptions.None)
             Select Case CInt(tmpComposants(0))
-                Case CInt(VELRELIA.Global.Centrale.Communication.ImprimerTicket)
+                Case CInt(VELRELIA.Global.Centrale.Ordre.RetardImprimerTicket)
                     RetardImprimerTicket(tmpComposants)
-                Case CInt(VELRELIA.Global.Centrale.Communication.AfficherEcran)
+                Case CInt(VELRELIA.Global.Centrale.Ordre.Afficher)
                     MessageBox.Show("Afficher (à developper)")
-                Case CInt(VELRELIA.Global.Centrale.Communication.AccesOuvrir)
+                Case CInt(VELRELIA.Global.Centrale.Ordre.AccesOuverture)
                     AccesOuvrir(tmpComposants)
-                Case CInt(VELRELIA.Global.Centrale.Communication.AccesOuvrirPermanent)
+                Case CInt(VELRELIA.Global.Centrale.Ordre.AccesOuverturePermanente)
                     AccesOuvrirPermanent(tmpComposants)
-                Case CInt(VELRELIA.Global.Centrale.Communication.AccesInhiberOuvrirPermanent)
+                Case CInt(VELRELIA.Global.Centrale.Ordre.AccesInhiberOuverturePermanente)
                     AccesInhiberOuvrirPermanent(tmpComposants)
-                Case CInt(VELRELIA.Global.Centrale.Communication.RefreshData)
+                Case CInt(VELRELIA.Global.Centrale.Ordre.RefreshData)
                     If Synchroniser Then
                         RefreshData()
                     End If
@@ -617,9 +628,9 @@ Module modMain
         Dim AdressePic As Integer = CInt(_Composants(1))
         If Trans.CartesPIC.Contains(AdressePic) Then
             Dim tmpCarte As CartePIC = CType(Trans.CartesPIC.Item(AdressePic), CartePIC)
-            Trans.Relais(tmpCarte.Adresse, frmTransPIC.CommandeRelais.Collage)
-            Trans.Relais(tmpCarte.LecteurAssocie2, frmTransPIC.CommandeRelais.Collage)
-            Trans.Relais(tmpCarte.LecteurAssocie3, frmTransPIC.CommandeRelais.Collage)
+            Trans.Relais(tmpCarte.Adresse, frmTransPIC.CommandeRelais.Travail)
+            Trans.Relais(tmpCarte.LecteurAssocie2, frmTransPIC.CommandeRelais.Travail)
+            Trans.Relais(tmpCarte.LecteurAssocie3, frmTransPIC.CommandeRelais.Travail)
             AfficherMessage("Télécommande ouverture permanente " & tmpCarte.LibelleAdresse, Color.Turquoise)
         End If
     End Sub
@@ -629,9 +640,9 @@ Module modMain
 
         If Trans.CartesPIC.Contains(AdressePic) Then
             Dim tmpCarte As CartePIC = CType(Trans.CartesPIC.Item(AdressePic), CartePIC)
-            Trans.Relais(tmpCarte.Adresse, frmTransPIC.CommandeRelais.Decollage)
-            Trans.Relais(tmpCarte.LecteurAssocie2, frmTransPIC.CommandeRelais.Decollage)
-            Trans.Relais(tmpCarte.LecteurAssocie3, frmTransPIC.CommandeRelais.Decollage)
+            Trans.Relais(tmpCarte.Adresse, frmTransPIC.CommandeRelais.Repos)
+            Trans.Relais(tmpCarte.LecteurAssocie2, frmTransPIC.CommandeRelais.Repos)
+            Trans.Relais(tmpCarte.LecteurAssocie3, frmTransPIC.CommandeRelais.Repos)
             AfficherMessage("Télécommande inhibe l'ouverture permanente " & tmpCarte.LibelleAdresse, Color.Turquoise)
         End If
     End Sub

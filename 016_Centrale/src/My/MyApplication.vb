@@ -4,7 +4,7 @@ Namespace My
 
         Private Sub MyApplication_UnhandledException(ByVal sender As Object, ByVal e As Global.Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs) Handles Me.UnhandledException
             ' Every unhandled exception is passed to modMain.ErreurInconnue for reporting.
-            Global.Centrale.modMain.ErreurInconnue(sender, e)
+            Global.Centrale.modMain.ErreurInconnue(sender, New System.Threading.ThreadExceptionEventArgs(e.Exception))
         End Sub
 
     End Class
