@@ -58,6 +58,8 @@ Public Class CentraleTests
         Assert.True(GlobalInit.InitGlobalConfigTS())
         Assert.True(GlobalInit.InitConnexionBDD(False), Variables.BDD.ErrorMessage)
         Assert.True(GlobalInit.InitGlobalData("Centrale"))
+        Variables.User_Id = -99
+        Variables.User_Nom = "HYPER"
 
         Dim Evrotec As New VELRELIA.Config.XMLConfig(Path.Combine(Dossier, "EVROTEC" & Guid.NewGuid.ToString("N") & ".cfg"))
         Evrotec.SetValue("GridPic_NbCarte", 1)
@@ -101,6 +103,10 @@ Public Class CentraleTests
         Next
         BDD.ExecuteCommandParam("DELETE FROM TSC_Journal WHERE Hote_Id = @p0", HOTE_ID)
         BDD.ExecuteCommandParam("DELETE FROM ACC_Lecteur WHERE Lecteur_Id = @p0", LECTEUR_ID)
+        BDD.ExecuteCommandParam("DELETE FROM RSV_Reserv WHERE Reserv_Id = @p0", HOTE_ID)
+        BDD.ExecuteCommandParam("DELETE FROM TSC_HoteTarif WHERE Tarif_Id = @p0", HOTE_ID)
+        BDD.ExecuteCommandParam("DELETE FROM TSC_Prix WHERE Tarif_Id = @p0", HOTE_ID)
+        BDD.ExecuteCommandParam("DELETE FROM TSC_Tarif WHERE Tarif_Id = @p0", HOTE_ID)
     End Sub
 
     Private Shared Function Compter(ByVal Sql As String) As Integer
@@ -128,6 +134,42 @@ Public Class CentraleTests
             Assert.Contains(Bus.Trames, Function(t) t.StartsWith(STX & "0AS") AndAlso Not t.StartsWith(STX & "0AS0"))
         Finally
             Nettoyer()
+        End Try
+    End Sub
+
+    ' Réservation : le lecteur de la borne 1 réserve, toute la journée, le déjeuner du jour au self
+    ' (borne 1) pour les élèves ; la réservation des élèves en argent est ouverte, tous les jours
+    ' sont ouvrés, l'hôte a son tarif, pas de planning (profil : repas non prévu accepté) et un cas
+    ' particulier (sans contrôle de solde) : la réservation est enregistrée.
+    <Fact>
+    Public Sub CarteAuLecteurReservationEnregistreLaReservation()
+        Dim Bus As BusPIC = Demarrer(Appli.Reservation)
+        Dim BDD = Variables.BDD
+        Nettoyer()
+        Try
+            Hote(0)
+            Assert.True(BDD.ExecuteCommandParam("UPDATE TSF_HoteProfil SET HoteProfil_Reserve = 8 WHERE Hote_Id = @p0", HOTE_ID), BDD.ErrorMessage)
+            Assert.True(BDD.ExecuteCommandParam("UPDATE TSF_Hote SET Hote_Cas_Particulier = true WHERE Hote_Id = @p0", HOTE_ID), BDD.ErrorMessage)
+            Assert.True(BDD.ExecuteCommandParam("INSERT INTO RSV_Reserv (Reserv_Id, Reserv_Borne_Reserv, Reserv_Elecom, Reserv_Borne_Self, Reserv_Debut, Reserv_Fin, Reserv_Usage, Reserv_Pour, Appli_Id, Reserv_Jour_Reserv) " &
+                                                "VALUES (@p0, 1, 0, 1, '00:00:00', '23:59:59', @p1, 0, 1, @p2)", HOTE_ID, CInt(Usage.Dejeuner), CInt(Now.DayOfWeek)), BDD.ErrorMessage)
+            Assert.True(BDD.ExecuteCommandParam("INSERT INTO TSC_Tarif (Tarif_Id, Appli_Id, Tarif_Num_Tarif, Tarif_Lib) VALUES (@p0, 1, 1, 'Essai')", HOTE_ID), BDD.ErrorMessage)
+            Assert.True(BDD.ExecuteCommandParam("INSERT INTO TSC_Prix (Prix_Id, Tarif_Id, Prix_Borne, Prix_Montant, Prix_Usage) VALUES (@p0, @p0, 1, 300, @p1)", HOTE_ID, CInt(Usage.Dejeuner)), BDD.ErrorMessage)
+            Assert.True(BDD.ExecuteCommandParam("INSERT INTO TSC_HoteTarif (Tarif_Id, Hote_Id) VALUES (@p0, @p0)", HOTE_ID), BDD.ErrorMessage)
+            Assert.True(BDD.ExecuteCommandParam("UPDATE RSV_Config SET Config_Conf_Elv = 2 WHERE Etab_Id = 1"), BDD.ErrorMessage)
+            Assert.True(BDD.ExecuteCommandParam("UPDATE TSF_Appli SET Appli_Nb_Bornes_Used = 1 WHERE Appli_Id = 1"), BDD.ErrorMessage)
+            Assert.True(BDD.ExecuteCommandParam("UPDATE TSF_EtabConfig SET EtabConfig_J_Ouvres = 127 WHERE Etab_Id = 1"), BDD.ErrorMessage)
+            Assert.True(GlobalInit.InitGlobalData("Centrale"))
+
+            Dim Passage As New Centrale.PassageReserv(CStr(CARTE), "", Lecteur(Bus), False)
+            Passage.Traiter()
+
+            Assert.Equal(1, Compter("SELECT COUNT(*) FROM RSV_Passage WHERE Hote_Id = @p0 AND Passage_Ok AND Passage_Reserv_Pour = CURRENT_DATE"))
+        Finally
+            Nettoyer()
+            BDD.ExecuteCommandParam("UPDATE RSV_Config SET Config_Conf_Elv = 0 WHERE Etab_Id = 1")
+            BDD.ExecuteCommandParam("UPDATE TSF_Appli SET Appli_Nb_Bornes_Used = NULL WHERE Appli_Id = 1")
+            BDD.ExecuteCommandParam("UPDATE TSF_EtabConfig SET EtabConfig_J_Ouvres = 31 WHERE Etab_Id = 1")
+            GlobalInit.InitGlobalData("Centrale")
         End Try
     End Sub
 
