@@ -302,7 +302,7 @@ Module modMain
         ' Arret de tout
         fMain.tmrScrut.Stop()
 
-        Listener = Nothing
+        Listener.StopListen()
 
         Trans.FermerPort()
         CType(Trans, Form).Close()
