@@ -532,7 +532,7 @@ Public Enum Appli
     ACCESS_PEAGE = 38
     AccesSite = 39
     Accueil = 40
-    Accès = 41
+    Accès = Acces
     actif = 42
     Administration = 43
     AETicket = 44
@@ -593,7 +593,7 @@ Public Enum Appli
     Config = 92
     Configuration = 93
     Connexion = 94
-    CONSULT = 95
+    CONSULT = Consultation
     Conteneur = 96
     control = 97
     Controles = 98
@@ -668,7 +668,7 @@ Public Enum Appli
     Module_Restaurant = 163
     Module_Retard = 164
     ModuleAidePersonnalisee = Aide
-    Montant = 165
+    Montant = Aide
     Obligeo = 166
     OP_ACC = 167
     OP_CFT = 168
