@@ -17,4 +17,17 @@ Public Enum Reservation
 
     ''' <summary>DEBIT REPAS PREVISIONNELS</summary>
     DebitsRepasReservesNonConsommes = 249
+    ' Noms employés par les autres parties (autre version de l'énumération)
+    ReservationsRepas = ReservationRepas
+    ConvivesDebitesPenalises = ConvivesDebites_Penalises
+    SyntheseParBorneReserv = SyntheseParBorne
+    ' Fichiers des choix et des filtres des éditions (077), sous le numéro de leur édition
+    EditionReserv = ReservationRepas
+    rsv_repas_enr = ReservationRepas
+    rsv_hoteconsomme = RepasPrisNonReserves
+    rsv_hotenonconsomme = RepasReservesNonConsommes
+    rsv_histoforfait = ConvivesDebites_Penalises
+    rsv_synthese_borne = SyntheseParBorne
+    rsv_tentative = TentativesReservations
+    rsv_usage_forfait = DebitsRepasReservesNonConsommes
 End Enum

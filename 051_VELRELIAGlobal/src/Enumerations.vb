@@ -340,6 +340,7 @@ Public Enum Acte
     TSF_Old_Acte_RecupSiecleReussi = 1563
     TSF_Old_Acte_SiecleReussiAvecAvoir = 1564
     TSPark_NbEntree = 1565
+    TSR_Reserv_DebManu = Debit_Collectif_Reservation
     TSResto_Acte_PrisR = 1566
     Validation = 1567
     ValidationBe = 1568
@@ -742,7 +743,7 @@ Public Enum Appli
     TS_Resto = 225
     TS_SELF = Self
     TSA = 226
-    TSAcces = 227
+    TSAcces = Acces
     TSAnnexe = 228
     TSBoutique = 229
     TSCantine = 230
@@ -772,7 +773,7 @@ Public Enum Appli
     TSRestoPERS = 252
     TSRestoStock = 253
     TSScolaire = 254
-    TSSelf = 255
+    TSSelf = Self
     TSSurveillante = 256
     TSTarif = 257
     Turbo_Acces = 258
@@ -800,6 +801,21 @@ Public Enum Applis
     SAB = 270
     TE = 271
     VF = 272
+End Enum
+
+''' <summary>
+''' Autre version de Appli : TSmartTheque n'a pas de nom dans Appli et suit la suite de Applis.
+''' </summary>
+Public Enum Applications
+    TS = Appli.TS
+    TSmartTheque = 273
+End Enum
+
+''' <summary>
+''' Autre version de Acte : VenteJournee n'a pas de nom dans Acte et suit sa suite.
+''' </summary>
+Public Enum TypeActe
+    VenteJournee = 1575
 End Enum
 
 Public Enum AujourdhuiDemain
@@ -1765,6 +1781,7 @@ Public Enum Mode
     Classique = 12
     Commensal = 13
     CONSO = 14
+    Debit = Argent
     [Default] = 15
     DEMI_PENSION = 16
     Demipension = 17
@@ -1800,6 +1817,7 @@ Public Enum Mode
     Maison = 46
     Manuelle = 47
     Midi = 48
+    Mixte = ForfaitModule
     ModeDefaut = 49
     ModeMS = 50
     ModeSM = 51

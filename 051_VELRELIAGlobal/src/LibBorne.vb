@@ -16,6 +16,8 @@ Public Class LibBorne
         LibSeul = 1
         BorneSeul = 2
         BorneLib = 3
+        ' Nom employé par les autres parties (autre version de l'énumération)
+        Canonical = 4
     End Enum
 
     ''' <summary>
