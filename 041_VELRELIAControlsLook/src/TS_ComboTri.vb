@@ -110,6 +110,7 @@ Public Class TS_ComboTri
         ElseIf _Ordre = VELRELIA.[Global].OrdreTri.Decroissant Then
             file = "VELRELIA.Ressources.TriZA1.ico"
         End If
+        If file = "" Then cmdTri.Appearance.Image = Nothing : Exit Sub
         Dim stream As System.IO.Stream
         stream = System.Reflection.Assembly.GetAssembly(GetType(VELRELIA.Ressources.Ressources)).GetManifestResourceStream(file)
 

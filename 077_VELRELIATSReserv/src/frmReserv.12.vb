@@ -49,7 +49,7 @@ Partial Public Class frmReserv
         BoutonsReserv.ModeEdit = ControlsLook.ModeEdit.Consultation
         grdReserv.ModeEdit = ControlsLook.ModeEdit.Consultation
 
-        If cboEtab.Value Is Nothing Then cboEtab.Init()
+        If cboEtab.Rows.Count = 0 Then cboEtab.Init()
         If cboEtab.Value IsNot Nothing Then InitChkConfig()
         SelectReserv()
     End Sub

@@ -89,18 +89,19 @@ Public Class ModulesTests
                  "INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre) VALUES (990401, 1, 0, 0, 'ZZRETARD', 'Un')")
         Dim Messages As New List(Of String)
         Dim fHote As New Form With {.Size = New Size(620, 600)}
-        Dim ctrl As New VELRELIA.TSRetard.TS_HoteRetard
+        Dim Onglet As New VELRELIA.TSRetard.TS_HoteRetard
         Try
             Using t As Timer = FermerBoites(Messages)
-                fHote.Controls.Add(ctrl)
+                fHote.Controls.Add(Onglet)
                 fHote.Show()
-                ctrl.Hote_Id = 990401
-                ctrl.Etab_Id = 1
-                ctrl.DateDebutAnneeSco = Today.AddMonths(-6)
-                ctrl.ChargeRetard()
+                Onglet.Hote_Id = 990401
+                Onglet.Etab_Id = 1
+                Onglet.DateDebutAnneeSco = Today.AddMonths(-6)
+                Onglet.ChargeRetard()
                 Application.DoEvents()
+                Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
 
-                Dim Boutons As TS_BoutonsEditDetail = Ctrl(Of TS_BoutonsEditDetail)(ctrl, "BoutonsRetard")
+                Dim Boutons As TS_BoutonsEditDetail = Ctrl(Of TS_BoutonsEditDetail)(Onglet, "BoutonsRetard")
                 Boutons.PerformAjouterClick()
                 Application.DoEvents()
                 Boutons.PerformValiderClick()
@@ -108,10 +109,10 @@ Public Class ModulesTests
             End Using
 
             Assert.Equal(1L, CLng(Valeur("SELECT COUNT(*) FROM RTD_Retard WHERE Hote_Id = 990401 AND Retard_Manuel")))
-            Assert.Equal(1, Ctrl(Of TS_Grid)(ctrl, "grdRetard").Rows.Count)
+            Assert.Equal(1, Ctrl(Of TS_Grid)(Onglet, "grdRetard").Rows.Count)
             Assert.Equal({"frmImpression"}, Messages.ToArray)
         Finally
-            ctrl.Dispose()
+            Onglet.Dispose()
             fHote.Dispose()
             Executer("DELETE FROM RTD_Retard WHERE Hote_Id = 990401", "DELETE FROM TSF_Hote WHERE Hote_Id = 990401")
         End Try
