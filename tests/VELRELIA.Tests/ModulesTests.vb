@@ -99,6 +99,9 @@ Public Class ModulesTests
                 Onglet.DateDebutAnneeSco = Today.AddMonths(-6)
                 Onglet.ChargeRetard()
                 Application.DoEvents()
+                ' La personne ouvre l'onglet Historique.
+                Ctrl(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(Onglet, "tabRetard").Tabs("Historique").Selected = True
+                Application.DoEvents()
                 Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
 
                 Dim Boutons As TS_BoutonsEditDetail = Ctrl(Of TS_BoutonsEditDetail)(Onglet, "BoutonsRetard")
