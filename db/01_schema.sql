@@ -2236,3 +2236,4 @@ ALTER TABLE col_idfconfig ADD COLUMN etab_id numeric, ADD COLUMN anneesco_id num
 ALTER TABLE col_idfregimeeleveregime ADD COLUMN etab_id numeric, ADD COLUMN anneesco_id numeric;
 ALTER TABLE aid_aide ADD COLUMN etab_id numeric, ADD COLUMN anneesco_id numeric;
 ALTER TABLE tsf_hoteprofil ADD COLUMN disable_antitimeback bool DEFAULT false;
+ALTER TABLE tsf_borne ADD COLUMN borne_ipaddress varchar(50) DEFAULT '';
