@@ -167,6 +167,48 @@ Public Class ModulesTests
         End Try
     End Sub
 
+    ' 060, onglet Accès de la fiche (frmHote), Droits : « l'accès est-il permis ? » sur un lecteur
+    ' où l'hôte n'a pas de droit ; la boîte (frmAccesPermis) répond non, avec la raison.
+    <Fact>
+    Public Sub AccesPermisRefuseSurUnLecteurSansDroit()
+        Demarrer()
+        Executer("DELETE FROM ACC_Lecteur WHERE Lecteur_Id = 990403", "DELETE FROM TSF_Hote WHERE Hote_Id = 990403", _
+                 "INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre) VALUES (990403, 1, 0, 0, 'ZZPERMIS', 'Un')", _
+                 "INSERT INTO ACC_Lecteur (Lecteur_Id, Lecteur_Lib) VALUES (990403, 'Portail essai')")
+        Dim Messages As New List(Of String)
+        Dim Reponse As String = ""
+        Dim fHote As New Form With {.Size = New Size(620, 600)}
+        Dim Onglet As New VELRELIA.TSAcces.TS_HoteAcces
+        Try
+            Using t As Timer = FermerBoites(Messages, Sub(Boite)
+                                                          Dim cbo As ComboBox = Ctrl(Of ComboBox)(Boite, "cboBorne")
+                                                          cbo.SelectedItem = cbo.Items.Cast(Of KeyValuePair(Of Integer, String)).First(Function(p) p.Key = 990403)
+                                                          Ctrl(Of Button)(Boite, "cmdTester").PerformClick()
+                                                          Reponse = Boite.Controls.OfType(Of Label).First(Function(l) l.Text.StartsWith("Accès")).Text & " : " & Ctrl(Of RichTextBox)(Boite, "rtbRapport").Text
+                                                          Boite.Close()
+                                                      End Sub)
+                fHote.Controls.Add(Onglet)
+                fHote.Show()
+                Onglet.Hote_Id = 990403
+                Onglet.Etab_Id = 1
+                Onglet.ErrorProviderHote = New ErrorProvider
+                Onglet.ChargeAcces()
+                Ctrl(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(Onglet, "tabAcces").Tabs("Droits").Selected = True
+                Application.DoEvents()
+                Ctrl(Of Button)(Onglet, "cmdAccesPermis").PerformClick()
+                Application.DoEvents()
+                Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+            End Using
+
+            Assert.StartsWith("Accès refusé : ", Reponse)
+            Assert.Contains(CStr(New Resources.ResourceManager("VELRELIA.Ressources.Rapport", GetType(VELRELIA.Ressources.Ressources).Assembly).GetString("AccesPermisAccesKo")), Reponse)
+        Finally
+            Onglet.Dispose()
+            fHote.Dispose()
+            Executer("DELETE FROM ACC_Lecteur WHERE Lecteur_Id = 990403", "DELETE FROM TSF_Hote WHERE Hote_Id = 990403")
+        End Try
+    End Sub
+
     ' 077, fenêtre Réservations (mnuConfigReserv), onglet Configuration : Ajouter une réservation
     ' type (la borne, le type d'hôte, le lundi, les heures, l'application), Valider ; elle est
     ' enregistrée (RSV_Reserv), une par jour coché.
