@@ -178,4 +178,6 @@ Public Enum ELRETRA
     Liste_PanneauArticleClient              = 11994
     Liste_RereelsAC                         = 11995
     Liste_RereelsEC                         = 11996
+    ' Nom employé par TSCompta
+    TSDRC_FQE = FQE
 End Enum

@@ -60,4 +60,11 @@ Public Enum TS_Compta
     InternetAutorisee                   = 2050
     InternetLoginMdp                    = 2051
     InternetDemandeAcces                = 2052
+    ' Noms employés par TSCompta (autre version de l'énumération)
+    BALANCEGENERALEJOUR = BFM_JOUR
+    BALANCEGENERALECUMUL = BFM_CUMUL
+    BALANCEGENERALEPAROP_SYN = BFM_ACTION
+    BALANCEGENERALEPAROP_DET = BFM_ACTION_DETAIL
+    BALANCEGENERALEDESCONSO = BFM_CONSO
+    Ordre_De_Recettes = 2053
 End Enum

@@ -42,6 +42,7 @@ Partial Public Class ELRETRA
         CreancesAvecAvance
         CreancesZero
         CreancesAvecResteDu
+        CreanceBeneficiaire = CreancesAvecResteDu
     End Enum
 
 

@@ -349,6 +349,28 @@ Public Enum Acte
     VenteDirecte = ArticleAVendre
     Verrou = 1573
     WARNING = 1574
+    ENCAISS_HOTE = Encaissement
+    DEPART_HOTE = 1575
+    ENCAISS_DIVERS = 1576
+    ENCAISS_RESTO = 1577
+    RETRO_RESTO = 1578
+    A_Export = 1579
+    AffectManuel = Reaffectation
+    EncaissManuel = Encaissement
+    PaiSepa = PaiementSepare
+    PrelevManuel = Prelevement
+    RemboursManuel = Remboursement
+    SelfService = Self
+    SnackBar = Cafeteria
+    VirementELRETRA = 1580
+    VirementManuel = Transfert
+    Correctif = 1581
+    TransfertEtablissement = Transfert
+    Acompte_Reps = 1582
+    Redevance = 1583
+    ActionCulturelle = 1584
+    Subvention = 1585
+    Dotation = 1586
 End Enum
 
 Public Enum ActionPresentMax
@@ -784,6 +806,11 @@ Public Enum Appli
     VIP = 264
     Vision = 265
     VoucherVie = 266
+    Pension = 273
+    CreanceDeRestauration = 274
+    TransacSecu = 275
+    ServiceFixe = 276
+    ESPACE_NUM = EspaceNum
 End Enum
 
 ''' <summary>
@@ -990,6 +1017,17 @@ Public Enum CompteAffecte
     Tous = 135
     TransfertDesProvisions = 136
     Usager = 137
+    HoteCantine = 138
+    InviteCantine = 139
+    InviteBDCantine = 140
+    HotePhoto = 141
+    InvitePhoto = 142
+    InviteBDPhoto = 143
+    HotesTarifs = 144
+    InvitesTarifs = 145
+    InvitesBDTarifs = 146
+    Potentiel = 147
+    Encaissement = 148
 End Enum
 
 Public Enum ELRETRASaisieMultiple
@@ -1662,6 +1700,7 @@ Public Enum Filtre
     Filtre_Hote_LstPrelevTS = 32
     Kiosk = 33
     UserFilter = 34
+    HoteJet = 35
 End Enum
 
 Public Enum Frequence
@@ -1715,6 +1754,7 @@ Public Enum KioskFonctionUsed
     EncaissEspece = 2
     Prelevement = 3
     EncaissWeb = 4
+    CHEQUE = EncaissChq
 End Enum
 
 Public Enum LecteurPortable
@@ -2000,6 +2040,8 @@ Public Enum Tri
     TriSelfGroupe = 74
     TypeTaux = 75
     Usage_Groupe = 76
+    Ascendant = 77
+    Descendant = 78
 End Enum
 
 Public Enum TriCarteJetable
@@ -2199,6 +2241,19 @@ Public Enum TypeHote
     TVAPaiement = 78
     TVARemboursement = 79
     Vide = 80
+    Administratif = 81
+    Cafet = 82
+    Heberge = 83
+    Self = 84
+    Axess = 85
+    Pegase = 86
+    Saga = 87
+    Sigale = 88
+    Agence = 89
+    Contractuel = 90
+    Elenia = 91
+    Elelica = 92
+    eleNIC75 = 93
 End Enum
 
 Public Enum TypeLecteur
@@ -2317,4 +2372,44 @@ Public Enum Usage
     UsageEXTRA = 98
     Visible = 99
     Visiteur = 100
+End Enum
+
+''' <summary>
+''' Autre nom de CompteAffecte pour les modules comptables ES, NDF, PP, SAB, TE et VF ; suit sa suite.
+''' </summary>
+Public Enum CptAffect
+    EsPaiementEchéance = 149
+    EsPaiementEchéanceStagiaire = 150
+    EsTVAPaiement = 151
+    EsTVARemboursement = 152
+    NDFRemboursement = 153
+    NDFRemboursementStagiaire = 154
+    NDFTVAPaiement = 155
+    NDFTVARemboursement = 156
+    PPAchat = 157
+    PPAchatStagiaire = 158
+    PPTVAPaiement = 159
+    PPTVARemboursement = 160
+    SABTVAPaiement = 161
+    SABTVARemboursement = 162
+    SABVente = 163
+    SABVenteStagiaire = 164
+    TERemboursement = 165
+    VFTVAPaiement = 166
+    VFTVARemboursement = 167
+    VFVente = 168
+    VFVenteStagiaire = 169
+End Enum
+
+' Autres noms (autre version des énumérations) employés par TSCompta.
+Public Enum ApplicationProduitFinancier
+    FacturationCharlemagne = 170
+End Enum
+
+Public Enum FichierFiltre
+    Compta_HoteCharlemagne = Filtre.FactureCharlemagne
+End Enum
+
+Public Enum NatureHote
+    Hote = TypeHote.Eleve
 End Enum

@@ -17,6 +17,21 @@ Imports System.Math
 ''' </history>
 Public Class Hote
 
+    ' Autres noms (autre version des énumérations) employés par TSCompta.
+    Public Enum EnumModeHote
+        AL = Mode.Argent
+        DP = Mode.Forfait
+        DPA = Mode.ForfaitModule
+    End Enum
+
+    Public Enum EnumModeElecom
+        Stagiaire = TypeHote.Stagiaire
+    End Enum
+
+    Public Const Elenia As TypeHote = TypeHote.Elenia
+    Public Const Elelica As TypeHote = TypeHote.Elelica
+    Public Const eleNIC75 As TypeHote = TypeHote.eleNIC75
+
 #Region " Attributs "
 
     ''' <summary>

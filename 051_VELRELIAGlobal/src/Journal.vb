@@ -22,12 +22,59 @@ Partial Public Class Journal
         CJ = 1
         Caution = 2
         ELRETRA = 3
+        ' Noms employés par les autres parties (autre version de l'énumération)
+        Aucun = Encaissement
+        Hote = Encaissement
+        Jet = CJ
+        Creance = ELRETRA
+        Creances = ELRETRA
+        CreanceCLT = ELRETRA
+        FactureELRETRA = ELRETRA
+        ET_Encaissement_ELRETRA = ELRETRA
+        CREDIT_COMPTE = 4
+        CREDIT_COMPTE_HOTE = 5
+        CREDIT_COMPTE_CREANCE = 6
+        VENTE_ET_CREDIT_COMPTE = 7
+        Facture = 8
+        Direct = 9
+        EstVirDirect = 10
+        ElèveIdentifié = 11
+        Bureau = 12
+        CreditTotal = 13
+        CreditTotalTous = 14
+        ContentieuxEnCours = 15
+        Encaissement_TS = Encaissement
+        EncaissementCarnetCollector = CJ
+        Depot_Caution = Caution
+        Encaissement_FORFAIT = ELRETRA
     End Enum
 
     Public Enum TypeTransf
         Transfert = 0
         VersELRETRA = 1
+        ' Noms employés par les autres parties (autre version de l'énumération)
+        None = 2
+        Interne = Transfert
+        TS_TS = Transfert
+        COMPTEBENEF = Transfert
+        ELRETRA = VersELRETRA
+        Dcr = VersELRETRA
+        Sapin = VersELRETRA
+        TS_TSRODL = VersELRETRA
+        CREANCEBENEF = VersELRETRA
+        Creance = VersELRETRA
     End Enum
+
+    Public Enum JournalActe
+        Transfert = Acte.Transfert
+    End Enum
+
+    ' Actes des encaissements relevés par la FQE (autres noms).
+    Public Const Encaiss_Reglement As Acte = Acte.Encaissement
+    Public Const Encaiss_Facture As Acte = Acte.Facture
+    Public Const Encaiss_Ajustement As Acte = Acte.ELRETRA_Ajustement
+    Public Const Encaiss_Acompte As Acte = Acte.AcompReglement
+    Public Const Encaiss_Acompte_Reps As Acte = Acte.Acompte_Reps
 
 #End Region
 

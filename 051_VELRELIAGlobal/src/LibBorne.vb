@@ -16,6 +16,8 @@ Public Class LibBorne
         LibSeul = 1
         BorneSeul = 2
         BorneLib = 3
+        NomBorne = LibSeul
+        Famille = LibSeul
     End Enum
 
     ''' <summary>

@@ -326,10 +326,10 @@ Public Class TS_HoteExtraitCompte
         If _ELRETRA = True Then
 
             ' In ELRETRA mode these four act natures are left out of both the list and the totals.
-            strSQL &= "AND J1.Journal_Acte NOT IN (" & Acte.NaturesELRETRA.Redevance & ", " & _
-                                                    Acte.NaturesELRETRA.ActionCulturelle & ", " & _
-                                                    Acte.NaturesELRETRA.Subvention & ", " & _
-                                                    Acte.NaturesELRETRA.Dotation & ") "
+            strSQL &= "AND J1.Journal_Acte NOT IN (" & Acte.Redevance & ", " & _
+                                                    Acte.ActionCulturelle & ", " & _
+                                                    Acte.Subvention & ", " & _
+                                                    Acte.Dotation & ") "
             If cboExtraitComptePeriode.Value <> Appli.PeriodeTous Then
                 strSQL &= " AND Cr1.Periode_Id = " & CInt(cboExtraitComptePeriode.Value) & " "
             End If
@@ -369,10 +369,10 @@ Public Class TS_HoteExtraitCompte
         End If
         If _ELRETRA = True Then
 
-            strSQL &= "AND TSC_Journal.Journal_Acte NOT IN (" & Acte.NaturesELRETRA.Redevance & ", " & _
-                                                             Acte.NaturesELRETRA.ActionCulturelle & ", " & _
-                                                             Acte.NaturesELRETRA.Subvention & ", " & _
-                                                             Acte.NaturesELRETRA.Dotation & ") "
+            strSQL &= "AND TSC_Journal.Journal_Acte NOT IN (" & Acte.Redevance & ", " & _
+                                                             Acte.ActionCulturelle & ", " & _
+                                                             Acte.Subvention & ", " & _
+                                                             Acte.Dotation & ") "
             If cboExtraitComptePeriode.Value <> Appli.PeriodeTous Then
 
                 strSQL &= " AND ELRETRA_Creance.Periode_Id = " & CInt(cboExtraitComptePeriode.Value) & " "

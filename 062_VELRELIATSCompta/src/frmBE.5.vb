@@ -260,14 +260,14 @@ Partial Public Class frmBE
             'EleCom est rempli par des valeurs concaténées en Perso.vb
             If drw.Item("Hote_EleCom").ToString.Contains(",") Then
                 'On remplace par le Type d'EleCom
-                If drw.Item("Hote_EleCom").ToString.Contains(rmTypeHote.GetString(Parametrage.TYPE_HOTE.CLIENT)) Then
+                If drw.Item("Hote_EleCom").ToString.Contains(rmTypeHote.GetString(Parametrage.TypeHote.CLIENT)) Then
                     ' A mixed list takes the first type found in the order CLIENT, AGENCE,
                     ' CONTRACTUEL, otherwise an empty label.
-                    drw.Item("Hote_EleCom") = rmTypeHote.GetString(Parametrage.TYPE_HOTE.CLIENT)
-                ElseIf drw.Item("Hote_EleCom").ToString.Contains(rmTypeHote.GetString(Parametrage.TYPE_HOTE.AGENCE)) Then
-                    drw.Item("Hote_EleCom") = rmTypeHote.GetString(Parametrage.TYPE_HOTE.AGENCE)
-                ElseIf drw.Item("Hote_EleCom").ToString.Contains(rmTypeHote.GetString(Parametrage.TYPE_HOTE.CONTRACTUEL)) Then
-                    drw.Item("Hote_EleCom") = rmTypeHote.GetString(Parametrage.TYPE_HOTE.CONTRACTUEL)
+                    drw.Item("Hote_EleCom") = rmTypeHote.GetString(Parametrage.TypeHote.CLIENT)
+                ElseIf drw.Item("Hote_EleCom").ToString.Contains(rmTypeHote.GetString(Parametrage.TypeHote.AGENCE)) Then
+                    drw.Item("Hote_EleCom") = rmTypeHote.GetString(Parametrage.TypeHote.AGENCE)
+                ElseIf drw.Item("Hote_EleCom").ToString.Contains(rmTypeHote.GetString(Parametrage.TypeHote.CONTRACTUEL)) Then
+                    drw.Item("Hote_EleCom") = rmTypeHote.GetString(Parametrage.TypeHote.CONTRACTUEL)
                 Else
                     drw.Item("Hote_EleCom") = String.Empty
                 End If

@@ -67,7 +67,7 @@ Partial Public Class frmEncaiss
             Dim m_Fichier As String = Variables.ConfigTS.Value("sCheminLocal", "C:\VELRELIA") & "\Bin\EditeurRTF.exe"
             ' The template file is named after the numeric value of the Encaissement act, since
             ' CStr on an enum gives its number.
-            File.OpenRTF(m_Fichier, Variables.EditionDir & "\" & CStr(Journal.Acte.Encaissement) & ".rtf")
+            File.OpenRTF(m_Fichier, Variables.EditionDir & "\" & CStr(Acte.Encaissement) & ".rtf")
         Catch Err As Exception
             MessageBox.Show(Err.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

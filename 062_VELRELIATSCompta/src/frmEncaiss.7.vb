@@ -93,7 +93,7 @@ Partial Public Class frmEncaiss
             ' day is included. For example, 01/03 to 31/03 becomes >= 01/03 and < 01/04.
             strSql += " WHERE TSC_Journal.Journal_Date_Heure_Action >= " & Convert.ToDateBDD(tsPeriode.DateDebut.ToString) & " "
             strSql += "	AND TSC_Journal.Journal_Date_Heure_Action < " & Convert.ToDateBDD(tsPeriode.DateFin.AddDays(1).ToString) & " "
-            strSql += "	AND TSC_Journal.Journal_Acte = " & Journal.Acte.CREDIT & " "
+            strSql += "	AND TSC_Journal.Journal_Acte = " & Acte.CREDIT & " "
             ' Lines linked to a deposit are left out.
             strSql += "	AND TSC_Journal.Caution_Id IS Null "
             ' Creances mode keeps only pieces that have a line linked to a creance. Every other
@@ -194,7 +194,7 @@ Partial Public Class frmEncaiss
                 strSql += "	  LEFT JOIN TSC_Tarif ON TSF_Jet.Tarif_Id = TSC_Tarif.Tarif_Id AND TSC_Tarif.Appli_Id = " & EnumAppli.ServiceFixe ' Tarifs Services Fixes
                 strSql += " WHERE TSC_Journal.Journal_Date_Heure_Action >= " & Convert.ToDateBDD(tsPeriode.DateDebut.ToString) & " "
                 strSql += "	AND TSC_Journal.Journal_Date_Heure_Action < " & Convert.ToDateBDD(tsPeriode.DateFin.AddDays(1).ToString) & " "
-                strSql += "	AND TSC_Journal.Journal_Acte = " & Journal.Acte.CREDIT & " "
+                strSql += "	AND TSC_Journal.Journal_Acte = " & Acte.CREDIT & " "
                 strSql += "	AND TSC_Journal.Caution_Id IS Null "
                 strSql += " AND " & IIf(_TypeEncaissement = Journal.TypeEncaiss.Creances, "", "NOT") & " EXISTS"
                 strSql += " (SELECT 1 FROM TSC_Journal AS J2"
@@ -269,7 +269,7 @@ Partial Public Class frmEncaiss
                 strSql += "	  INNER JOIN TSF_Hote ON TSC_Journal.Hote_Id = TSF_Hote.Hote_Id "
                 strSql += " WHERE TSC_Journal.Journal_Date_Heure_Action >= " & Convert.ToDateBDD(tsPeriode.DateDebut.ToString) & " "
                 strSql += "	AND TSC_Journal.Journal_Date_Heure_Action < " & Convert.ToDateBDD(tsPeriode.DateFin.AddDays(1).ToString) & " "
-                strSql += "	AND TSC_Journal.Journal_Acte = " & Journal.Acte.CREDIT & " "
+                strSql += "	AND TSC_Journal.Journal_Acte = " & Acte.CREDIT & " "
                 strSql += "	AND TSC_Journal.Caution_Id IS Null "
                 strSql += " AND " & IIf(_TypeEncaissement = Journal.TypeEncaiss.Creances, "", "NOT") & " EXISTS"
                 strSql += " (SELECT 1 FROM TSC_Journal AS J2"
@@ -331,7 +331,7 @@ Partial Public Class frmEncaiss
                     strSql += "	  INNER JOIN TSF_JetDistrib ON TSF_JetDistrib.JetDistrib_Id = TSF_Jet.JetDistrib_Id "
                     strSql += " WHERE TSC_Journal.Journal_Date_Heure_Action >= " & Convert.ToDateBDD(tsPeriode.DateDebut.ToString) & " "
                     strSql += "	AND TSC_Journal.Journal_Date_Heure_Action < " & Convert.ToDateBDD(tsPeriode.DateFin.AddDays(1).ToString) & " "
-                    strSql += "	AND TSC_Journal.Journal_Acte = " & Journal.Acte.CREDIT & " "
+                    strSql += "	AND TSC_Journal.Journal_Acte = " & Acte.CREDIT & " "
                     strSql += "	AND TSC_Journal.Caution_Id IS Null "
                     strSql += " AND " & IIf(_TypeEncaissement = Journal.TypeEncaiss.Creances, "", "NOT") & " EXISTS"
                     strSql += " (SELECT 1 FROM TSC_Journal AS J2"

@@ -382,7 +382,7 @@ Partial Public Class frmFQE
                 HashTableParam.Add("dtDateFQE", Me.grdFQE.Selected.Rows(0).Cells("Fqe_Date").Value)
                 HashTableParam.Add("bELRETRA", _ELRETRA)
 
-                EtatCrystal.PrintEtat(VELRELIA.Global.CrystalReportsEtats.TSDRC_FQE, IIf(IsDBNull(Me.grdFQE.Selected.Rows(0).Cells("Etab_Id").Value) = True, 1, Me.grdFQE.Selected.Rows(0).Cells("Etab_Id").Value), sTitre & " (Duplicata)", HashTableParam)
+                EtatCrystal.PrintEtat(CrystalReportsEtats.TSDRC_FQE, IIf(IsDBNull(Me.grdFQE.Selected.Rows(0).Cells("Etab_Id").Value) = True, 1, Me.grdFQE.Selected.Rows(0).Cells("Etab_Id").Value), sTitre & " (Duplicata)", HashTableParam)
             Else
                 HashTableParam.Add("iNumFQE", Me.spnNumFqe.Text)
                 HashTableParam.Add("dtDateFQE", Me.dtDate.Text)
@@ -392,7 +392,7 @@ Partial Public Class frmFQE
                 If cboEtab.Value = 0 Then
                     sTitre &= vbCrLf & "Tous les établissements"
                 End If
-                EtatCrystal.PrintEtat(VELRELIA.Global.CrystalReportsEtats.TSDRC_FQE, IIf(cboEtab.Value = 0, 1, cboEtab.Value), sTitre, HashTableParam)
+                EtatCrystal.PrintEtat(CrystalReportsEtats.TSDRC_FQE, IIf(cboEtab.Value = 0, 1, cboEtab.Value), sTitre, HashTableParam)
             End If
             EtatCrystal.ShowDialog(Me)
             sw1 = True
