@@ -56,7 +56,7 @@ Public Class XMLConfig
     ''' </summary>
     ''' <param name="Key">Clé</param>
     ''' <returns>La valeur, ou selon le préfixe de la clé False (b), 0 (i) ou une chaîne vide si elle est absente ; l'affecter la donne à la clé (SetValue)</returns>
-    Public Property Value(ByVal Key As String) As Object
+    Default Public Property Value(ByVal Key As String) As Object
         Get
             If Key.StartsWith("b", StringComparison.Ordinal) Then Return Value(Key, False)
             If Key.StartsWith("i", StringComparison.Ordinal) Then Return Value(Key, 0)
@@ -74,7 +74,7 @@ Public Class XMLConfig
     ''' </summary>
     ''' <param name="Key">Clé</param>
     ''' <param name="ValeurDefaut">Valeur retournée si la clé est absente ou illisible</param>
-    Public ReadOnly Property Value(ByVal Key As String, ByVal ValeurDefaut As Object) As Object
+    Default Public ReadOnly Property Value(ByVal Key As String, ByVal ValeurDefaut As Object) As Object
         Get
             Dim Row As DataRow = Ligne(Key)
             If Row Is Nothing OrElse IsDBNull(Row("value")) Then Return ValeurDefaut

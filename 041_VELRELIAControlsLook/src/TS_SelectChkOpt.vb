@@ -510,6 +510,9 @@ Public Class TS_SelectChkOpt
     Public Enum Style
         StyleOption
         StyleCheck
+        ' Noms employés par TSCompta (autre version de l'énumération)
+        Classique = StyleCheck
+        Vertical = StyleCheck
     End Enum
 
     Public Enum Selection
@@ -517,6 +520,9 @@ Public Class TS_SelectChkOpt
         Hote
         Mode
         Sexe
+        ' Noms employés par TSCompta (autre version de l'énumération) : les types d'hôte
+        Multiple = Hote
+        chkMulti = Hote
     End Enum
 #End Region
 

@@ -115,7 +115,7 @@ Partial Public Class frmEncaiss
         End If
         strSql &= "   INNER JOIN TSC_Compte ON TSC_Journal.Compte_Id = TSC_Compte.Compte_Id "
         strSql &= "   LEFT JOIN TSC_FQE ON TSC_FQE.Fqe_Id = TSC_Journal.Fqe_Id "
-        strSql &= " WHERE TSC_Journal.Journal_Acte = " & Journal.Acte.CREDIT
+        strSql &= " WHERE TSC_Journal.Journal_Acte = " & Acte.CREDIT
         strSql &= "   AND TSC_Journal.Journal_Mnt_Credit Is Not Null "
         strSql &= "   AND TSC_Journal.Journal_Piece IN (SELECT TSC_Journal.Journal_Piece FROM TSC_Journal "
         strSql &= "        INNER JOIN TSC_JournalEncaiss ON TSC_JournalEncaiss.Journal_Id = TSC_Journal.Journal_Id "

@@ -120,6 +120,23 @@ Public Class FormTS
         _Traitement.StopAnnulation()
     End Sub
 
+    ''' <summary>La fenêtre d'arrêt du dernier traitement (son thread reste lisible après la fin).</summary>
+    Public ReadOnly Property FormStopTraitement() As frmStopTraitement
+        Get
+            Return _Traitement.Dernier
+        End Get
+    End Property
+
+    ''' <summary>Le bouton de fermeture de la fenêtre est actif.</summary>
+    Public Property EnableFermer() As Boolean
+        Get
+            Return cmdFermerTS.Enabled
+        End Get
+        Set(ByVal value As Boolean)
+            cmdFermerTS.Enabled = value
+        End Set
+    End Property
+
     Private Sub _Traitement_AnnuleTraitement() Handles _Traitement.AnnuleTraitement
         RaiseEvent AnnuleTraitement()
     End Sub

@@ -12,6 +12,8 @@ Friend Class GestionTraitement
     Private WithEvents fStopTraitement As frmStopTraitement
     Private _ProgressBar As Object
     Public Annule As Boolean = False
+    ''' <summary>La fenêtre d'arrêt du dernier traitement lancé, gardée après sa fin.</summary>
+    Public Dernier As frmStopTraitement
 
     Public ReadOnly Property EnCours() As Boolean
         Get
@@ -25,6 +27,7 @@ Friend Class GestionTraitement
         th.IsBackground = True
         fStopTraitement = New frmStopTraitement
         fStopTraitement.ThreadAppele = th
+        Dernier = fStopTraitement
         If AvecParametre Then fStopTraitement.ParametreThread = Parametre
         Try
             fStopTraitement.ShowDialog()

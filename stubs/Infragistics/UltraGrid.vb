@@ -1192,11 +1192,22 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
         End Property
 
-        Public ReadOnly Property Activated As Boolean
+        Public Property Activated As Boolean
             Get
                 Dim c As DataGridViewCell = CelluleGrille
                 Return c IsNot Nothing AndAlso c.DataGridView.CurrentCell Is c
             End Get
+            Set(ByVal value As Boolean)
+                ' True makes it the current cell; False leaves it when it is the current one.
+                If value Then
+                    Activate()
+                ElseIf Activated Then
+                    Try
+                        CelluleGrille.DataGridView.CurrentCell = Nothing
+                    Catch ex As InvalidOperationException
+                    End Try
+                End If
+            End Set
         End Property
 
         Public Property Selected As Boolean
