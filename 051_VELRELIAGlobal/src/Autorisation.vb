@@ -4,6 +4,11 @@ Imports Infragistics.Win.UltraWinTabControl
 
 Public Class Autorisation
 
+    ''' <summary>Classe des comptes proposés par défaut (4 : comptes client, du donateur).</summary>
+    Public Enum Filtre
+        Donat = 4
+    End Enum
+
     ''' <summary>
     ''' All refusal messages read the key Droit.MsgBoxAcces from this shared resource set.
     ''' </summary>

@@ -701,7 +701,7 @@ Public Class frmConsommation
                     row.Cells("Solde").Value = AmountToDecimal(nSoldeNum)
                     row.Cells("Solde_Num").Value = nSoldeNum
                     row.Cells("Nb").Value = GetNbRepas(CInt(row.Cells("Hote_Id").Value), _
-                                                       CInt(row.Cells("Hote_Elecom").Value), _
+                                                       CType(row.Cells("Hote_Elecom").Value, TypeHote), _
                                                        Appli.TSCantine, Usage.Consommation, 1, _
                                                        nResteNum, nSoldeNum)
 
@@ -716,7 +716,7 @@ Public Class frmConsommation
                     band.Columns("Nb").Header.Caption = rmLibelle.GetString(Me.Name & _
                         ".nb_photocopie")
                     row.Cells("Nb").Value = GetNbPhotocop(CInt(row.Cells("Hote_Id").Value), _
-                                                          CInt(row.Cells("Hote_Elecom").Value), _
+                                                          CType(row.Cells("Hote_Elecom").Value, TypeHote), _
                                                           Usage.Photocop, 1, nResteNum, nSoldeNum)
 
                     row.Cells("Reste").Value = AmountToDecimal(nResteNum)
@@ -736,7 +736,7 @@ Public Class frmConsommation
                     band.Columns("Nb").Header.Caption = rmLibelle.GetString(Me.Name & _
                         ".nb_point")
                     row.Cells("Nb").Value = GetNbRepas(CInt(row.Cells("Hote_Id").Value), _
-                                                        CInt(row.Cells("Hote_Elecom").Value), _
+                                                        CType(row.Cells("Hote_Elecom").Value, TypeHote), _
                                                        Appli.TSTarif, Usage.Consommation, 1, _
                                                        nCreditValide, nSoldeNum)
                     row.Cells("Reste").Value = AmountToDecimal(nCreditValide)
