@@ -126,6 +126,13 @@ Partial Public Class frmTransPIC
         NewSoldeRepasSelf
         NewSoldeArgentSelf
         RetardMotifLib
+        ' Noms employés par TSCompta (reçu d'encaissement) : autre version de l'énumération
+        strTexte1 = Titre
+        strEleNom = Nom
+        strElePre = Prenom
+        uiMontant = MontantTotal
+        objEncaiss = InfoEncaiss
+        strLibEuro = Monnaie
     End Enum
 
     Public Enum ChampsUtilsTicketCB

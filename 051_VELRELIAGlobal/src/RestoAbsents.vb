@@ -20,11 +20,15 @@ Partial Public Class Resto
         Dim dsAbsents As New DataSet
         Dim sOrdre As String = IIf(CStr(_Ordre).ToUpper.StartsWith("DESC"), " DESC", " ASC")
         Dim sVacances As String = IIf(_Etab_Id > 0, Data.GetJoursVacances(_DateDebut.Date, _DateFin.Date, _Etab_Id), Data.GetJoursVacances(_DateDebut.Date, _DateFin.Date))
+        Dim lstVacances As New List(Of Date)
+        For Each sJour As String In sVacances.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
+            lstVacances.Add(CDate(sJour.Trim("'"c)).Date)
+        Next
         Dim sSql As String = ""
 
         Dim Jour As Date = _DateDebut.Date
         While Jour <= _DateFin.Date
-            If Not sVacances.Contains("'" & Jour.ToString("dd/MM/yy") & "'") Then
+            If Not lstVacances.Contains(Jour) Then
                 For Each sUsage As String In CStr(_Usages).Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
                     Dim eUsage As Usage = CType(CInt(sUsage), Usage)
                     If sSql.Length > 0 Then sSql &= " UNION ALL "
