@@ -56,7 +56,7 @@ Partial Public Class Journal
     Public Shared Function IsCloturePossible(ByVal Cloture As DetailCloture) As Boolean
         For Each Mois As Date In Cloture.ListeMois
             Dim ds As New DataSet
-            Dim sSql As String = "SELECT TSC_DiskTG.Creance_Id, TSC_DiskTG.DiskTG_Prelevement, ELRETRA_Creance.TypeAvance_Id "
+            Dim sSql As String = "SELECT TSC_DiskTG.Creance_Id, TSC_DiskTG.DiskTG_Prelevement, TSC_DiskTG.TypeAvance_Id "
             sSql &= " FROM TSC_DiskTG "
             sSql &= "   INNER JOIN TSF_Hote ON TSC_DiskTG.Hote_Id = TSF_Hote.Hote_Id "
             sSql &= "   LEFT JOIN ELRETRA_Creance ON TSC_DiskTG.Creance_Id = ELRETRA_Creance.Creance_Id "
