@@ -700,6 +700,17 @@ Namespace Infragistics.Win.UltraWinSchedule
         Public Property SpinButtonsVisible As Boolean
         Public Property NullDateLabel As String
         Public Property AllowNull As Boolean
+
+        ''' <summary>Format d'affichage de la date (chaîne de format .NET, « ddd dd MMM yyyy »).</summary>
+        Public Shadows Property Format As String
+            Get
+                Return CustomFormat
+            End Get
+            Set(ByVal value As String)
+                CustomFormat = value
+                MyBase.Format = DateTimePickerFormat.Custom
+            End Set
+        End Property
     End Class
 
     Namespace CalendarCombo
