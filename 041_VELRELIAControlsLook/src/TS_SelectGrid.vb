@@ -37,7 +37,9 @@ Public Class TS_SelectGrid
         EditionConditionRecouvrement_BourseTaux
     End Enum
 
-    Private Const COLONNE_SELECT As String = "Select"
+    ' La colonne à cocher : B_SELECT, le nom que les écrans lisent après Charger (062 frmEncaiss, 074
+    ' frmOpposition, 034 Import) et que TS_Grid reconnaît.
+    Private Const COLONNE_SELECT As String = "B_SELECT"
 
     Public Property Etab As Long
     Public Property Appli As VELRELIA.[Global].Appli
