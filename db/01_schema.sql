@@ -221,7 +221,6 @@ CREATE TABLE tsc_etabcompta (
   etabcompta_visa_fact text,
   etabcompta_num_bfm int4,
   etabcompta_visa_bfm text,
-  etabcompta_visa_or text,
   etabcompta_delai_exig int2,
   etabcompta_cpt_cpy bool DEFAULT false,
   etabcompta_taux_particip int2,
@@ -725,7 +724,6 @@ CREATE TABLE tsc_journal (
   jet_id numeric,
   fqe_id numeric,
   bfm_id numeric,
-  or_id numeric,
   regime_id numeric,
   journal_passage_ok bool DEFAULT false,
   journal_user varchar(20),
@@ -2233,6 +2231,7 @@ CREATE TABLE syn_hotecorrespondance (
 
 -- Columns that the code's SQL reads and writes beyond the upgrades' lists.
 ALTER TABLE tsc_etabcompta ADD COLUMN etabcompta_num_or int4, ADD COLUMN etabcompta_visa_or text;
+ALTER TABLE tsc_journal ADD COLUMN or_id numeric;
 ALTER TABLE tsf_hoteinfos ADD COLUMN hoteinfos_nb_points_fidelite int4 DEFAULT 0;
 ALTER TABLE col_idfconfig ADD COLUMN etab_id numeric, ADD COLUMN anneesco_id numeric, ADD COLUMN idfconfig_modele int2;
 ALTER TABLE col_idfregimeeleveregime ADD COLUMN etab_id numeric, ADD COLUMN anneesco_id numeric;

@@ -140,7 +140,7 @@ Partial Public Class Journal
         Catch ex As Exception
             p.Error = ex.Message
         Finally
-            If bTransaction Then BDD.RollbackTransaction(False)
+            If bTransaction AndAlso BDD.IsOpen Then BDD.RollbackTransaction(False)
             BDD.Close()
             If p.Fenetre IsNot Nothing Then p.Fenetre.StopTraitement()
         End Try
