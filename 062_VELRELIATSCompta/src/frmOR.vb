@@ -888,7 +888,7 @@ fin:
                 Dim Bfm_Date As Date = CDate(ds.Tables("Bfm").Rows(0)("Bfm_Date"))
 
                 If Not BDD.ExecuteCommandParam("DELETE FROM TSC_HoteCompte WHERE HoteCompte_Date = @p0 AND Hote_Id IN (SELECT Hote_Id FROM TSF_Hote WHERE Etab_Id = @p1)", Bfm_Date, Etab_Id) _
-                   OrElse Not BDD.ExecuteCommandParam("UPDATE TSC_Journal SET Bfm_Id = Null WHERE Bfm_Id = @p0", Bfm_Id) _
+                   OrElse Not BDD.ExecuteCommandParam("UPDATE TSC_Journal SET Bfm_Id = Null, Or_Id = Null WHERE Bfm_Id = @p0", Bfm_Id) _
                    OrElse Not BDD.ExecuteCommandParam("DELETE FROM TSC_Or WHERE Bfm_Id = @p0", Bfm_Id) _
                    OrElse Not BDD.ExecuteCommandParam("DELETE FROM TSC_Bfm WHERE Bfm_Id = @p0", Bfm_Id) Then
                     Throw New Exception(BDD.ErrorMessage)
