@@ -19,7 +19,7 @@ Partial Public Class Resto
                                            ByVal _Etab_Id As Integer, ByVal _PlateauStdSeul As Boolean) As DataSet
         Dim dsAbsents As New DataSet
         Dim sOrdre As String = IIf(CStr(_Ordre).ToUpper.StartsWith("DESC"), " DESC", " ASC")
-        Dim sVacances As String = IIf(_Etab_Id > 0, Data.GetJoursVacances(_DateDebut.Date, _DateFin.Date, _Etab_Id), Data.GetJoursVacances(_DateDebut.Date, _DateFin.Date))
+        Dim sVacances As String = If(_Etab_Id > 0, Data.GetJoursVacances(_DateDebut.Date, _DateFin.Date, _Etab_Id), Data.GetJoursVacances(_DateDebut.Date, _DateFin.Date))
         Dim lstVacances As New List(Of Date)
         For Each sJour As String In sVacances.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
             lstVacances.Add(CDate(sJour.Trim("'"c)).Date)

@@ -143,4 +143,37 @@ Public Class ComptaTests
         End Try
     End Sub
 
+    ' Avis d'absence de frmAvis : un hôte qui a droit au déjeuner du lundi et du mardi et n'est
+    ' passé que le lundi est absent le mardi seulement (Resto.GetAbsentsRepas).
+    <Fact>
+    Public Sub AbsentsAuRepas()
+        ConnecterBase()
+        Nettoyer()
+        CreerHoteEtComptes()
+        Dim BDD = Variables.BDD
+        Try
+            Dim Grille As String = "REPEAT('1', 168)"
+            Assert.True(BDD.ExecuteInsert("INSERT INTO TSF_DroitResto (DroitResto_Id, Appli_Id, DroitResto_En_Service, DroitResto_Borne, DroitResto_Lib) VALUES (990101, " & CInt(Appli.Self) & ", true, 1, 'Essai')"), BDD.ErrorMessage)
+            Assert.True(BDD.ExecuteInsert("INSERT INTO TSF_HoteDroitResto (DroitResto_Id, Hote_Id) VALUES (990101, 990101)"), BDD.ErrorMessage)
+            For Each Jour As Date In {#3/6/2000#, #3/7/2000#}
+                Assert.True(BDD.ExecuteInsert("INSERT INTO TSF_DroitRestoGrille (DroitRestoGrille_Id, DroitResto_Id, DroitRestoGrille_Semaine, DroitRestoGrille_Usage, DroitRestoGrille_Lun, DroitRestoGrille_Mar, DroitRestoGrille_Mer, DroitRestoGrille_Jeu, DroitRestoGrille_Ven, DroitRestoGrille_Sam, DroitRestoGrille_Dim) " &
+                    "SELECT NextId('TSF_DroitRestoGrille'), 990101, " & Resto.GetSemaine(Jour) & ", " & CInt(Usage.Dejeuner) & ", " & Grille & ", " & Grille & ", " & Grille & ", " & Grille & ", " & Grille & ", " & Grille & ", " & Grille &
+                    " WHERE NOT EXISTS (SELECT 1 FROM TSF_DroitRestoGrille WHERE DroitResto_Id = 990101 AND DroitRestoGrille_Semaine = " & Resto.GetSemaine(Jour) & ")"), BDD.ErrorMessage)
+            Next
+            Assert.True(BDD.ExecuteInsert("INSERT INTO TSC_Journal (Journal_Id, Hote_Id, Journal_Piece, Journal_Acte, Journal_Usage, Journal_Passage_Ok, Journal_Date_Heure, Journal_Date_Heure_Action) VALUES (990103, 990101, 990103, " & CInt(Acte.Self) & ", " & CInt(Usage.Dejeuner) & ", true, '2000-03-06 12:00', '2000-03-06 12:00')"), BDD.ErrorMessage)
+            Assert.True(BDD.ExecuteInsert("INSERT INTO TSC_JournalResto (JournalResto_Id, Journal_Id, JournalResto_Borne, JournalResto_Cft_Plateau) VALUES (990103, 990103, 1, true)"), BDD.ErrorMessage)
+
+            Dim ds As DataSet = Resto.GetAbsentsRepas(#3/6/2000#, #3/7/2000#, Appli.Restaurant, CStr(CInt(Usage.Dejeuner)), " AND TSF_Hote.Hote_Id = 990101", Tri.Date_, "ASC", True, False, False, 0, False)
+            Assert.NotNull(ds)
+            Assert.Equal(1, ds.Tables(0).Rows.Count)
+            Assert.Equal(#3/7/2000#, CDate(ds.Tables(0).Rows(0)("Jour")))
+        Finally
+            BDD.ExecuteDelete("DELETE FROM TSC_JournalResto WHERE JournalResto_Id = 990103")
+            BDD.ExecuteDelete("DELETE FROM TSF_DroitRestoGrille WHERE DroitResto_Id = 990101")
+            BDD.ExecuteDelete("DELETE FROM TSF_HoteDroitResto WHERE DroitResto_Id = 990101")
+            BDD.ExecuteDelete("DELETE FROM TSF_DroitResto WHERE DroitResto_Id = 990101")
+            Nettoyer()
+        End Try
+    End Sub
+
 End Class
