@@ -152,6 +152,7 @@ Public Enum Acte
     ATO_CHANGE_DATE_PC = 1376
     AuthentificationSortieDefinitive = 1377
     AutoRgtIamDom = 1378
+    Autre_Conso = Cafeteria
     AvantEntree = 1379
     BDRCM = 1380
     BonDesert = 1381
@@ -811,6 +812,12 @@ Public Enum Appli
     TransacSecu = 275
     ServiceFixe = 276
     ESPACE_NUM = EspaceNum
+    ' Noms lus par 042 EspaceNum : paiement en ligne (TSC_Compte -2 et Appli 33, comme 062 frmEncaiss),
+    ' prix du déjeuner et compte du self, forfait sur la créance ELRETRA
+    EmailPaiement = EspaceNum
+    EspacePaiementLigneSelf = Self
+    FORFAIT_Creance = Elretra
+    RepasAnnuel = Self
 End Enum
 
 ''' <summary>
@@ -2254,6 +2261,12 @@ Public Enum TypeHote
     Elenia = 91
     Elelica = 92
     eleNIC75 = 93
+    ENFANT_DU_PERSONNEL = Stagiaire
+End Enum
+
+''' <summary>Type d'utilisation d'une fiche, tel que frmPronote le lit dans Hote_Elecom (valeurs de TypeHote).</summary>
+Public Enum TypeUtilisation
+    Commensal = TypeHote.Commensal
 End Enum
 
 Public Enum TypeLecteur
@@ -2332,7 +2345,7 @@ Public Enum Usage
     Invalide = 64
     Invite = 65
     Libre = 66
-    MANGER = 67
+    MANGER = Dejeuner
     Midi = 68
     Nimporte = 69
     NoirEtBlancA3 = A3
@@ -2358,7 +2371,7 @@ Public Enum Usage
     Regulier_Semaine = 85
     RERD = 86
     Reservation = 87
-    Restaurant = 88
+    Restaurant = Dejeuner
     Resto = 89
     Resto_Cfr = 90
     Self = 91
@@ -2412,4 +2425,23 @@ End Enum
 
 Public Enum NatureHote
     Hote = TypeHote.Eleve
+End Enum
+
+''' <summary>
+''' Position du bit de ZZZ_Parametre MailSortant (IsBitTrue) : adresses où partent les factures et
+''' l'espace numérique (1 HoteInfos_Mail1, 2 HoteInfos_Mail2, 4 HoteInfos_Mail2_Bis, comme
+''' DataBase les écrit).
+''' </summary>
+Public Enum TypeMail
+    Facture_Mail_Principal = 1
+    Facture_Mail_Secondaire = 2
+    Facture_Mail_Secondaire_bis = 3
+End Enum
+
+''' <summary>
+''' Comptes fixes de TSC_Compte : -2 est le compte 51150 du paiement en ligne, débité par les
+''' paiements de l'espace numérique.
+''' </summary>
+Public Enum Compte
+    SOLDE_REPORTE = -2
 End Enum
