@@ -917,6 +917,9 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
                 Case "{double:9.2}" : Return ""
             End Select
             If m.StartsWith("{") Then Return ""
+            ' An IP address (#99.#99.#99.#99) is typed and read as it stands, "127.0.0.1": a MaskedTextBox
+            ' would take its dots for the culture's decimal separator and fill the sections one after the other.
+            If m = "#99.#99.#99.#99" Then Return ""
             Dim sb As New System.Text.StringBuilder()
             For Each c As Char In m
                 Select Case c
