@@ -2231,6 +2231,7 @@ CREATE TABLE syn_hotecorrespondance (
 
 -- Columns that the code's SQL reads and writes beyond the upgrades' lists.
 ALTER TABLE tsc_etabcompta ADD COLUMN etabcompta_num_or int4, ADD COLUMN etabcompta_visa_or text;
+ALTER TABLE tsc_journal ADD COLUMN or_id numeric;
 ALTER TABLE tsf_hoteinfos ADD COLUMN hoteinfos_nb_points_fidelite int4 DEFAULT 0;
 ALTER TABLE col_idfconfig ADD COLUMN etab_id numeric, ADD COLUMN anneesco_id numeric, ADD COLUMN idfconfig_modele int2;
 ALTER TABLE col_idfregimeeleveregime ADD COLUMN etab_id numeric, ADD COLUMN anneesco_id numeric;
