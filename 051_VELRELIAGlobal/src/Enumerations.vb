@@ -128,6 +128,7 @@ Public Enum Acte
     _Vir_depuisCollectivite = 1352
     AccepterHote = 1353
     AccesSelf = Self
+    Resto_Passage = Self
     Achat = 1355
     AcompReglement = 1356
     ACTE_MISEAJOUR = 1357
@@ -1896,6 +1897,15 @@ Public Enum Mode
     Tva = 77
     Valide = 78
     Vente_Publique = 79
+    NonDefini = 80
+    LibreParametre = Libre
+    Menu = 81
+    Hybride = 82
+    Rapide = 83
+    Tactile = 84
+    TSAvance = 85
+    Normal = 86
+    Recovery = 87
 End Enum
 
 Public Enum ModeCafet
@@ -2280,6 +2290,9 @@ Public Enum TypeHote
     Elelica = 92
     eleNIC75 = 93
     ENFANT_DU_PERSONNEL = Stagiaire
+    NonPrecis = NonDefini
+    Regime = 94
+    Groupe = 95
 End Enum
 
 ''' <summary>Type d'utilisation d'une fiche, tel que frmPronote le lit dans Hote_Elecom (valeurs de TypeHote).</summary>
@@ -2462,4 +2475,32 @@ End Enum
 ''' </summary>
 Public Enum Compte
     SOLDE_REPORTE = -2
+End Enum
+
+' Autres noms (autre version des énumérations) employés par TSResto, qualifiés par Global.
+Public Enum Commensalite
+    Eleve = TypeHote.Eleve
+    Commensal = TypeHote.Commensal
+    Staff = TypeHote.Stagiaire
+    CarteJetable = TypeHote.CarteJetable
+End Enum
+
+Public Enum TypeMode
+    Standard = Mode.Standard
+    Rapide = Mode.Rapide
+    Tactile = Mode.Tactile
+End Enum
+
+Public Enum FonctionCrypto
+    TSAvance = Mode.TSAvance
+    Normal = Mode.Normal
+    Recovery = Mode.Recovery
+End Enum
+
+' Actes du journal sous les noms de TSResto : les consommations de la cafétéria, les passages au
+' self, les encaissements.
+Public Enum ActionResto
+    Restauration = Acte.Cafeteria
+    ConsoSelf = Acte.Self
+    Encaissement = Acte.Encaissement
 End Enum

@@ -83,8 +83,8 @@ Public Class HoteResto
             myReq &= " FROM TSF_DroitResto "
             myReq &= " WHERE Appli_Id = " & _Appli
             myReq &= " ORDER BY DroitResto_Id "
-            If Not [Global].BDD.ExecuteSelect(myReq, "grillepassage", myDs) Then
-                MessageBox.Show([Global].BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If Not [Global].Variables.BDD.ExecuteSelect(myReq, "grillepassage", myDs) Then
+                MessageBox.Show([Global].Variables.BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Cursor.Current = Affichage.Curseur(Affichage.Curseurs.Defaut)
                 Exit Sub
             End If
@@ -129,8 +129,8 @@ Public Class HoteResto
         MyReq &= "	INNER JOIN TSF_DroitResto ON TSF_HoteDroitResto.DroitResto_Id = TSF_DroitResto.DroitResto_Id "
         MyReq &= "WHERE TSF_HoteDroitResto.Hote_Id = " & HoteId & " "
         MyReq &= "	AND TSF_DroitResto.Appli_Id = " & Appli & " "
-        If Not [Global].BDD.ExecuteSelect(MyReq, "DroitResto", MyDs, False) Then
-            MessageBox.Show([Global].BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        If Not [Global].Variables.BDD.ExecuteSelect(MyReq, "DroitResto", MyDs, False) Then
+            MessageBox.Show([Global].Variables.BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
 
@@ -159,8 +159,8 @@ Public Class HoteResto
             ' Only entitlements of this appli are removed; the guest's rows for other applis are
             ' kept.
             MyReq &= "AND DroitResto_Id In (SELECT TSF_DroitResto.DroitResto_Id FROM TSF_DroitResto WHERE TSF_DroitResto.Appli_Id = " & Appli & ")"
-            If Not [Global].BDD.ExecuteDelete(MyReq, False) Then
-                MessageBox.Show([Global].BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If Not [Global].Variables.BDD.ExecuteDelete(MyReq, False) Then
+                MessageBox.Show([Global].Variables.BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
             ' Splitting an empty list gives one empty entry, so Length is 1 both for no ticks and
@@ -176,8 +176,8 @@ Public Class HoteResto
                 MyReq &= "INNER JOIN TSF_DroitResto ON TSF_RegimeDroitResto.DroitResto_Id = TSF_DroitResto.DroitResto_Id "
                 MyReq &= "WHERE Regime_Id = " & Me._Hote_Regime & " "
                 MyReq &= "AND Appli_Id = " & Appli & " "
-                If Not [Global].BDD.ExecuteSelect(MyReq, "RegimeDroitResto", DsCheck, False) Then
-                    MessageBox.Show([Global].BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                If Not [Global].Variables.BDD.ExecuteSelect(MyReq, "RegimeDroitResto", DsCheck, False) Then
+                    MessageBox.Show([Global].Variables.BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
                 End If
 
@@ -202,8 +202,8 @@ Public Class HoteResto
                     MyReq &= "VALUES ("
                     MyReq &= HoteId & ", "
                     MyReq &= listID(ii) & ")"
-                    If Not [Global].BDD.ExecuteInsert(MyReq, False) Then
-                        MessageBox.Show([Global].BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    If Not [Global].Variables.BDD.ExecuteInsert(MyReq, False) Then
+                        MessageBox.Show([Global].Variables.BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Exit Sub
                     End If
                 End If
@@ -223,8 +223,8 @@ Public Class HoteResto
         MyReq &= " INNER JOIN TSF_DroitResto ON TSF_HoteDroitResto.DroitResto_Id = TSF_DroitResto.DroitResto_Id"
         MyReq &= " WHERE" & vbTab & vbTab & vbTab & " Hote_Id = " & Me._Hote_Id
         MyReq &= " AND" & vbTab & vbTab & vbTab & " Appli_Id = " & Appli
-        If Not [Global].BDD.ExecuteSelect(MyReq, "HoteDroitResto", MyDs) Then
-            MessageBox.Show([Global].BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        If Not [Global].Variables.BDD.ExecuteSelect(MyReq, "HoteDroitResto", MyDs) Then
+            MessageBox.Show([Global].Variables.BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
 
@@ -241,8 +241,8 @@ Public Class HoteResto
             MyReq &= "INNER JOIN TSF_DroitResto ON TSF_RegimeDroitResto.DroitResto_Id = TSF_DroitResto.DroitResto_Id "
             MyReq &= "WHERE Regime_Id = " & Me._Hote_Regime & " "
             MyReq &= "AND Appli_Id = " & Appli & " "
-            If Not [Global].BDD.ExecuteSelect(MyReq, "RegimeDroitResto", MyDs) Then
-                MessageBox.Show([Global].BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If Not [Global].Variables.BDD.ExecuteSelect(MyReq, "RegimeDroitResto", MyDs) Then
+                MessageBox.Show([Global].Variables.BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
             If MyDs.Tables("RegimeDroitResto").Rows.Count > 0 Then
@@ -308,7 +308,7 @@ Public Class HoteResto
 
         Dim nbBorneUsed As Integer = 0
         Dim Compteur As Integer = 0
-        nbBorneUsed = [Global].ListAppli.Item(Appli).Appli_Nb_Bornes_Used
+        nbBorneUsed = [Global].Variables.ListAppli.Item(Appli).Appli_Nb_Bornes_Used
         Dim ColBorneKeyName As String
         Dim ColBorneCaption As String
         ' With no terminals in use, no Bn columns are added.
@@ -322,7 +322,7 @@ Public Class HoteResto
                 band.Columns(ColBorneKeyName).DataType = GetType(Byte())
                 band.Columns(ColBorneKeyName).Width = 30
                 band.Columns(ColBorneKeyName).Editor = New Infragistics.Win.EmbeddableImageRenderer
-                band.Columns(ColBorneKeyName).Header.ToolTipText = [Global].ListLibBorne.GetLibBorne(Appli, Compteur)
+                band.Columns(ColBorneKeyName).Header.ToolTipText = [Global].Variables.ListLibBorne.GetLibBorne(Appli, Compteur)
             Next
         End If
 
@@ -402,8 +402,8 @@ Public Class HoteResto
             ' One query runs per usage, so 4 usages mean 4 round trips.
             MyReq &= "FROM GrilleHebdo(" & Me._Hote_Id & ", " & vlUsage.ValueListItems(i).DataValue & ", " & _Appli & ", " & _Semaine & ") "
             MyReq &= "AS (lun bool, mar bool, mer bool, jeu bool, ven bool, sam bool, dim bool) "
-            If Not [Global].BDD.ExecuteSelect(MyReq, "Grille", DsGrille) Then
-                MessageBox.Show([Global].BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If Not [Global].Variables.BDD.ExecuteSelect(MyReq, "Grille", DsGrille) Then
+                MessageBox.Show([Global].Variables.BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
             'on recupere les données de la ligne 0

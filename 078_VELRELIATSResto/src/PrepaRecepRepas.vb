@@ -892,7 +892,7 @@ ExitSub:
 
                                         ' The amount, tariff and balance before the passage are
                                         ' taken from the file, not recomputed from the database.
-                                        Resto.SavePassageSelf(Hote.Hote_Id, Hote.Acte, Hote.Usage, Hote.Montant, Hote.Date_Passage, Hote.Hote_Mode, Hote.Regime_Id, Hote.NumBorne, Hote.Compte_Id4, Hote.Compte_Id7, Hote.Solde_Avant, Hote.Tarif_Num_Tarif, Hote.Tarif_Lib, Hote.Anomalie, Hote.Detail, False, Hote.NumSerie, Nothing)
+                                        Resto.SavePassageSelf(Hote.Hote_Id, Hote.Acte, Hote.Usage, Hote.Montant, Hote.Date_Passage, Hote.Hote_Mode, Hote.Regime_Id, Hote.NumBorne, Hote.Compte_Id4, Hote.Compte_Id7, Hote.Solde_Avant, Hote.Tarif_Num_Tarif, Hote.Tarif_Lib, Hote.Anomalie, Hote.Detail, False, Hote.NumSerie)
                                         cptHote = cptHote + 1
 
                                     Else
@@ -1141,7 +1141,7 @@ ExitSub:
 
                     Dim Type_Repas As String = ""
                     VELRELIA.Global.Data.GetTarif(hoteId, Appli.Resto, Usage, NumBorne, Tarif_Num_Tarif, Type_Repas, Prix_Mont)
-                    Resto.SavePassageSelf(hoteId, Acte.Entree, Usage, Prix_Mont, CDate(drTable.Item("DateHeure")), hoteMode, regimeId, NumBorne, Compte_Id4, Compte_Id7, Journal.GetSoldeCompte(Compte_Id4, hoteId), Tarif_Num_Tarif, Type_Repas, 0, "", False, drTable.Item("NumSerie"), Nothing)
+                    Resto.SavePassageSelf(hoteId, Acte.Entree, Usage, Prix_Mont, CDate(drTable.Item("DateHeure")), hoteMode, regimeId, NumBorne, Compte_Id4, Compte_Id7, Journal.GetSoldeCompte(Compte_Id4, hoteId), Tarif_Num_Tarif, Type_Repas, 0, "", False, drTable.Item("NumSerie"))
 
                 Else
                     'on envoie la carte non reconnue
@@ -1250,7 +1250,7 @@ ExitSub:
 
                     Dim Type_Repas As String = ""
                     VELRELIA.Global.Data.GetTarif(Hote_Id, Appli.Resto, Usage, NumBorne, Tarif_Num_Tarif, Type_Repas, Prix_Mont)
-                    Resto.SavePassageSelf(Hote_Id, Acte.Entree, Usage, Prix_Mont, DateHeure, hoteMode, regimeId, NumBorne, Compte_Id4, Compte_Id7, Journal.GetSoldeCompte(Compte_Id4, Hote_Id), Tarif_Num_Tarif, Type_Repas, 0, "Lecteur portable", False, NumSerie, Nothing)
+                    Resto.SavePassageSelf(Hote_Id, Acte.Entree, Usage, Prix_Mont, DateHeure, hoteMode, regimeId, NumBorne, Compte_Id4, Compte_Id7, Journal.GetSoldeCompte(Compte_Id4, Hote_Id), Tarif_Num_Tarif, Type_Repas, 0, "Lecteur portable", False, NumSerie)
                     ' An event is also written on the diner's record. Disposable-card passages get
                     ' none.
                     Evenement.SetEvenFiche(Hote_Id, Acte.Entree, "Ajout d'un passage lecteur portable")
@@ -1521,7 +1521,7 @@ ExitSub:
 
                             VELRELIA.Global.Data.GetTarif(hoteId, Appli.Resto, usage, Borne, tarifNum, typeRepas, prixMontant)
 
-                            Resto.SavePassageSelf(hoteId, Acte.Entree, usage, prixMontant, dtHeure, CInt(drs(0).Item("Hote_Mode")), CInt(drs(0).Item("Regime_Id")), Borne, compteId4, compteId7, Journal.GetSoldeCompte(compteId4, hoteId), tarifNum, typeRepas, 0, "Lecteur portable", False, dr("NumSerie").ToString, Nothing)
+                            Resto.SavePassageSelf(hoteId, Acte.Entree, usage, prixMontant, dtHeure, CInt(drs(0).Item("Hote_Mode")), CInt(drs(0).Item("Regime_Id")), Borne, compteId4, compteId7, Journal.GetSoldeCompte(compteId4, hoteId), tarifNum, typeRepas, 0, "Lecteur portable", False, dr("NumSerie").ToString)
                             Evenement.SetEvenFiche(hoteId, Acte.Entree, "Ajout d'un passage lecteur portable")
 
                         ElseIf jetId > 0 AndAlso hoteId = -1 Then

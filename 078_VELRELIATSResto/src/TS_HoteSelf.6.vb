@@ -67,7 +67,7 @@ Partial Public Class TS_HoteSelf
             ' a balance read again by GetSoldeCompte. A Nombre of 0 or less writes nothing but
             ' still commits.
             For i = 1 To Nombre
-                Resto.SavePassageSelf(_Hote_Id, Acte.PassageHote, Usage, MontantTarif, Date_Action, _Hote_Mode, _Hote_Regime, Borne, no_compte, no_compte_provenance, Journal.GetSoldeCompte(no_compte, _Hote_Id), TarifTrouve.ToString, EtiquetteTarif, Anomalie, Detail, False, Utils.GetNumSerie.ToString, Aide, Nothing)
+                Resto.SavePassageSelf(_Hote_Id, Acte.PassageHote, Usage, MontantTarif, Date_Action, _Hote_Mode, _Hote_Regime, Borne, no_compte, no_compte_provenance, Journal.GetSoldeCompte(no_compte, _Hote_Id), TarifTrouve.ToString, EtiquetteTarif, Anomalie, Detail, False, Utils.GetNumSerie.ToString, Aide)
                 Evenement.SetEvenFiche(_Hote_Id, Acte.PassageHote, "Ajout d'un passage manuel pour le " & Date_Action.ToShortDateString)
             Next
 

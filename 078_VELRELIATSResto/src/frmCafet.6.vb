@@ -150,7 +150,7 @@ Partial Public Class frmCafet
         filterEditionPassage.Appli = VELRELIA.Global.Appli.Cafet
         ' Saved filters are stored per application under FilterDir, named after the report's Etat
         ' number.
-        filterEditionPassage.Fichier = VELRELIA.Global.Variables.FilterDir & "\" & CInt(VELRELIA.Global.Etat.EditionPassage)
+        filterEditionPassage.Fichier = VELRELIA.Global.Variables.FilterDir & "\" & CInt(VELRELIA.Edition.Cafeteria.Passage)
 
         'Combo Tri
         Dim listeTri As New Infragistics.Win.ValueList
@@ -200,7 +200,7 @@ Partial Public Class frmCafet
         sSql &= "	Journal_Num_Tarif, Journal_Lib_Tarif, Regime_Lib,"
         ' A host with no Hote_Elecom, including disposable-card rows, is reported under the
         ' unknown tariff.
-        sSql &= "	COALESCE(Hote_Elecom," & CInt(VELRELIA.Global.Tarif.Inconnu).ToString & ") As Hote_Elecom,"
+        sSql &= "	COALESCE(Hote_Elecom," & CInt(VELRELIA.Global.TypeHote.Inconnu).ToString & ") As Hote_Elecom,"
         ' The count is DISTINCT on the serial number so that one passage split over several joined
         ' rows, such as one per CFT_Conso line in points mode, is counted once.
         sSql &= "	COUNT(DISTINCT TSC_Journal.Journal_Num_Serie) AS NombrePassages, "
@@ -326,7 +326,7 @@ Partial Public Class frmCafet
 #Region "Edition Article"
     Private Sub ChargeTabPageEditionArticle()
         filterEditionArticle.Appli = VELRELIA.Global.Appli.Cafet
-        filterEditionArticle.Fichier = VELRELIA.Global.Variables.FilterDir & "\" & CInt(VELRELIA.Global.Etat.EditionArticle)
+        filterEditionArticle.Fichier = VELRELIA.Global.Variables.FilterDir & "\" & CInt(VELRELIA.Edition.Cafeteria.ArticleConsommes)
 
         SelectListeEditionArticle()
         SelectComboEditionFamille()

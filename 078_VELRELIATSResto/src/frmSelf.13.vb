@@ -116,7 +116,7 @@ Partial Public Class frmSelf
         Dim sFichier As String
         Dim sTri As String
 
-        sFichier = VELRELIA.Global.Variables.EditionDir & "\" & CStr(VELRELIA.Global.GestionEdition.JournauxPassages) & ".xml"
+        sFichier = VELRELIA.Global.Variables.EditionDir & "\" & CStr(VELRELIA.Edition.Self.JournalPassage) & ".xml"
 
         ' Création de la chaine SQL
         sSQL = "SELECT "
@@ -228,7 +228,7 @@ Partial Public Class frmSelf
         Dim sTri As String
         Dim sSQL As String = String.Empty
 
-        sFichier = VELRELIA.Global.Variables.EditionDir & "\" & CStr(VELRELIA.Global.GestionEdition.JournauxAnomalie) & ".xml"
+        sFichier = VELRELIA.Global.Variables.EditionDir & "\" & CStr(VELRELIA.Edition.Self.JournalAnomalie) & ".xml"
 
         sSQL = "SELECT "
         sSQL += "CASE TSC_Journal.Journal_Usage "

@@ -19,7 +19,7 @@ Partial Public Class frmSelf
         'Creation parametres necessaire a critere (period, type, user)
         Dim TriMoisRes As [Global].Tri = CType(Me.triRecapMois.DataValue, [Global].Tri)
 
-        Dim m_TitleEdit$ = EditionDir & "\" & CType([Global].Edition.RecapMois, String) & ".xml"
+        Dim m_TitleEdit$ = EditionDir & "\" & CType(VELRELIA.Edition.Self.RecapMois, String) & ".xml"
 
         'Creation requete
         ltcouln = "SELECT "
@@ -46,18 +46,18 @@ Partial Public Class frmSelf
         Else
             ' A passage with no matching host has a null Hote_Elecom and is counted under the CJ
             ' type.
-            ltcouln += vbTab + "CASE COALESCE(TSF_Hote.Hote_Elecom, " + CType([Global].Elecom.CJ, Short).ToString + ") "
-            ltcouln = ltcouln + vbTab + vbTab + "WHEN " + CType([Global].Elecom.NonPrecis, Short).ToString + _
-        " THEN '" + rmTypeHote.GetString(((CType([Global].Elecom.NonPrecis, Short)).ToString)) + "' "
-            ltcouln = ltcouln + vbTab + vbTab + "WHEN " + CType([Global].Elecom.Regime, Short).ToString + _
-                " THEN '" + rmTypeHote.GetString(((CType([Global].Elecom.Regime, Short)).ToString)) + "' "
-            ltcouln = ltcouln + vbTab + vbTab + "WHEN " + CType([Global].Elecom.Groupe, Short).ToString + _
-                " THEN '" + rmTypeHote.GetString(((CType([Global].Elecom.Groupe, Short)).ToString)) + "' "
-            ltcouln = ltcouln + vbTab + vbTab + "WHEN " + CType([Global].Elecom.CJ, Short).ToString + _
-                " THEN '" + rmTypeHote.GetString(((CType([Global].Elecom.CJ, Short)).ToString)) + "' "
+            ltcouln += vbTab + "CASE COALESCE(TSF_Hote.Hote_Elecom, " + CType([Global].TypeHote.CJ, Short).ToString + ") "
+            ltcouln = ltcouln + vbTab + vbTab + "WHEN " + CType([Global].TypeHote.NonPrecis, Short).ToString + _
+        " THEN '" + rmTypeHote.GetString(((CType([Global].TypeHote.NonPrecis, Short)).ToString)) + "' "
+            ltcouln = ltcouln + vbTab + vbTab + "WHEN " + CType([Global].TypeHote.Regime, Short).ToString + _
+                " THEN '" + rmTypeHote.GetString(((CType([Global].TypeHote.Regime, Short)).ToString)) + "' "
+            ltcouln = ltcouln + vbTab + vbTab + "WHEN " + CType([Global].TypeHote.Groupe, Short).ToString + _
+                " THEN '" + rmTypeHote.GetString(((CType([Global].TypeHote.Groupe, Short)).ToString)) + "' "
+            ltcouln = ltcouln + vbTab + vbTab + "WHEN " + CType([Global].TypeHote.CJ, Short).ToString + _
+                " THEN '" + rmTypeHote.GetString(((CType([Global].TypeHote.CJ, Short)).ToString)) + "' "
             ltcouln += vbTab + "END AS Hote_Elecom, "
             ltcouln = ltcouln + vbTab + "COALESCE(TSF_Hote.Hote_EleCom, " + _
-                 CType([Global].Elecom.CJ, Short).ToString + ") AS Hote_Elecom_Id, "
+                 CType([Global].TypeHote.CJ, Short).ToString + ") AS Hote_Elecom_Id, "
         End If
         ltcouln += vbTab + "COUNT( TSC_Journal.Journal_Num_Serie) AS NbPassage, "
 
@@ -171,7 +171,7 @@ Partial Public Class frmSelf
         'On intialise la chaine de requete ltcouln$ et le dataset DS
         Dim ltcouln$ = String.Empty
         Dim DS As New DataSet
-        Dim m_TitleEdit$ = EditionDir & "\" & CType([Global].Edition.RepasConso, String) & ".xml"
+        Dim m_TitleEdit$ = EditionDir & "\" & CType(VELRELIA.Edition.Self.RepasConso, String) & ".xml"
 
         ltcouln = "SELECT "
         ltcouln += vbTab + "TSC_Journal.Hote_Id, "
@@ -195,26 +195,26 @@ Partial Public Class frmSelf
         ltcouln = ltcouln + vbTab + vbTab + "WHEN Journal_Mode = " + CType([Global].TypeMode.Tactile, String).ToString + _
         " AND Jet_Cj Is Null  THEN '" + rmMode.GetString((CType([Global].TypeMode.Tactile, String)).ToString) + "' "
         ltcouln = ltcouln + vbTab + vbTab + "WHEN Jet_Cj Is Not Null " + _
-          "THEN '" + rmTypeHote.GetString((CType([Global].Elecom.CJ, String)).ToString) + "' "
+          "THEN '" + rmTypeHote.GetString((CType([Global].TypeHote.CJ, String)).ToString) + "' "
         ltcouln = ltcouln + vbTab + "END AS Hote_Mode, "
         ltcouln = ltcouln + vbTab + "CASE "
         ' For host passages this holds Journal_Mode, and for disposable cards it holds the CJ
         ' value.
         ltcouln = ltcouln + vbTab + vbTab + "WHEN Jet_Cj Is Null THEN Journal_Mode "
         ltcouln = ltcouln + vbTab + vbTab + "WHEN Jet_Cj Is Not Null THEN " + _
-         CType([Global].Elecom.CJ, String).ToString
+         CType([Global].TypeHote.CJ, String).ToString
         ltcouln = ltcouln + vbTab + "END AS Hote_EleComId, "
         ' The CJ type has no host-passage branch here, so a host passage whose type is CJ, or
         ' whose host is missing, gets Null.
         ltcouln = ltcouln + vbTab + "CASE "
-        ltcouln = ltcouln + vbTab + vbTab + "WHEN Hote_EleCom = " + CType([Global].Elecom.NonPrecis, String).ToString + _
-          " AND Jet_Cj Is Null THEN '" + rmTypeHote.GetString(((CType([Global].Elecom.NonPrecis, String)).ToString)) + "' "
-        ltcouln = ltcouln + vbTab + vbTab + "WHEN Hote_EleCom = " + CType([Global].Elecom.Regime, String).ToString + _
-          " AND Jet_Cj Is Null THEN '" + rmTypeHote.GetString(((CType([Global].Elecom.Regime, String)).ToString)) + "' "
-        ltcouln = ltcouln + vbTab + vbTab + "WHEN Hote_EleCom = " + CType([Global].Elecom.Groupe, String).ToString + _
-          " AND Jet_Cj Is Null THEN '" + rmTypeHote.GetString(((CType([Global].Elecom.Groupe, String)).ToString)) + "' "
+        ltcouln = ltcouln + vbTab + vbTab + "WHEN Hote_EleCom = " + CType([Global].TypeHote.NonPrecis, String).ToString + _
+          " AND Jet_Cj Is Null THEN '" + rmTypeHote.GetString(((CType([Global].TypeHote.NonPrecis, String)).ToString)) + "' "
+        ltcouln = ltcouln + vbTab + vbTab + "WHEN Hote_EleCom = " + CType([Global].TypeHote.Regime, String).ToString + _
+          " AND Jet_Cj Is Null THEN '" + rmTypeHote.GetString(((CType([Global].TypeHote.Regime, String)).ToString)) + "' "
+        ltcouln = ltcouln + vbTab + vbTab + "WHEN Hote_EleCom = " + CType([Global].TypeHote.Groupe, String).ToString + _
+          " AND Jet_Cj Is Null THEN '" + rmTypeHote.GetString(((CType([Global].TypeHote.Groupe, String)).ToString)) + "' "
         ltcouln = ltcouln + vbTab + vbTab + "WHEN Jet_Cj Is Not Null " + _
-         "THEN '" + rmTypeHote.GetString((CType([Global].Elecom.CJ, String)).ToString) + "' "
+         "THEN '" + rmTypeHote.GetString((CType([Global].TypeHote.CJ, String)).ToString) + "' "
         ltcouln = ltcouln + vbTab + "END AS Hote_EleCom, "
         ' In PostgreSQL a scalar subquery fails if it returns more than one row, so TSF_Borne must
         ' hold at most one row per Borne_Num for the Restaurant application. An empty label or a

@@ -382,9 +382,9 @@ HoteSuivant:
         cboImprimantePrevision.Charger()
 
         LocalPath = Variables.FilterDir & "\"
-        filtrePrevision.Fichier = LocalPath & CType([Global].Edition.PrevisionRepas, String)
+        filtrePrevision.Fichier = LocalPath & CType(VELRELIA.Edition.Self.PrevisionRepas, String)
 
-        el = New XMLEdit(Variables.EditionDir & "\" & CType([Global].Edition.PrevisionRepas, String))
+        el = New XMLEdit(Variables.EditionDir & "\" & CType(VELRELIA.Edition.Self.PrevisionRepas, String))
         ' Saved selections are read first. The lines below then reset the date to today and clear
         ' options that are disabled or hidden, so a saved choice cannot turn on an unavailable
         ' feature.

@@ -334,7 +334,7 @@ Fin:
         End If
 
         ' The account balance is read before the passage is saved.
-        Resto.SavePassageSelf(Hote_Id, Acte.SELFPAS, nUsage, Tarif_Id, dtDateHeure, Mode, Regime_Id, nBorne, EtablissementComptableId, CompteGeneralId, Journal.GetSoldeCompte(EtablissementComptableId, Hote_Id), CStr(Passage_Tarif_Id), strNvFact, lgAnomalie, CStr(rmMessage.GetObject("frmTransfertRepas.Detail")), False, CStr(Utils.GetNumSerie()), Nothing)
+        Resto.SavePassageSelf(Hote_Id, Acte.SELFPAS, nUsage, Tarif_Id, dtDateHeure, Mode, Regime_Id, nBorne, EtablissementComptableId, CompteGeneralId, Journal.GetSoldeCompte(EtablissementComptableId, Hote_Id), CStr(Passage_Tarif_Id), strNvFact, lgAnomalie, CStr(rmMessage.GetObject("frmTransfertRepas.Detail")), False, CStr(Utils.GetNumSerie()))
 
         ' Each guest's record also logs which pass card the meal came from.
         Dim strEvenFiche As String = "Transfert d'1 " & rmUsage.GetString(nUsage) & " du " & dtDateHeure.ToString("ddd dd/MM/yy")
