@@ -12,4 +12,7 @@ Public Enum Aide
     AvisFamille = 405
     HoteBareme = 406
     DecisionAide = 407
+    ' Fichiers des filtres de la remise à zéro et de l'attribution en masse (078 frmAide)
+    Aides = 408
+    AttributionAide = 409
 End Enum

@@ -50,4 +50,11 @@ Public Enum Self
     
     'PASSAGE MULTI
     PassageMulti = 151
+
+    ' Noms employés par TSResto (autre version de l'énumération)
+    EditionTotalRepas = TotalRepas
+    TotalRepasNiveauSelf = TotalRepasNiveau
+    ResultatDetailMois = DetailMois
+    RecapitulatifAnnee = RecapAnnuel
+    TotalArticleMois = 152
 End Enum

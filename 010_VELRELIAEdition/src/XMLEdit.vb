@@ -21,6 +21,14 @@ Public Class XMLEdit
         Write
     End Enum
 
+    ''' <summary>Fichiers des filtres des éditions des aides (078 frmAide), au numéro de l'édition.</summary>
+    Public Enum Vue
+        EDITION_AIDE_RECAP = Aide.Recapitulatif
+        EDITION_PARTICIPATION_FAMILLE = Aide.ParticipationFamille
+        EDITION_AVIS_FAMILLE = Aide.AvisFamille
+        EDITION_DECISION_AIDE = Aide.DecisionAide
+    End Enum
+
     Private _NbDivSelect As Integer = 0
     Private _Valeur As String = String.Empty
     Private grdDiv As UltraGrid = Nothing

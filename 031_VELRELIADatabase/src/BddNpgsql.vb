@@ -491,6 +491,11 @@ Public Class BddNpgsql
 
     End Function
 
+    ''' <summary>Valeur booléenne écrite dans une requête.</summary>
+    Public Function SqlValueBool(ByVal Valeur As Boolean) As String
+        Return If(Valeur, "true", "false")
+    End Function
+
     Public Function ExecuteSelect(ByVal Requete As String, ByVal Nom As String, ByRef Resultat As DataSet) As Boolean
         Return ExecuteSelect(Requete, Nom, Resultat, Not bOpen)
     End Function

@@ -506,6 +506,7 @@ Public Enum Anomalie
     SC = 84
     SoldeInsuffisant = Solde_insuffisant
     TarifNonDefini = Tarif_non_defini
+    Modification = 85
 End Enum
 
 Public Enum Appli
@@ -1668,6 +1669,7 @@ Public Enum Droit
     VOIR_JOURNAL_LISTE_ECRITURE = 412
     vueCommerEtens = 413
     vueEleve = 414
+    [Select] = 415
 End Enum
 
 Public Enum EtatCarteJet
@@ -1906,6 +1908,7 @@ Public Enum Mode
     TSAvance = 85
     Normal = 86
     Recovery = 87
+    [New] = 88
 End Enum
 
 Public Enum ModeCafet
@@ -2503,4 +2506,9 @@ Public Enum ActionResto
     Restauration = Acte.Cafeteria
     ConsoSelf = Acte.Self
     Encaissement = Acte.Encaissement
+End Enum
+
+' Édition des absences du self imprimée pour l'application Self (078 frmSelf).
+Public Enum Priorite
+    Self = Appli.Self
 End Enum

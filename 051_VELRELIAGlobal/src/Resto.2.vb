@@ -10,6 +10,9 @@ Imports VELRELIA.Conversion
 Imports VELRELIA.Environnement
 
 Partial Public Class Resto
+	''' <summary>Numéro de l'avis d'absence (courrier EditionDir\&lt;n&gt;.rtf, 078 frmAvisAbsence) : l'édition Self.AvisAbsentsRepas.</summary>
+	Public Const Avis_Absence As Integer = 110
+
 #Region "COMPTE"
 	''' <summary>
 	''' Retourne le compte d'un HOTE pour la CAFETERIA

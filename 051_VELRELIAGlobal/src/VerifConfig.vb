@@ -21,6 +21,8 @@ Public Class VerifConfig
         OK
         Erreur
         Avertissement
+        ' Nom employé par TSResto : un compte non lié (VerifLiaisonCompte en erreur)
+        NonLieALaPersonne = Erreur
     End Enum
 
     ''' <summary>

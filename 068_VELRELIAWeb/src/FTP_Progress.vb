@@ -47,6 +47,12 @@ Public Class FTP_Progress
         OK = 0
         Cancel = 1
         Erreur = 2
+        ' Noms employés par TSResto (autre version de l'énumération)
+        ANNULE = Cancel
+        ERREUR_EXTENSION = 3
+        ERREUR_PARAMETRES = 4
+        DeconnectionServeur = 5
+        FichierInexistent = 6
     End Enum
 
     Private Enum SENS_ECHANGE

@@ -460,17 +460,17 @@ Partial Public Class TS_HoteSelf
             ' the previous one returned bResultat True, so a failure skips the later steps and the
             ' whole set is rolled back below.
             dResultat = RestoCalcul.RecalculerPassageModeTarif(_Etab_Id, Appli.Self, Usage.Hote, _
-                        dateDebutPropose, dateFinPropose, _Hote_Id,, 0, 40)
+                        dateDebutPropose, dateFinPropose, _Hote_Id, Nothing, 0, 40)
 
             If dResultat.bResultat Then
 
                 dResultat = RestoCalcul.RecalculerAidesAuxRepas(Etab_Id, Appli.Self, Usage.Hote, dateDebutPropose, _
-                            dateFinPropose, _Hote_Id,, recalculAidesRepas, 40, 60)
+                            dateFinPropose, _Hote_Id, Nothing, recalculAidesRepas, 40, 60)
 
                 If dResultat.bResultat Then
 
                     dResultat = RestoCalcul.RecalculerPassageDivisionQualiteTranche(Etab_Id, Appli.Self, Usage.Hote, _
-                                dateDebutPropose, dateFinPropose, _Hote_Id,, 60, 100)
+                                dateDebutPropose, dateFinPropose, _Hote_Id, Nothing, 60, 100)
 
                     If dResultat.bResultat Then
 

@@ -274,7 +274,7 @@ Partial Public Class frmAide
         ' Aids from the RENMEMEX source are locked only in edit mode and only when the RENMEMEX feature is
         ' in use. A configured source id of zero or less locks nothing. Any error while checking
         ' is swallowed, so the cell can then be activated.
-        If grdAide.ModeEdit = ModeEdit.Edition AndAlso Collectivite.IsSpecificiteUtilisee(CollectiviteSpecificite.RENMEMEX) Then
+        If grdAide.ModeEdit = ModeEdit.Edition AndAlso [Global].Collectivite.IsSpecificiteUtilisee(CollectiviteSpecificite.RENMEMEX) Then
             Try
                 Dim iSourceAideId As Integer = CollectiviteValraZo.GetConfigSourceAide()
                 If iSourceAideId > 0 AndAlso e.Cell.Row.Cells("Source_Id").Value = iSourceAideId Then
@@ -289,7 +289,7 @@ Partial Public Class frmAide
     End Sub
 
     Private Sub grdAide_CellChange(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.CellEventArgs) Handles grdAide.CellChange
-        If Collectivite.IsSpecificiteUtilisee(CollectiviteSpecificite.RENMEMEX) Then
+        If [Global].Collectivite.IsSpecificiteUtilisee(CollectiviteSpecificite.RENMEMEX) Then
             Try
                 Dim iSourceAideId As Integer = CollectiviteValraZo.GetConfigSourceAide()
                 If iSourceAideId > 0 Then

@@ -117,7 +117,7 @@ Partial Public Class frmAide
 
         ' With the RENMEMEX module the scale brackets cannot be changed here. Deleting is refused
         ' before any selection check.
-        If Collectivite.IsSpecificiteUtilisee(CollectiviteSpecificite.ModuleValraZo) Then
+        If [Global].Collectivite.IsSpecificiteUtilisee(CollectiviteSpecificite.ModuleValraZo) Then
             MessageBox.Show("Les tranches de barèmes étant pilotées par la Région Ile de France (module RENMEMEX), elles ne sont pas modifiables.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             BoutonsBareme.Cancel = True
             Exit Sub
@@ -317,7 +317,7 @@ Partial Public Class frmAide
         EditionUsage.Init()
 
         ' Cache le HoteBareme si le module n'est pas utilisé
-        If Not Bareme.UseBareme OrElse Collectivite.IsSpecificiteUtilisee(CollectiviteSpecificite.ModuleValraZo) Then
+        If Not Bareme.UseBareme OrElse [Global].Collectivite.IsSpecificiteUtilisee(CollectiviteSpecificite.ModuleValraZo) Then
             VELRELIA.Global.Controls.EnleveItemDansUltraOptionSet(optEdition, "HoteBareme")
             pnlHoteBareme.Visible = False
         Else

@@ -151,7 +151,7 @@ Partial Public Class frmCafet
                     Else
                         ' Character 8 is Backspace and always passes.
                         If Asc(e.KeyChar) <> 8 Then
-                            If Not Validate.IsValidKey(CShort(Asc(e.KeyChar)), Validate.TypeSaise.Decimale) Then e.Handled = True
+                            If Not Validation.Validate.IsValidKey(CShort(Asc(e.KeyChar)), Validation.Validate.TypeSaise.Decimale) Then e.Handled = True
                         End If
                     End If
                 Case "article_nb_points"
@@ -165,7 +165,7 @@ Partial Public Class frmCafet
                         If Asc(e.KeyChar) <> 8 Then
                             ' Points may be negative, so the MontantNegatif key set is used here
                             ' instead of Decimale.
-                            If Not Validate.IsValidKey(CShort(Asc(e.KeyChar)), Validate.TypeSaise.MontantNegatif) Then
+                            If Not Validation.Validate.IsValidKey(CShort(Asc(e.KeyChar)), Validation.Validate.TypeSaise.MontantNegatif) Then
                                 e.Handled = True
                                 Exit Sub
                             End If

@@ -154,7 +154,7 @@ Public Class frmSelectionArticlesCafet
 
     Private Sub ModifGridArticle()
 
-        grdArticle.ModeEdit = ModeEdit.ModificationPossible
+        grdArticle.ModeEdit = ControlsLook.ModeEdit.ModificationPossible
 
         Dim Band As UltraGridBand = grdArticle.Bands(0)
 

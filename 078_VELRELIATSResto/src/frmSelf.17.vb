@@ -314,7 +314,7 @@ Partial Public Class frmSelf
                 If bComptabiliserQuota Then
                     For i = 0 To aBorne.Length - 1
                         iPrixRepas = GetPrixRepas(iEtab, Appli.TSResto, Usage, CInt(aBorne(i)))
-                        If IsQuotaOK(iEtab, Jour, Appli.TSResto, Usage, CInt(aBorne(i)), 0, iPrixRepas) Then
+                        If Journal.IsQuotaOK(iEtab, Jour, Appli.TSResto, Usage, CInt(aBorne(i)), 0, iPrixRepas) Then
                             If sBornePrevu <> "" Then sBornePrevu &= ","
                             sBornePrevu &= aBorne(i)
                         End If

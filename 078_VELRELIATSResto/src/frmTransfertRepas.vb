@@ -169,7 +169,7 @@ Public Class frmTransfertRepas
             ' An error while checking for an existing passage is ignored, and the guest still
             ' receives the meal.
             Try
-                nbR = Resto.GetNbPassages(aHotes(i), Acte.SELFPAS, cboUsage.Value, dtDebJour, dtFinJour, cptBorne.Value)
+                nbR = Resto.GetNbPassages(CInt(aHotes(i)), Acte.SELFPAS, cboUsage.Value, dtDebJour, dtFinJour, cptBorne.Value)
 
                 If nbR > 0 Then
 

@@ -92,6 +92,10 @@ Public Module Affichage
         curseurFlecheQSablier
     End Enum
 
+    ' Noms de curseurs d'une autre version (078 frmCafet).
+    Public Const CurseurWait As Curseurs = Curseurs.Attente
+    Public Const CurseurFleche As Curseurs = Curseurs.Fleche
+
     ''' <summary>
     ''' Rend le curseur Windows correspondant : sablier pour les noms d'attente, flèche avec
     ''' sablier pour les traitements en fond, flèche sinon.
