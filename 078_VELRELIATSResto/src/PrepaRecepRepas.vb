@@ -214,7 +214,7 @@ Public Class PrepaRecepRepas
     End Function
 
     'teste si le passage existe deja sur portable grace au num de serie
-    Private Shared Function IsPassageExist(ByVal NumSerie As String) As Boolean
+    Friend Shared Function IsPassageExist(ByVal NumSerie As String) As Boolean
         Dim req As String
         Dim dsPassageExist As DataSet
 

@@ -311,7 +311,7 @@ Partial Public Class frmLecteurPortable
                 If row.Item("Hote_Id") > 0 Then
                     ' A passage whose serial number is already recorded is counted as existing and
                     ' is not inserted again.
-                    If IsPassageExist(row.Item("NumSerie")) Then
+                    If PrepaRecepRepas.IsPassageExist(row.Item("NumSerie")) Then
                         cptNotGo += 1
                     Else
                         dateusage = CDate(row.Item("DateHeure"))
@@ -367,7 +367,7 @@ Partial Public Class frmLecteurPortable
             Variables.fMain.ProgressBar.LabelMessage = Variables.fMain.ProgressBar.Position & " / " & Variables.fMain.ProgressBar.Maximum
             If CBool(row.Item("B_Select")) Then
                 If row.Item("Hote_Id") > 0 Then
-                    If IsPassageExist(row.Item("NumSerie")) Then
+                    If PrepaRecepRepas.IsPassageExist(row.Item("NumSerie")) Then
                         cptNotGo += 1
                     Else
                         DMM.Usage = CType(row.Item("Usage"), Usage)
