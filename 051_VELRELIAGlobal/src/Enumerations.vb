@@ -503,10 +503,10 @@ Public Enum Anomalie
     RepasPrisSansRepartResident = 81
     ReservationAutreBorne = 82
     ReservationNonRespecte = 83
-    SC = 84
+    SC = Debit_manuel
     SoldeInsuffisant = Solde_insuffisant
     TarifNonDefini = Tarif_non_defini
-    Modification = 85
+    Modification = Debit_manuel
 End Enum
 
 Public Enum Appli

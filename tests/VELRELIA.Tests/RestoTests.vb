@@ -61,7 +61,11 @@ Public Class RestoTests
         Next
     End Sub
 
-    Private Const Nettoyer As String = "DELETE FROM TSC_JournalResto WHERE Journal_Id IN (SELECT Journal_Id FROM TSC_Journal WHERE Hote_Id IN (990501, 990502))"
+    Private Shared ReadOnly Nettoyer() As String = { _
+        "DELETE FROM TSC_JournalResto WHERE Journal_Id IN (SELECT Journal_Id FROM TSC_Journal WHERE Hote_Id IN (990501, 990502))", _
+        "DELETE FROM TSC_Journal WHERE Hote_Id IN (990501, 990502)", "DELETE FROM TSC_HoteCompteSolde WHERE Hote_Id IN (990501, 990502)", _
+        "DELETE FROM TSF_Hote WHERE Hote_Id IN (990501, 990502)", _
+        "DELETE FROM TSC_CptAffect WHERE CptAffect_Id IN (990501, 990502)", "DELETE FROM TSC_Compte WHERE Compte_Id IN (990501, 990502)"}
 
     ''' <summary>
     ''' Le débit manuel collectif de frmSelf (le choix de frmHotePassage validé : DMM rempli, puis
@@ -70,7 +74,10 @@ Public Class RestoTests
     <Fact>
     Public Sub DebitManuelCollectif_EnregistreLesPassages()
         Demarrer()
-        Executer(Nettoyer, "DELETE FROM TSC_Journal WHERE Hote_Id IN (990501, 990502)", "DELETE FROM TSF_Hote WHERE Hote_Id IN (990501, 990502)", _
+        Executer(Nettoyer)
+        ' Les comptes du self des élèves de l'établissement (classe 4 et classe 7), que le débit lit.
+        Executer("INSERT INTO TSC_Compte (Compte_Id, Compte_Cpt_Affect, Compte_Lib) VALUES (990501, '4111', 'Self élèves'), (990502, '7061', 'Repas élèves')", _
+                 "INSERT INTO TSC_CptAffect (CptAffect_Id, Etab_Id, Compte_Id, CptAffect_Application) VALUES (990501, 1, 990501, " & CInt(CompteAffecte.SelfEleves) & "), (990502, 1, 990502, " & CInt(CompteAffecte.SelfEleves) & ")", _
                  "INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre) VALUES (990501, 1, 0, 0, 'ZZSELF', 'Un')", _
                  "INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre) VALUES (990502, 1, 0, 0, 'ZZSELF', 'Deux')")
         Dim Messages As New List(Of String)
@@ -90,12 +97,13 @@ Public Class RestoTests
             Application.DoEvents()
 
             Assert.True(frm.DMM.Succes, String.Join(" | ", Messages))
-            Assert.Equal(1L, CLng(Valeur("SELECT COUNT(*) FROM TSC_Journal WHERE Hote_Id = 990501")))
-            Assert.Equal(1L, CLng(Valeur("SELECT COUNT(*) FROM TSC_Journal WHERE Hote_Id = 990502")))
+            ' Un passage s'écrit en deux lignes du journal (compte de classe 4 et de classe 7), d'un même numéro de série.
+            Assert.True(Valeur("SELECT COUNT(DISTINCT Journal_Num_Serie) FROM TSC_Journal WHERE Hote_Id = 990501 AND Journal_Acte = " & CInt(Acte.Self)).ToString = "1", String.Join(" | ", Messages))
+            Assert.Equal(1L, CLng(Valeur("SELECT COUNT(DISTINCT Journal_Num_Serie) FROM TSC_Journal WHERE Hote_Id = 990502 AND Journal_Acte = " & CInt(Acte.Self))))
         Finally
             t.Stop()
             fMain.Close()
-            Executer(Nettoyer, "DELETE FROM TSC_Journal WHERE Hote_Id IN (990501, 990502)", "DELETE FROM TSF_Hote WHERE Hote_Id IN (990501, 990502)")
+            Executer(Nettoyer)
         End Try
     End Sub
 
