@@ -725,7 +725,7 @@ Public Enum Appli
     Restauration = Self
     Restauration_Aide = Aide
     Resto = Self
-    Resto_Cafet = 190
+    Resto_Cafet = Cafeteria
     Resto_Scolaire = 191
     RONDEAU = 192
     RouteurTicket = 193

@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports Xunit
 Imports VELRELIA.Global
 
-' 078 : le self et les plages horaires, menés sur la base locale : les fenêtres comme 072 les
+' 078 : le self, mené sur la base locale : les fenêtres comme 072 les
 ' ouvre (AfficherForm : création, ChargeFeuille).
 Public Class RestoTests
 
