@@ -571,4 +571,223 @@ Partial Public Class frmMain
         Return frm.sCheminSauvegarde
     End Function
 
+
+#Region "Evènements"
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        rmLibelle = New ResourceManager("VELRELIA.Ressources.Libelle_ConsultLog", GetType(VELRELIA.Ressources.Ressources).Assembly)
+        iTotalPieces = New Dictionary(Of String, Integer)
+        iTotalBillets = New Dictionary(Of String, Integer)
+        monFTP = New VELRELIA.Web.FTP_Progress
+        InitIcones()
+        ' Les journaux sont dans le dossier local du poste (sCheminLocal de TS.CFG), à défaut dans
+        ' celui du programme
+        If GlobalInit.InitGlobalConfigBasic(False, False) Then
+            ActualiserChemins(Variables.AppDir)
+        Else
+            ActualiserChemins(Application.StartupPath)
+        End If
+        ' Le support (Hyper) choisit le dossier et récupère les journaux des clients sur le FTP ;
+        ' l'envoi sur le FTP est celui du client
+        pnlRepLog.Visible = Hyper.IsHyperOk
+        grpHyper.Enabled = Hyper.IsHyperOk
+        lblPasDispoSiHyper.Visible = Hyper.IsHyperOk
+        cmdEnvoyerFTP.Enabled = Not Hyper.IsHyperOk
+    End Sub
+
+    ' Ctrl+F cherche un texte dans le journal affiché, F3 passe au suivant
+    Private Sub frmMain_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
+        If Not txtContent.Visible Then Exit Sub
+        If e.Control AndAlso e.KeyCode = Keys.F Then
+            sSearch = InputBox("Texte à rechercher :", Application.ProductName, sSearch)
+            ChercherProchain()
+        ElseIf e.KeyCode = Keys.F3 AndAlso sSearch IsNot Nothing Then
+            ChercherProchain()
+        End If
+    End Sub
+
+    ' Journaux texte : chaque bouton porte son fichier dans sa Tag (ActualiserChemins)
+    Private Sub cmdLogTexte_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdTSVersion.Click, cmdLogTransactionCB.Click, cmdLogCAD30.Click, cmdLogCentrale.Click, cmdLogKiosk.Click, cmdMemoire.Click, cmdLogSelf.Click, cmdLogClientWinSock.Click, cmdLogSynchroOnLine.Click, cmdLogBackupOnLine.Click
+        grdRapport.Visible = False
+        grdRapport.Tag = ""
+        txtContent.Visible = True
+        txtContent.Text = ""
+        txtContent.Tag = ""
+        If System.IO.File.Exists(sender.Tag) Then
+            txtContent.Text = System.IO.File.ReadAllText(sender.Tag)
+            txtContent.Tag = sender.Tag
+            txtContent.Select(txtContent.TextLength, 0)
+            txtContent.ScrollToCaret()
+        End If
+        cmdRazRapport.Enabled = (txtContent.TextLength > 0)
+    End Sub
+
+    ' Journaux lus en rapport dans la grille
+    Private Sub cmdLogRapport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdLogMonnayeur.Click, cmdJournalDeFondCB.Click, cmdLogSelfTrace.Click, cmdLogPostgre.Click
+        txtContent.Visible = False
+        txtContent.Tag = ""
+        grdRapport.Visible = True
+        If sender Is cmdLogMonnayeur Then
+            TraiterLogMonnayeur(cmdLogMonnayeur.Tag)
+        ElseIf sender Is cmdJournalDeFondCB Then
+            TraiterJournalDeFondCB(cmdJournalDeFondCB.Tag)
+        ElseIf sender Is cmdLogSelfTrace Then
+            TraiterLogSelfTrace(cmdLogSelfTrace.Tag)
+        Else
+            TraiterLogPostgre(cmdLogPostgre.Tag)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Un bloc par erreur SQL (BddNpgsql.LogErreur) : la ligne datée, le message, la pile
+    ''' d'appels, la requête, puis la ligne d'étoiles qui le ferme.
+    ''' </summary>
+    Private Sub TraiterLogPostgre(ByVal sFichier As String)
+        Dim res As New DataSet
+        Dim drLigne As DataRow = Nothing
+        Dim sColonne As String = "Message"
+        Dim dDate As Date
+        grdRapport.Tag = ""
+        res.Tables.Add("LogPostgre")
+        res.Tables(0).Columns.Add("Date", GetType(Date))
+        res.Tables(0).Columns.Add("Message", GetType(String))
+        res.Tables(0).Columns.Add("Pile", GetType(String))
+        res.Tables(0).Columns.Add("Requete", GetType(String))
+        If System.IO.File.Exists(sFichier) Then
+            For Each sLigne As String In System.IO.File.ReadAllLines(sFichier)
+                If drLigne Is Nothing Then
+                    If sLigne.Length >= 19 AndAlso Date.TryParseExact(sLigne.Substring(0, 19), "dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dDate) Then
+                        drLigne = res.Tables(0).NewRow
+                        drLigne("Date") = dDate
+                        sColonne = "Message"
+                    End If
+                ElseIf sLigne.StartsWith("*****") Then
+                    res.Tables(0).Rows.Add(drLigne)
+                    drLigne = Nothing
+                ElseIf sLigne.Trim = "Pile d'appels:" Then
+                    sColonne = "Pile"
+                ElseIf sLigne.Trim = "Requete:" Then
+                    sColonne = "Requete"
+                ElseIf sLigne.Trim.Length > 0 Then
+                    drLigne(sColonne) = IIf(IsDBNull(drLigne(sColonne)), "", drLigne(sColonne) & vbCrLf) & sLigne.Trim
+                End If
+            Next
+            grdRapport.Tag = sFichier
+        End If
+
+        If res.Tables(0).Rows.Count > 0 Then
+            grdRapport.DataSource = res
+            ModifGridRapportLogPostgre()
+        Else
+            grdRapport.DataSource = Nothing
+        End If
+        grdRapport.UpdateData()
+        grdRapport.Refresh()
+        cmdRazRapport.Enabled = (res.Tables(0).Rows.Count > 0)
+    End Sub
+
+    ' Vide le journal affiché (texte ou rapport)
+    Private Sub cmdRazRapport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdRazRapport.Click
+        Dim sFichier As String = CStr(IIf(txtContent.Visible, txtContent.Tag, grdRapport.Tag))
+        If sFichier <> "" AndAlso MessageBox.Show("Voulez-vous vider le fichier " & sFichier & " ?", Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+            Call New VELRELIA.IO.FileRW(sFichier).ClearLogFile(False)
+            ActualiserChemins(_RepertoireLog)
+        End If
+    End Sub
+
+    Private Sub cmdParcourir_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdParcourir.Click
+        Dim dlg As New FolderBrowserDialog
+        dlg.SelectedPath = _RepertoireLog
+        If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then ActualiserChemins(dlg.SelectedPath)
+    End Sub
+
+    ''' <summary>
+    ''' Le client envoie ses journaux, avec une sauvegarde de la base s'il le veut, dans son
+    ''' dossier (code client) des LOGS du FTP : LOGS_&lt;date&gt;_&lt;code&gt;.zip.
+    ''' </summary>
+    Private Sub cmdEnvoyerFTP_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdEnvoyerFTP.Click
+        Dim iEtabId As Integer, sEtabNom As String = "", iCode2p5 As Integer, sRNE As String = "", sRapport As String = ""
+        If Not GlobalInit.InitGlobalConfigBasic(True) Then Exit Sub
+        GlobalInit.InitEtab()
+        If Not Data.GetEtabPrincipalInfos(iEtabId, sEtabNom, iCode2p5, sRNE, sRapport) Then
+            MessageBox.Show(sRapport, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
+        Dim Fichiers As New ArrayList
+        For Each cmd As Infragistics.Win.Misc.UltraButton In New Infragistics.Win.Misc.UltraButton() {cmdLogPostgre, cmdTSVersion, cmdLogTransactionCB, cmdJournalDeFondCB, cmdLogCAD30, cmdLogCentrale, cmdLogKiosk, cmdMemoire, cmdLogMonnayeur, cmdLogSelf, cmdLogSelfTrace, cmdLogClientWinSock, cmdLogSynchroOnLine, cmdLogBackupOnLine}
+            If System.IO.File.Exists(cmd.Tag) Then Fichiers.Add(cmd.Tag)
+        Next
+        Dim sSauvegarde As String = ProposerJoindreSauvegarde()
+        If sSauvegarde <> "" Then Fichiers.Add(sSauvegarde)
+        Dim sNomZip As String = "LOGS_" & iCode2p5.ToString("0000") & "_" & Now.ToString("yyyyMMdd-HHmmss") & ".zip"
+        Dim sZip As String = System.IO.Path.Combine(System.IO.Path.GetTempPath, sNomZip)
+        Call New VELRELIA.IO.ZIP().Zip(sZip, Fichiers)
+        progressBar.Visible = True
+        Dim iRetour As FTP_Progress.RETOUR_FTP = monFTP.EnvoyerFichier(sZip, SITE_FTP_LOGS & iCode2p5.ToString("0000") & "/" & sNomZip, "prendre valeur dans VELRELIA.Passe.Secret", "prendre valeur dans VELRELIA.Passe.Secret", progressBar, 0, 100)
+        progressBar.Visible = False
+        If iRetour = FTP_Progress.RETOUR_FTP.OK Then
+            MessageBox.Show("Les fichiers de LOGS ont été envoyés.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Else
+            MessageBox.Show("Erreur d'envoi des fichiers de LOGS" & vbCrLf & vbCrLf & "Détail :" & vbCrLf & monFTP.GetDerniereErreur, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End If
+    End Sub
+
+    Private Sub cmdClientFtp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdClientFtp.Click
+        If Not IsNumeric(txtCodeClientFtp.Text) Then
+            MessageBox.Show("Veuillez saisir le code client", Application.ProductName, MessageBoxButtons.OK)
+            Exit Sub
+        End If
+        Dim frm As New frmChoixLogClientFtp
+        frm.DirLogs = SITE_FTP_LOGS
+        frm.Code2p5 = CInt(txtCodeClientFtp.Text)
+        frm.ShowDialog()
+        If frm.FichierChoisi <> "" Then
+            RecupererLogsFtp(SITE_FTP_LOGS & CInt(txtCodeClientFtp.Text).ToString("0000") & "/" & frm.FichierChoisi, txtCodeClientFtp.Text)
+        End If
+    End Sub
+
+    Private Sub txtCodeClientFtp_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtCodeClientFtp.KeyDown
+        If e.KeyCode = Keys.Enter Then cmdClientFtp.PerformClick()
+    End Sub
+
+    Private Sub cmdRefreshLogsFtp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdRefreshLogsFtp.Click
+        tvwLogsFtp.Nodes.Clear()
+        If Not AjouterRepertoireFtpAuTreeView(Nothing) Then
+            MessageBox.Show("Erreur de récupération des fichiers de LOGS du FTP" & vbCrLf & vbCrLf & "Détail:" & vbCrLf & monFTP.GetDerniereErreur, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End If
+    End Sub
+
+    ' Entrée récupère le pack de LOGS choisi dans l'arbre, Suppr le supprime du FTP
+    Private Sub tvwLogsFtp_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles tvwLogsFtp.KeyDown
+        Dim noeud As UltraTreeNode = tvwLogsFtp.SelectedNode
+        If noeud Is Nothing OrElse noeud.Parent Is Nothing OrElse CType(noeud.Tag, EltFtp)._IsRepertoire Then Exit Sub
+        Dim sRepertoire As String = SITE_FTP_LOGS & noeud.Parent.FullPath.Replace("\", "/")
+        Dim sCode2p5 As String = noeud.Parent.FullPath.Split("\"c)(0)
+        If e.KeyCode = Keys.Enter Then
+            RecupererLogsFtp(sRepertoire & "/" & noeud.Name, sCode2p5)
+        ElseIf e.KeyCode = Keys.Delete AndAlso MessageBox.Show("Voulez-vous supprimer " & noeud.Name & " du FTP ?", Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+            If monFTP.SupprimerFichier(sRepertoire, noeud.Name, "prendre valeur dans VELRELIA.Passe.Secret", "prendre valeur dans VELRELIA.Passe.Secret", True) = FTP_Progress.RETOUR_FTP.OK Then
+                noeud.Remove()
+            Else
+                MessageBox.Show("Erreur de suppression du fichier" & vbCrLf & vbCrLf & "Détail :" & vbCrLf & monFTP.GetDerniereErreur, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End If
+        End If
+    End Sub
+
+    ' Télécharge un pack de LOGS, le décompresse dans le dossier temporaire et l'ouvre
+    Private Sub RecupererLogsFtp(ByVal sFichierDistant As String, ByVal sCode2p5 As String)
+        Dim sZip As String = System.IO.Path.Combine(System.IO.Path.GetTempPath, sFichierDistant.Substring(sFichierDistant.LastIndexOf("/") + 1))
+        Dim sRepertoire As String = sZip.Substring(0, sZip.Length - 4)
+        progressBar.Visible = True
+        Dim iRetour As FTP_Progress.RETOUR_FTP = monFTP.TelechargerFichier(sZip, sFichierDistant, "prendre valeur dans VELRELIA.Passe.Secret", "prendre valeur dans VELRELIA.Passe.Secret", progressBar, 0, 100)
+        progressBar.Visible = False
+        If iRetour <> FTP_Progress.RETOUR_FTP.OK Then
+            MessageBox.Show("Erreur de récupération du fichier de LOGS" & vbCrLf & vbCrLf & "Détail :" & vbCrLf & monFTP.GetDerniereErreur, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
+        Call New VELRELIA.IO.ZIP().Unzip(sZip, sRepertoire)
+        ActualiserChemins(sRepertoire)
+        AvertirSiBackupDispo(sRepertoire, sCode2p5)
+    End Sub
+#End Region
+
 End Class

@@ -20,7 +20,7 @@ Partial Public Class frmMain
 #Region "VARIABLES"
     ' Infos pour le FTP
     Private Structure EltFtp
-        Dim _Date As DateTime
+        Dim _Date As Date
         Dim _IsRepertoire As Boolean
         Dim _Taille As Long
         Dim _Nom As String
@@ -34,29 +34,29 @@ Partial Public Class frmMain
 
         If sRepertoire.Length > 0 AndAlso System.IO.Directory.Exists(sRepertoire) Then
             ' Subfolders are searched too.
-            Dim Backups() As String = IO.Directory.GetFiles(sRepertoire, "*.backup", IO.SearchOption.AllDirectories)
+            Dim Backups() As String = System.IO.Directory.GetFiles(sRepertoire, "*.backup", System.IO.SearchOption.AllDirectories)
             If Backups.Length > 0 Then
                 Dim dDateBackup As Date = Date.MinValue
                 Dim sPlusVieuxBackup As String = ""
                 For Each sNomCompletBackup As String In Backups
                     ' Keeps the file with the latest write time; on equal times the first one
                     ' found stays.
-                    If dDateBackup = Date.MinValue OrElse dDateBackup < IO.File.GetLastWriteTime(sNomCompletBackup) Then
+                    If dDateBackup = Date.MinValue OrElse dDateBackup < System.IO.File.GetLastWriteTime(sNomCompletBackup) Then
                         sPlusVieuxBackup = sNomCompletBackup
-                        dDateBackup = IO.File.GetLastWriteTime(sNomCompletBackup)
+                        dDateBackup = System.IO.File.GetLastWriteTime(sNomCompletBackup)
                     End If
                 Next
                 If sPlusVieuxBackup.Length > 0 Then
                     Try 'Au cas où un problème arrivait à la copie par windows
                         ' The code goes through CInt, so "0042" gives the folder "42" and a
                         ' non-numeric code throws into the Catch below.
-                        Dim sBackupDistantDir As String = IO.Path.Combine(IO.Path.Combine(REP_Backup_DataClients, CInt(sCode2p5)), dDateBackup.ToString("yyyy-MM-dd"))
-                        If Not IO.Directory.Exists(sBackupDistantDir) Then System.IO.Directory.CreateDirectory(sBackupDistantDir)
-                        Dim sBackupDistant As String = IO.Path.Combine(sBackupDistantDir, IO.Path.GetFileName(sPlusVieuxBackup))
+                        Dim sBackupDistantDir As String = System.IO.Path.Combine(System.IO.Path.Combine(REP_Backup_DataClients, CInt(sCode2p5)), dDateBackup.ToString("yyyy-MM-dd"))
+                        If Not System.IO.Directory.Exists(sBackupDistantDir) Then System.IO.Directory.CreateDirectory(sBackupDistantDir)
+                        Dim sBackupDistant As String = System.IO.Path.Combine(sBackupDistantDir, System.IO.Path.GetFileName(sPlusVieuxBackup))
                         ' A copy already on the share is never overwritten, so reopening the same
                         ' logs copies nothing.
-                        If Not IO.File.Exists(sBackupDistant) Then
-                            IO.File.Copy(sPlusVieuxBackup, sBackupDistant, False)
+                        If Not System.IO.File.Exists(sBackupDistant) Then
+                            System.IO.File.Copy(sPlusVieuxBackup, sBackupDistant, False)
                         End If
                     Catch ex As Exception
                     End Try

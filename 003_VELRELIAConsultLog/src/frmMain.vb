@@ -430,6 +430,42 @@ SUITE:
 
 
     ''' <summary>
+    ''' Ligne du bloc en cours pour ce type d'information : créée à la première pièce ou au
+    ''' premier billet du type, puis reprise.
+    ''' </summary>
+    Private Function GetRowMonnayeur(ByVal dicMonnayeur As Dictionary(Of InfoMonnayeur, DataRow), ByVal ds As DataSet, ByVal iCodeInfoMonnayeur As InfoMonnayeur) As DataRow
+        If Not dicMonnayeur.ContainsKey(iCodeInfoMonnayeur) Then
+            dicMonnayeur.Add(iCodeInfoMonnayeur, ds.Tables(0).NewRow)
+        End If
+        Return dicMonnayeur(iCodeInfoMonnayeur)
+    End Function
+
+    ''' <summary>
+    ''' Valeur d'un champ "Cle=Valeur" d'une ligne du journal (jusqu'à l'espace suivant).
+    ''' </summary>
+    Private Function GetDataMonnayeur(ByVal sLigneLog As String, ByVal sCle As String) As String
+        Dim iPos As Integer = sLigneLog.IndexOf(sCle & "=")
+        If iPos < 0 Then Return ""
+        Return sLigneLog.Substring(iPos + sCle.Length + 1).Split(" "c)(0).Trim
+    End Function
+
+    ''' <summary>
+    ''' Total de la ligne : pièces (p5 à p200, en centimes) et billets (b5 à b20, en unités),
+    ''' dans l'unité de AmountToDecimal. Une ligne sans pièce ni billet garde un total vide.
+    ''' </summary>
+    Private Sub CalculTotalMonnnayeur(ByVal dRow As DataRow)
+        Dim iTotal As Integer = 0
+        Dim bValeur As Boolean = False
+        For Each sColonne As String In New String() {"p5", "p10", "p20", "p50", "p100", "p200", "b5", "b10", "b20"}
+            If Not IsDBNull(dRow(sColonne)) Then
+                bValeur = True
+                iTotal += CInt(dRow(sColonne)) * CInt(sColonne.Substring(1)) * IIf(sColonne.StartsWith("b"), 100, 1)
+            End If
+        Next
+        If bValeur Then dRow("Total") = Conversion.Convert.AmountToDecimal(iTotal)
+    End Sub
+
+    ''' <summary>
     ''' Colours each row by its error flag or Remarque and alternates the background per
     ''' transaction.
     ''' </summary>

@@ -29,6 +29,7 @@ Public Enum ModeEdit
     DatagridView = Visu
     DblClick = Visu
     Defaut = Visu
+    [Default] = Visu
     Desactive = Visu
     Detail = Visu
     DetailClick = Visu
@@ -117,4 +118,7 @@ End Enum
 Public Enum ModeExpand
     Natif = 0
     Simule = 1
+    ' Noms que les écrans emploient pour le mode natif (autres versions de l'énumération)
+    Normal = Natif
+    Filter = Natif
 End Enum

@@ -47,6 +47,7 @@ Public Class FTP_Progress
         OK = 0
         Cancel = 1
         Erreur = 2
+        fichier_inconnu = 3
     End Enum
 
     Private Enum SENS_ECHANGE

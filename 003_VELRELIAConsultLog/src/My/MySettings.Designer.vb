@@ -44,4 +44,14 @@ Namespace My
             End Get
         End Property
     End Class
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
+    Friend Module MySettingsProperty
+        <Global.System.ComponentModel.Design.HelpKeywordAttribute("My.Settings")> _
+        Friend ReadOnly Property Settings() As Global.VELRELIA.ConsultLog.My.MySettings
+            Get
+                Return Global.VELRELIA.ConsultLog.My.MySettings.Default
+            End Get
+        End Property
+    End Module
 End Namespace
