@@ -1,0 +1,102 @@
+Imports System.IO
+Imports System.Reflection
+Imports Xunit
+
+''' <summary>
+''' Les petits programmes de la suite : ConsultLog (003) lit les journaux que les programmes
+''' écrivent. Les fenêtres sont montrées sous le Xvfb des tests.
+''' </summary>
+Public Class ProgramsTests2
+
+    ' Ouvre ConsultLog sur un dossier de journaux, comme après le choix du dossier (Parcourir).
+    Private Shared Function OuvrirConsultLog(ByVal sRepertoire As String) As VELRELIA.ConsultLog.frmMain
+        Dim frm As New VELRELIA.ConsultLog.frmMain
+        frm.Show()
+        GetType(VELRELIA.ConsultLog.frmMain).GetMethod("ActualiserChemins", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, New Object() {sRepertoire})
+        Return frm
+    End Function
+
+    Private Shared Function Controle(Of T As Control)(ByVal frm As Form, ByVal sNom As String) As T
+        Return CType(frm.Controls.Find(sNom, True)(0), T)
+    End Function
+
+    Private Shared Function NouveauRepertoire() As String
+        Dim sRepertoire As String = Path.Combine(Path.GetTempPath(), "ConsultLog_" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(sRepertoire)
+        Return sRepertoire
+    End Function
+
+    ' Un journal texte écrit par FileRW : seul son bouton s'active, et il s'affiche.
+    <Fact>
+    Public Sub ConsultLog_AfficheUnJournalTexte()
+        Dim sRepertoire As String = NouveauRepertoire()
+        VELRELIA.IO.FileRW.AddToLogFile(Path.Combine(sRepertoire, "LogCentrale.txt"), "Import terminé")
+        Dim frm As VELRELIA.ConsultLog.frmMain = OuvrirConsultLog(sRepertoire)
+        Try
+            Assert.False(Controle(Of Button)(frm, "cmdLogSelf").Enabled)
+            Dim cmd As Button = Controle(Of Button)(frm, "cmdLogCentrale")
+            Assert.True(cmd.Enabled)
+            cmd.PerformClick()
+            Dim txt As TextBox = Controle(Of TextBox)(frm, "txtContent")
+            Assert.True(txt.Visible)
+            Assert.Contains("Import terminé", txt.Text)
+        Finally
+            frm.Close()
+            Directory.Delete(sRepertoire, True)
+        End Try
+    End Sub
+
+    ' Journal du monnayeur : 1,50 à payer, deux pièces de 1,00 insérées, une de 0,50 rendue.
+    ' Le rapport donne la ligne des espèces, celle du rendu, et 1,50 réellement encaissé.
+    <Fact>
+    Public Sub ConsultLog_RapportMonnayeur()
+        Dim sRepertoire As String = NouveauRepertoire()
+        VELRELIA.IO.FileRW.AddToLogFile(Path.Combine(sRepertoire, "LogMonnayeur.txt"), New String() {
+            "[StartTransaction] MntAPayer=1,50 Hote_Carte=12345",
+            "Coin Routed To Tube/Hopper 1,00",
+            "Coin Routed To Tube/Hopper 1,00",
+            "Payout Summary",
+            "Type: 3 1",
+            "[InsererEncaiss]"})
+        Dim frm As VELRELIA.ConsultLog.frmMain = OuvrirConsultLog(sRepertoire)
+        Try
+            Controle(Of Button)(frm, "cmdLogMonnayeur").PerformClick()
+            Dim grd As VELRELIA.ControlsLook.TS_Grid = Controle(Of VELRELIA.ControlsLook.TS_Grid)(frm, "grdRapport")
+            Dim dt As DataTable = CType(grd.DataSource, DataSet).Tables(0)
+            Assert.Equal("2", dt.Rows(0)("p100").ToString)
+            Assert.Equal("2,00", dt.Rows(0)("Total").ToString)
+            Assert.Equal("1", dt.Rows(1)("p50").ToString)
+            Assert.Equal("0,50", dt.Rows(1)("Total").ToString)
+            Assert.Equal("TOTAUX", dt.Rows(dt.Rows.Count - 1)("Date").ToString)
+            Assert.Equal("1,50", dt.Rows(dt.Rows.Count - 1)("Total").ToString)
+        Finally
+            frm.Close()
+            Directory.Delete(sRepertoire, True)
+        End Try
+    End Sub
+
+    ' Une requête en erreur écrit son bloc dans LogPostgre.txt (BddNpgsql) ; le rapport des
+    ' requêtes SQL en fait une ligne : message, pile et requête.
+    <Fact>
+    Public Sub ConsultLog_RapportRequetesSQL()
+        Dim sRepertoire As String = NouveauRepertoire()
+        Dim BDD As New VELRELIA.Database.BddNpgsql("Server=127.0.0.1;Port=5432;User Id=postgres;Password=DB_PASSWORD;Database=LorbeVo;Encoding=UNICODE;Pooling=True;CommandTimeout=1200")
+        BDD.FichierLog = Path.Combine(sRepertoire, "LogPostgre.txt")
+        Dim ds As DataSet = Nothing
+        Assert.False(BDD.ExecuteSelect("SELECT * FROM table_absente", "Absente", ds))
+        Dim frm As VELRELIA.ConsultLog.frmMain = OuvrirConsultLog(sRepertoire)
+        Try
+            Controle(Of Button)(frm, "cmdLogPostgre").PerformClick()
+            Dim grd As VELRELIA.ControlsLook.TS_Grid = Controle(Of VELRELIA.ControlsLook.TS_Grid)(frm, "grdRapport")
+            Dim dt As DataTable = CType(grd.DataSource, DataSet).Tables(0)
+            Assert.Equal(1, dt.Rows.Count)
+            Assert.Contains("table_absente", dt.Rows(0)("Message").ToString)
+            Assert.Equal("SELECT * FROM table_absente", dt.Rows(0)("Requete").ToString)
+            Assert.False(IsDBNull(dt.Rows(0)("Pile")))
+        Finally
+            frm.Close()
+            Directory.Delete(sRepertoire, True)
+        End Try
+    End Sub
+
+End Class
