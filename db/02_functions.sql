@@ -140,6 +140,16 @@ RETURN sPassWord;
 END;$BODY$
 LANGUAGE 'plpgsql' VOLATILE;
 
+-- getvalidepwd() (V30) : mot de passe Kiosk sur 5 caractères (GenererPasse)
+CREATE OR REPLACE FUNCTION getvalidepwd()
+RETURNS character varying AS
+$BODY$DECLARE
+BEGIN
+-- Fonction qui renvoi un mot de passe non répertorié dans la base sur 5 caractères
+RETURN getvalidepwd(5,'Hote_Pwd');
+END;$BODY$
+LANGUAGE 'plpgsql' VOLATILE;
+
 -- division_dans_journal_trigger (V49)
 CREATE OR REPLACE FUNCTION division_dans_journal_trigger()
   RETURNS "trigger" AS

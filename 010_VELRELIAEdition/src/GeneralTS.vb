@@ -36,6 +36,11 @@ Public Enum GeneralTS
     ''' </summary>
     KioskListeMdp           = 5030
     KioskAvisMdp            = 5031
+    ' Noms que GenererPasse emploie pour ces éditions, et pour le courrier des codes d'accès
+    ' internet (TS_Compta)
+    Kiosk_Pwd               = KioskAvisMdp
+    Kiosk_ListePwd          = KioskListeMdp
+    MotsDePasse_Courrier    = TS_Compta.InternetLoginMdp
 
     Groupe                  = 5100
     MembreGroupe            = 5101
