@@ -121,4 +121,5 @@ Public Enum ModeExpand
     ' Noms que les écrans emploient pour le mode natif (autres versions de l'énumération)
     Normal = Natif
     Filter = Natif
+    Mono = Natif
 End Enum

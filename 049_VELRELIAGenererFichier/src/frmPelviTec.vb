@@ -18,7 +18,7 @@ Public Class frmPelviTec
     Private Sub frmPelviTec_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         tsPeriode.InitPeriode(ControlsLook.TS_Periode.InitDate.MONTH)
         'on initialise au mois précédent pour ne pas envoyer de dates dans le futur !
-        tsPeriode.DateDebut = New DateTime(Now.AddMonths(-1).Year, Now.AddMonths(-1).Month, 1)
+        tsPeriode.DateDebut = New Date(Now.AddMonths(-1).Year, Now.AddMonths(-1).Month, 1)
         ' One month after the first day, minus one day, gives the last day of that month, e.g. 1
         ' March minus one day is the last day of February.
         tsPeriode.DateFin = tsPeriode.DateDebut.AddMonths(1).AddDays(-1)
@@ -67,10 +67,10 @@ Public Class frmPelviTec
             ' including Exit Sub and errors.
             Me.Enabled = False
             'Variables
-            Dim dateDebut As DateTime = tsPeriode.DateDebut.Date
+            Dim dateDebut As Date = tsPeriode.DateDebut.Date
             ' The end date is passed to the queries plus one day as an exclusive bound, so actions
             ' at any time on the last day are counted.
-            Dim dateFin As DateTime = tsPeriode.DateFin.Date
+            Dim dateFin As Date = tsPeriode.DateFin.Date
             Dim dtConsosSelf As New DataTable("ConsosSelf")
             Dim dtConsosCafet As New DataTable("ConsosCafet")
             Dim dtVentesBadges As New DataTable("VentesBadges")
@@ -128,7 +128,7 @@ Public Class frmPelviTec
         End Try
     End Sub
 
-    Private Sub CalculerMouvements(ByRef dtMouvements As DataTable, ByVal dateDebutIncluse As DateTime, ByVal dateFinExclue As DateTime, ByVal eTypeCalcul As TypeCalcul)
+    Private Sub CalculerMouvements(ByRef dtMouvements As DataTable, ByVal dateDebutIncluse As Date, ByVal dateFinExclue As Date, ByVal eTypeCalcul As TypeCalcul)
         ''Variables
         Dim ds As New DataSet
         ' The start date is included and the end date is excluded. ToDateBDD's result is embedded
@@ -287,7 +287,7 @@ Public Class frmPelviTec
                 If Not IsDBNull(dr(dc)) Then
                     If dc.DataType Is GetType(String) Then
                         ligne &= """" & dr(dc) & """" ''Format alphanumérique
-                    ElseIf dc.DataType Is GetType(DateTime) Then
+                    ElseIf dc.DataType Is GetType(Date) Then
                         ligne &= CDate(dr(dc)).ToString("yyyy-MM-dd") ''Format date
                     ElseIf dc.DataType Is GetType(Decimal) Then
                         ' Under a culture with a decimal comma, "12,34" becomes "12.34".

@@ -43,14 +43,14 @@ Public Class frmTALMEREX
         ' January–March, April–July, or August–December.
         If VELRELIA.[Global].Data.GetAnneeScoId(Now) = cboAnneeSco.Value Then
             If Now.Month <= 3 Then
-                tsPeriode.DateDebut = New DateTime(Now.Year, 1, 1)
-                tsPeriode.DateFin = New DateTime(Now.Year, 3, 31)
+                tsPeriode.DateDebut = New Date(Now.Year, 1, 1)
+                tsPeriode.DateFin = New Date(Now.Year, 3, 31)
             ElseIf Now.Month <= 7 Then
-                tsPeriode.DateDebut = New DateTime(Now.Year, 4, 1)
-                tsPeriode.DateFin = New DateTime(Now.Year, 7, 31)
+                tsPeriode.DateDebut = New Date(Now.Year, 4, 1)
+                tsPeriode.DateFin = New Date(Now.Year, 7, 31)
             Else
-                tsPeriode.DateDebut = New DateTime(Now.Year, 8, 1)
-                tsPeriode.DateFin = New DateTime(Now.Year, 12, 31)
+                tsPeriode.DateDebut = New Date(Now.Year, 8, 1)
+                tsPeriode.DateFin = New Date(Now.Year, 12, 31)
             End If
         Else
             If VELRELIA.[Global].Data.GetAnneeScoId(tsPeriode.DateDebut) <> cboAnneeSco.Value Then

@@ -114,6 +114,12 @@ Partial Public Class Data
 
   End Function
 
+  ' Début de l'année scolaire d'un libellé "2023/2024" (GetAnneeScolaire) : le 1er du mois
+  ' MoisDebutAnneeSco de sa première année
+  Public Shared Function GetDateDebutAnneeScolaireFromAnneeScoLib(ByVal AnneeScoLib As String) As Date
+    Return New Date(CInt(AnneeScoLib.Split("/"c)(0)), CInt(ListParametre("MoisDebutAnneeSco").Parametre_Valeur), 1)
+  End Function
+
   Public Shared Function GetDateDerniereRecupSiecleReussie(ByVal EtabId As Integer) As Date
 
     Dim ResultSelect As New DataSet

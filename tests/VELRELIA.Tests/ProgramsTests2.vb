@@ -99,4 +99,45 @@ Public Class ProgramsTests2
         End Try
     End Sub
 
+    ' GenererFichier (049), écran du site 2893 : l'export des ventes de badges d'une période,
+    ' calculé sur la base locale (une vente de 5,00 dans la période, sur le compte des badges)
+    ' et mis en CSV comme le fait GenererFichier.
+    <Fact>
+    Public Sub GenererFichier_CsvDesVentesDeBadges()
+        Dim Dossier As String = NouveauRepertoire()
+        Dim Cfg As New VELRELIA.Config.XMLConfig(Path.Combine(Dossier, "TS.CFG"))
+        Cfg.SetValue("sCheminLocal", Dossier)
+        Cfg.SetValue("sIpServerBDD", "127.0.0.1")
+        Cfg.SetValue("sPortServerBDD", "5432")
+        VELRELIA.Global.Variables._ConfigDir = Dossier
+        Assert.True(VELRELIA.Global.GlobalInit.InitGlobalConfigTS())
+        Assert.True(VELRELIA.Global.GlobalInit.InitConnexionBDD(False), VELRELIA.Global.Variables.BDD.ErrorMessage)
+        Dim BDD = VELRELIA.Global.Variables.BDD
+        Assert.True(BDD.Open(), BDD.ErrorMessage)
+        Assert.True(BDD.BeginTransaction())
+        Try
+            Assert.True(BDD.ExecuteCommand("INSERT INTO tsf_hoteinfos (hoteinfos_id) VALUES (9001);" &
+                "INSERT INTO tsf_hote (hote_id, etab_id, hoteinfos_id, hote_elenom, hote_elepre, hote_elecom) VALUES (9001, 1, 9001, 'Durand', 'Léa', 0);" &
+                "INSERT INTO tsc_compte (compte_id, compte_cpt_affect, compte_lib) VALUES (9001, '4758850000', 'Badges');" &
+                "INSERT INTO tsc_journal (journal_id, hote_id, compte_id, journal_acte, journal_date_heure_action, journal_mnt_credit) VALUES (9001, 9001, 9001, 1004, '2026-11-12 12:00', 500)"), BDD.ErrorMessage)
+            Dim frm As New VELRELIA.GenererFichier.frmPelviTec
+            Dim T As Type = GetType(VELRELIA.GenererFichier.frmPelviTec)
+            Dim args As Object() = {Nothing, New Date(2026, 11, 1), New Date(2026, 12, 1), [Enum].ToObject(T.GetNestedType("TypeCalcul", BindingFlags.NonPublic), 2)}
+            T.GetMethod("CalculerMouvements", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, args)
+            Dim sCsv As String = CStr(T.GetMethod("ConvertirDataTableEnLignesCSV", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, New Object() {args(0)}))
+            Dim Lignes As String() = sCsv.Split(New String() {vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+            Assert.Equal(2, Lignes.Length)
+            Assert.StartsWith("id_aurore;id_partenaire;", Lignes(0))
+            Dim Entetes As New List(Of String)(Lignes(0).Split(";"c))
+            Dim Valeurs As String() = Lignes(1).Split(";"c)
+            Assert.Equal("""1-0001-9001""", Valeurs(Entetes.IndexOf("id_partenaire")))
+            Assert.Equal("5.00", Valeurs(Entetes.IndexOf("total_vente_badges")))
+            Assert.Equal("0.00", Valeurs(Entetes.IndexOf("solde_debut_annee_sco")))
+        Finally
+            BDD.RollbackTransaction()
+            BDD.Close()
+            Directory.Delete(Dossier, True)
+        End Try
+    End Sub
+
 End Class
