@@ -122,4 +122,5 @@ Public Enum ModeExpand
     Normal = Natif
     Filter = Natif
     Mono = Natif
+    [Default] = Natif
 End Enum

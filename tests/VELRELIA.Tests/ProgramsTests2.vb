@@ -140,4 +140,69 @@ Public Class ProgramsTests2
         End Try
     End Sub
 
+    ' RecupSelf (022) : un déjeuner que le Self a écrit dans son fichier (FicRepas) est listé,
+    ' puis reconstitué en RetourSelf.zip dans le dossier de la clé USB d'EVROTEC.CFG.
+    <Fact>
+    Public Sub RecupSelf_RetourDepuisLesFichiersDuSelf()
+        Dim Dossier As String = NouveauRepertoire()
+        Directory.CreateDirectory(Path.Combine(Dossier, "Temp"))
+        Directory.CreateDirectory(Path.Combine(Dossier, "USB"))
+        Dim Cfg As New VELRELIA.Config.XMLConfig(Path.Combine(Dossier, "TS.CFG"))
+        Cfg.SetValue("sCheminLocal", Dossier)
+        Cfg.SetValue("sIpServerBDD", "127.0.0.1")
+        Cfg.SetValue("sPortServerBDD", "5432")
+        VELRELIA.Global.Variables._ConfigDir = Dossier
+        Assert.True(VELRELIA.Global.GlobalInit.InitGlobalConfigTS())
+        Assert.True(VELRELIA.Global.GlobalInit.InitConnexionBDD(False), VELRELIA.Global.Variables.BDD.ErrorMessage)
+        Dim Evrotec As New VELRELIA.Config.XMLConfig(Path.Combine(Dossier, "EVROTEC.CFG"))
+        Evrotec.SetValue("bCheminLocal", "True")
+        Evrotec.SetValue("bCheminUSB", "True")
+        Evrotec.SetValue("sCheminUSB", Path.Combine(Dossier, "USB"))
+        VELRELIA.Global.Variables.ConfigEVROTEC = Evrotec
+
+        Dim Fichier As String = Path.Combine(Dossier, "Dejeuner_07.xml")
+        Dim Xml As New VELRELIA.IO.XML(Fichier)
+        Xml.CreateRoot("Passages")
+        Dim Passage As New Hashtable
+        Passage.Add("Hote_Id", "1")
+        Passage.Add("Acte", "1006")
+        Passage.Add("Usage", CInt(VELRELIA.Global.Usage.Dejeuner).ToString)
+        Passage.Add("Prix_Montant", "350")
+        Passage.Add("Date_Passage", New Date(2026, 12, 7, 12, 5, 0).ToString)
+        Passage.Add("NumSerie", "42")
+        Xml.AddElement("Passages/Passage", Passage)
+
+        Dim frm As New RecupSelf.frmMain
+        frm.Show()
+        Try
+            Dim grd As VELRELIA.ControlsLook.TS_Grid = Controle(Of VELRELIA.ControlsLook.TS_Grid)(frm, "grdRepas")
+            Dim Ligne As Infragistics.Win.UltraWinGrid.UltraGridRow = Nothing
+            For Each r As Infragistics.Win.UltraWinGrid.UltraGridRow In grd.Rows
+                If CDate(r.Cells("Date").Value) = New Date(2026, 12, 7) AndAlso CInt(r.Cells("Usage").Value) = VELRELIA.Global.Usage.Dejeuner Then Ligne = r
+            Next
+            Assert.NotNull(Ligne)
+            Assert.Equal(1, CInt(Ligne.Cells("Nb_Passage").Value))
+            Assert.Equal(Fichier & ";", Ligne.Cells("FileName").Text)
+            Ligne.Selected = True
+            ' La copie finie, CreateRetourRepas l'annonce dans une boîte, fermée ici.
+            Using t As New Timer With {.Interval = 100}
+                AddHandler t.Tick, Sub()
+                                       For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If f.GetType.Name.Contains("MessageBox") Then f.Close()
+                                       Next
+                                   End Sub
+                t.Start()
+                GetType(RecupSelf.frmMain).GetMethod("ReconstituerRetourRepasFichier", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, Nothing)
+            End Using
+            Assert.True(File.Exists(Path.Combine(Dossier, "USB", "RetourSelf.zip")))
+            Dim Retour As New DataSet
+            Retour.ReadXml(Path.Combine(Dossier, "Temp", "RetourSelf.xml"))
+            Assert.Equal("42", Retour.Tables("Passage").Rows(0)("NumSerie").ToString)
+        Finally
+            frm.Close()
+            VELRELIA.Global.Variables.ConfigEVROTEC = Nothing
+            Directory.Delete(Dossier, True)
+        End Try
+    End Sub
+
 End Class
