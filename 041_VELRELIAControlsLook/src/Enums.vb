@@ -123,4 +123,5 @@ Public Enum ModeExpand
     Filter = Natif
     Mono = Natif
     [Default] = Natif
+    MasterDetail = Natif
 End Enum

@@ -133,9 +133,9 @@ Public Class frmMain
         If Not grdPassage.DataSource Is Nothing Then
             grdPassage.ModeEdit = 2
             Band.Columns(0).CellActivation = Activation.NoEdit
-            Band.Columns(1).Style = ColumnStyle.DropDownList
-            Band.Columns(2).Style = ColumnStyle.DropDownList
-            Band.Columns(3).Style = ColumnStyle.DropDownList
+            Band.Columns(1).Style = UltraWinGrid.ColumnStyle.DropDownList
+            Band.Columns(2).Style = UltraWinGrid.ColumnStyle.DropDownList
+            Band.Columns(3).Style = UltraWinGrid.ColumnStyle.DropDownList
             Band.Columns(0).Header.Caption = "Date"
             Band.Columns(1).Header.Caption = "Petit Déj."
             Band.Columns(2).Header.Caption = "Déj."
