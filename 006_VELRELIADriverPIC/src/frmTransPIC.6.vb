@@ -44,7 +44,7 @@ Partial Public Class frmTransPIC
 
         ' With no establishment, header still holds the TG2460 line feeds, so they come before the
         ' date line instead.
-        header = header & DateTime.Now.ToShortDateString & " " & DateTime.Now.ToShortTimeString & vbLf
+        header = header & Date.Now.ToShortDateString & " " & Date.Now.ToShortTimeString & vbLf
 
         TicketBuilder.Append(p.PreparerLigne(header, Printer.FontStyle.Normal, Printer.FontTaille.Double, _
                          Printer.FontCouleur.Noir, Printer.Alignement.Gauche))
@@ -92,7 +92,7 @@ Partial Public Class frmTransPIC
         If _AppliConteneur = 20 AndAlso ConfigEVROTEC.Value("iKSKImpPortCom", 0) > 0 Then
             ImprimerTicket(TicketBuilder.ToString)
         Else
-            ImprimerTicket(adr, Printers(VELRELIA.Global.Appli.AutomateCaisse), TicketBuilder.ToString)
+            ImprimerTicket(adr, Printers(VELRELIA.Global.Appli.Kiosk), TicketBuilder.ToString)
         End If
     End Sub
 #End Region
@@ -127,7 +127,7 @@ Partial Public Class frmTransPIC
             Case 0 'Eleve Format Preformate ou Argent
 
                 'Parametrage Format Preformate si le bit mode vaut 1
-                If champs(ChampsUtilsTicket.Mode) = VELRELIA.Global.Mode.Preformate Then
+                If champs(ChampsUtilsTicket.Mode) = VELRELIA.Global.Mode.Forfait Then
                     'Flag pour imprimer le ticket
                     bImprimerTicket = ConfigEVROTEC.Value("bSelfTicketElvFor", False)
                     'Flag pour imprimer la souche
@@ -167,7 +167,7 @@ Partial Public Class frmTransPIC
             TextTicket(0) = CType(Printers(VELRELIA.Global.Appli.Self), Printer).Init() & CType(Printers(VELRELIA.Global.Appli.Self), Printer).PreparerLigne(Champ, _
                          Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)  'Reset Imprimante
 
-            Champ = DateTime.Now.ToShortDateString & " " & DateTime.Now.ToShortTimeString & "  " & champs(ChampsUtilsTicket.NumeroSerie)
+            Champ = Date.Now.ToShortDateString & " " & Date.Now.ToShortTimeString & "  " & champs(ChampsUtilsTicket.NumeroSerie)
 
             'Numero Serie Lecteur
             TextTicket(1) = CType(Printers(VELRELIA.Global.Appli.Self), Printer).PreparerLigne(Champ, _
@@ -178,7 +178,7 @@ Partial Public Class frmTransPIC
             TextTicket(2) = CType(Printers(VELRELIA.Global.Appli.Self), Printer).PreparerLigne(Champ, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
 
             'Usage
-            Champ = champs(ChampsUtilsTicket.Usage) & "  " & DateTime.Now.ToLongTimeString & "        BORNE " & champs(ChampsUtilsTicket.BornePassage)
+            Champ = champs(ChampsUtilsTicket.Usage) & "  " & Date.Now.ToLongTimeString & "        BORNE " & champs(ChampsUtilsTicket.BornePassage)
             TextTicket(3) = CType(Printers(VELRELIA.Global.Appli.Self), Printer).PreparerLigne(Champ, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
 
             Champ = ""
@@ -193,7 +193,7 @@ Partial Public Class frmTransPIC
             TextTicket(6) = CType(Printers(VELRELIA.Global.Appli.Self), Printer).PreparerLigne(Champ, Printer.FontStyle.Normal, Printer.FontTaille.Normal, Printer.FontCouleur.Noir)
 
             'Solde antecedant 
-            If champs(ChampsUtilsTicket.Mode) <> VELRELIA.Global.Mode.Preformate Then
+            If champs(ChampsUtilsTicket.Mode) <> VELRELIA.Global.Mode.Forfait Then
 
                 ' When bSelfSuppPassageBorne is set, the balance lines are left out of both the
                 ' ticket and the stub.
@@ -238,7 +238,7 @@ Partial Public Class frmTransPIC
             TextTicket(11) = CType(Printers(VELRELIA.Global.Appli.Self), Printer).PreparerLigne(Champ, VELRELIA.DriverPIC.Printer.FontStyle.Normal, VELRELIA.DriverPIC.Printer.FontTaille.Normal, VELRELIA.DriverPIC.Printer.FontCouleur.Noir)
 
             'Solde Nouveau 
-            If champs(ChampsUtilsTicket.Mode) <> VELRELIA.Global.Mode.Preformate Then
+            If champs(ChampsUtilsTicket.Mode) <> VELRELIA.Global.Mode.Forfait Then
                 If bImprimerCoupure Then
                     Champ = "Nouveau Solde : " & champs(ChampsUtilsTicket.NewSoldeArgent) & "     " & champs(ChampsUtilsTicket.NewSoldeRepas)
                     TextTicket(12) = CType(Printers(VELRELIA.Global.Appli.Self), Printer).PreparerLigne(Champ, VELRELIA.DriverPIC.Printer.FontStyle.Normal, VELRELIA.DriverPIC.Printer.FontTaille.Normal, VELRELIA.DriverPIC.Printer.FontCouleur.Rouge)

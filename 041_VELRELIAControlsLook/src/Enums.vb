@@ -118,10 +118,100 @@ End Enum
 Public Enum ModeExpand
     Natif = 0
     Simule = 1
+<<<<<<< HEAD
     ' Noms que les écrans emploient pour le mode natif (autres versions de l'énumération)
     Normal = Natif
     Filter = Natif
     Mono = Natif
     [Default] = Natif
     MasterDetail = Natif
+=======
+    ' Noms que les écrans emploient pour ces modes (autres versions de l'énumération) : ceux des
+    ' grilles dont la ligne dépliée montre un panneau dans l'espace ouvert sous elle (frmUser,
+    ' frmPlageHoraire, frmRetard, frmKiosk : TS_Grid la replie au Valider) valent Simule.
+    ChargeALaDemande = Simule
+    Detail = Simule
+    Variable = Simule
+    Active = Natif
+    AfficheNSC = Natif
+    Affiliation = Natif
+    ALL = Natif
+    Aucun = Natif
+    AucunDetail = Natif
+    Aucune = Natif
+    AucunSelect = Natif
+    Auto = Natif
+    Automatique = Natif
+    Bande = Natif
+    Basic = Natif
+    ChargeIntegrale = Natif
+    Colonne = Natif
+    CurseurOnly = Natif
+    [Default] = Natif
+    default_row = Natif
+    Defaut = Natif
+    DerniereColonne = Natif
+    Desactive = Natif
+    Developper = Natif
+    DoubleClick = Natif
+    EnBloc = Natif
+    Etendu = Natif
+    Expand = Natif
+    Expandable = Natif
+    ExpandAutomatique = Natif
+    EXPANDED = Natif
+    Expansible = Natif
+    Expansion = Natif
+    FICHE = Natif
+    Filter = Natif
+    FiltreAllByDefault = Natif
+    FirstRowExpanded = Natif
+    Fixe = Natif
+    FloatingFringe = Natif
+    Free = Natif
+    FullExpand = Natif
+    Generique = Natif
+    Grid_Aucun = Natif
+    Horizontaux = Natif
+    Inactive = Natif
+    InGrid = Natif
+    Integration = Natif
+    Invisible = Natif
+    Lig = Natif
+    Ligne = Natif
+    LigneAvecSousLigne = Natif
+    Masquable = Natif
+    MasterDetail = Natif
+    mePlusMoins = Natif
+    Mono = Natif
+    MULTI = Natif
+    MultiExtend = Natif
+    Multiple = Natif
+    NiveauSuivant = Natif
+    NonDefini = Natif
+    None = Natif
+    Normal = Natif
+    Pyjama = Natif
+    Reduire = Natif
+    RowSelect = Natif
+    SansDetail = Natif
+    SansExpandtion = Natif
+    SansMar = Natif
+    SansZoomLigne = Natif
+    Selection = Natif
+    SeulementPremier = Natif
+    SeulementUneLigneExpand = Natif
+    Simple = Natif
+    SimpleDetail = Natif
+    SimpleLigneSimple = Natif
+    Standard = Natif
+    Toggle = Natif
+    Tous = Natif
+    Toutes = Natif
+    TypeNormal = Natif
+    Un = Natif
+    UnSeul = Natif
+    Voir = Natif
+    Vuex = Natif
+>>>>>>> main
 End Enum
