@@ -118,14 +118,6 @@ End Enum
 Public Enum ModeExpand
     Natif = 0
     Simule = 1
-<<<<<<< HEAD
-    ' Noms que les écrans emploient pour le mode natif (autres versions de l'énumération)
-    Normal = Natif
-    Filter = Natif
-    Mono = Natif
-    [Default] = Natif
-    MasterDetail = Natif
-=======
     ' Noms que les écrans emploient pour ces modes (autres versions de l'énumération) : ceux des
     ' grilles dont la ligne dépliée montre un panneau dans l'espace ouvert sous elle (frmUser,
     ' frmPlageHoraire, frmRetard, frmKiosk : TS_Grid la replie au Valider) valent Simule.
@@ -213,5 +205,4 @@ Public Enum ModeExpand
     UnSeul = Natif
     Voir = Natif
     Vuex = Natif
->>>>>>> main
 End Enum
