@@ -9,6 +9,8 @@ Public Class TS_SelectPrinter
 
     Public Sub New()
         Me.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        ' Les écrans le posent sur un fond transparent (BackColor Transparent)
+        Me.SetStyle(System.Windows.Forms.ControlStyles.SupportsTransparentBackColor, True)
     End Sub
 
     Public Sub Charger()

@@ -205,4 +205,43 @@ Public Class ProgramsTests2
         End Try
     End Sub
 
+    ' GenererPasse (050), accès Kiosk : un hôte sans mot de passe en reçoit un de 5 caractères
+    ' (GetValidePwd de la base), celui qui en a un le garde (case « écraser » décochée).
+    <Fact>
+    Public Sub GenererPasse_MotsDePasseKiosk()
+        Dim Dossier As String = NouveauRepertoire()
+        Dim Cfg As New VELRELIA.Config.XMLConfig(Path.Combine(Dossier, "TS.CFG"))
+        Cfg.SetValue("sCheminLocal", Dossier)
+        Cfg.SetValue("sIpServerBDD", "127.0.0.1")
+        Cfg.SetValue("sPortServerBDD", "5432")
+        VELRELIA.Global.Variables._ConfigDir = Dossier
+        VELRELIA.Global.Variables.User_Id = 1
+        VELRELIA.Global.Variables.User_Nom = "admin"
+        Dim frm As New GenererPasse.frmMain
+        frm.Show()
+        ' GenererPwdKiosk ouvre et ferme sa connexion : les hôtes de l'essai sont supprimés à la fin.
+        Dim BDD = VELRELIA.Global.Variables.BDD
+        Try
+            Assert.True(BDD.ExecuteCommand("INSERT INTO tsf_hoteinfos (hoteinfos_id) VALUES (9101), (9102);" &
+                "INSERT INTO tsf_hote (hote_id, etab_id, hoteinfos_id, hote_elenom, hote_pwd) VALUES (9101, 1, 9101, 'Martin', NULL), (9102, 1, 9102, 'Petit', 'abcde')"), BDD.ErrorMessage)
+            Using t As New Timer With {.Interval = 100}
+                AddHandler t.Tick, Sub()
+                                       For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If f.GetType.Name.Contains("MessageBox") Then f.Close()
+                                       Next
+                                   End Sub
+                t.Start()
+                GetType(GenererPasse.frmMain).GetMethod("GenererPwdKiosk", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, Nothing)
+            End Using
+            Dim ds As DataSet = Nothing
+            Assert.True(BDD.ExecuteSelect("SELECT hote_id, hote_pwd FROM tsf_hote WHERE hote_id IN (9101, 9102) ORDER BY hote_id", "Hote", ds), BDD.ErrorMessage)
+            Assert.Matches("^[a-z0-9]{5}$", ds.Tables(0).Rows(0)("hote_pwd").ToString)
+            Assert.Equal("abcde", ds.Tables(0).Rows(1)("hote_pwd").ToString)
+        Finally
+            BDD.ExecuteCommand("DELETE FROM tsf_hote WHERE hote_id IN (9101, 9102); DELETE FROM tsf_hoteinfos WHERE hoteinfos_id IN (9101, 9102)")
+            frm.Close()
+            Directory.Delete(Dossier, True)
+        End Try
+    End Sub
+
 End Class
