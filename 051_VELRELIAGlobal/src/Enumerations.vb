@@ -341,6 +341,7 @@ Public Enum Acte
     TSF_Old_Acte_RecupSiecleReussi = 1563
     TSF_Old_Acte_SiecleReussiAvecAvoir = 1564
     TSPark_NbEntree = 1565
+    TSR_Reserv_DebManu = Debit_Collectif_Reservation
     TSResto_Acte_PrisR = 1566
     Validation = 1567
     ValidationBe = 1568
@@ -350,6 +351,28 @@ Public Enum Acte
     VenteDirecte = ArticleAVendre
     Verrou = 1573
     WARNING = 1574
+    ENCAISS_HOTE = Encaissement
+    DEPART_HOTE = 1575
+    ENCAISS_DIVERS = 1576
+    ENCAISS_RESTO = 1577
+    RETRO_RESTO = 1578
+    A_Export = 1579
+    AffectManuel = Reaffectation
+    EncaissManuel = Encaissement
+    PaiSepa = PaiementSepare
+    PrelevManuel = Prelevement
+    RemboursManuel = Remboursement
+    SelfService = Self
+    SnackBar = Cafeteria
+    VirementELRETRA = 1580
+    VirementManuel = Transfert
+    Correctif = 1581
+    TransfertEtablissement = Transfert
+    Acompte_Reps = 1582
+    Redevance = 1583
+    ActionCulturelle = 1584
+    Subvention = 1585
+    Dotation = 1586
 End Enum
 
 Public Enum ActionPresentMax
@@ -532,7 +555,7 @@ Public Enum Appli
     ACCESS_PEAGE = 38
     AccesSite = 39
     Accueil = 40
-    Accès = 41
+    Accès = Acces
     actif = 42
     Administration = 43
     AETicket = 44
@@ -593,7 +616,7 @@ Public Enum Appli
     Config = 92
     Configuration = 93
     Connexion = 94
-    CONSULT = 95
+    CONSULT = Consultation
     Conteneur = 96
     control = 97
     Controles = 98
@@ -668,7 +691,7 @@ Public Enum Appli
     Module_Restaurant = 163
     Module_Retard = 164
     ModuleAidePersonnalisee = Aide
-    Montant = 165
+    Montant = Aide
     Obligeo = 166
     OP_ACC = 167
     OP_CFT = 168
@@ -743,7 +766,7 @@ Public Enum Appli
     TS_Resto = 225
     TS_SELF = Self
     TSA = 226
-    TSAcces = 227
+    TSAcces = Acces
     TSAnnexe = 228
     TSBoutique = 229
     TSCantine = 230
@@ -773,7 +796,7 @@ Public Enum Appli
     TSRestoPERS = 252
     TSRestoStock = 253
     TSScolaire = 254
-    TSSelf = 255
+    TSSelf = Self
     TSSurveillante = 256
     TSTarif = 257
     Turbo_Acces = 258
@@ -785,6 +808,11 @@ Public Enum Appli
     VIP = 264
     Vision = 265
     VoucherVie = 266
+    Pension = 273
+    CreanceDeRestauration = 274
+    TransacSecu = 275
+    ServiceFixe = 276
+    ESPACE_NUM = EspaceNum
     ' Noms lus par 042 EspaceNum : paiement en ligne (TSC_Compte -2 et Appli 33, comme 062 frmEncaiss),
     ' prix du déjeuner et compte du self, forfait sur la créance ELRETRA
     EmailPaiement = EspaceNum
@@ -807,6 +835,21 @@ Public Enum Applis
     SAB = 270
     TE = 271
     VF = 272
+End Enum
+
+''' <summary>
+''' Autre version de Appli : TSmartTheque n'a pas de nom dans Appli et suit la suite de Applis.
+''' </summary>
+Public Enum Applications
+    TS = Appli.TS
+    TSmartTheque = 273
+End Enum
+
+''' <summary>
+''' Autre version de Acte : VenteJournee n'a pas de nom dans Acte et suit sa suite.
+''' </summary>
+Public Enum TypeActe
+    VenteJournee = 1575
 End Enum
 
 Public Enum AujourdhuiDemain
@@ -997,6 +1040,17 @@ Public Enum CompteAffecte
     Tous = 135
     TransfertDesProvisions = 136
     Usager = 137
+    HoteCantine = 138
+    InviteCantine = 139
+    InviteBDCantine = 140
+    HotePhoto = 141
+    InvitePhoto = 142
+    InviteBDPhoto = 143
+    HotesTarifs = 144
+    InvitesTarifs = 145
+    InvitesBDTarifs = 146
+    Potentiel = 147
+    Encaissement = 148
 End Enum
 
 Public Enum ELRETRASaisieMultiple
@@ -1669,6 +1723,7 @@ Public Enum Filtre
     Filtre_Hote_LstPrelevTS = 32
     Kiosk = 33
     UserFilter = 34
+    HoteJet = 35
 End Enum
 
 Public Enum Frequence
@@ -1722,6 +1777,7 @@ Public Enum KioskFonctionUsed
     EncaissEspece = 2
     Prelevement = 3
     EncaissWeb = 4
+    CHEQUE = EncaissChq
 End Enum
 
 Public Enum LecteurPortable
@@ -1772,6 +1828,7 @@ Public Enum Mode
     Classique = 12
     Commensal = 13
     CONSO = 14
+    Debit = Argent
     [Default] = 15
     DEMI_PENSION = 16
     Demipension = 17
@@ -1807,6 +1864,7 @@ Public Enum Mode
     Maison = 46
     Manuelle = 47
     Midi = 48
+    Mixte = ForfaitModule
     ModeDefaut = 49
     ModeMS = 50
     ModeSM = 51
@@ -2007,6 +2065,8 @@ Public Enum Tri
     TriSelfGroupe = 74
     TypeTaux = 75
     Usage_Groupe = 76
+    Ascendant = 77
+    Descendant = 78
 End Enum
 
 Public Enum TriCarteJetable
@@ -2206,6 +2266,19 @@ Public Enum TypeHote
     TVAPaiement = 78
     TVARemboursement = 79
     Vide = 80
+    Administratif = 81
+    Cafet = 82
+    Heberge = 83
+    Self = 84
+    Axess = 85
+    Pegase = 86
+    Saga = 87
+    Sigale = 88
+    Agence = 89
+    Contractuel = 90
+    Elenia = 91
+    Elelica = 92
+    eleNIC75 = 93
     ENFANT_DU_PERSONNEL = Stagiaire
 End Enum
 
@@ -2330,6 +2403,46 @@ Public Enum Usage
     UsageEXTRA = 98
     Visible = 99
     Visiteur = 100
+End Enum
+
+''' <summary>
+''' Autre nom de CompteAffecte pour les modules comptables ES, NDF, PP, SAB, TE et VF ; suit sa suite.
+''' </summary>
+Public Enum CptAffect
+    EsPaiementEchéance = 149
+    EsPaiementEchéanceStagiaire = 150
+    EsTVAPaiement = 151
+    EsTVARemboursement = 152
+    NDFRemboursement = 153
+    NDFRemboursementStagiaire = 154
+    NDFTVAPaiement = 155
+    NDFTVARemboursement = 156
+    PPAchat = 157
+    PPAchatStagiaire = 158
+    PPTVAPaiement = 159
+    PPTVARemboursement = 160
+    SABTVAPaiement = 161
+    SABTVARemboursement = 162
+    SABVente = 163
+    SABVenteStagiaire = 164
+    TERemboursement = 165
+    VFTVAPaiement = 166
+    VFTVARemboursement = 167
+    VFVente = 168
+    VFVenteStagiaire = 169
+End Enum
+
+' Autres noms (autre version des énumérations) employés par TSCompta.
+Public Enum ApplicationProduitFinancier
+    FacturationCharlemagne = 170
+End Enum
+
+Public Enum FichierFiltre
+    Compta_HoteCharlemagne = Filtre.FactureCharlemagne
+End Enum
+
+Public Enum NatureHote
+    Hote = TypeHote.Eleve
 End Enum
 
 ''' <summary>

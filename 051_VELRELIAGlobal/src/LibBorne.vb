@@ -16,6 +16,10 @@ Public Class LibBorne
         LibSeul = 1
         BorneSeul = 2
         BorneLib = 3
+        ' Noms employés par les autres parties (autre version de l'énumération)
+        Canonical = 4
+        NomBorne = LibSeul
+        Famille = LibSeul
     End Enum
 
     ''' <summary>
