@@ -820,7 +820,7 @@ Public Class PassageSelf
             ' which is committed and closed here. The later IsOpen test then finds the connection
             ' closed.
             If Not ConfigEVROTEC.Value("bSemiTempsReel", False) Then
-                If Not Resto.SavePassageSelf(_Hote_Id, Acte.Passage, _Usage, _Prix_Montant, _Date_Passage, _Hote_Mode, _Regime_Id, _Borne, _Compte_Id4, _Compte_Id7, GetSoldeArgent(), _Tarif_Num_Tarif.ToString, _Tarif_Lib, iListAnomalie, "", JournalLocal, NumSerieSt, True, _HoteProfil_Forfait_Module, Nothing) Then
+                If Not Resto.SavePassageSelf(_Hote_Id, Acte.Passage, _Usage, _Prix_Montant, _Date_Passage, _Hote_Mode, _Regime_Id, _Borne, _Compte_Id4, _Compte_Id7, GetSoldeArgent(), _Tarif_Num_Tarif.ToString, _Tarif_Lib, iListAnomalie, "", JournalLocal, NumSerieSt, True, _HoteProfil_Forfait_Module) Then
                     _ErreurSauvegarde = True
                     Exit Sub
                 ElseIf Not BDD.ExecuteCommand("COMMIT", False) Then
@@ -860,15 +860,15 @@ Public Class PassageSelf
                                     _ErreurSauvegarde = True
                                     Exit Sub
                                 Else
-                                    Resto.SavePassageSelf(_Hote_Id, Acte.Passage, _Usage, _Prix_Montant, _Date_Passage, _Hote_Mode, _Regime_Id, _Borne, _Compte_Id4, _Compte_Id7, GetSoldeArgent(), _Tarif_Num_Tarif.ToString, _Tarif_Lib, iListAnomalie, "", False, NumSerieSt, True, _HoteProfil_Forfait_Module, Nothing)
+                                    Resto.SavePassageSelf(_Hote_Id, Acte.Passage, _Usage, _Prix_Montant, _Date_Passage, _Hote_Mode, _Regime_Id, _Borne, _Compte_Id4, _Compte_Id7, GetSoldeArgent(), _Tarif_Num_Tarif.ToString, _Tarif_Lib, iListAnomalie, "", False, NumSerieSt, True, _HoteProfil_Forfait_Module)
                                 End If
                             End If
                         Else
-                            Resto.SavePassageSelf(_Hote_Id, Acte.Passage, _Usage, _Prix_Montant, _Date_Passage, _Hote_Mode, _Regime_Id, _Borne, _Compte_Id4, _Compte_Id7, GetSoldeArgent(), _Tarif_Num_Tarif.ToString, _Tarif_Lib, iListAnomalie, "", True, NumSerieSt, True, _HoteProfil_Forfait_Module, Nothing)
+                            Resto.SavePassageSelf(_Hote_Id, Acte.Passage, _Usage, _Prix_Montant, _Date_Passage, _Hote_Mode, _Regime_Id, _Borne, _Compte_Id4, _Compte_Id7, GetSoldeArgent(), _Tarif_Num_Tarif.ToString, _Tarif_Lib, iListAnomalie, "", True, NumSerieSt, True, _HoteProfil_Forfait_Module)
                         End If
                     End If
                 Else
-                    Resto.SavePassageSelf(_Hote_Id, Acte.Passage, _Usage, _Prix_Montant, _Date_Passage, _Hote_Mode, _Regime_Id, _Borne, _Compte_Id4, _Compte_Id7, GetSoldeArgent(), _Tarif_Num_Tarif.ToString, _Tarif_Lib, iListAnomalie, "", True, NumSerieSt, True, _HoteProfil_Forfait_Module, Nothing)
+                    Resto.SavePassageSelf(_Hote_Id, Acte.Passage, _Usage, _Prix_Montant, _Date_Passage, _Hote_Mode, _Regime_Id, _Borne, _Compte_Id4, _Compte_Id7, GetSoldeArgent(), _Tarif_Num_Tarif.ToString, _Tarif_Lib, iListAnomalie, "", True, NumSerieSt, True, _HoteProfil_Forfait_Module)
                 End If
             End If
             ' A pass made with a replacement card marks that card as used for self-service today.
@@ -976,23 +976,23 @@ Public Class PassageSelf
         Dim ht As New Hashtable
         ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Usage, rmUsage.GetString(CStr(CInt(UsageActuel))))
         ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.UsageAbrev, rmUsageAbrev.GetString(CStr(CInt(UsageActuel))))
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Eleve_Com, _Hote_TypeHote)
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Hote_Nom, _Hote_EleNom)
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Hote_Prenom, _Hote_ElePre)
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Hote_Divcod, _Division_Divcod)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.EleCom, _Hote_TypeHote)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Nom, _Hote_EleNom)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Prenom, _Hote_ElePre)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Division, _Division_Divcod)
         ' Tickets for commensal diners leave the diet label blank.
         If _Hote_TypeHote = TypeHote.Commensal Then
-            ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Regime_Lib, "")
+            ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Regime, "")
         Else
-            ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Regime_Lib, _Regime_Lib)
+            ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Regime, _Regime_Lib)
         End If
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Hote_Mode, _Hote_Mode)
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Hote_Carte, _Hote_Carte)
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Hote_Carte2, _Hote_Carte2)
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Tarif_Lib, _Tarif_Lib)
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Etablissement_Nom, _Etab_Nom)
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.CompteurTicket, fMain.Compteur.Valeur)
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Borne, _Borne)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Mode, _Hote_Mode)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Carte1, _Hote_Carte)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Carte2, _Hote_Carte2)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Tarif, _Tarif_Lib)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Etablissement, _Etab_Nom)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.NumeroSerie, fMain.Compteur.Valeur)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.BornePassage, _Borne)
         Try
             ' A missing terminal label leaves the field out instead of stopping the print.
             ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.LibelleBorne, ListLibBorne.GetLibBorne(Appli.SelfService, _Borne, LibBorne.TypeAffichage.AbrevAppliAffichage))
@@ -1001,7 +1001,7 @@ Public Class PassageSelf
         ' These are the cached balances, which stay 0 until SoldeArgent or SoldeRepas has been
         ' read.
         ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.SoldeRepas, _SoldeRepas)
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.SoldeArgentEuro, AmountToDecimal(_SoldeArgent))
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.SoldeArgent, AmountToDecimal(_SoldeArgent))
         ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.NewSoldeRepas, _NewSoldeRepas)
         ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.NewSoldeArgent, _NewSoldeArgent)
         Trans.ImprimerTicketSelf(_PicUsed.Imprimante, ht)
@@ -1009,8 +1009,8 @@ Public Class PassageSelf
     Public Sub ImprimerTicketCarteInconnue(ByVal NumCarte As String)
         Dim ht As New Hashtable
         ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Usage, rmUsage.GetString(CStr(CInt(UsageActuel))))
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Hote_Carte, NumCarte)
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Borne, _Borne)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Carte1, NumCarte)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.BornePassage, _Borne)
         Trans.ImprimerTicketCarteInconnue(_PicUsed.Imprimante, ht)
     End Sub
 #End Region

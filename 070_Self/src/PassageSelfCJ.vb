@@ -433,27 +433,27 @@ Public Class PassageSelfCJ
     Public Sub ImprimerTicket()
 
         Dim ChampsTicket As Hashtable = New Hashtable
-        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.typeHote, rmUsage.GetString(CStr(UsageActuel)))
-        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.typeHoteAbrev, rmUsageAbrev.GetString(CStr(UsageActuel)))
-        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.typeHoteEtab, "3")
-        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.infosup1Num, rmMsg.GetString("carte_jetable") & " " & CStr(_Jet_Cj) & " " & _Jet_Utilisateur)
-        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.infosup1Lib, "")
-        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.infosup2Num, "")
-        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.InfoSup2Lib, "")
-        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.InfoSup3Num, Nothing)
-        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.InfoSup3Lib, _Jet_Cj)
-        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.InfoSup4Num, "")
-        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.InfoSup4Lib, "")
-        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.etabnom, _Etab_Nom)
-        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.Compteur, fMain.Compteur.Valeur)
+        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.Usage, rmUsage.GetString(CStr(UsageActuel)))
+        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.UsageAbrev, rmUsageAbrev.GetString(CStr(UsageActuel)))
+        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.EleCom, "3")
+        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.Nom, rmMsg.GetString("carte_jetable") & " " & CStr(_Jet_Cj) & " " & _Jet_Utilisateur)
+        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.Prenom, "")
+        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.Division, "")
+        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.Regime, "")
+        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.Carte2, Nothing)
+        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.Carte1, _Jet_Cj)
+        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.Tarif, "")
+        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.MsgEleve, "")
+        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.Etablissement, _Etab_Nom)
+        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.NumeroSerie, fMain.Compteur.Valeur)
         ' The printed balance is one less than the cached balance and never below 0. For example,
         ' a quota of 10 with 3 counted passages gives 7, printed as 6.
         Dim iSolde As Integer = SoldePassage - 1
         If iSolde < 0 Then
             iSolde = 0
         End If
-        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.compteLib, iSolde)
-        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.rechprixtotal, "")
+        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.SoldeRepas, iSolde)
+        ChampsTicket.Add(frmTransPIC.ChampsUtilsTicket.MontantTotal, "")
         Trans.ImprimerTicketSelf(_PicUsed.Imprimante, ChampsTicket)
     End Sub
     Private Sub SelectCJ(ByVal CarteS As String, ByVal Etabs As String)

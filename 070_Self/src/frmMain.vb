@@ -315,7 +315,7 @@ forcage_borne1:
                 End If
             Case Keys.C
                 If e.Control = True Then
-                    fBiometrie = AfficherForm(fBiometrie, GetType(frmBiometrie))
+                    fBiometrie = AfficherForm(fBiometrie, GetType(frmBiometrieNettoyage))
                 End If
             Case Keys.G
                 If e.Control = True Then
@@ -1465,7 +1465,7 @@ forcage_borne1:
         If bCarteOublie Then
             bCarteOublie = False
             If bCJ = False Then
-                Trans_Afficher(GetFirstLecteurBorne(iNumBorne), sNom, sPrenom, frmTransPIC.Voyant.Eteint, 0, frmTransPIC.Defilement.Aucun, 0, False, Nothing, False)
+                Trans_Afficher(GetFirstLecteurBorne(iNumBorne), sNom, sPrenom, frmTransPIC.Voyant.Aucun, 0, frmTransPIC.Defilement.Statique, 0, False, Nothing, False)
                 TraiterPassageCarteOublie(iHoteId, iNumBorne)
             Else
                 TraiterPassageCarteOublieCJ(iCarte, iNumBorne)
@@ -1989,7 +1989,7 @@ forcage_borne1:
 
             For i As Integer = 1 To BorneSelf.Count
                 If BorneSelf(i).Active Then
-                    Trans_Afficher(GetFirstLecteurBorne(i), "Total repas Borne " & i, BorneSelf(i).TotalRepas, frmTransPIC.Voyant.Eteint, Nothing, False)
+                    Trans_Afficher(GetFirstLecteurBorne(i), "Total repas Borne " & i, BorneSelf(i).TotalRepas, frmTransPIC.Voyant.Aucun, Nothing, False)
                 End If
             Next
 

@@ -97,7 +97,7 @@ Module modFonctions
     Public Sub Trans_SetMessageBloque(ByVal PIC As VELRELIA.DriverPIC.CartePIC)
         ' Six spaces plus a 34-character left pad make 40 characters, matching the 40-character
         ' right-padded second line for the two-line scroll.
-        Trans_Afficher(PIC, "      " + LSet(rmMessage.GetString("Afficheur.Bloque"), 34), RSet(rmMessage.GetString("Afficheur.Bloque"), 40), VELRELIA.DriverPIC.frmTransPIC.Voyant.Rouge, 0, VELRELIA.DriverPIC.frmTransPIC.Defilement.Bilineaire, 0, False)
+        Trans_Afficher(PIC, "      " + LSet(rmMessage.GetString("Afficheur.Bloque"), 34), RSet(rmMessage.GetString("Afficheur.Bloque"), 40), VELRELIA.DriverPIC.frmTransPIC.Voyant.Rouge, 0, VELRELIA.DriverPIC.frmTransPIC.Defilement.Statique, 0, False)
     End Sub
 
 
@@ -106,7 +106,7 @@ Module modFonctions
     End Sub
 
     Public Sub Trans_SetMessageVeille(ByVal PIC As VELRELIA.DriverPIC.CartePIC)
-        Trans_Afficher(PIC, LSet(rmMessage.GetString("Afficheur.PassezVotreCarte"), 40), RSet(rmMessage.GetString("Afficheur.PassezVotreCarte"), 40), VELRELIA.DriverPIC.frmTransPIC.Voyant.Rouge, 0, VELRELIA.DriverPIC.frmTransPIC.Defilement.Bilineaire, 0, True)
+        Trans_Afficher(PIC, LSet(rmMessage.GetString("Afficheur.PassezVotreCarte"), 40), RSet(rmMessage.GetString("Afficheur.PassezVotreCarte"), 40), VELRELIA.DriverPIC.frmTransPIC.Voyant.Rouge, 0, VELRELIA.DriverPIC.frmTransPIC.Defilement.Statique, 0, True)
     End Sub
 
     Public Sub Trans_SynchroDateTime(ByVal borne As Integer)
@@ -489,7 +489,7 @@ Module modFonctions
             Dim ResultatRequete As Object
             ' The date range runs from the start of the passage day to the start of the next day.
             ' A configured count of 0 is sent as -1.
-            ResultatRequete = Resto.GetNbPassages(P.Hote_Id, Acte.AccesSelf, UsageActuel, P.DatePassage.Date, P.DatePassage.AddDays(1).Date, IIf(NbPassageBornePrincipaleDuJour = 0, -1, NbPassageBornePrincipaleDuJour))
+            ResultatRequete = VELRELIA.Global.Resto.GetNbPassages(P.Hote_Id, Acte.AccesSelf, UsageActuel, P.DatePassage.Date, P.DatePassage.AddDays(1).Date, IIf(NbPassageBornePrincipaleDuJour = 0, -1, NbPassageBornePrincipaleDuJour))
             If ResultatRequete = 0 Then 'On empêche qu'un convive n'utilise ce procédé pour se faire rembourser
                 MsgRetour = rmAnomalie.GetString(Anomalie.ReservationAutreBorne)
                 P.ListeAnomalie.Add(Anomalie.ReservationAutreBorne)
@@ -1233,12 +1233,12 @@ Module modFonctions
                 End If
 
             Case VELRELIA.Global.CarteSpeciale.NbRepas
-                Dim nbrepas As Integer = Resto.GetTotalRepas(Now, Acte.AccesSelf, UsageActuel)
+                Dim nbrepas As Integer = VELRELIA.Global.Resto.GetTotalRepas(Now, Acte.AccesSelf, UsageActuel)
                 ' The total adds regular and disposable-card meals.
                 nbrepas += CarteJetable.GetTotalRepas(Now, Acte.AccesSelf, UsageActuel)
                 Trans_Afficher(PIC, "Total Repas", nbrepas)
             Case VELRELIA.Global.CarteSpeciale.NbReserv
-                Trans_Afficher(PIC, "Total Reservations", Reserv.GetTotalReserv(Now, Appli.Libre_Service, UsageActuel))
+                Trans_Afficher(PIC, "Total Reservations", VELRELIA.Global.Reserv.GetTotalReserv(Now, Appli.Libre_Service, UsageActuel))
             Case VELRELIA.Global.CarteSpeciale.VerrouillerClavier
                 If fMain.VerrouClavier.Verrouille Then
                     fMain.ClavierDeverrouille()
@@ -1346,11 +1346,11 @@ Module modFonctions
             If LigneDeCmd.ModePointage Then
                 If NumBorne = 1 Then TotalRp = FileModePointage.Passages
             Else
-                b.TotalEleves = Resto.GetTotalRepas(Now, Acte.AccesSelf, UsageActuel, TypeHote.Personnel, NumBorne)
+                b.TotalEleves = VELRELIA.Global.Resto.GetTotalRepas(Now, Acte.AccesSelf, UsageActuel, TypeHote.Personnel, NumBorne)
                 TotalRp += b.TotalEleves
-                b.TotalCommensaux = Resto.GetTotalRepas(Now, Acte.AccesSelf, UsageActuel, TypeHote.Commensaux, NumBorne)
+                b.TotalCommensaux = VELRELIA.Global.Resto.GetTotalRepas(Now, Acte.AccesSelf, UsageActuel, TypeHote.Commensaux, NumBorne)
                 TotalRp += b.TotalCommensaux
-                b.TotalStagiaires = Resto.GetTotalRepas(Now, Acte.AccesSelf, UsageActuel, TypeHote.Enfant, NumBorne)
+                b.TotalStagiaires = VELRELIA.Global.Resto.GetTotalRepas(Now, Acte.AccesSelf, UsageActuel, TypeHote.Enfant, NumBorne)
                 TotalRp += b.TotalStagiaires
                 b.TotalJetables = CarteJetable.GetTotalRepas(Now, Acte.AccesSelf, UsageActuel, NumBorne)
                 TotalRp += b.TotalJetables

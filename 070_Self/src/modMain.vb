@@ -34,7 +34,7 @@ Module modMain
     Public fPlageHoraire As frmPlageHoraire
     Public fListePassage As frmListePassage
     Public fSplash As frmSplash = New frmSplash
-    Public fBiometrie As frmBiometrie
+    Public fBiometrie As frmBiometrieNettoyage
 
     Public AppliUsed As Hashtable = New Hashtable
     Public JournalLocal As Boolean
@@ -50,7 +50,7 @@ Module modMain
 
     Public SelfBloque As Boolean
 
-    Public HeureLancement As DateTime
+    Public HeureLancement As Date
     Public BorneSelf As Dictionary(Of Integer, TS_Borne) = New Dictionary(Of Integer, TS_Borne)
     Public HtCtrlAff As Hashtable = New Hashtable
     Public HtLimiteCouvert As Hashtable
@@ -96,7 +96,7 @@ Module modMain
     ''' <summary>
     ''' Dernière date de passage.
     ''' </summary>
-    Public datePassage As DateTime = Now
+    Public datePassage As Date = Now
 
 
     Sub Demarrage()
@@ -571,7 +571,7 @@ Module modMain
 ' Asks for a folder until PreparationSelf.zip exists there or the user cancels. The chosen folder
 ' is saved to sCheminUSB for the next start, and cancelling ends the program.
 scan:
-                    If File.Exists(source) = False Then
+                    If System.IO.File.Exists(source) = False Then
 
                         msgBox.Show("Dans la fenêtre qui va s'afficher, veuillez" & vbCrLf & _
                                      "préciser où se trouve la préparation de repas.", Application.ProductName, _
@@ -590,7 +590,7 @@ scan:
                     End If
 
 
-                    If File.Exists(source) = False Then GoTo scan
+                    If System.IO.File.Exists(source) = False Then GoTo scan
 
 exitProc:
                     If source = "" Then
@@ -635,7 +635,7 @@ exitProc:
                             End If
 
 
-                        Loop While Not File.Exists(source)
+                        Loop While Not System.IO.File.Exists(source)
 
                     End If
 
