@@ -995,7 +995,7 @@ Public Class PassageSelf
         ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.BornePassage, _Borne)
         Try
             ' A missing terminal label leaves the field out instead of stopping the print.
-            ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.LibelleBorne, ListLibBorne.GetLibBorne(Appli.SelfService, _Borne, LibBorne.TypeAffichage.AbrevAppliAffichage))
+            ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.LibelleBorne, ListLibBorne.GetLibBorne(Appli.SelfService, _Borne, LibBorne.TypeAffichage.LibSeul))
         Catch ex As Exception
         End Try
         ' These are the cached balances, which stay 0 until SoldeArgent or SoldeRepas has been

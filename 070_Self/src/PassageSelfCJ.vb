@@ -394,7 +394,7 @@ Public Class PassageSelfCJ
             OpenOk = False
             ' The pre-control entry is cleared only after the save reached this point. After an
             ' exception it remains.
-            CarteJetable.DeletePassagePreControl(_Jet_Id, True)
+            Resto.DeletePassagePreControl(_Jet_Id, True)
 
             IsErreur = False
         Catch ex As Exception

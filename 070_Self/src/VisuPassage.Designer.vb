@@ -82,7 +82,7 @@ Partial Class VisuPassage
         Me.grdPassage.Location = New System.Drawing.Point(9, 6)
         Me.grdPassage.MarqueeText = ""
         Me.grdPassage.ModeEdit = VELRELIA.ControlsLook.ModeEdit.ReadOnly
-        Me.grdPassage.ModeExpand = VELRELIA.ControlsLook.ModeExpand.Toutes
+        Me.grdPassage.ModeExpand = VELRELIA.ControlsLook.ModeExpand.Natif
         Me.grdPassage.Name = "grdPassage"
         Me.grdPassage.NbSelect = Nothing
         Me.grdPassage.RowSelectors = Infragistics.Win.DefaultableBoolean.[Default]
@@ -134,7 +134,7 @@ Partial Class VisuPassage
         Me.grdRecap.Location = New System.Drawing.Point(9, 6)
         Me.grdRecap.MarqueeText = ""
         Me.grdRecap.ModeEdit = VELRELIA.ControlsLook.ModeEdit.ReadOnly
-        Me.grdRecap.ModeExpand = VELRELIA.ControlsLook.ModeExpand.Toutes
+        Me.grdRecap.ModeExpand = VELRELIA.ControlsLook.ModeExpand.Natif
         Me.grdRecap.Name = "grdRecap"
         Me.grdRecap.NbSelect = Nothing
         Me.grdRecap.RowSelectors = Infragistics.Win.DefaultableBoolean.[Default]

@@ -80,7 +80,7 @@ Partial Class frmListePassage
         Me.cmdCalculer = New Infragistics.Win.Misc.UltraButton
         Me.grdAbsents = New VELRELIA.ControlsLook.TS_Grid
         Me.UltraTabSharedControlsPage1 = New Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
-        Me.tabPassage = New VELRELIA.ControlsLook.TS_TabControl(Me.components)
+        Me.tabPassage = New VELRELIA.ControlsLook.TS_TabControl()
         Me.chkAbsRepasInclureOpp = New System.Windows.Forms.CheckBox
         Me.tabPagePassage.SuspendLayout()
         Me.GroupBox3.SuspendLayout()
@@ -211,7 +211,7 @@ Partial Class frmListePassage
         Me.grdPassage.Location = New System.Drawing.Point(18, 96)
         Me.grdPassage.MarqueeText = ""
         Me.grdPassage.ModeEdit = VELRELIA.ControlsLook.ModeEdit.Aucun
-        Me.grdPassage.ModeExpand = VELRELIA.ControlsLook.ModeExpand.Aucun
+        Me.grdPassage.ModeExpand = VELRELIA.ControlsLook.ModeExpand.Natif
         Me.grdPassage.Name = "grdPassage"
         Me.grdPassage.NbSelect = 0
         Me.grdPassage.RowSelectors = Infragistics.Win.DefaultableBoolean.[Default]
@@ -401,7 +401,7 @@ Partial Class frmListePassage
         Me.grdAbsents.Location = New System.Drawing.Point(18, 96)
         Me.grdAbsents.MarqueeText = ""
         Me.grdAbsents.ModeEdit = VELRELIA.ControlsLook.ModeEdit.Aucun
-        Me.grdAbsents.ModeExpand = VELRELIA.ControlsLook.ModeExpand.Aucun
+        Me.grdAbsents.ModeExpand = VELRELIA.ControlsLook.ModeExpand.Natif
         Me.grdAbsents.Name = "grdAbsents"
         Me.grdAbsents.NbSelect = 0
         Me.grdAbsents.RowSelectors = Infragistics.Win.DefaultableBoolean.[Default]

@@ -65,7 +65,7 @@ Partial Public Class frmListePassage
         If Variables.User_Id <> -99 OrElse Autorisation.TypeAcces(Droit.Gestion_Du_Journal_De_Passage) <> TypeAcces.Lecture_seule Then
 
             ' Si ACR autorisé : possibilité de supprimer un passage
-            If Not Autorisation.IsAccesModule(CInt(1008)) Then
+            If Autorisation.TypeAcces(CInt(1008)) = VELRELIA.Global.TypeAcces.AucunAcces Then
                 cmdSupprimer.Enabled = False
             End If
 

@@ -172,7 +172,7 @@ Partial Class frmListeRecherche
         Me.grdListeConvive.Location = New System.Drawing.Point(3, 3)
         Me.grdListeConvive.MarqueeText = ""
         Me.grdListeConvive.ModeEdit = VELRELIA.ControlsLook.ModeEdit.[ReadOnly]
-        Me.grdListeConvive.ModeExpand = VELRELIA.ControlsLook.ModeExpand.None
+        Me.grdListeConvive.ModeExpand = VELRELIA.ControlsLook.ModeExpand.Natif
         Me.grdListeConvive.Name = "grdListeConvive"
         Me.grdListeConvive.NbSelect = 0
         Me.grdListeConvive.RowSelectors = Infragistics.Win.DefaultableBoolean.[Default]

@@ -565,7 +565,7 @@ Module modFonctions
                 ' refuse the passage. It only names that terminal.
                 If Not LigneDeCmd.ModePointage AndAlso P.IsRepasReservSurUneBorneASimuler Then
                     Try
-                        P.CtrlPassage.MessageL1 = "Passage sur " & ListLibBorne.GetLibBorne(Appli.Libre_Service, P.Borne, LibBorne.TypeAffichage.Plein)
+                        P.CtrlPassage.MessageL1 = "Passage sur " & ListLibBorne.GetLibBorne(Appli.Libre_Service, P.Borne, LibBorne.TypeAffichage.BorneLib)
                     Catch ex As Exception
                         P.CtrlPassage.MessageL1 = "Passage sur la borne " & P.Borne
                     End Try
@@ -849,7 +849,7 @@ Module modFonctions
             If P.ListeAnomalie.Count > 0 Then
                 Trans.Beep(P.PicUsed.Adresse)
                 VELRELIA.Audio.Player.JouerSonBeep()
-                If ModeRs232 Then Trans.SetTrameDirectRS232(ControlChars.Bell)
+                If ModeRs232 Then Trans.SetTrameDirectRS232(Chr(7))
             End If
 
             lstTrace.Add(New String() {"SauvePassage", cStopWatch.ElapsedMilliseconds.ToString})

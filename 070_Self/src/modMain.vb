@@ -117,7 +117,7 @@ Module modMain
             ' AnalyseConfigEVROTEC creates Trans and fills BorneSelf, and everything below depends on
             ' both.
             If Not AnalyseConfigEVROTEC(RaisonKO) Then
-                msgBox.Show(rmMsg.GetString("erreur_evrotec") & vbCrLf & RaisonKO & vbCrLf & vbCrLf & rmMsg.GetString("impossible_continuer"), "STOP", , MessageBoxIcon.Warning)
+                msgBox.Show(rmMsg.GetString("erreur_evrotec") & vbCrLf & RaisonKO & vbCrLf & vbCrLf & rmMsg.GetString("impossible_continuer"), "STOP", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Application.Exit()
                 Exit Sub
             End If
@@ -319,7 +319,7 @@ Module modMain
                         iId += 1
 
                         ' -- Booléen "Active" a pour déterminer si l'Interface active.
-                        curBorne.Active = (cPic.Etat = CartePIC.EtatPIC.Active)
+                        curBorne.Active = (cPic.Etat = CartePIC.EtatPIC.Actif)
 
                         ' -- Parcourt les cartes pour affecter les bons lecteurs / afficheurs / Imprimaintes à la collection Borne.
                         Select Case iId
@@ -409,6 +409,49 @@ Module modMain
 
     End Sub
 
+
+    ''' <summary>
+    ''' Initialisation de l'écran : un affichage par borne du self (Aff1, Aff2), rangé dans
+    ''' HtCtrlAff sous le numéro de la borne ; un affichage sans borne est caché.
+    ''' </summary>
+    Sub InitEcran()
+        Dim Affs() As TS_PassageHote = {fMain.Aff1, fMain.Aff2}
+        Dim i As Integer = 0
+
+        HtCtrlAff.Clear()
+        For Each b As TS_Borne In BorneSelf.Values
+            If i > Affs.GetUpperBound(0) Then Exit For
+            Affs(i).NumBorne = b.Numero
+            Affs(i).Visible = True
+            HtCtrlAff.Add(b.Numero, Affs(i))
+            i += 1
+        Next
+        For j As Integer = i To Affs.GetUpperBound(0)
+            Affs(j).Visible = False
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Initialisation de la liaison avec les lecteurs (démarrage, rechargement de l'EVROTEC,
+    ''' reprise du repas, sauvegarde biométrique), puis relance de la scrutation.
+    ''' </summary>
+    Public Sub InitTrans()
+        fMain.tmrScrut.Stop()
+
+        ' The RS232 reader keeps the port opened at its creation; the PIC bus is reset, purged and
+        ' its clocks synchronised.
+        If Not ModeRs232 Then
+            Trans.PortCom = Variables.ConfigEVROTEC.Value("iPortComSelf", 1)
+            Trans.RazCommunication()
+            Trans.Purger()
+            Trans.SynchroDateTime()
+        End If
+
+        fMain.tmrScrut.Start()
+        fMain.tmrSurveil.Start()
+        ' tmrRepas stays off in pointage mode, where tmrSurveil_Tick watches for the meal change.
+        If Not LigneDeCmd.ModePointage Then fMain.tmrRepas.Start()
+    End Sub
 
     ''' <summary>
     ''' frm is passed ByVal, so the caller must store the returned form. A new instance uses
@@ -683,7 +726,7 @@ exitProc:
         Dim RaisonKO As String = ""
 
         ' Config article # 1
-        If VerifConfig.VerifCompte(RaisonKO) = VerifConfig.Result.KO Then
+        If VerifConfig.VerifCompte(RaisonKO) = VerifConfig.Result.Erreur Then
             msgBox.Show(rmMsg.GetString("erreur_param1"), Application.ProductName, _
                          MessageBoxButtons.OK, MessageBoxIcon.Error)
             Application.Exit()
@@ -691,7 +734,7 @@ exitProc:
         End If
 
         ' Config article Liaison Compte
-        If VerifConfig.VerifLiaisonCompte(IIf(AppliUsed.Contains(Appli.SelfAvecReservation), Appli.Reservation, Appli.Self)) = VerifConfig.Result.KO Then
+        If VerifConfig.VerifLiaisonCompte(IIf(AppliUsed.Contains(Appli.SelfAvecReservation), Appli.Reservation, Appli.Self)) = VerifConfig.Result.Erreur Then
             System.Windows.Forms.MessageBox.Show(rmMsg.GetString("erreur_param1"), Application.ProductName, _
                                  MessageBoxButtons.OK, MessageBoxIcon.Error)
             Application.Exit()
@@ -700,7 +743,7 @@ exitProc:
 
 
         ' Config article #2
-        If VerifConfig.VerifPlageHoraire() = VerifConfig.Result.KO Then
+        If VerifConfig.VerifPlageHoraire() = VerifConfig.Result.Erreur Then
             msgBox.Show(rmMsg.GetString("erreur_param2"), Application.ProductName, _
                         MessageBoxButtons.OK, MessageBoxIcon.Error)
             Application.Exit()
@@ -713,7 +756,7 @@ exitProc:
         listeAppli.ValueListItems.Add(Appli.Self, "Self")
 
         RaisonKO = ""
-        If VerifConfig.VerifTarif(listeAppli, RaisonKO) = VerifConfig.Result.KO Then
+        If VerifConfig.VerifTarif(listeAppli, RaisonKO) = VerifConfig.Result.Erreur Then
             msgBox.Show(rmMsg.GetString("erreur_param3"), Application.ProductName, _
                          MessageBoxButtons.OK, MessageBoxIcon.Error)
             Application.Exit()
@@ -722,7 +765,7 @@ exitProc:
 
 
         ' Config article #4
-        If VerifConfig.VerifCodeEtab() = VerifConfig.Result.KO Then
+        If VerifConfig.VerifCodeEtab() = VerifConfig.Result.Erreur Then
             msgBox.Show(rmMsg.GetString("erreur_param4"), Application.ProductName, _
                          MessageBoxButtons.OK, MessageBoxIcon.Error)
             Application.Exit()
@@ -731,7 +774,7 @@ exitProc:
 
 
         ' Config article #5
-        If VerifConfig.VerifRepas() = VerifConfig.Result.KO Then
+        If VerifConfig.VerifRepas() = VerifConfig.Result.Erreur Then
             msgBox.Show(rmMsg.GetString("erreur_param5"), Application.ProductName, _
                         MessageBoxButtons.OK, MessageBoxIcon.Error)
             Application.Exit()
@@ -940,7 +983,7 @@ exitProc:
             PortBDD = Variables.ConfigEVROTEC.Value("iPortIpReseau")
 
             Dim strReseau As String = "Server=" & IpBDD & ";Port=" & PortBDD & ";User Id=" & _
-               VELRELIA.Passe.Secret.PG_USER & ";Password=" & Passe.Secret.PG_PWD & _
+               VELRELIA.Passe.Secret.PG_USER & ";Password=" & VELRELIA.Passe.Secret.PG_PWD & _
                ";Database=" & BDDName & ";Encoding=UNICODE;"
 
             ' In semi-real-time mode the network string goes to BDDServeur, and BDD is pointed at
@@ -977,7 +1020,7 @@ exitProc:
             ' The string always targets 127.0.0.1. sIpLocal is only stored in Variables.IpBDD.
             Dim strLocal As String = "Server=127.0.0.1;Port=" & PortBDD & _
                 ";User Id=" & VELRELIA.Passe.Secret.PG_USER & _
-                ";Password=" & Passe.Secret.PG_PWD & ";Database=" & BDDName & _
+                ";Password=" & VELRELIA.Passe.Secret.PG_PWD & ";Database=" & BDDName & _
                 ";Encoding=UNICODE;"
 
             'Case Timeout Local

@@ -68,7 +68,7 @@ Partial Class MyApplication
                 ' Activation errors are ignored, and this process ends either way.
                 Try
                     AppActivate(pid)
-                    Affichage.SetFocusAppli(Diagnostics.Process.GetProcessById(pid).MainWindowHandle)
+                    Environnement.SetFocusAppli(Diagnostics.Process.GetProcessById(pid).ProcessName)
                 Catch
                 End Try
                 End
