@@ -1079,7 +1079,7 @@ forcage_borne1:
         End If
     End Sub
 
-    Public Sub Aff_Forcage_Click(ByVal NumBorne As Integer)
+    Public Sub Aff_Forcage_Click(ByVal NumBorne As Integer) Handles Aff1.Forcage_Click, Aff2.Forcage_Click
         If Me.VerrouClavier.Verrouille = True Then
             DeverrouillerClavier()
             Exit Sub

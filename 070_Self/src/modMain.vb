@@ -238,6 +238,7 @@ Module modMain
             Trans = New frmTransPIC(Appli.Self)
             Trans.AppliConteneur = Appli.Self
         End If
+        AddHandler Trans.EtatPrinter, AddressOf fMain.Trans_EtatPrinter
 
         ' -- S'il n'y a aucune carte, on sort.
         htSelf = Trans.CartesPIC

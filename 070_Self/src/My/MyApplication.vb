@@ -93,7 +93,7 @@ Partial Class MyApplication
     End Sub
 
     Private Sub MyApplication_UnhandledException(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs) Handles Me.UnhandledException
-        ErreurInconnue(sender, e)
+        ErreurInconnue(sender, New System.Threading.ThreadExceptionEventArgs(e.Exception))
     End Sub
 
 End Class
