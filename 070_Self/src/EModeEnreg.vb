@@ -1,3 +1,4 @@
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("VELRELIA.Tests")>
 ''' <summary>
 ''' Mode d'enregistrement des passages (clé "Mode" de l'EVROTEC) : connecté, les passages des cartes
 ''' jetables vont d'abord au serveur ; déconnecté, au journal local.
