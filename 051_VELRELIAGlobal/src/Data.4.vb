@@ -153,7 +153,7 @@ Partial Public Class Data
         ListeAide = New DataSet()
         ' With the amount module inactive, no aid is ever computed and the database is not
         ' queried.
-        If Not ListAppli(Appli.Montant).IsActivate() Then
+        If Not ListAppli.ContainsKey(Appli.Montant) OrElse Not ListAppli(Appli.Montant).IsActivate() Then
             Return 0
         End If
 

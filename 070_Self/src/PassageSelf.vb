@@ -546,7 +546,7 @@ Public Class PassageSelf
         If IsBitTrue(_ExploitSelf.ExploitSelf_Autorisations, 19) Then
             Return True
         Else
-            Return Resto.IsRepasPrevu(_Hote_Id, _Date_Passage, _Usage, _Borne, ConfigGeneral.Config_Semaine_Actuel, IIf(PicUsed.Application = 22, Appli.Cafeteria, Appli.SelfService))
+            Return Resto.IsRepasPrevu(_Hote_Id, _Date_Passage, _Usage, _Borne, ConfigGeneral.Config_Semaine_Actuel, IIf(PicUsed.Application = 22, Appli.Cafeteria, Appli.Self))
         End If
     End Function
     Public Function IsRepasReserv() As Boolean
@@ -568,7 +568,7 @@ Public Class PassageSelf
                         Else
                             ' Bookings are always looked up as self-service, even when iBorne is a
                             ' simulated terminal.
-                            If Reserv.IsRepasReserv(_Hote_Id, _Date_Passage, Appli.SelfService, _Usage, iBorne) Then
+                            If Reserv.IsRepasReserv(_Hote_Id, _Date_Passage, Appli.Self, _Usage, iBorne) Then
                                 ' A found booking marks the meal as reserved unless bit 34 is set.
                                 ' The diner passes either way.
                                 _RepasReserve = Not IsBitTrue(_ExploitSelf.ExploitSelf_Autorisations, 34)
@@ -803,7 +803,7 @@ Public Class PassageSelf
             Dim NumSerieSt As String = NumSerie.ToString
 
             'Request 6851- Prix change - pass the price change without anomalies
-            If _PrixRepas = Nothing OrElse ListAppli(Appli.Caisse).IsActivate Then
+            If _PrixRepas = Nothing OrElse (ListAppli.ContainsKey(Appli.Caisse) AndAlso ListAppli(Appli.Caisse).IsActivate) Then
                 _PrixDernierRepas = GetPrixRepas()
             Else
                 _PrixDernierRepas = _PrixRepas
@@ -874,7 +874,7 @@ Public Class PassageSelf
             ' A pass made with a replacement card marks that card as used for self-service today.
             ' A failure aborts the save before the meal file is written.
             If _CarteRemplace_Carte.Length > 0 Then
-                If Not VELRELIA.Global.Data.MarquerCarteRemplaceCommeUtilisee(Appli.SelfService, _Hote_Id, CInt(_CarteRemplace_Carte), Date.Today) Then
+                If Not VELRELIA.Global.Data.MarquerCarteRemplaceCommeUtilisee(Appli.Self, _Hote_Id, CInt(_CarteRemplace_Carte), Date.Today) Then
                     _ErreurSauvegarde = True
                     Exit Sub
                 ElseIf CInt(_CarteRemplace_Carte) < 65525 Then
@@ -995,7 +995,7 @@ Public Class PassageSelf
         ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.BornePassage, _Borne)
         Try
             ' A missing terminal label leaves the field out instead of stopping the print.
-            ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.LibelleBorne, ListLibBorne.GetLibBorne(Appli.SelfService, _Borne, LibBorne.TypeAffichage.LibSeul))
+            ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.LibelleBorne, ListLibBorne.GetLibBorne(Appli.Self, _Borne, LibBorne.TypeAffichage.LibSeul))
         Catch ex As Exception
         End Try
         ' These are the cached balances, which stay 0 until SoldeArgent or SoldeRepas has been
@@ -1091,7 +1091,7 @@ Public Class PassageSelf
     ''' when the cash module is active.
     ''' </summary>
     Private Function ModifSoldeAvecMntMaxAide() As Integer
-        If ListAppli(Appli.Caisse).IsActivate Then
+        If ListAppli.ContainsKey(Appli.Caisse) AndAlso ListAppli(Appli.Caisse).IsActivate Then
             Dim TotalAide As Integer = 0
             Dim MntMaxAide As Integer = 0
             Dim SoldeSupplementaire As Integer = 0
@@ -1121,7 +1121,7 @@ Public Class PassageSelf
     ''' cached.
     ''' </summary>
     Private Function GetSoldeRepas() As Integer
-        If Not bSoldeRepas OrElse ListAppli(Appli.Caisse).IsActivate Then
+        If Not bSoldeRepas OrElse (ListAppli.ContainsKey(Appli.Caisse) AndAlso ListAppli(Appli.Caisse).IsActivate) Then
             _SoldeRepas = Resto.GetNbRepas(_Hote_Id, _Hote_TypeHote, getAppli(), _Usage, _Borne, _SoldeReliquat, _SoldeArgent)
             bSoldeRepas = True
         End If
@@ -1132,13 +1132,13 @@ Public Class PassageSelf
     ''' call. An active cash module also forces a reload each time.
     ''' </summary>
     Private Function GetPrixRepas() As Integer
-        If _PrixRepas = Nothing OrElse ListAppli(Appli.Caisse).IsActivate Then
+        If _PrixRepas = Nothing OrElse (ListAppli.ContainsKey(Appli.Caisse) AndAlso ListAppli(Appli.Caisse).IsActivate) Then
             _PrixRepas = Resto.GetPrixRepas(_Hote_Id, getAppli(), _Usage, _Borne, True, _Prix_Montant)
         End If
         Return _PrixRepas
     End Function
     Private Function getAppli() As Appli
-        Return IIf(_PicUsed.Application = 22, Appli.Cafeteria, Appli.SelfService)
+        Return IIf(_PicUsed.Application = 22, Appli.Cafeteria, Appli.Self)
     End Function
     ''' <summary>
     ''' A read can hold several cards separated by commas. The first card decides which query runs,

@@ -228,7 +228,7 @@ Public Class TS_PassageHote
     Set(ByVal Value As Integer)
       _NumBorne = Value
       If Not ListLibBorne Is Nothing Then
-        lblLibBorne.Text = ListLibBorne.GetLibBorne(Appli.cSelf, _NumBorne, LibBorne.TypeAffichage.LibSeul)
+        lblLibBorne.Text = ListLibBorne.GetLibBorne(Appli.Self, _NumBorne, LibBorne.TypeAffichage.LibSeul)
       Else
         lblLibBorne.Text = "Borne " & Value.ToString
       End If

@@ -565,7 +565,7 @@ Module modFonctions
                 ' refuse the passage. It only names that terminal.
                 If Not LigneDeCmd.ModePointage AndAlso P.IsRepasReservSurUneBorneASimuler Then
                     Try
-                        P.CtrlPassage.MessageL1 = "Passage sur " & ListLibBorne.GetLibBorne(Appli.Libre_Service, P.Borne, LibBorne.TypeAffichage.BorneLib)
+                        P.CtrlPassage.MessageL1 = "Passage sur " & ListLibBorne.GetLibBorne(Appli.Self, P.Borne, LibBorne.TypeAffichage.BorneLib)
                     Catch ex As Exception
                         P.CtrlPassage.MessageL1 = "Passage sur la borne " & P.Borne
                     End Try
@@ -1238,7 +1238,7 @@ Module modFonctions
                 nbrepas += CarteJetable.GetTotalRepas(Now, Acte.AccesSelf, UsageActuel)
                 Trans_Afficher(PIC, "Total Repas", nbrepas)
             Case VELRELIA.Global.CarteSpeciale.NbReserv
-                Trans_Afficher(PIC, "Total Reservations", VELRELIA.Global.Reserv.GetTotalReserv(Now, Appli.Libre_Service, UsageActuel))
+                Trans_Afficher(PIC, "Total Reservations", VELRELIA.Global.Reserv.GetTotalReserv(Now, Appli.Self, UsageActuel))
             Case VELRELIA.Global.CarteSpeciale.VerrouillerClavier
                 If fMain.VerrouClavier.Verrouille Then
                     fMain.ClavierDeverrouille()
