@@ -15,6 +15,11 @@ Public Class FormTS
     Public Event Ferme()
     ''' <summary>Levé quand l'utilisateur annule le traitement en cours.</summary>
     Public Event AnnuleTraitement()
+    ''' <summary>
+    ''' Annulation de la saisie en cours, donnée par la fenêtre (le clic sur son bouton Annuler) :
+    ''' appelée quand l'utilisateur ferme la fenêtre en cours de saisie.
+    ''' </summary>
+    Public AnnulationSaisie As MethodInvoker
 
     Private WithEvents _Traitement As New GestionTraitement
     Private _ModeSaisie As Boolean = False
@@ -120,6 +125,23 @@ Public Class FormTS
         _Traitement.StopAnnulation()
     End Sub
 
+    ''' <summary>La fenêtre d'arrêt du dernier traitement (son thread reste lisible après la fin).</summary>
+    Public ReadOnly Property FormStopTraitement() As frmStopTraitement
+        Get
+            Return _Traitement.Dernier
+        End Get
+    End Property
+
+    ''' <summary>Le bouton de fermeture de la fenêtre est actif.</summary>
+    Public Property EnableFermer() As Boolean
+        Get
+            Return cmdFermerTS.Enabled
+        End Get
+        Set(ByVal value As Boolean)
+            cmdFermerTS.Enabled = value
+        End Set
+    End Property
+
     Private Sub _Traitement_AnnuleTraitement() Handles _Traitement.AnnuleTraitement
         RaiseEvent AnnuleTraitement()
     End Sub
@@ -140,6 +162,7 @@ Public Class FormTS
         If _EnFermeture Then Exit Sub
         _EnFermeture = True
         Try
+            If _ModeSaisie AndAlso Not AnnulationSaisie Is Nothing Then AnnulationSaisie()
             RaiseEvent Ferme()
             If Not Me.IsDisposed AndAlso Me.Visible Then Me.Close()
         Finally
