@@ -107,6 +107,44 @@ Public Class ControlsTests
         End Using
     End Sub
 
+    ' Le bouton Excel de la barre d'état enregistre ce que la grille montre : les lignes dans leur
+    ' ordre, les colonnes visibles sous leur titre, sans les colonnes cachées.
+    <Fact>
+    Public Sub GrilleExporteCeQuElleMontre()
+        Dim Fichier As String = Path.Combine(Path.GetTempPath(), "HotesControls.xls")
+        If File.Exists(Fichier) Then File.Delete(Fichier)
+        Dim grd As New TS_Grid With {.Name = "grdHotes", .AfficheExportExcel = True}
+        Using f As Form = Afficher(grd)
+            grd.RempliGrid(Hotes())
+            grd.Bands(0).Columns("Hote_Id").Hidden = True
+            grd.Bands(0).Columns("Hote_Nom").Header.Caption = "Nom"
+            grd.Bands(0).SortedColumns.Add("Hote_Nom", False)
+            Dim t As New Timer With {.Interval = 100}
+            AddHandler t.Tick, Sub()
+                                   For Each fr As Form In Application.OpenForms
+                                       If fr Is f OrElse fr.AcceptButton Is Nothing Then Continue For
+                                       t.Stop()
+                                       ' La boîte d'enregistrement propose le nom de la grille sans « grd ».
+                                       Dim Nom As Control = fr.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.Text = "Hotes.xls")
+                                       If Nom IsNot Nothing Then Nom.Text = Fichier
+                                       CType(fr.AcceptButton, Button).PerformClick()
+                                       Exit For
+                                   Next
+                               End Sub
+            t.Start()
+            Dim Barre = CType(grd.Controls.Find("StatusBarGrid", True)(0), Infragistics.Win.UltraWinStatusBar.UltraStatusBar)
+            Barre.Items(Barre.Panels.IndexOf(Barre.Panels("ExportExcel"))).PerformClick()
+            t.Dispose()
+        End Using
+        Dim Doc As New Xml.XmlDocument
+        Doc.Load(Fichier)
+        Dim Lignes As New List(Of String)
+        For Each Ligne As Xml.XmlElement In Doc.GetElementsByTagName("Row", "urn:schemas-microsoft-com:office:spreadsheet")
+            Lignes.Add(String.Join("|", Ligne.ChildNodes.Cast(Of Xml.XmlNode).Select(Function(c) c.InnerText)))
+        Next
+        Assert.Equal({"Nom", "Bernard", "Durand", "Martin"}, Lignes.ToArray)
+    End Sub
+
     ' La barre Ajouter / Modifier / Supprimer / Valider / Annuler : chaque bouton lève son
     ' événement ; Ajouter et Modifier passent en saisie (Valider, Annuler), Valider et Annuler
     ' reviennent en consultation, sauf quand le gestionnaire pose Cancel.
