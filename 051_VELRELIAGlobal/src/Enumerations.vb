@@ -2209,6 +2209,16 @@ Public Enum TypeHote
     ENFANT_DU_PERSONNEL = Stagiaire
 End Enum
 
+''' <summary>
+''' Les catégories d'hôtes sous leur numéro (Hote_EleCom), tel que Autorisation.GetListElecom les
+''' met dans ses listes : la clause IN des requêtes et les valeurs des cases à cocher.
+''' </summary>
+Public NotInheritable Class Eleve_Commensal
+    Public Const Eleve As Integer = TypeHote.Eleve
+    Public Const Commensal As Integer = TypeHote.Commensal
+    Public Const Stagiaire As Integer = TypeHote.Stagiaire
+End Class
+
 ''' <summary>Type d'utilisation d'une fiche, tel que frmPronote le lit dans Hote_Elecom (valeurs de TypeHote).</summary>
 Public Enum TypeUtilisation
     Commensal = TypeHote.Commensal

@@ -312,6 +312,45 @@ Public Class ControlsTests
         End Try
     End Sub
 
+    ' Comme frmReaffect (005) et frmTransfertSolde (062) : Init liste les hôtes que l'utilisateur
+    ' voit, Hote_Id choisit l'un d'eux et lève HoteSelected, -1 le retire et le lève encore.
+    <Fact>
+    Public Sub IdentiteHoteTrouveLHoteEtLeSignale()
+        Dim Dossier As String = Path.Combine(Path.GetTempPath(), "VELRELIAControlsTests")
+        Directory.CreateDirectory(Dossier)
+        Dim Cfg As New VELRELIA.Config.XMLConfig(Path.Combine(Dossier, "TS.CFG"))
+        Cfg.SetValue("sCheminLocal", Dossier)
+        Cfg.SetValue("sIpServerBDD", "127.0.0.1")
+        Cfg.SetValue("sPortServerBDD", "5432")
+        VELRELIA.Global.Variables._ConfigDir = Dossier
+        Assert.True(VELRELIA.Global.GlobalInit.InitGlobalConfigTS())
+        Assert.True(VELRELIA.Global.GlobalInit.InitConnexionBDD(False), VELRELIA.Global.Variables.BDD.ErrorMessage)
+        VELRELIA.Global.Variables.User_Id = 1
+        Assert.True(VELRELIA.Global.GlobalInit.InitGlobalData("TS", True))
+        Dim BDD = VELRELIA.Global.Variables.BDD
+        Assert.True(BDD.ExecuteInsert("INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_EleNom, Hote_ElePre, Hote_Carte, Hote_Mode) VALUES (990011, 1, 0, 'ZZIDENT', 'Jeanne', 4251, 1), (990012, 1, 1, 'ZZIDENT', 'Marc', 4252, 0)"), BDD.ErrorMessage)
+        Try
+            Dim Identite As New TS_IdentiteHote
+            Dim Signales As New List(Of Integer)
+            AddHandler Identite.HoteSelected, Sub() Signales.Add(Identite.Hote_Id)
+            Using f As Form = Afficher(Identite, 500, 120)
+                Using t As Timer = FermerMessages()
+                    Identite.Init()
+                End Using
+                Assert.Equal(-1, Identite.Hote_Id)
+                Identite.Hote_Id = 990011
+                Assert.Equal({990011}, Signales.ToArray)
+                Assert.Equal(1, Identite.Etab_Id)
+                Assert.Equal(VELRELIA.Global.Mode.Forfait, Identite.Hote_Mode)
+                Assert.Equal("ZZIDENT", Identite.Hote_EleNom)
+                Identite.Hote_Id = -1
+                Assert.Equal({990011, -1}, Signales.ToArray)
+            End Using
+        Finally
+            BDD.ExecuteDelete("DELETE FROM TSF_Hote WHERE Hote_Id IN (990011, 990012)")
+        End Try
+    End Sub
+
     ' Le pavé numérique tape dans la zone qui a le focus de sa fenêtre.
     <Fact>
     Public Sub ClavierTapeDansLaZoneActive()
