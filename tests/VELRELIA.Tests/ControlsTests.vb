@@ -107,6 +107,44 @@ Public Class ControlsTests
         End Using
     End Sub
 
+    ' Le bouton Excel de la barre d'état enregistre ce que la grille montre : les lignes dans leur
+    ' ordre, les colonnes visibles sous leur titre, sans les colonnes cachées.
+    <Fact>
+    Public Sub GrilleExporteCeQuElleMontre()
+        Dim Fichier As String = Path.Combine(Path.GetTempPath(), "HotesControls.xls")
+        If File.Exists(Fichier) Then File.Delete(Fichier)
+        Dim grd As New TS_Grid With {.Name = "grdHotes", .AfficheExportExcel = True}
+        Using f As Form = Afficher(grd)
+            grd.RempliGrid(Hotes())
+            grd.Bands(0).Columns("Hote_Id").Hidden = True
+            grd.Bands(0).Columns("Hote_Nom").Header.Caption = "Nom"
+            grd.Bands(0).SortedColumns.Add("Hote_Nom", False)
+            Dim t As New Timer With {.Interval = 100}
+            AddHandler t.Tick, Sub()
+                                   For Each fr As Form In Application.OpenForms
+                                       If fr Is f OrElse fr.AcceptButton Is Nothing Then Continue For
+                                       t.Stop()
+                                       ' La boîte d'enregistrement propose le nom de la grille sans « grd ».
+                                       Dim Nom As Control = fr.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.Text = "Hotes.xls")
+                                       If Nom IsNot Nothing Then Nom.Text = Fichier
+                                       CType(fr.AcceptButton, Button).PerformClick()
+                                       Exit For
+                                   Next
+                               End Sub
+            t.Start()
+            Dim Barre = CType(grd.Controls.Find("StatusBarGrid", True)(0), Infragistics.Win.UltraWinStatusBar.UltraStatusBar)
+            Barre.Items(Barre.Panels.IndexOf(Barre.Panels("ExportExcel"))).PerformClick()
+            t.Dispose()
+        End Using
+        Dim Doc As New Xml.XmlDocument
+        Doc.Load(Fichier)
+        Dim Lignes As New List(Of String)
+        For Each Ligne As Xml.XmlElement In Doc.GetElementsByTagName("Row", "urn:schemas-microsoft-com:office:spreadsheet")
+            Lignes.Add(String.Join("|", Ligne.ChildNodes.Cast(Of Xml.XmlNode).Select(Function(c) c.InnerText)))
+        Next
+        Assert.Equal({"Nom", "Bernard", "Durand", "Martin"}, Lignes.ToArray)
+    End Sub
+
     ' La barre Ajouter / Modifier / Supprimer / Valider / Annuler : chaque bouton lève son
     ' événement ; Ajouter et Modifier passent en saisie (Valider, Annuler), Valider et Annuler
     ' reviennent en consultation, sauf quand le gestionnaire pose Cancel.
@@ -271,6 +309,45 @@ Public Class ControlsTests
             End Using
         Finally
             BDD.Close()
+        End Try
+    End Sub
+
+    ' Comme frmReaffect (005) et frmTransfertSolde (062) : Init liste les hôtes que l'utilisateur
+    ' voit, Hote_Id choisit l'un d'eux et lève HoteSelected, -1 le retire et le lève encore.
+    <Fact>
+    Public Sub IdentiteHoteTrouveLHoteEtLeSignale()
+        Dim Dossier As String = Path.Combine(Path.GetTempPath(), "VELRELIAControlsTests")
+        Directory.CreateDirectory(Dossier)
+        Dim Cfg As New VELRELIA.Config.XMLConfig(Path.Combine(Dossier, "TS.CFG"))
+        Cfg.SetValue("sCheminLocal", Dossier)
+        Cfg.SetValue("sIpServerBDD", "127.0.0.1")
+        Cfg.SetValue("sPortServerBDD", "5432")
+        VELRELIA.Global.Variables._ConfigDir = Dossier
+        Assert.True(VELRELIA.Global.GlobalInit.InitGlobalConfigTS())
+        Assert.True(VELRELIA.Global.GlobalInit.InitConnexionBDD(False), VELRELIA.Global.Variables.BDD.ErrorMessage)
+        VELRELIA.Global.Variables.User_Id = 1
+        Assert.True(VELRELIA.Global.GlobalInit.InitGlobalData("TS", True))
+        Dim BDD = VELRELIA.Global.Variables.BDD
+        Assert.True(BDD.ExecuteInsert("INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_EleNom, Hote_ElePre, Hote_Carte, Hote_Mode) VALUES (990011, 1, 0, 'ZZIDENT', 'Jeanne', 4251, 1), (990012, 1, 1, 'ZZIDENT', 'Marc', 4252, 0)"), BDD.ErrorMessage)
+        Try
+            Dim Identite As New TS_IdentiteHote
+            Dim Signales As New List(Of Integer)
+            AddHandler Identite.HoteSelected, Sub() Signales.Add(Identite.Hote_Id)
+            Using f As Form = Afficher(Identite, 500, 120)
+                Using t As Timer = FermerMessages()
+                    Identite.Init()
+                End Using
+                Assert.Equal(-1, Identite.Hote_Id)
+                Identite.Hote_Id = 990011
+                Assert.Equal({990011}, Signales.ToArray)
+                Assert.Equal(1, Identite.Etab_Id)
+                Assert.Equal(VELRELIA.Global.Mode.Forfait, Identite.Hote_Mode)
+                Assert.Equal("ZZIDENT", Identite.Hote_EleNom)
+                Identite.Hote_Id = -1
+                Assert.Equal({990011, -1}, Signales.ToArray)
+            End Using
+        Finally
+            BDD.ExecuteDelete("DELETE FROM TSF_Hote WHERE Hote_Id IN (990011, 990012)")
         End Try
     End Sub
 
