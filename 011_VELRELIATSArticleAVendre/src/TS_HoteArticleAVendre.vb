@@ -448,7 +448,7 @@ Public Class TS_HoteArticleAVendre
     ''' transaction, so any failure rolls back every row. JournalPieceEncaiss receives the piece
     ''' number of the payment and keeps its incoming value when no payment is made.
     ''' </summary>
-    Private Sub InsertConsoArticle(ByVal Date_Action As DateTime, ByVal Montant As Integer, ByVal Nombre As Integer, ByVal Detail As String, ByVal ListeArticles As DataTable, ByVal bEncaisserEnMemeTemps As Boolean, ByVal CompteDebit_Id As Integer, ByVal InfoEncaiss As Journal.DetailEncaiss, ByRef JournalPieceEncaiss As Integer)
+    Private Sub InsertConsoArticle(ByVal Date_Action As Date, ByVal Montant As Integer, ByVal Nombre As Integer, ByVal Detail As String, ByVal ListeArticles As DataTable, ByVal bEncaisserEnMemeTemps As Boolean, ByVal CompteDebit_Id As Integer, ByVal InfoEncaiss As Journal.DetailEncaiss, ByRef JournalPieceEncaiss As Integer)
 
         Dim CompteCredit_DefId As Integer
         Dim CompteDebit_DefId As Integer

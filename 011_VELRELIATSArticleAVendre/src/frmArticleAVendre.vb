@@ -2,7 +2,7 @@ Imports System.Resources
 Imports Infragistics.Win
 Imports Infragistics.Win.UltraWinTabControl
 
-Public Class frmArticleAVendre
+Partial Public Class frmArticleAVendre
     Inherits Forms.FormTS
 
     'Ressources

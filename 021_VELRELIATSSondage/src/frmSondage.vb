@@ -3,7 +3,6 @@
 Imports VELRELIA.Ressources
 Imports System.Resources
 Imports VELRELIA.Global
-Imports VELRELIA.ControlsLook.TS_Grid
 Imports VELRELIA.Edition
 Imports VELRELIA.Global.Variables
 Imports VELRELIA.Global.Autorisation

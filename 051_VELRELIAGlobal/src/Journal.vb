@@ -25,6 +25,8 @@ Partial Public Class Journal
         ' Noms employés par les autres parties (autre version de l'énumération)
         Aucun = Encaissement
         Hote = Encaissement
+        Espece = Encaissement
+        Journal = Encaissement
         Jet = CJ
         Creance = ELRETRA
         Creances = ELRETRA

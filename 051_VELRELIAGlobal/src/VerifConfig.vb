@@ -21,6 +21,8 @@ Public Class VerifConfig
         OK
         Erreur
         Avertissement
+        ' Nom employé par 011 (autre version de l'énumération)
+        CompteHS = Erreur
     End Enum
 
     ''' <summary>

@@ -15,6 +15,8 @@ Partial Public Class DiskTG
         PaiementSepareELRETRA
         PrelevementELRETRA
         Prelevement
+        ' Nom employé par 027 (autre version de l'énumération)
+        Remboursement = RemboursementCaution
     End Enum
 
     Enum FormatDiskTG
