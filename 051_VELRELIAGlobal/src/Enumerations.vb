@@ -148,7 +148,7 @@ Public Enum Acte
     ApprentiEtab = 1372
     ApresSortie = 1373
     Article__Achat_Insertion = 1374
-    ArticleMenuSeul = 1375
+    ArticleMenuSeul = ArticleAVendre
     ATO_CHANGE_DATE_PC = 1376
     AuthentificationSortieDefinitive = 1377
     AutoRgtIamDom = 1378
@@ -169,7 +169,7 @@ Public Enum Acte
     Cloture_ELRETRA = 1392
     Compenser = 1393
     COMPTA_changement_tarif = 1394
-    ConsoArticleAVendre = 1395
+    ConsoArticleAVendre = ArticleAVendre
     Consommation = 1396
     CONSTATATION = 1397
     ConstatationCrée = 1398

@@ -116,12 +116,18 @@ Namespace Infragistics.Win.UltraWinGrid
             End If
             If table IsNot Nothing AndAlso table.DataSet IsNot Nothing Then
                 Dim i As Integer = 1
-                For Each rel As DataRelation In table.ChildRelations
-                    If Bands.Count <= i Then Bands.Add(New UltraGridBand(rel.RelationName, 0))
-                    For Each dcol As DataColumn In rel.ChildTable.Columns
-                        If Not Bands(i).Columns.Exists(dcol.ColumnName) Then Bands(i).Columns.Add(dcol.ColumnName).DataType = dcol.DataType
+                ' one band for each relation, the children's children after them
+                Dim tables As New List(Of DataTable) From {table}
+                For k As Integer = 0 To Integer.MaxValue
+                    If k >= tables.Count Then Exit For
+                    For Each rel As DataRelation In tables(k).ChildRelations
+                        If Bands.Count <= i Then Bands.Add(New UltraGridBand(rel.RelationName, 0))
+                        For Each dcol As DataColumn In rel.ChildTable.Columns
+                            If Not Bands(i).Columns.Exists(dcol.ColumnName) Then Bands(i).Columns.Add(dcol.ColumnName).DataType = dcol.DataType
+                        Next
+                        tables.Add(rel.ChildTable)
+                        i += 1
                     Next
-                    i += 1
                 Next
             End If
         End Sub

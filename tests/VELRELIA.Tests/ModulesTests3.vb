@@ -1,0 +1,125 @@
+Imports System.IO
+Imports Xunit
+Imports VELRELIA.Global
+Imports VELRELIA.ControlsLook
+Imports Infragistics.Win.UltraWinGrid
+
+' 011, 021, 027 : les articles à vendre, les sondages et les baux, menés comme une personne le
+' ferait, sur la base locale : les fenêtres comme 072 les ouvre (AfficherForm : création,
+' ChargeFeuille), les onglets de la fiche de l'hôte comme frmHote les charge.
+Public Class ModulesTests3
+
+    Private Shared Sub Demarrer()
+        Dim Dossier As String = Path.Combine(Path.GetTempPath(), "VELRELIAModulesTests3")
+        Directory.CreateDirectory(Dossier)
+        Dim Cfg As New VELRELIA.Config.XMLConfig(Path.Combine(Dossier, "TS.CFG"))
+        Cfg.SetValue("sCheminLocal", Dossier)
+        Cfg.SetValue("sIpServerBDD", "127.0.0.1")
+        Cfg.SetValue("sPortServerBDD", "5432")
+        Variables._ConfigDir = Dossier
+        Assert.True(GlobalInit.InitGlobalConfigTS())
+        Assert.True(GlobalInit.InitConnexionBDD(False), Variables.BDD.ErrorMessage)
+        Variables.User_Id = 1
+        Variables.User_Nom = "admin"
+        Assert.True(GlobalInit.InitGlobalData("TS", True))
+        GlobalInit.InitGlobalDroit()
+    End Sub
+
+    ''' <summary>
+    ''' Relève et ferme les boîtes de message ; les autres boîtes modales sont menées par Mener, ou
+    ''' fermées sans choix.
+    ''' </summary>
+    Private Shared Function FermerBoites(ByVal Messages As List(Of String), Optional ByVal Mener As Action(Of Form) = Nothing) As Timer
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                   If Not f.Visible OrElse Not f.Modal Then Continue For
+                                   If f.GetType.Name.Contains("MessageBox") Then
+                                       Messages.Add(String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                                       f.Close()
+                                   ElseIf Mener IsNot Nothing Then
+                                       Mener(f)
+                                   Else
+                                       Messages.Add(f.GetType.Name)
+                                       f.Close()
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
+    Private Shared Function Ctrl(Of T As Control)(ByVal f As Control, ByVal Nom As String) As T
+        Return CType(f.Controls.Find(Nom, True)(0), T)
+    End Function
+
+    Private Shared Function Valeur(ByVal sql As String) As Object
+        Dim ds As DataSet = Nothing
+        Assert.True(Variables.BDD.ExecuteSelect(sql, "t", ds), Variables.BDD.ErrorMessage)
+        If ds.Tables(0).Rows.Count = 0 Then Return Nothing
+        Return ds.Tables(0).Rows(0)(0)
+    End Function
+
+    Private Shared Sub Executer(ByVal ParamArray Sql() As String)
+        For Each s As String In Sql
+            Assert.True(Variables.BDD.ExecuteCommandParam(s), Variables.BDD.ErrorMessage)
+        Next
+    End Sub
+
+    ' 011, onglet Articles à vendre de la fiche (frmHote) : Ajouter, deux cahiers dans la saisie de
+    ' la vente (frmHoteConso) ; la vente est enregistrée (ART_Conso, TSC_Journal) et l'historique
+    ' la montre.
+    <Fact>
+    Public Sub ArticleVenduAUnHoteSurSaFiche()
+        Demarrer()
+        Dim Nettoyer As String() = {"DELETE FROM ART_Conso WHERE Article_Id = 990301", _
+                                    "DELETE FROM TSC_Journal WHERE Hote_Id = 990301", _
+                                    "DELETE FROM ART_Article WHERE Article_Id = 990301", _
+                                    "DELETE FROM TSC_CptAffect WHERE CptAffect_Id IN (990301, 990302)", _
+                                    "DELETE FROM TSC_Compte WHERE Compte_Id IN (990301, 990302)", _
+                                    "DELETE FROM TSF_Hote WHERE Hote_Id = 990301"}
+        Executer(Nettoyer)
+        Executer("INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre) VALUES (990301, 1, 0, 0, 'ZZARTICLE', 'Un')", _
+                 "INSERT INTO ART_Article (Article_Id, Article_Code, Article_Nom, Article_Prix_Vente, Article_Prix_Revient, Tva_Id) VALUES (990301, 'ZZ301', 'Cahier', 250, 100, NULL)", _
+                 "INSERT INTO TSC_Compte (Compte_Id, Compte_Cpt_Affect, Compte_Lib) VALUES (990301, '4110', 'Élèves'), (990302, '7060', 'Ventes')", _
+                 "INSERT INTO TSC_CptAffect (CptAffect_Id, Etab_Id, Compte_Id, CptAffect_Application) VALUES (990301, 1, 990301, " & CInt(CompteAffecte.ArticleAVendreEleves) & "), (990302, 1, 990302, " & CInt(CompteAffecte.ArticleAVendreEleves) & ")")
+        Dim Messages As New List(Of String)
+        Dim fHote As New Form With {.Size = New Size(620, 600)}
+        Dim Onglet As New VELRELIA.TSArticleAVendre.TS_HoteArticleAVendre
+        Try
+            Using t As Timer = FermerBoites(Messages, Sub(f)
+                                                          If TypeOf f Is VELRELIA.Forms.frmHoteConso Then
+                                                              Dim grd As DataGridView = Ctrl(Of DataGridView)(f, "grdArticle")
+                                                              grd.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Article_Code").Value) = "ZZ301").Cells("Nb_Article").Value = 2
+                                                              Ctrl(Of Button)(f, "cmdOk").PerformClick()
+                                                          Else
+                                                              Messages.Add(f.GetType.Name)
+                                                              f.Close()
+                                                          End If
+                                                      End Sub)
+                fHote.Controls.Add(Onglet)
+                fHote.Show()
+                Onglet.Hote_Id = 990301
+                Onglet.Etab_Id = 1
+                Onglet.Hote_EleCom = TypeHote.Eleve
+                Onglet.Hote_Mode = 0
+                Onglet.ChargeArticleAVendre()
+                Application.DoEvents()
+                Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+
+                Ctrl(Of TS_BoutonsEditDetail)(Onglet, "BoutonsArticleAVendreHistorique").PerformAjouterClick()
+                Application.DoEvents()
+            End Using
+
+            Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+            Assert.Equal(2L, CLng(Valeur("SELECT COUNT(*) FROM ART_Conso WHERE Article_Id = 990301 AND Conso_Prix_Vente = 250")))
+            Assert.Equal(500L, CLng(Valeur("SELECT SUM(Journal_Mnt_Debit) FROM TSC_Journal WHERE Hote_Id = 990301")))
+            Assert.True(Ctrl(Of TS_Grid)(Onglet, "grdArticleAVendreHistorique").Rows.Count > 0)
+        Finally
+            Onglet.Dispose()
+            fHote.Dispose()
+            Executer(Nettoyer)
+        End Try
+    End Sub
+
+End Class
