@@ -822,8 +822,16 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
         End Property
 
+        ''' <summary>For a row of a child band, the grid's row that holds its parent row (Nothing otherwise).</summary>
         Public ReadOnly Property ParentRow As UltraGridRow
             Get
+                Dim dr As DataRow = TryCast(_listObject, DataRow)
+                If dr Is Nothing OrElse _bande Is Nothing OrElse _bande.Grille Is Nothing OrElse dr.Table.DataSet Is Nothing OrElse Not dr.Table.DataSet.Relations.Contains(_bande.Key) Then Return Nothing
+                Dim parent As DataRow = dr.GetParentRow(dr.Table.DataSet.Relations(_bande.Key))
+                For Each r As UltraGridRow In _bande.Grille.Rows
+                    Dim drv As DataRowView = TryCast(r.ListObject, DataRowView)
+                    If drv IsNot Nothing AndAlso drv.Row Is parent Then Return r
+                Next
                 Return Nothing
             End Get
         End Property

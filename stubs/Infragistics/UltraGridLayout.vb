@@ -439,6 +439,14 @@ Namespace Infragistics.Win.UltraWinGrid
                 If ds Is Nothing OrElse Not ds.Relations.Contains(Key) Then Return Nothing
                 Dim t As DataTable = ds.Relations(Key).ChildTable
                 Dim dr As DataRow = t.NewRow()
+                ' under the active row: that row is committed, and the new row takes its keys
+                Dim parent As DataRowView = If(g.ActiveRow Is Nothing, Nothing, TryCast(g.ActiveRow.ListObject, DataRowView))
+                If parent IsNot Nothing AndAlso parent.Row.Table Is ds.Relations(Key).ParentTable Then
+                    parent.EndEdit()
+                    For k As Integer = 0 To ds.Relations(Key).ChildColumns.Length - 1
+                        dr(ds.Relations(Key).ChildColumns(k)) = parent(ds.Relations(Key).ParentColumns(k).ColumnName)
+                    Next
+                End If
                 t.Rows.Add(dr)
                 Return New UltraGridRow(Me, dr, t.Rows.Count - 1)
             End If

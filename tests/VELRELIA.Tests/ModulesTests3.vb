@@ -49,6 +49,20 @@ Public Class ModulesTests3
         Return t
     End Function
 
+    ''' <summary>Comme AfficherForm (072) : fille MDI de la fenêtre principale, ChargeFeuille, à sa taille.</summary>
+    Private Shared Sub Ouvrir(ByVal fMain As Form, ByVal frm As VELRELIA.Forms.FormTS)
+        fMain.IsMdiContainer = True
+        fMain.Size = New Size(1024, 768)
+        fMain.Show()
+        frm.Size = New Size(1, 1)
+        frm.MdiParent = fMain
+        frm.ChargeFeuille()
+        frm.WindowState = FormWindowState.Normal
+        frm.Location = New Point(0, 0)
+        frm.Size = If(frm.MaximumSize.IsEmpty, New Size(1000, 700), frm.MaximumSize)
+        Application.DoEvents()
+    End Sub
+
     Private Shared Function Ctrl(Of T As Control)(ByVal f As Control, ByVal Nom As String) As T
         Return CType(f.Controls.Find(Nom, True)(0), T)
     End Function
@@ -118,6 +132,53 @@ Public Class ModulesTests3
         Finally
             Onglet.Dispose()
             fHote.Dispose()
+            Executer(Nettoyer)
+        End Try
+    End Sub
+
+    ' 021, fenêtre Sondages (mnuConfigSondage), onglet Configuration : Ajouter, le titre, la
+    ' question, la période et deux réponses, Valider ; le sondage et ses réponses sont enregistrés
+    ' (SND_Sondage, SND_SondageReponse).
+    <Fact>
+    Public Sub SondageEnregistreAvecSesReponses()
+        Demarrer()
+        Dim Nettoyer As String() = {"DELETE FROM SND_SondageReponse WHERE Sondage_Id IN (SELECT Sondage_Id FROM SND_Sondage WHERE Sondage_Titre = 'ZZSONDAGE')", _
+                                    "DELETE FROM SND_Sondage WHERE Sondage_Titre = 'ZZSONDAGE'"}
+        Executer(Nettoyer)
+        Dim Messages As New List(Of String)
+        Dim fMain As New Form
+        Dim fSondage As New VELRELIA.TSSondage.frmSondage
+        Try
+            Using t As Timer = FermerBoites(Messages)
+                Ouvrir(fMain, fSondage)
+                fSondage.AfficheConfig()
+                Application.DoEvents()
+                Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+
+                Dim Boutons As TS_BoutonsEditDetail = Ctrl(Of TS_BoutonsEditDetail)(fSondage, "BoutonsSondage")
+                Dim grd As TS_Grid = Ctrl(Of TS_Grid)(fSondage, "grdSondage")
+                Boutons.PerformAjouterClick()
+                Application.DoEvents()
+                Dim Ligne As UltraGridRow = grd.Rows(grd.Rows.Count - 1)
+                ' Le titre se tape dans la cellule que l'ajout a mise en saisie.
+                Ctrl(Of DataGridView)(grd, "grd").EditingControl.Text = "ZZSONDAGE"
+                Ligne.Cells("Sondage_Question").Value = "Le menu vous plaît-il ?"
+                Ligne.Cells("Sondage_DateDebut").Value = Today
+                Ligne.Cells("Sondage_DateFin").Value = Today.AddDays(7)
+                Ligne.ChildBands(0).Rows(0).Cells("SondageReponse_Lib").Value = "Oui"
+                Application.DoEvents()
+                Ligne.ChildBands(0).Rows(Ligne.ChildBands(0).Rows.Count - 1).Cells("SondageReponse_Lib").Value = "Non"
+                grd.UpdateData()
+                Boutons.PerformValiderClick()
+                Application.DoEvents()
+            End Using
+
+            Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+            Assert.Equal("Le menu vous plaît-il ?", CStr(Valeur("SELECT Sondage_Question FROM SND_Sondage WHERE Sondage_Titre = 'ZZSONDAGE'")))
+            Assert.Equal("Non,Oui", CStr(Valeur("SELECT STRING_AGG(SondageReponse_Lib, ',' ORDER BY SondageReponse_Lib) FROM SND_SondageReponse WHERE Sondage_Id IN (SELECT Sondage_Id FROM SND_Sondage WHERE Sondage_Titre = 'ZZSONDAGE')")))
+        Finally
+            fSondage.Dispose()
+            fMain.Dispose()
             Executer(Nettoyer)
         End Try
     End Sub
