@@ -482,6 +482,7 @@ Fin:
                 ' On récupére le compte 4 par défaut
                 ' ----------------------------------
                 Compte4_Id = VELRELIA.Global.Data.GetDefaultCompte(CType(row.Cells("Etab_Id").Value, Integer), VELRELIA.Global.CompteAffecte.Caution, 4)
+                _DetailCredit.Compte_Credit_Id = Compte4_Id
                 ' Every selected row is cashed for the same amount, _DetailCredit.Mnt_Credit.
                 ' At the first failure the loop stops, rows already handled are not revisited,
                 ' and the grid is still refreshed.

@@ -658,7 +658,7 @@ Public Enum Appli
     gcoMode_ETABLISSEMENT = 131
     gcoMode_FAMILLE = 132
     GESTIMMO = 133
-    GestionClient = 134
+    GestionClient = GestClef
     Hote = 135
     HoteForfait = 136
     Hotelière = 137

@@ -183,4 +183,87 @@ Public Class ModulesTests3
         End Try
     End Sub
 
+    ' 027, fenêtre Baux (mnuConfigBail), onglet Affectations : le bail choisi, l'hôte sélectionné,
+    ' Caution, 150,00 en espèces dans la saisie (frmDeposeCaution), Oui ; la caution est encaissée
+    ' (TSC_Caution) au débit du moyen de paiement et au crédit du compte des cautions (TSC_Journal).
+    <Fact>
+    Public Sub CautionDeposeeSurUnHoteDuBail()
+        Demarrer()
+        Dim Nettoyer As String() = {"DELETE FROM TSC_JournalEncaiss WHERE Journal_Id IN (SELECT Journal_Id FROM TSC_Journal WHERE Caution_Id = 990501)", _
+                                    "DELETE FROM TSC_Journal WHERE Caution_Id = 990501", _
+                                    "DELETE FROM BAI_HoteBail WHERE Bail_Id = 990501", "DELETE FROM TSC_Caution WHERE Caution_Id = 990501", _
+                                    "DELETE FROM BAI_Bail WHERE Bail_Id = 990501", "DELETE FROM TSF_Hote WHERE Hote_Id = 990501", _
+                                    "DELETE FROM TSC_CptAffect WHERE CptAffect_Id = 990502", "DELETE FROM TSC_CompteEtab WHERE Compte_Id = 990501", _
+                                    "DELETE FROM TSC_MoyPaiement WHERE MoyPaiement_Id = 990501", "DELETE FROM TSC_Compte WHERE Compte_Id IN (990501, 990502)"}
+        Executer(Nettoyer)
+        Executer("INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre) VALUES (990501, 1, 0, 0, 'ZZBAIL', 'Un')", _
+                 "INSERT INTO BAI_Bail (Bail_Id, Bail_Lib, Bail_Usage, Bail_Capacite) VALUES (990501, 'ZZ Chambre 1', -1, 2)", _
+                 "INSERT INTO TSC_Caution (Caution_Id, Appli_Id, Hote_Id, Caution_Date_Enreg, Caution_Usage, Caution_Encaisse, Caution_Rendue) VALUES (990501, 14, 990501, now(), -1, False, False)", _
+                 "INSERT INTO BAI_HoteBail (Bail_Id, Hote_Id, Caution_Id) VALUES (990501, 990501, 990501)", _
+                 "INSERT INTO TSC_Compte (Compte_Id, Compte_Cpt_Affect, Compte_Lib) VALUES (990501, '5310', 'Caisse'), (990502, '4190', 'Cautions')", _
+                 "INSERT INTO TSC_MoyPaiement (MoyPaiement_Id, MoyPaiement_Lib, MoyPaiement_Abreviation, Compte_Id) VALUES (990501, 'Espèces', 'ESP', 990501)", _
+                 "INSERT INTO TSC_CompteEtab (Compte_Id, Etab_Id) VALUES (990501, 1)", _
+                 "INSERT INTO TSC_CptAffect (CptAffect_Id, Etab_Id, Compte_Id, CptAffect_Application) VALUES (990502, 1, 990502, " & CInt(CompteAffecte.Caution) & ")")
+        Dim Messages As New List(Of String)
+        Dim fMain As New Form
+        Dim fBail As New VELRELIA.TSBail.frmBail
+        Try
+            Using t As Timer = FermerBoites(Messages)
+                Ouvrir(fMain, fBail)
+                fBail.AfficheConfig()
+                Ctrl(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(fBail, "tabBail").Tabs("Affectations").Selected = True
+                Application.DoEvents()
+                Ctrl(Of Infragistics.Win.UltraWinGrid.UltraCombo)(fBail, "cboBailAffecte").Value = 990501
+                Application.DoEvents()
+                Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+                Dim grd As TS_Grid = Ctrl(Of TS_Grid)(fBail, "grdAffectation")
+                Assert.Equal(1, grd.Rows.Count)
+                grd.Rows(0).Selected = True
+            End Using
+
+            ' La saisie de la caution, puis Oui à la confirmation.
+            Dim Reponses As New Timer With {.Interval = 100}
+            AddHandler Reponses.Tick, Sub()
+                                          For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                              If Not f.Visible Then Continue For
+                                              If TypeOf f Is VELRELIA.TSBail.frmDeposeCaution Then
+                                                  Try
+                                                      Ctrl(Of Infragistics.Win.UltraWinEditors.UltraNumericEditor)(f, "txtMontant").Value = 150
+                                                      Ctrl(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(f, "cboMoyPaiement").Value = 990501
+                                                      Ctrl(Of TS_BoutonOk)(f, "cmdOk").PerformClick()
+                                                  Catch ex As Exception
+                                                      Messages.Add(ex.Message)
+                                                      f.Close()
+                                                  End Try
+                                              ElseIf f.GetType.Name = "frmMessageBox" Then
+                                                  Messages.Add(f.Controls.Find("cmdBouton1", True)(0).Text)
+                                                  For Each n As String In {"cmdBouton1", "cmdBouton2", "cmdBouton3"}
+                                                      Dim b As Button = CType(f.Controls.Find(n, True)(0), Button)
+                                                      If b.Visible AndAlso b.Text = "Oui" Then b.PerformClick() : Exit For
+                                                  Next
+                                              ElseIf f.Modal Then
+                                                  Messages.Add(f.GetType.Name & " " & String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                                                  f.Close()
+                                              End If
+                                          Next
+                                      End Sub
+            Reponses.Start()
+            Try
+                Ctrl(Of Button)(fBail, "cmdCaution").PerformClick()
+                Application.DoEvents()
+            Finally
+                Reponses.Dispose()
+            End Try
+
+            Assert.Equal({"Oui"}, Messages.ToArray)
+            Assert.True(CBool(Valeur("SELECT Caution_Encaisse FROM TSC_Caution WHERE Caution_Id = 990501")))
+            Assert.Equal(15000L, CLng(Valeur("SELECT Journal_Mnt_Debit FROM TSC_Journal WHERE Caution_Id = 990501 AND Compte_Id = 990501")))
+            Assert.Equal(15000L, CLng(Valeur("SELECT Journal_Mnt_Credit FROM TSC_Journal WHERE Caution_Id = 990501 AND Compte_Id = 990502")))
+        Finally
+            fBail.Dispose()
+            fMain.Dispose()
+            Executer(Nettoyer)
+        End Try
+    End Sub
+
 End Class
