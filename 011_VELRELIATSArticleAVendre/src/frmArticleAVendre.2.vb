@@ -3,7 +3,7 @@ Imports Infragistics.Win.UltraWinTabControl
 Partial Public Class frmArticleAVendre
 
     ''' <summary>
-    ''' En saisie du catalogue, seul l'onglet sélectionné reste accessible, et l'impression se ferme.
+    ''' En saisie du catalogue, seul l'onglet sélectionné reste accessible.
     ''' </summary>
     Private Sub ModeControlArticleAVendre(ByVal Saisie As Boolean)
         For Each itab As UltraTab In tabArticleAVendre.Tabs
