@@ -23,6 +23,8 @@ Public Class VerifConfig
         Avertissement
         ' Nom employé par TSResto : un compte non lié (VerifLiaisonCompte en erreur)
         NonLieALaPersonne = Erreur
+        ' Nom employé par 011 (autre version de l'énumération)
+        CompteHS = Erreur
     End Enum
 
     ''' <summary>

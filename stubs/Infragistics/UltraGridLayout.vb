@@ -116,12 +116,18 @@ Namespace Infragistics.Win.UltraWinGrid
             End If
             If table IsNot Nothing AndAlso table.DataSet IsNot Nothing Then
                 Dim i As Integer = 1
-                For Each rel As DataRelation In table.ChildRelations
-                    If Bands.Count <= i Then Bands.Add(New UltraGridBand(rel.RelationName, 0))
-                    For Each dcol As DataColumn In rel.ChildTable.Columns
-                        If Not Bands(i).Columns.Exists(dcol.ColumnName) Then Bands(i).Columns.Add(dcol.ColumnName).DataType = dcol.DataType
+                ' one band for each relation, the children's children after them
+                Dim tables As New List(Of DataTable) From {table}
+                For k As Integer = 0 To Integer.MaxValue
+                    If k >= tables.Count Then Exit For
+                    For Each rel As DataRelation In tables(k).ChildRelations
+                        If Bands.Count <= i Then Bands.Add(New UltraGridBand(rel.RelationName, 0))
+                        For Each dcol As DataColumn In rel.ChildTable.Columns
+                            If Not Bands(i).Columns.Exists(dcol.ColumnName) Then Bands(i).Columns.Add(dcol.ColumnName).DataType = dcol.DataType
+                        Next
+                        tables.Add(rel.ChildTable)
+                        i += 1
                     Next
-                    i += 1
                 Next
             End If
         End Sub
@@ -433,6 +439,14 @@ Namespace Infragistics.Win.UltraWinGrid
                 If ds Is Nothing OrElse Not ds.Relations.Contains(Key) Then Return Nothing
                 Dim t As DataTable = ds.Relations(Key).ChildTable
                 Dim dr As DataRow = t.NewRow()
+                ' under the active row: that row is committed, and the new row takes its keys
+                Dim parent As DataRowView = If(g.ActiveRow Is Nothing, Nothing, TryCast(g.ActiveRow.ListObject, DataRowView))
+                If parent IsNot Nothing AndAlso parent.Row.Table Is ds.Relations(Key).ParentTable Then
+                    parent.EndEdit()
+                    For k As Integer = 0 To ds.Relations(Key).ChildColumns.Length - 1
+                        dr(ds.Relations(Key).ChildColumns(k)) = parent(ds.Relations(Key).ParentColumns(k).ColumnName)
+                    Next
+                End If
                 t.Rows.Add(dr)
                 Return New UltraGridRow(Me, dr, t.Rows.Count - 1)
             End If
