@@ -278,6 +278,7 @@ CREATE TABLE tsf_exploitself (
   exploitself_nbrepasneg_elv int2,
   exploitself_nbrepasneg_com int2,
   exploitself_nbrepasneg_stg int2,
+  exploitself_affichemessage bool DEFAULT false,
   PRIMARY KEY (exploitself_id)
 );
 CREATE TABLE tsf_limitecouvert (
@@ -776,6 +777,7 @@ CREATE TABLE tsc_journalresto (
   journalresto_lib_tarif varchar(50),
   journalresto_mnt_tarif int4,
   facture_id numeric,
+  precommande_id numeric,
   PRIMARY KEY (journalresto_id)
 );
 CREATE TABLE rsv_reserv (
@@ -1827,7 +1829,10 @@ CREATE TABLE cft_config (
   config_coupe_total bool DEFAULT false,
   config_data_etab bool DEFAULT false,
   config_data_hote bool DEFAULT false,
-  config_imprimetva bool DEFAULT false
+  config_imprimetva bool DEFAULT false,
+  config_pointsfidelite bool DEFAULT false,
+  config_pointsfidelitemax int4 DEFAULT 0,
+  config_synchro_sol bool DEFAULT false
 );
 CREATE TABLE pro_config (
   config_id numeric PRIMARY KEY,
@@ -2077,7 +2082,9 @@ CREATE TABLE cft_precommandearticle (
   precommandearticle_id numeric PRIMARY KEY,
   precommande_id numeric,
   article_id numeric,
-  quantite int4
+  quantite int4,
+  formule_id numeric,
+  article_offert bool DEFAULT false
 );
 CREATE TABLE gcl_batiment (
   batiment_id numeric PRIMARY KEY,

@@ -55,6 +55,9 @@ Partial Public Class frmTransPIC
         Passage
         ListArticle
         SyntheseEncaiss
+        ' Éditions des précommandes de la caisse cafétéria (037)
+        Precommande
+        SynthesePrecommande
     End Enum
 
     Public Enum Afficheur
@@ -126,6 +129,19 @@ Partial Public Class frmTransPIC
         NewSoldeRepasSelf
         NewSoldeArgentSelf
         RetardMotifLib
+        ' Champs de la caisse cafétéria (037) sans équivalent ci-dessus
+        NuméroTicket
+        PointsFidelite
+        PrecommandeNum
+        nb_resa
+        TicketGlobal
+        TypeHote
+        Lib1
+        Lib2
+        Credit
+        SoldeAvant
+        DateExpiration
+        Libre
         ' Noms employés par TSCompta (reçu d'encaissement) : autre version de l'énumération
         strTexte1 = Titre
         strEleNom = Nom

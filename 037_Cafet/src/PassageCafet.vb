@@ -276,6 +276,19 @@ Public Class PassageCafet
            End Get
        End Property
 
+       ''' <summary>
+       ''' Collation du convive ce jour (affichée quand l'établissement montre les messages) : prise
+       ''' ou non, d'après son dernier passage au repas Collation.
+       ''' </summary>
+       Public ReadOnly Property Collation_Msg() As String
+           Get
+               Dim ds As New DataSet
+               If Not Variables.BDD.ExecuteSelectParam("SELECT MAX(Journal_Date_Heure_Action) AS DateCollation FROM TSC_Journal WHERE Hote_Id = @p0 AND Journal_Usage = @p1 AND Journal_Date_Heure_Action >= @p2", "Collation", ds, _Hote_Id, CInt(Usage.Collation), Date.Today) Then Return ""
+               If IsDBNull(ds.Tables(0).Rows(0)("DateCollation")) Then Return rmUsage.GetString(CInt(Usage.Collation).ToString) & " : non prise"
+               Return rmUsage.GetString(CInt(Usage.Collation).ToString) & " prise à " & CDate(ds.Tables(0).Rows(0)("DateCollation")).ToString("HH:mm")
+           End Get
+       End Property
+
        Public ReadOnly Property Hote_Date_Sortie() As Date
            Get
                Return (_Hote_Date_Sortie)
@@ -596,17 +609,17 @@ Public Class PassageCafet
 
                cConfig = Variables.ListConfigCafet(_Etab_Id)
                If cConfig IsNot Nothing Then
-                   oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.NomEtablissement, IIf(cConfig.Config_Data_Etab, _Etab_Nom, ""))
+                   oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Etablissement, IIf(cConfig.Config_Data_Etab, _Etab_Nom, ""))
 
                    If cConfig.Config_Data_Hote Then
-                       oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.NomHote, _Hote_EleNom)
-                       oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.PrenomHote, _Hote_ElePre)
-                       oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Classe, _Division_Divcod)
+                       oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Nom, _Hote_EleNom)
+                       oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Prenom, _Hote_ElePre)
+                       oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Division, _Division_Divcod)
                        oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Regime, _Regime_Lib)
                        oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Mode, _Hote_Mode)
-                       oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.CarteHote, _Hote_Carte)
-                       oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.CarteHote2, _Hote_Carte2)
-                       oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.NomTarif, _Tarif_Lib)
+                       oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Carte1, _Hote_Carte)
+                       oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Carte2, _Hote_Carte2)
+                       oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Tarif, _Tarif_Lib)
 
                        If (Variables.ListConfigCafet(_Etab_Id).Config_PointsFidelite) Then
                            sChampsValeurs = vbLf & "Points fidélité acquis : " & _PointsFidelite & vbLf
@@ -615,21 +628,21 @@ Public Class PassageCafet
                            oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.PointsFidelite, sChampsValeurs)
                        End If
                    Else
-                       oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.NomHote, "")
+                       oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Nom, "")
                    End If
 
-                   oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.EnteteTicket, cConfig.Config_Entete.Trim)
-                   oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.PiedTicket, cConfig.Config_Pied.Trim)
+                   oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.EntetePerso, cConfig.Config_Entete.Trim)
+                   oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.PiedPerso, cConfig.Config_Pied.Trim)
                    oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.ImprimeTva, cConfig.Config_ImprimeTva)
                End If
-               oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.ArticlesCafet, _ListeArticles)
+               oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.ArticleCafet, _ListeArticles)
                Dim lTotalMontantCentime As Integer
                lTotalMontantCentime = GetPrixRepas()
                sChampsValeurs = Convert.AmountToDecimal(modMain.fMain.ctrlTicket.TotalArgent)
-               oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.TotalMontantCentime, sChampsValeurs)
-               oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Borne, _PicUsed.Borne)
+               oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.MontantTotal, sChampsValeurs)
+               oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.BornePassage, _PicUsed.Borne)
                oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.NumeroTicket, modMain.fMain.ctrlTicket.NumTicket)
-               oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Reprise, modMain.fMain.ctrlTicket.Reprise)
+               oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.RepriseTicket, modMain.fMain.ctrlTicket.Reprise)
                oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.PrecommandeNum, _Precommande_Num)
 
                If (_SoldePoints - CInt(_SoldePoints / 100) * 100) = 0 Then
@@ -638,12 +651,12 @@ Public Class PassageCafet
                    sChampsValeurs = Convert.AmountToDecimal(_SoldePoints)
                End If
                sChampsValeurs = sChampsValeurs & " " & IIf(_SoldePoints < -100 OrElse _SoldePoints > 100, "pts", "pt")
-               oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.TotalPoints, sChampsValeurs)
+               oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.SoldePoints, sChampsValeurs)
 
                sChampsValeurs = Convert.AmountToDecimal(_SoldeArgent)
                sChampsValeurs = sChampsValeurs & " " & Convert.GetLibMonnaie(Environnement.GetCurrencySymbol())
                sChampsValeurs = sChampsValeurs & IIf(_SoldeArgent < -100 OrElse _SoldeArgent > 100, "s", "")
-               oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.SoldeMontantTotal, sChampsValeurs)
+               oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.SoldeArgent, sChampsValeurs)
 
                Dim iNewSoldeCafet As Integer = _SoldeArgent - _TotalConsommeCptCafet
 
@@ -682,15 +695,15 @@ Public Class PassageCafet
                sChampsValeurs = sChampsValeurs & " " & IIf(iNewSoldePoints < -100 OrElse iNewSoldePoints > 100, "pts", "pt")
                oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.NewSoldePoints, sChampsValeurs)
 
-               oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.MonnaieLib, Convert.GetLibMonnaie(Environnement.GetCurrencySymbol()))
-               oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.TicketDouble, False)
+               oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Monnaie, Convert.GetLibMonnaie(Environnement.GetCurrencySymbol()))
+               oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Duplicata, False)
 
-               modMain.Trans.ImprimerTicketCafet(_PicUsed.Imprimante, oHashTable, DriverPIC.frmTransPIC.TypeTicketCafet.Passage)
+               modMain.Trans.ImprimerTicketCafet(_PicUsed.Imprimante, oHashTable, DriverPIC.frmTransPIC.TypeTicketCafet.TicketRepas)
 
                If CBool(Variables.ConfigEVROTEC.Value("bCFTTicketDouble")) Then
 
-                   oHashTable.Item(DriverPIC.frmTransPIC.ChampsUtilsTicket.TicketDouble) = True
-                   modMain.Trans.ImprimerTicketCafet(_PicUsed.Imprimante, oHashTable, DriverPIC.frmTransPIC.TypeTicketCafet.Passage)
+                   oHashTable.Item(DriverPIC.frmTransPIC.ChampsUtilsTicket.Duplicata) = True
+                   modMain.Trans.ImprimerTicketCafet(_PicUsed.Imprimante, oHashTable, DriverPIC.frmTransPIC.TypeTicketCafet.TicketRepas)
                End If
 
                Cursor.Current = Affichage.Curseur(Affichage.Curseurs.Defaut)
@@ -705,8 +718,8 @@ Public Class PassageCafet
            Cursor.Current = Affichage.Curseur(Affichage.Curseurs.Attente)
            oHashTable = New Hashtable
            oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Usage, rmUsage.GetString(_Usage))
-           oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.CarteHote, NumCarte)
-           oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Borne, _PicUsed.Borne)
+           oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Carte1, NumCarte)
+           oHashTable.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.BornePassage, _PicUsed.Borne)
            modMain.Trans.ImprimerTicketCarteInconnue(_PicUsed.Imprimante, oHashTable)
            Cursor.Current = Affichage.Curseur(Affichage.Curseurs.Defaut)
        End Sub
@@ -1188,8 +1201,7 @@ Public Class PassageCafet
                                                            , iStandardeAnomalie _
                                                            , "Passage Cafétéria (Plateau standard)" _
                                                            , False _
-                                                           , CStr(VELRELIA.Global.Utils.GetNumSerie()) _
-                                                           , Nothing) Then
+                                                           , CStr(VELRELIA.Global.Utils.GetNumSerie())) Then
 
                                        Evenement.SetEvenFiche(_Hote_Id _
                                                     , Acte.Passage_Cafeteria _

@@ -275,18 +275,18 @@ Public Class PassageCafetCJ
             Dim TabChamps As Hashtable = New Hashtable
 
             TabChamps.Add(frmTransPIC.ChampsUtilsTicket.Usage, rmUsage.GetString(_Usage))
-            TabChamps.Add(frmTransPIC.ChampsUtilsTicket.UsageAbrege, rmUsageAbrev.GetString(_Usage))
+            TabChamps.Add(frmTransPIC.ChampsUtilsTicket.UsageAbrev, rmUsageAbrev.GetString(_Usage))
             TabChamps.Add(frmTransPIC.ChampsUtilsTicket.TypeHote, CStr(TypeHote.CJetable))
-            TabChamps.Add(frmTransPIC.ChampsUtilsTicket.NumCompte, rmMessage.GetString("carte_jetable") & " " & _Jet_Cj & " " & _Jet_Utilisateur)
+            TabChamps.Add(frmTransPIC.ChampsUtilsTicket.Nom, rmMessage.GetString("carte_jetable") & " " & _Jet_Cj & " " & _Jet_Utilisateur)
             TabChamps.Add(frmTransPIC.ChampsUtilsTicket.Lib1, "")
             TabChamps.Add(frmTransPIC.ChampsUtilsTicket.Lib2, "")
             TabChamps.Add(frmTransPIC.ChampsUtilsTicket.Credit, "")
             TabChamps.Add(frmTransPIC.ChampsUtilsTicket.SoldeAvant, Nothing)
-            TabChamps.Add(frmTransPIC.ChampsUtilsTicket.NumCJ, _Jet_Cj)
-            TabChamps.Add(frmTransPIC.ChampsUtilsTicket.NumSerie, "")
+            TabChamps.Add(frmTransPIC.ChampsUtilsTicket.Carte1, _Jet_Cj)
+            TabChamps.Add(frmTransPIC.ChampsUtilsTicket.NumeroSerie, "")
             TabChamps.Add(frmTransPIC.ChampsUtilsTicket.DateExpiration, "")
-            TabChamps.Add(frmTransPIC.ChampsUtilsTicket.EtabResid, _Etab_Nom)
-            TabChamps.Add(frmTransPIC.ChampsUtilsTicket.NumTicket, fMain.Compteur.Valeur)
+            TabChamps.Add(frmTransPIC.ChampsUtilsTicket.Etablissement, _Etab_Nom)
+            TabChamps.Add(frmTransPIC.ChampsUtilsTicket.NumeroTicket, fMain.Compteur.Valeur)
 
             Dim SoldeApresOperation As Integer
 
@@ -295,10 +295,10 @@ Public Class PassageCafetCJ
             SoldeApresOperation = SoldeArgent - 1
             If SoldeApresOperation < 0 Then SoldeApresOperation = 0
 
-            TabChamps.Add(frmTransPIC.ChampsUtilsTicket.SoldeApres, SoldeApresOperation)
+            TabChamps.Add(frmTransPIC.ChampsUtilsTicket.NewSoldeArgent, SoldeApresOperation)
             TabChamps.Add(frmTransPIC.ChampsUtilsTicket.Libre, "")
 
-            Trans.ImprimerTicketCafet(_PicUsed.Imprimante, TabChamps, frmTransPIC.TypeTicketCafet.Passage)
+            Trans.ImprimerTicketCafet(_PicUsed.Imprimante, TabChamps, frmTransPIC.TypeTicketCafet.TicketRepas)
         End If
     End Sub
 

@@ -93,12 +93,12 @@ Public Class TS_Edition
         ' Each line adds "label (count), " for one meal type, but only when that type has at least
         ' one passage. RTRIM with ', ' then strips the trailing separator. Example: 3 passages of
         ' DejAunRepas1 and 1 of PRC give the first label "(3)", a comma, then the PRC label "(1)".
-        Sql = Sql & " CASE (SUM(CASE Journal_Usage WHEN " & CFT_Usage.Type.DejAunRepas1 & " THEN 1 ELSE 0 END) > 0) WHEN True THEN " & Convert.ToTxtBDD(modFonctions.rmUsage.GetString(CFT_Usage.Type.DejAunRepas1)) & " || ' (' || SUM(CASE Journal_Usage WHEN " & CFT_Usage.Type.DejAunRepas1 & " THEN 1 ELSE 0 END) || '), ' else '' END || "
-        Sql = Sql & " CASE (SUM(CASE Journal_Usage WHEN " & CFT_Usage.Type.DejAunRepas2 & " THEN 1 ELSE 0 END) > 0) WHEN True THEN " & Convert.ToTxtBDD(modFonctions.rmUsage.GetString(CFT_Usage.Type.DejAunRepas2)) & " || ' (' || SUM(CASE Journal_Usage WHEN " & CFT_Usage.Type.DejAunRepas2 & " THEN 1 ELSE 0 END) || '), ' else '' END || "
-        Sql = Sql & " CASE (SUM(CASE Journal_Usage WHEN " & CFT_Usage.Type.PRC & " THEN 1 ELSE 0 END) > 0) WHEN True THEN " & Convert.ToTxtBDD(modFonctions.rmUsage.GetString(CFT_Usage.Type.PRC)) & " || ' (' || SUM(CASE Journal_Usage WHEN " & CFT_Usage.Type.PRC & " THEN 1 ELSE 0 END) || '), ' else '' END || "
-        Sql = Sql & " CASE (SUM(CASE Journal_Usage WHEN " & CFT_Usage.Type.Hote_Occas & " THEN 1 ELSE 0 END) > 0) WHEN True THEN " & Convert.ToTxtBDD(modFonctions.rmUsage.GetString(CFT_Usage.Type.Hote_Occas)) & " || ' (' || SUM(CASE Journal_Usage WHEN " & CFT_Usage.Type.Hote_Occas & " THEN 1 ELSE 0 END) || '), ' else '' END || "
-        Sql = Sql & " CASE (SUM(CASE Journal_Usage WHEN " & CFT_Usage.Type.Multi & " THEN 1 ELSE 0 END) > 0) WHEN True THEN " & Convert.ToTxtBDD(modFonctions.rmUsage.GetString(CFT_Usage.Type.Multi)) & " || ' (' || SUM(CASE Journal_Usage WHEN " & CFT_Usage.Type.Multi & " THEN 1 ELSE 0 END) || '), ' else '' END || "
-        Sql = Sql & " CASE (SUM(CASE Journal_Usage WHEN " & CFT_Usage.Type.Desire & " THEN 1 ELSE 0 END) > 0) WHEN True THEN " & Convert.ToTxtBDD(modFonctions.rmUsage.GetString(CFT_Usage.Type.Desire)) & " || ' (' || SUM(CASE Journal_Usage WHEN " & CFT_Usage.Type.Desire & " THEN 1 ELSE 0 END) || '), ' else '' END "
+        Sql = Sql & " CASE (SUM(CASE Journal_Usage WHEN " & Usage.Petit_Dejeuner & " THEN 1 ELSE 0 END) > 0) WHEN True THEN " & Convert.ToTxtBDD(modFonctions.rmUsage.GetString(Usage.Petit_Dejeuner)) & " || ' (' || SUM(CASE Journal_Usage WHEN " & Usage.Petit_Dejeuner & " THEN 1 ELSE 0 END) || '), ' else '' END || "
+        Sql = Sql & " CASE (SUM(CASE Journal_Usage WHEN " & Usage.Collation & " THEN 1 ELSE 0 END) > 0) WHEN True THEN " & Convert.ToTxtBDD(modFonctions.rmUsage.GetString(Usage.Collation)) & " || ' (' || SUM(CASE Journal_Usage WHEN " & Usage.Collation & " THEN 1 ELSE 0 END) || '), ' else '' END || "
+        Sql = Sql & " CASE (SUM(CASE Journal_Usage WHEN " & Usage.Dejeuner & " THEN 1 ELSE 0 END) > 0) WHEN True THEN " & Convert.ToTxtBDD(modFonctions.rmUsage.GetString(Usage.Dejeuner)) & " || ' (' || SUM(CASE Journal_Usage WHEN " & Usage.Dejeuner & " THEN 1 ELSE 0 END) || '), ' else '' END || "
+        Sql = Sql & " CASE (SUM(CASE Journal_Usage WHEN " & Usage.Gouter & " THEN 1 ELSE 0 END) > 0) WHEN True THEN " & Convert.ToTxtBDD(modFonctions.rmUsage.GetString(Usage.Gouter)) & " || ' (' || SUM(CASE Journal_Usage WHEN " & Usage.Gouter & " THEN 1 ELSE 0 END) || '), ' else '' END || "
+        Sql = Sql & " CASE (SUM(CASE Journal_Usage WHEN " & Usage.Diner & " THEN 1 ELSE 0 END) > 0) WHEN True THEN " & Convert.ToTxtBDD(modFonctions.rmUsage.GetString(Usage.Diner)) & " || ' (' || SUM(CASE Journal_Usage WHEN " & Usage.Diner & " THEN 1 ELSE 0 END) || '), ' else '' END || "
+        Sql = Sql & " CASE (SUM(CASE Journal_Usage WHEN " & Usage.Extra & " THEN 1 ELSE 0 END) > 0) WHEN True THEN " & Convert.ToTxtBDD(modFonctions.rmUsage.GetString(Usage.Extra)) & " || ' (' || SUM(CASE Journal_Usage WHEN " & Usage.Extra & " THEN 1 ELSE 0 END) || '), ' else '' END "
 
         Sql = Sql & " , ', ') AS NbPassages "
         Sql = Sql & " FROM TSC_JournalResto "
@@ -112,7 +112,7 @@ Public Class TS_Edition
         Sql = Sql & " WHERE Journal_Date_Heure_Action >= " & VELRELIA.Conversion.Convert.ToDateBDD(Me.tsPeriode.DateDebut.ToShortDateString)
         Sql = Sql & "	AND Journal_Date_Heure_Action < " & VELRELIA.Conversion.Convert.ToDateBDD(Me.tsPeriode.DateFin.AddDays(1).ToShortDateString)
         Sql = Sql & "	AND JournalResto_Borne = " & BorneCafet.Numero
-        Sql = Sql & "	AND Journal_Acte = " & Type_ActeSortie.ArticleClavier
+        Sql = Sql & "	AND Journal_Acte = " & Acte.Cafeteria
         ' A passage is kept when either its host or its jet distributor belongs to an authorised
         ' establishment. Both joins are LEFT, so one side is usually null.
         Sql = Sql & " AND (TSF_Hote.Etab_Id IN (" & Autorisation.GetListEtab & ") "
@@ -278,14 +278,14 @@ Public Class TS_Edition
             'Récupération des infos Config
             Dim ConfigCafetInfos As CFT_Config = ListConfigCafet(1)
 
-            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.etab_info, GetEtabInfos())
-            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Periode, TicketPeriode)
+            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Etablissement, GetEtabInfos())
+            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Date, TicketPeriode)
             hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Usage, Me.EditionUsage.ValeurToText)
-            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Articles, DSTicket)
-            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Borne, BorneCafet.Numero.ToString)
-            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.CartePIC, Convert.GetLibMonnaie(Environnement.GetCurrencySymbol()))
+            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.ArticleCafet, DSTicket)
+            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.BornePassage, BorneCafet.Numero.ToString)
+            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Monnaie, Convert.GetLibMonnaie(Environnement.GetCurrencySymbol()))
             ' Calling this consumes a new report number.
-            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.NumReleve, GetNumReleve)
+            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.NumeroReleve, GetNumReleve)
             hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.ImprimeTva, ConfigCafetInfos.Config_ImprimeTva)
             'Edition 1 : Synthèse
             Trans.ImprimerTicketCafet(CType(Trans.CartesPIC(BorneCafet.Lecteur1), CartePIC).Imprimante, hsValeurs, frmTransPIC.TypeTicketCafet.Synthese)
@@ -311,7 +311,7 @@ Public Class TS_Edition
         Sql = Sql & " TSC_Journal.Journal_Date_Heure_Action >= " & Convert.ToDateBDD(Me.tsPeriode.DateDebut.ToShortDateString)
         Sql = Sql & " AND TSC_Journal.Journal_Date_Heure_Action < " & Convert.ToDateBDD(Me.tsPeriode.DateFin.AddDays(1).ToShortDateString)
         Sql = Sql & " AND Appli_Id = " & VELRELIA.Global.Appli.Resto
-        Sql = Sql & " AND Journal_Acte = " & ActeSortie.Encaissement
+        Sql = Sql & " AND Journal_Acte = " & Acte.Encaissement
         Sql = Sql & " AND TSF_Hote.Etab_Id IN (" & VELRELIA.Global.Autorisation.GetListEtab & ") "
         Sql = Sql & " GROUP BY Journal_Date_Heure_Action"
         Sql = Sql & " ORDER BY Journal_Date_Heure_Action"
@@ -337,13 +337,13 @@ Public Class TS_Edition
         'Récupération des infos Config
         Dim ConfigCafetInfos As CFT_Config = ListConfigCafet(1)
 
-        hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.etab_info, GetEtabInfos())
-        hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Periode, TicketPeriode)
+        hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Etablissement, GetEtabInfos())
+        hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Date, TicketPeriode)
         hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Usage, Me.EditionUsage.ValeurToText)
-        hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Articles, DSTicket)
-        hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Borne, BorneCafet.Numero.ToString)
-        hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.CartePIC, Convert.GetLibMonnaie(Environnement.GetCurrencySymbol()))
-        hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.NumReleve, GetNumReleve)
+        hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.ArticleCafet, DSTicket)
+        hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.BornePassage, BorneCafet.Numero.ToString)
+        hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Monnaie, Convert.GetLibMonnaie(Environnement.GetCurrencySymbol()))
+        hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.NumeroReleve, GetNumReleve)
         hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.ImprimeTva, ConfigCafetInfos.Config_ImprimeTva)
 
         'Edition 6 : Synthèse des encaissements
@@ -426,14 +426,14 @@ Public Class TS_Edition
                 ' and from the plural set when it counts more. A row with a Jet_Id gets the jet
                 ' label. A row matching no branch gets a null label.
                 Sql = Sql & " CASE  "
-                Sql = Sql & "   WHEN TSF_Hote.Hote_EleCom = " & EleCom.Hote & " AND Count(TSC_Journal.Journal_Id) <= 1 THEN '" & rmLibHote.GetString(EleCom.Hote) & "' "
-                Sql = Sql & "	WHEN TSF_Hote.Hote_EleCom = " & EleCom.Repas & " AND Count(TSC_Journal.Journal_Id) <= 1 THEN '" & rmLibHote.GetString(EleCom.Repas) & "' "
-                Sql = Sql & "	WHEN TSF_Hote.Hote_EleCom = " & EleCom.Enfant & " AND Count(TSC_Journal.Journal_Id) <= 1 THEN '" & rmLibHote.GetString(EleCom.Enfant) & "' "
-                Sql = Sql & "	WHEN TSC_Journal.Jet_Id Is Not Null AND Count(TSC_Journal.Journal_Id) <= 1 THEN '" & rmLibHote.GetString(EleCom.Jet) & "' "
-                Sql = Sql & "	WHEN TSF_Hote.Hote_EleCom = " & EleCom.Hote & " AND Count(TSC_Journal.Journal_Id) > 1 THEN '" & rmLibHotes.GetString(EleCom.Hote) & "' "
-                Sql = Sql & "	WHEN TSF_Hote.Hote_EleCom = " & EleCom.Repas & " AND Count(TSC_Journal.Journal_Id) > 1 THEN '" & rmLibHotes.GetString(EleCom.Repas) & "' "
-                Sql = Sql & "	WHEN TSF_Hote.Hote_EleCom = " & EleCom.Enfant & " AND Count(TSC_Journal.Journal_Id) > 1 THEN '" & rmLibHotes.GetString(EleCom.Enfant) & "' "
-                Sql = Sql & "	WHEN TSC_Journal.Jet_Id Is Not Null AND Count(TSC_Journal.Journal_Id) > 1 THEN '" & rmLibHotes.GetString(EleCom.Jet) & "' "
+                Sql = Sql & "   WHEN TSF_Hote.Hote_EleCom = " & TypeHote.Eleve & " AND Count(TSC_Journal.Journal_Id) <= 1 THEN '" & rmLibHote.GetString(TypeHote.Eleve) & "' "
+                Sql = Sql & "	WHEN TSF_Hote.Hote_EleCom = " & TypeHote.Commensal & " AND Count(TSC_Journal.Journal_Id) <= 1 THEN '" & rmLibHote.GetString(TypeHote.Commensal) & "' "
+                Sql = Sql & "	WHEN TSF_Hote.Hote_EleCom = " & TypeHote.Stagiaire & " AND Count(TSC_Journal.Journal_Id) <= 1 THEN '" & rmLibHote.GetString(TypeHote.Stagiaire) & "' "
+                Sql = Sql & "	WHEN TSC_Journal.Jet_Id Is Not Null AND Count(TSC_Journal.Journal_Id) <= 1 THEN '" & rmLibHote.GetString(TypeHote.Jetable) & "' "
+                Sql = Sql & "	WHEN TSF_Hote.Hote_EleCom = " & TypeHote.Eleve & " AND Count(TSC_Journal.Journal_Id) > 1 THEN '" & rmLibHotes.GetString(TypeHote.Eleve) & "' "
+                Sql = Sql & "	WHEN TSF_Hote.Hote_EleCom = " & TypeHote.Commensal & " AND Count(TSC_Journal.Journal_Id) > 1 THEN '" & rmLibHotes.GetString(TypeHote.Commensal) & "' "
+                Sql = Sql & "	WHEN TSF_Hote.Hote_EleCom = " & TypeHote.Stagiaire & " AND Count(TSC_Journal.Journal_Id) > 1 THEN '" & rmLibHotes.GetString(TypeHote.Stagiaire) & "' "
+                Sql = Sql & "	WHEN TSC_Journal.Jet_Id Is Not Null AND Count(TSC_Journal.Journal_Id) > 1 THEN '" & rmLibHotes.GetString(TypeHote.Jetable) & "' "
                 Sql = Sql & " END AS Hote_EleCom"
                 Sql = Sql & " FROM TSC_Journal "
                 Sql = Sql & "	LEFT JOIN TSF_Hote ON TSC_Journal.Hote_Id = TSF_Hote.Hote_Id "
@@ -467,14 +467,14 @@ Public Class TS_Edition
                 '.  Récupération des Elecom
                 Sql = "SELECT Count(TSC_Journal.Journal_Id) As Nb_Elecom, Journal_User,"
                 Sql = Sql & " CASE  "
-                Sql = Sql & "   WHEN TSF_Hote.Hote_EleCom = " & EleCom.Hote & " AND Count(TSC_Journal.Journal_Id) <= 1 THEN '" & rmLibHote.GetString(EleCom.Hote) & "' "
-                Sql = Sql & "   WHEN TSF_Hote.Hote_EleCom = " & EleCom.Repas & " AND Count(TSC_Journal.Journal_Id) <= 1 THEN '" & rmLibHote.GetString(EleCom.Repas) & "' "
-                Sql = Sql & "	WHEN TSF_Hote.Hote_EleCom = " & EleCom.Enfant & " AND Count(TSC_Journal.Journal_Id) <= 1 THEN '" & rmLibHote.GetString(EleCom.Enfant) & "' "
-                Sql = Sql & "	WHEN TSC_Journal.Jet_Id Is Not Null AND Count(TSC_Journal.Journal_Id) <= 1 THEN '" & rmLibHote.GetString(EleCom.Jet) & "' "
-                Sql = Sql & "	WHEN TSF_Hote.Hote_EleCom = " & EleCom.Hote & " AND Count(TSC_Journal.Journal_Id) > 1 THEN '" & rmLibHotes.GetString(EleCom.Hote) & "' "
-                Sql = Sql & "	WHEN TSF_Hote.Hote_EleCom = " & EleCom.Repas & " AND Count(TSC_Journal.Journal_Id) > 1 THEN '" & rmLibHotes.GetString(EleCom.Repas) & "' "
-                Sql = Sql & "	WHEN TSF_Hote.Hote_EleCom = " & EleCom.Enfant & " AND Count(TSC_Journal.Journal_Id) > 1 THEN '" & rmLibHotes.GetString(EleCom.Enfant) & "' "
-                Sql = Sql & "	WHEN TSC_Journal.Jet_Id Is Not Null AND Count(TSC_Journal.Journal_Id) > 1 THEN '" & rmLibHotes.GetString(EleCom.Jet) & "' "
+                Sql = Sql & "   WHEN TSF_Hote.Hote_EleCom = " & TypeHote.Eleve & " AND Count(TSC_Journal.Journal_Id) <= 1 THEN '" & rmLibHote.GetString(TypeHote.Eleve) & "' "
+                Sql = Sql & "   WHEN TSF_Hote.Hote_EleCom = " & TypeHote.Commensal & " AND Count(TSC_Journal.Journal_Id) <= 1 THEN '" & rmLibHote.GetString(TypeHote.Commensal) & "' "
+                Sql = Sql & "	WHEN TSF_Hote.Hote_EleCom = " & TypeHote.Stagiaire & " AND Count(TSC_Journal.Journal_Id) <= 1 THEN '" & rmLibHote.GetString(TypeHote.Stagiaire) & "' "
+                Sql = Sql & "	WHEN TSC_Journal.Jet_Id Is Not Null AND Count(TSC_Journal.Journal_Id) <= 1 THEN '" & rmLibHote.GetString(TypeHote.Jetable) & "' "
+                Sql = Sql & "	WHEN TSF_Hote.Hote_EleCom = " & TypeHote.Eleve & " AND Count(TSC_Journal.Journal_Id) > 1 THEN '" & rmLibHotes.GetString(TypeHote.Eleve) & "' "
+                Sql = Sql & "	WHEN TSF_Hote.Hote_EleCom = " & TypeHote.Commensal & " AND Count(TSC_Journal.Journal_Id) > 1 THEN '" & rmLibHotes.GetString(TypeHote.Commensal) & "' "
+                Sql = Sql & "	WHEN TSF_Hote.Hote_EleCom = " & TypeHote.Stagiaire & " AND Count(TSC_Journal.Journal_Id) > 1 THEN '" & rmLibHotes.GetString(TypeHote.Stagiaire) & "' "
+                Sql = Sql & "	WHEN TSC_Journal.Jet_Id Is Not Null AND Count(TSC_Journal.Journal_Id) > 1 THEN '" & rmLibHotes.GetString(TypeHote.Jetable) & "' "
                 Sql = Sql & " END AS Hote_EleCom"
                 Sql = Sql & " FROM TSC_Journal "
                 Sql = Sql & "	LEFT JOIN TSF_Hote ON TSC_Journal.Hote_Id = TSF_Hote.Hote_Id "
@@ -492,9 +492,9 @@ Public Class TS_Edition
             ' The key it is stored under (rp_service or rp_user) tells the ticket which grouping
             ' the Tarif and Elecom tables use.
             If ModeTri Then
-                hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.rp_service, DSTicket)
+                hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.PassagesCafetParService, DSTicket)
             Else
-                hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.rp_user, DSTicket)
+                hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.PassagesCafetParUser, DSTicket)
             End If
 
             '.  Période
@@ -511,15 +511,15 @@ Public Class TS_Edition
                 TicketPeriode = TicketPeriode & " au " & tsPeriode.DateFin.ToString("ddd dd/MM/yy")
             End If
 
-            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Periode, TicketPeriode)
+            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Date, TicketPeriode)
 
             hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Usage, Me.EditionUsage.ValeurToText)
-            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.etab_info, GetEtabInfos())
-            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Borne, BorneCafet.Numero.ToString)
-            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.NumReleve, GetNumReleve)
+            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Etablissement, GetEtabInfos())
+            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.BornePassage, BorneCafet.Numero.ToString)
+            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.NumeroReleve, GetNumReleve)
 
             'Edition 4 : Récapitulatif des passages
-            Trans.ImprimerTicketCafet(CType(Trans.CartesPIC(BorneCafet.Lecteur1), CartePIC).Imprimante, hsValeurs, frmTransPIC.TypeTicketCafet.RecapPassage)
+            Trans.ImprimerTicketCafet(CType(Trans.CartesPIC(BorneCafet.Lecteur1), CartePIC).Imprimante, hsValeurs, frmTransPIC.TypeTicketCafet.Passage)
         End If
         System.Windows.Forms.Cursor.Current = Curseur(Curseurs.Normal)
     End Sub
@@ -572,14 +572,14 @@ Public Class TS_Edition
             End If
 
             '.  Remplissage des Hs
-            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.etab_info, GetEtabInfos())
-            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Periode, TicketPeriode)
+            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Etablissement, GetEtabInfos())
+            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Date, TicketPeriode)
             hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Usage, Me.EditionUsage.ValeurToText)
             ' The ticket receives the Article table here, not the whole DataSet.
-            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Articles, DSTicket.Tables(0))
-            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Borne, BorneCafet.Numero.ToString)
-            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.CartePIC, Convert.GetLibMonnaie(Environnement.GetCurrencySymbol()))
-            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.NumReleve, GetNumReleve)
+            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.ArticleCafet, DSTicket.Tables(0))
+            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.BornePassage, BorneCafet.Numero.ToString)
+            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Monnaie, Convert.GetLibMonnaie(Environnement.GetCurrencySymbol()))
+            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.NumeroReleve, GetNumReleve)
             'Edition 2 : Cout de revient
             Trans.ImprimerTicketCafet(CType(Trans.CartesPIC(BorneCafet.Lecteur1), CartePIC).Imprimante, hsValeurs, frmTransPIC.TypeTicketCafet.CoutRevient)
         End If
@@ -655,11 +655,11 @@ Public Class TS_Edition
             Exit Sub
         End If
 
-        hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.etab_info, GetEtabInfos())
-        hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Articles, DSTicket.Tables(0))
-        hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Borne, BorneCafet.Numero.ToString)
+        hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Etablissement, GetEtabInfos())
+        hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.ArticleCafet, DSTicket.Tables(0))
+        hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.BornePassage, BorneCafet.Numero.ToString)
         'Edition 5 : liste article du jour
-        Trans.ImprimerTicketCafet(CType(Trans.CartesPIC(BorneCafet.Lecteur1), CartePIC).Imprimante, hsValeurs, frmTransPIC.TypeTicketCafet.ListeArticle)
+        Trans.ImprimerTicketCafet(CType(Trans.CartesPIC(BorneCafet.Lecteur1), CartePIC).Imprimante, hsValeurs, frmTransPIC.TypeTicketCafet.ListArticle)
         System.Windows.Forms.Cursor.Current = Curseur(Curseurs.Normal)
     End Sub
 
@@ -669,10 +669,10 @@ Public Class TS_Edition
         Try
             'Edition 7 : Precommande
             Dim Precommande As DataSet = VELRELIA.Global.Resto.GetPrecommandeCafetToPrint(tsPeriode.DateDebut, tsPeriode.DateFin, BorneCafet.Numero, Me.EditionUsage.Valeur)
-            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.CartePIC, Convert.GetLibMonnaie(Environnement.GetCurrencySymbol()))
-            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Articles, Precommande)
+            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Monnaie, Convert.GetLibMonnaie(Environnement.GetCurrencySymbol()))
+            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.ArticleCafet, Precommande)
             ' This ticket prints the till's label rather than its number.
-            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Borne, ListLibBorne.GetLibBorne(VELRELIA.Global.Appli.Resto, BorneCafet.Numero, LibBorne.TypeAffichage.Courant))
+            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.BornePassage, ListLibBorne.GetLibBorne(VELRELIA.Global.Appli.Resto, BorneCafet.Numero, LibBorne.TypeAffichage.LibSeul))
             Trans.ImprimerTicketCafet(CType(Trans.CartesPIC(BorneCafet.Lecteur1), CartePIC).Imprimante, hsValeurs, frmTransPIC.TypeTicketCafet.Precommande)
         Catch ex As Exception
             MessageBox.Show(ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -768,19 +768,19 @@ Public Class TS_Edition
             '.  Remplissage des Hs
             hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.nb_resa, nbPrecommande)
             hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Usage, Me.EditionUsage.ValeurToText)
-            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Periode, TicketPeriode)
+            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Date, TicketPeriode)
             ' The global ticket, with no till given, prints no establishment block and shows
             ' "Toutes" as the till.
             If borneSelf Is Nothing Then
-                hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.etab_info, String.Empty)
+                hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Etablissement, String.Empty)
             Else
-                hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.etab_info, GetEtabInfos())
+                hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Etablissement, GetEtabInfos())
             End If
-            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Articles, DSTicket.Tables("Article"))
+            hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.ArticleCafet, DSTicket.Tables("Article"))
             If borneSelf Is Nothing Then
-                hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Borne, "Toutes")
+                hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.BornePassage, "Toutes")
             Else
-                hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.Borne, ListLibBorne.GetLibBorne(VELRELIA.Global.Appli.Resto, borneSelf.Value, LibBorne.TypeAffichage.Courant))
+                hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.BornePassage, ListLibBorne.GetLibBorne(VELRELIA.Global.Appli.Resto, borneSelf.Value, LibBorne.TypeAffichage.LibSeul))
             End If
             ' True only for the all-tills ticket.
             hsValeurs.Add(frmTransPIC.ChampsUtilsTicket.TicketGlobal, borneSelf Is Nothing)
@@ -803,7 +803,7 @@ Public Class TS_Edition
         Sql = " TSC_Journal.Journal_Passage_Ok "
         Sql = Sql & " AND TSC_Journal.Journal_Date_Heure_Action >= " & Convert.ToDateBDD(Me.tsPeriode.DateDebut.ToShortDateString)
         Sql = Sql & " AND TSC_Journal.Journal_Date_Heure_Action < " & Convert.ToDateBDD(Me.tsPeriode.DateFin.AddDays(1).ToShortDateString)
-        Sql = Sql & " AND TSC_Journal.Journal_Acte = " & Type_ActeSortie.ArticleClavier
+        Sql = Sql & " AND TSC_Journal.Journal_Acte = " & Acte.Cafeteria
         ' This test on a TSC_JournalResto column drops journal rows that have no TSC_JournalResto
         ' row, even when the query joins that table with LEFT JOIN.
         Sql = Sql & " AND JournalResto_Borne = " & BorneCafet.Numero

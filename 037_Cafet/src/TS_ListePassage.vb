@@ -154,7 +154,7 @@ Public Class TS_ListePassage
         ' authorised.
         Dim Req As String = "SELECT DISTINCT COALESCE(Hote_Elenom,'Carte Jetable') As Hote_Elenom, " _
                 & " COALESCE(Hote_Elepre,'') As Hote_Elepre, " _
-                & " COALESCE(Hote_Elecom," & modConstantes.CodeHote.ePersonnelExterne & ") As Hote_Elecom," _
+                & " COALESCE(Hote_Elecom," & CInt(VELRELIA.Global.TypeHote.Externe) & ") As Hote_Elecom," _
                 & " COALESCE(JournalResto_Cft_Ticket, 1) As JournalResto_Cft_Ticket," _
                 & " COALESCE(TSF_Division.Division_Divcod,'') As Division_Divcod, Journal_Date_Heure_Action, " _
                 & " Journal_Num_Serie,  Journal_Mnt_Debit " _
@@ -164,7 +164,7 @@ Public Class TS_ListePassage
                 & "	LEFT JOIN TSF_JetDistrib ON TSF_Jet.JetDistrib_Id = TSF_JetDistrib.JetDistrib_Id" _
                 & "	LEFT JOIN TSF_Division ON TSF_Hote.Division_Id = TSF_Division.Division_Id" _
                 & "	INNER JOIN TSC_JournalResto ON TSC_Journal.Journal_Id = TSC_JournalResto.Journal_Id" _
-                & " WHERE Journal_Acte = " & modConstantes.TypeJournal.eAchat _
+                & " WHERE Journal_Acte = " & CInt(VELRELIA.Global.Acte.Cafeteria) _
                 & "	AND Journal_Usage = " & _Usage _
                 & "	AND Journal_Date_Heure_Action >= " & VELRELIA.Conversion.Convert.ToDateBDD(CStr(modMain.TagRepas.Date)) _
                 & "	AND Journal_Date_Heure_Action < " & VELRELIA.Conversion.Convert.ToDateBDD(modMain.TagRepas.Date.AddDays(1).ToShortDateString()) _

@@ -52,7 +52,7 @@ Partial Public Class frmMain
         imgLockEncaiss.Visible = Autorisation.TypeAcces(Droit.GereCarteRecharge) <> TypeAcces.ACCES_TOTAL
         imgLockEdition.Visible = Not Autorisation.AccesControl(Droit.MnuEditionDiv, cmdEdition)
 
-        dtLastBFM = GetLastDateBFM(Usage.UsageEXTRA)
+        dtLastBFM = VELRELIA.Global.Data.GetLastDateBFM(0)
         VerifBFM()
 
         precommandeExists = IsPrecommandeExists()
@@ -67,7 +67,7 @@ Partial Public Class frmMain
         If Index >= 0 Then
             tabEcrans.SelectedTab = tabEcrans.Tabs(Index)
             ' Aff ecran selectionné ---------------------------
-            CType(tabEcrans.SelectedTab.TabPage.Controls.Item(0), TS_BoutonCafetGroupe).KeyPress(e.KeyChar, False)
+            CType(tabEcrans.SelectedTab.TabPage.Controls.Item(0), VELRELIA.ControlsLook.TS_BoutonCafetGroupe).KeyPress(e.KeyChar, False)
         End If
     End Sub
 
@@ -142,7 +142,7 @@ Partial Public Class frmMain
         ctrlTicket.PointValue = BorneCafet.PassageEnCours.Prix_Montant
 
         'Gestion précommande HOTE --------------------------------------------------------------------------
-        If ListAppli(Environnement.Applis.Precommande).IsActivate Then
+        If ListAppli.ContainsKey(Appli.Precommande) AndAlso ListAppli(Appli.Precommande).IsActivate Then
             Dim PreCmd_Id, PreCmd_HoteId As Integer
             ' -1 means no pre-order. A lookup is made only for a PassageCafet whose
             ' Hote_Carte_Pass is False.
@@ -168,8 +168,8 @@ Partial Public Class frmMain
             End If
         End If
 
-        If (ListAppli(Appli.SelfCafet).IsActivate AndAlso ListAppli(Environnement.Applis.Precommande).IsActivate) AndAlso (BorneCafet.PassageEnCours.GetType Is GetType(PassageCafet) AndAlso Not BorneCafet.PassageEnCours.IsRepasReserv) Then
-            BorneCafet.PassageEnCours.CtrlPassage.MessageL2 = rmAnomalie.GetString(FormAnomalie.ANO_DROIT_SELFCAFET)
+        If (ListAppli.ContainsKey(Appli.SelfCafet) AndAlso ListAppli(Appli.SelfCafet).IsActivate AndAlso ListAppli.ContainsKey(Appli.Precommande) AndAlso ListAppli(Appli.Precommande).IsActivate) AndAlso (BorneCafet.PassageEnCours.GetType Is GetType(PassageCafet) AndAlso Not BorneCafet.PassageEnCours.IsRepasReserv) Then
+            BorneCafet.PassageEnCours.CtrlPassage.MessageL2 = rmAnomalie.GetString(Anomalie.Repas_non_reserve)
         End If
 
         ModeControl(True)
@@ -253,7 +253,7 @@ Partial Public Class frmMain
                 ctrlListePassage.AddPassage(.Hote_EleNom, .Hote_ElePre, .Division_Divcod, Now.ToString, ctrlTicket.NumTicket, ctrlTicket.NumSerie, CStr(.Hote_EleCom), ctrlTicket.Reprise, ctrlTicket.TotalArgent)
             End With
         Else
-            ctrlListePassage.AddPassage("Carte jetable", "", "", Now.ToString, ctrlTicket.NumTicket, ctrlTicket.NumSerie, CStr(Web.TypeCarte.JETABLE), ctrlTicket.Reprise, ctrlTicket.TotalArgent)
+            ctrlListePassage.AddPassage("Carte jetable", "", "", Now.ToString, ctrlTicket.NumTicket, ctrlTicket.NumSerie, CStr(TypeHote.Jetable), ctrlTicket.Reprise, ctrlTicket.TotalArgent)
         End If
 
         ' A resumed passage has already been counted, so the meal and the counter are added only
@@ -394,7 +394,7 @@ Partial Public Class frmMain
                 ' Every other period change resets the counter and empties the pre-control
                 ' journal.
                 Variables.BDD.ExecuteDelete("DELETE FROM TSC_JournalPreControl")
-                dtLastBFM = GetLastDateBFM(Usage.UsageEXTRA)
+                dtLastBFM = VELRELIA.Global.Data.GetLastDateBFM(0)
                 precommandeExists = IsPrecommandeExists()
             End If
 

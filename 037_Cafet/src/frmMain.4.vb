@@ -133,12 +133,12 @@ Partial Public Class frmMain
             If e.Nb_Points - (CInt(e.Nb_Points / 100) * 100) = 0 Then
                 TransDebit = (CInt(e.Nb_Points / 100)).ToString()
             Else
-                TransDebit = e.Nb_Points.AmountToDecimal
+                TransDebit = AmountToDecimal(e.Nb_Points)
             End If
         Else
             ' Money mode converts points with the ticket's point value. Example: 250 points at
             ' PointValue 100 gives 250 before formatting.
-            TransDebit = (e.Nb_Points * ctrlTicket.PointValue / 100).AmountToDecimal
+            TransDebit = AmountToDecimal(e.Nb_Points * ctrlTicket.PointValue / 100)
         End If
         TransLine1 = CalculAffichage(e.Libelle, TransDebit)
 
@@ -146,13 +146,13 @@ Partial Public Class frmMain
             If ctrlTicket.TotalPoints - (CInt(ctrlTicket.TotalPoints / 100) * 100) = 0 Then
                 TransLine2 = "Total : " & (CInt(ctrlTicket.TotalPoints / 100)).ToString()
             Else
-                TransLine2 = "Total : " & ctrlTicket.TotalPoints.AmountToDecimal
+                TransLine2 = "Total : " & AmountToDecimal(ctrlTicket.TotalPoints)
             End If
             AfficheTotal(ctrlTicket.TotalPoints)
         Else
             ' The balance shown is what remains after the current ticket, not the stored balance.
             Dim Solde As Integer = BorneCafet.PassageEnCours.SoldeArgent - ctrlTicket.TotalArgent
-            TransLine2 = CalculAffichage("Sld:" & Solde.ToString().AmountToDecimal, "Tot:" & ctrlTicket.TotalArgent.AmountToDecimal)
+            TransLine2 = CalculAffichage("Sld:" & AmountToDecimal(Solde.ToString()), "Tot:" & AmountToDecimal(ctrlTicket.TotalArgent))
             AfficheTotal(ctrlTicket.TotalArgent)
         End If
         ' The terminal display and the customer display get the same two lines.
@@ -258,7 +258,7 @@ Partial Public Class frmMain
             If Montant - (CInt(Montant / 100) * 100) = 0 Then
                 pnlTotal.Tag = CInt(Montant / 100).ToString() & " Pt"
             Else
-                pnlTotal.Tag = Montant.AmountToDecimal & " Pt"
+                pnlTotal.Tag = AmountToDecimal(Montant) & " Pt"
             End If
             ' The plural "s" is added only above 1 point. Example: 100 gives "1 Pt", 200 gives "2
             ' Pts".
@@ -266,7 +266,7 @@ Partial Public Class frmMain
                 pnlTotal.Tag &= "s"
             End If
         Else
-            pnlTotal.Tag = Montant.AmountToDecimal & " " & Environnement.GetCurrencySymbol
+            pnlTotal.Tag = AmountToDecimal(Montant) & " " & Environnement.GetCurrencySymbol
         End If
 
         pnlTotal.Invalidate()
@@ -364,7 +364,7 @@ Partial Public Class frmMain
             Port = ConfigEVROTEC.Value("iPortIpLocal")
         End If
 
-        Return TitleVersion("CAFETERIA", IpValue, Port) & "  -   " & rmMessage.GetString("mode_fonctionnement_cafet") & " : " & FctCafet.ToString
+        Return Utils.TitleVersion("CAFETERIA", IpValue, Port) & "  -   " & rmMessage.GetString("mode_fonctionnement_cafet") & " : " & FctCafet.ToString
     End Function
 
     ''' <summary>
@@ -433,7 +433,7 @@ Partial Public Class frmMain
 
         ' The formule tab is built only when the TeamBox application is active. A failed call
         ' leaves the article screens as built.
-        If ListAppli(ID_Application.TeamBox).IsActivate Then
+        If ListAppli.ContainsKey(Appli.TeamBox) AndAlso ListAppli(Appli.TeamBox).IsActivate Then
             Dim dsFormule As New DataSet
             Try
                 dsFormule = TeamBoxClientWS.RestCallDataSet("/cafeteria/formules?precommandable=false&numCaisse=" & BorneCafet.Numero)

@@ -296,7 +296,7 @@ Partial Public Class frmMain
 
     Public Sub InitAfficheurs(ByVal UsageCompteur As String)
         Trans.AfficherPartout(rmMessage.GetString("presenter"), rmMessage.GetString("votre_carte"))
-        Trans.DisplayClient(frmTransPIC.Afficheur.PresenterCarte)
+        Trans.DisplayClient(frmTransPIC.Afficheur.Init_Date)
         Aff1.MessageL2 = rmMessage.GetString("presenter_carte")
         ' Init compteur
         Compteur.Libelle = UsageCompteur
@@ -415,7 +415,7 @@ Partial Public Class frmMain
                 ctrlTicket.NumSerie = NumSerie
                 ctrlTicket.RepriseMontant = TotalConsomme
                 ' Affichage des infos de reprise sur l'afficheur opérateur et sur l'afficheur client
-                Trans_Afficher(Reponse.Tables(0).Rows(0)("Hote_Elenom") & " " & Reponse.Tables(0).Rows(0)("Hote_Elepre"), "Reprise du passage", frmTransPIC.Voyant.Aucun, 0, frmTransPIC.Defilement.Aucun, 0, False)
+                Trans_Afficher(Reponse.Tables(0).Rows(0)("Hote_Elenom") & " " & Reponse.Tables(0).Rows(0)("Hote_Elepre"), "Reprise du passage", frmTransPIC.Voyant.Aucun, 0, frmTransPIC.Defilement.Statique, 0, False)
                 Trans.DisplayClient(Reponse.Tables(0).Rows(0)("Hote_Elenom") & " " & Reponse.Tables(0).Rows(0)("Hote_Elepre"), "Reprise du passage")
                 ' A new passage is processed unless the last passage is being resumed and one is
                 ' still current. In that case the current passage is reused, its balance is
@@ -455,7 +455,7 @@ Partial Public Class frmMain
 
         Trans_Afficher("Total des passages", BorneCafet.TotalRepas)
 
-        Trans.DisplayClient(frmTransPIC.Afficheur.Cloture)
+        Trans.DisplayClient(frmTransPIC.Afficheur.Cafet_Fermee)
 
         Trans.FermerPort()
         Trans.Close()

@@ -52,7 +52,7 @@ Partial Public Class frmMain
         ModeControl(False)
         cmdImprimer.Enabled = False
         ctrlTicket.Clear()
-        Trans.DisplayClient(frmTransPIC.Afficheur.eTakeCare)
+        Trans.DisplayClient(frmTransPIC.Afficheur.Init_Date)
         ' -1 is the same value GetPrecommandeHote returns when no pre-order is found.
         fListeRecherche.Precommande_Id = -1
     End Sub
@@ -240,7 +240,7 @@ Partial Public Class frmMain
                 Else
                     totalQte = CInt(drV.Item("Quantite"))
 
-                    If Not drV.Item("Article_Offert") Then Nb_Pts_Fidelite += SiDbNull(drV.Item("article_nb_points_fidelite"), Convert.RetourDbNull.eZero)
+                    If Not drV.Item("Article_Offert") Then Nb_Pts_Fidelite += Convert.SiDbNull(drV.Item("article_nb_points_fidelite"), Convert.RetourDbNull.eZero)
 
                     'SI ON A UNE FORMULE
                     If Not IsDBNull(drV.Item("Formule_Id")) Then
@@ -252,7 +252,7 @@ Partial Public Class frmMain
                         fe.Formule_Id = CInt(drV.Item("Formule_Id"))
                         fe.Libelle = CStr(drV.Item("Formule_Article_Lib"))
                         fe.Nom = CStr(drV.Item("Formule_Article_Nom"))
-                        fe.Tva_Taux = SiDbNull(drV.Item("Tva_taux"), Convert.RetourDbNull.eZero)
+                        fe.Tva_Taux = Convert.SiDbNull(drV.Item("Tva_taux"), Convert.RetourDbNull.eZero)
                         fe.Plateau = CBool(drV.Item("Formule_Plateau"))
 
                         ' On a flat-rate day only the first tray of the ticket is free.
@@ -269,7 +269,7 @@ Partial Public Class frmMain
                             fe.Article_Mnt = ctrlTicket.PointValue * drV.Item("Formule_Article_Nb_Points")
                         End If
 
-                        fe.Prix_Revient = SiDbNull(drV.Item("Formule_Article_Prix_Revient"), Convert.RetourDbNull.eZero)
+                        fe.Prix_Revient = Convert.SiDbNull(drV.Item("Formule_Article_Prix_Revient"), Convert.RetourDbNull.eZero)
 
                         asAjouter.Clear()
                         lstFamille.Clear()
@@ -301,7 +301,7 @@ Partial Public Class frmMain
                             leArticle.ArticleOffert = CBool(drV.Item("Article_Offert"))
                             lstFamille.Add(CStr(drV.Item("Famille_Parent")))
                             asAjouter.Add(leArticle)
-                            If Not drV.Item("Article_Offert") Then Nb_Pts_Fidelite += SiDbNull(drV.Item("article_nb_points_fidelite"), Convert.RetourDbNull.eZero)
+                            If Not drV.Item("Article_Offert") Then Nb_Pts_Fidelite += Convert.SiDbNull(drV.Item("article_nb_points_fidelite"), Convert.RetourDbNull.eZero)
 
                             i += 1
                         End While
@@ -336,10 +336,10 @@ Partial Public Class frmMain
                         End If
                         ae.Nom = CStr(drV.Item("Article_Nom"))
                         ae.Prix_Revient = CInt(drV.Item("Article_Prix_Revient"))
-                        ae.Tva_Taux = SiDbNull(drV.Item("Tva_Taux"), Convert.RetourDbNull.eZero)
+                        ae.Tva_Taux = Convert.SiDbNull(drV.Item("Tva_Taux"), Convert.RetourDbNull.eZero)
                         ' When the article has no parent family, its own family is used in its
                         ' place.
-                        ae.Famille_Id = SiDbNull(drV.Item("Famille_Id"), CInt(drV.Item("SousFamille_Id")))
+                        ae.Famille_Id = Convert.SiDbNull(drV.Item("Famille_Id"), CInt(drV.Item("SousFamille_Id")))
                         ae.SousFamille_Id = CInt(drV.Item("SousFamille_Id"))
                         ae.ArticleOffert = CBool(drV.Item("Article_Offert"))
 

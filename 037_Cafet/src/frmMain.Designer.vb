@@ -97,7 +97,7 @@ Partial Class frmMain
         '
         Me.BoutonsCafet.Ecran = 1
         Me.BoutonsCafet.Location = New System.Drawing.Point(2, 0)
-        Me.BoutonsCafet.ModeEdit = VELRELIA.ControlsLook.BoutonCafet.Aucun
+        Me.BoutonsCafet.ModeEdit = VELRELIA.ControlsLook.BoutonCafet.NoEdit
         Me.BoutonsCafet.Name = "BoutonsCafet"
         Me.BoutonsCafet.Size = New System.Drawing.Size(541, 385)
         Me.BoutonsCafet.TabIndex = 0

@@ -44,7 +44,7 @@ Partial Public Class frmMain
     ''' These three forms are built by field initializers, so they exist before InitializeComponent
     ''' runs, and each frmMain instance creates its own.
     ''' </summary>
-    Friend WithEvents fListeRecherche As New VELRELIA.Forms.frmListeRecherche()
+    Friend WithEvents fListeRecherche As New frmListeRecherche()
     Friend WithEvents fPasseClavier As New VELRELIA.Forms.frmPasseClavier()
     Friend WithEvents fMaintenance As New VELRELIA.Forms.frmMaintenance()
     Friend WithEvents ctrlEdition As TS_Edition

@@ -66,7 +66,7 @@ Module modMain
         '--------------------------------------------------
         If Not GlobalInit.InitGlobalData("Cafet") Then
             ' A failed base-data or version check triggers a full update check before quitting.
-            Web.Update.DeclencherMaj(True, True, TypeUpdate.Complet) ' Verif des updates dispo
+            GlobalInit.CheckUpdateDispo() ' Verif des updates dispo
             Application.Exit()
             Exit Sub
         End If
@@ -120,19 +120,19 @@ Module modMain
         ' Compte
         '-------
         Dim infosCompte As String = ""
-        If VerifConfig.VerifCompte(infosCompte) = VerifConfig.Result.ERR Then
+        If VerifConfig.VerifCompte(infosCompte) = VerifConfig.Result.Erreur Then
             MessageBox.Show(rmMessage.GetString("erreur_param1"), Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Application.Exit()
             Exit Sub
         End If
-        If VerifConfig.VerifLiaisonCompte(Appli.Cafet) = VerifConfig.Result.ERR Then
+        If VerifConfig.VerifLiaisonCompte(Appli.Cafet) = VerifConfig.Result.Erreur Then
             MessageBox.Show(rmMessage.GetString("erreur_param1"), Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Application.Exit()
             Exit Sub
         End If
         ' Période Scolaire 
         '------------------
-        If VerifConfig.VerifPlageHoraire = VerifConfig.Result.ERR Then
+        If VerifConfig.VerifPlageHoraire = VerifConfig.Result.Erreur Then
             MessageBox.Show(rmMessage.GetString("erreur_param2"), Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Application.Exit()
             Exit Sub
@@ -145,7 +145,7 @@ Module modMain
         infosCompte = ""
         '
         ' + Mettre à jour le montant du/des tarification(s) sans rapport de la cafet ainsi que les tarifs associés au cafet
-        If VerifConfig.VerifTarif(listTarif, infosCompte) = VerifConfig.Result.ERR Then
+        If VerifConfig.VerifTarif(listTarif, infosCompte) = VerifConfig.Result.Erreur Then
             MessageBox.Show(rmMessage.GetString("erreur_param3"), Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Application.Exit()
             Exit Sub
@@ -154,14 +154,14 @@ Module modMain
         ' 
         ' *) Le code etablissement est nécessaire pour pouvoir écouter les cartes avec le même RS232
         '---------------------
-        If VerifConfig.VerifCodeEtab() = VerifConfig.Result.ERR Then
+        If VerifConfig.VerifCodeEtab() = VerifConfig.Result.Erreur Then
             MessageBox.Show(rmMessage.GetString("erreur_param4"), Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Application.Exit()
             Exit Sub
         End If
         ' Repas 
         '-------
-        If VerifConfig.VerifRepas() = VerifConfig.Result.ERR Then
+        If VerifConfig.VerifRepas() = VerifConfig.Result.Erreur Then
             MessageBox.Show(rmMessage.GetString("erreur_param5"), Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Application.Exit()
             Exit Sub
@@ -172,7 +172,7 @@ Module modMain
         ' CAFETERIA : Module / reservat. Externe ?
         '----------------------------------------
         If Variables.ListAppli(Appli.Self).IsActivate AndAlso
-            Variables.ListAppli(Appli.Reservation_Externe).IsActivate AndAlso
+            Variables.ListAppli.ContainsKey(Appli.Reservation_Externe) AndAlso Variables.ListAppli(Appli.Reservation_Externe).IsActivate AndAlso
             Variables.ConfigEVROTEC.Value("bRSVPasReservSelf", False) Then
             ' IgnorerReserv is only ever set here, never cleared, so it keeps its default False
             ' unless all three conditions hold.
@@ -232,7 +232,7 @@ Module modMain
             Trans.AppliConteneur = Appli.Cafet
             newPIC.Borne = Variables.ConfigEVROTEC.Value("iCFTBorneRS232", 1)
             newPIC.Libelle = "Lecteur RS232"
-            newPIC.Type = DriverPIC.CartePIC.TypePIC.tpicBorneClient
+            newPIC.Type = DriverPIC.CartePIC.TypePIC.Lecteur
             ' The RS232 reader is keyed 0 in CartesPIC. Hashtable.Add throws if key 0 is already
             ' present.
             Trans.CartesPIC.Add(0, newPIC)
@@ -278,7 +278,7 @@ Module modMain
                     ' Only tpicBorneClient cards for Cafet are counted, in Hashtable enumeration
                     ' order, which follows neither key nor insertion order. The first three
                     ' matches fill slots 1 to 3 and any further ones are ignored.
-                    If CDbl(newPIC.Application) = Appli.Cafet And newPIC.Type = DriverPIC.CartePIC.TypePIC.tpicBorneClient Then
+                    If CDbl(newPIC.Application) = Appli.Cafet And newPIC.Type = DriverPIC.CartePIC.TypePIC.Lecteur Then
                         i = i + 1
                         Select Case i
 
@@ -555,7 +555,7 @@ Module modMain
                 Trans.Purger()
                 Trans.SynchroDateTime()
             End If
-            Trans.DisplayClient(DriverPIC.frmTransPIC.Afficheur.Cafet)
+            Trans.DisplayClient(DriverPIC.frmTransPIC.Afficheur.Init_Date)
             fMain.tmrScrut.Start()
         End If
 

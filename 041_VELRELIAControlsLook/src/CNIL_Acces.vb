@@ -445,6 +445,17 @@ Public Class ArticleEventArgs
         End Set
     End Property
 
+    ' Article offert (ticket de la caisse cafétéria, 037) : compté à zéro
+    Private _ArticleOffert As Boolean = False
+    Property ArticleOffert() As Boolean
+        Get
+            Return Me._ArticleOffert
+        End Get
+        Set(ByVal value As Boolean)
+            Me._ArticleOffert = value
+        End Set
+    End Property
+
     Private _Prix_Revient As Integer = 0
     Property Prix_Revient() As Integer
         Get

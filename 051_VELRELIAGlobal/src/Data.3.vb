@@ -622,4 +622,12 @@ Partial Public Class Data
         GetTarif(_Hote_Id, _Appli_Id, _Usage, _Num_Borne, _Tarif_Num_Tarif, _Tarif_Lib, _Prix_Montant, Tmp_Prix_Montant)
     End Sub
 
+    ''' <summary>
+    ''' Requêtes de recherche d'un convive par carte (caisse cafétéria, 037) : la deuxième carte
+    ''' ([REMPLACE_CARTE2]) est comparée sur ses 8 derniers caractères.
+    ''' </summary>
+    Public Shared Sub ModifRequete_Carte2_Compare8Dernier(ByRef sSql As String)
+        sSql = sSql.Replace("[REMPLACE_CARTE2]", "RIGHT(Trim(Hote_Carte2), 8)")
+    End Sub
+
 End Class

@@ -819,6 +819,9 @@ Public Enum Appli
     EspacePaiementLigneSelf = Self
     FORFAIT_Creance = Elretra
     RepasAnnuel = Self
+    ' Modules lus par 037 Cafet (précommandes, boîtier TeamBox) ; absents de TSF_Appli, ils sont inactifs
+    Precommande = 277
+    TeamBox = 278
 End Enum
 
 ''' <summary>

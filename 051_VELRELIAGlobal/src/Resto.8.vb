@@ -21,7 +21,7 @@ Partial Public Class Resto
   ByVal _Anomalie As Long, ByVal _Detail As String, _
   ByVal _Local As Boolean, ByVal _NumSerie As String, _
   ByVal _Aide As Boolean, ByVal _Forfait_Module As Integer, _
-  ByVal _Num_Ticket As Integer, ByVal _Num_Service As Integer, ByVal _RepriseTicket As Boolean) As Boolean
+  ByVal _Num_Ticket As Integer, ByVal _Num_Service As Integer, ByVal _RepriseTicket As Boolean, Optional ByVal _Precommande_Id As Integer = -1) As Boolean
     Dim IndexA, IndexB, NbArticle, JournalResto_Id As Integer
     Dim StrSQL, MessageErreur As String
 
@@ -98,6 +98,8 @@ Partial Public Class Resto
       StrSQL = " UPDATE TSC_JournalResto"
 
       StrSQL = StrSQL + " SET JournalResto_Cft_Plateau = " + CStr(PltEncours)
+      ' The pre-order served by this passage (-1: none) is marked as taken.
+      If _Precommande_Id > 0 Then StrSQL = StrSQL + ", Precommande_Id = " + CStr(_Precommande_Id)
       StrSQL = StrSQL + " WHERE Journal_Id = " + CStr(JournalResto_Id)
 
       If BDD.ExecuteUpdate(StrSQL, False) = False Then
@@ -305,5 +307,59 @@ Partial Public Class Resto
     ' False also means nothing was due: zero anomaly, no matching majoration, or already charged
     ' today. It is not only an error signal.
     Return SaveOk
+  End Function
+  ''' <summary>
+  ''' Caisse cafétéria (037) : la précommande servie par ce passage prend le contenu du ticket
+  ''' (une ligne par article avec sa quantité, sa formule et l'article offert). Sans précommande
+  ''' chargée (-1) il n'y a rien à enregistrer et -1 est rendu ; une erreur lève une exception.
+  ''' </summary>
+  Public Shared Function InsertOrUpdatePrecommande(ByVal _Hote_Id As Integer, ByVal _ListeArticles As DataTable, ByVal _Usage As Usage, _
+  ByVal _Total As Integer, ByVal _Date_Passage As Date, ByVal _Precommande_Id As Integer) As Integer
+    If _Precommande_Id <= 0 Then Return -1
+
+    If Not BDD.ExecuteCommandParam("DELETE FROM CFT_PrecommandeArticle WHERE Precommande_Id = @p0", _Precommande_Id) Then
+      Throw New Exception(BDD.ErrorMessage)
+    End If
+    For Each r As DataRow In _ListeArticles.Rows
+      Dim Formule_Id As Object = If(_ListeArticles.Columns.Contains("Formule_Id") AndAlso Not IsDBNull(r("Formule_Id")), r("Formule_Id"), DBNull.Value)
+      Dim Offert As Boolean = _ListeArticles.Columns.Contains("ArticleOffert") AndAlso Not IsDBNull(r("ArticleOffert")) AndAlso CBool(r("ArticleOffert"))
+      If Not BDD.ExecuteCommandParam("INSERT INTO CFT_PrecommandeArticle (PrecommandeArticle_Id, Precommande_Id, Article_Id, Quantite, Formule_Id, Article_Offert)" _
+                                     & " VALUES (NextId('CFT_PrecommandeArticle'), @p0, @p1, @p2, @p3, @p4)", _
+                                     _Precommande_Id, CInt(r("Article_Id")), CInt(r("Nb_Article")), Formule_Id, Offert) Then
+        Throw New Exception(BDD.ErrorMessage)
+      End If
+    Next
+    Return _Precommande_Id
+  End Function
+
+  ''' <summary>
+  ''' Caisse cafétéria (037), édition des précommandes : celles de la période et des repas donnés
+  ''' (liste d'usages séparés par des virgules) que la caisse peut servir et qu'aucun passage n'a
+  ''' encore prises, une ligne par article commandé.
+  ''' </summary>
+  Public Shared Function GetPrecommandeCafetToPrint(ByVal _DateDebut As Date, ByVal _DateFin As Date, ByVal _Num_Borne As Integer, ByVal _Usages As String) As DataSet
+    Dim ds As New DataSet
+    Dim Masque As Long = CLng(2 ^ (_Num_Borne - 1))
+    Dim sSql As String = "SELECT p.Precommande_Id, p.Precommande_Num, TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre, rsv.Passage_Reserv_Pour, rsv.Passage_Usage," _
+        & " a.Article_Id, a.Article_Lib, pa.Quantite" _
+        & " FROM RSV_Passage rsv" _
+        & " INNER JOIN CFT_Precommande p ON p.Passage_Id = rsv.Passage_Id" _
+        & " INNER JOIN TSF_Hote ON TSF_Hote.Hote_Id = rsv.Hote_Id" _
+        & " INNER JOIN CFT_PrecommandeArticle pa ON pa.Precommande_Id = p.Precommande_Id" _
+        & " INNER JOIN CFT_Article a ON a.Article_Id = pa.Article_Id" _
+        & " LEFT JOIN TSC_JournalResto jResto ON jResto.Precommande_Id = p.Precommande_Id" _
+        & " WHERE rsv.Passage_Reserv_Pour >= @p0 AND rsv.Passage_Reserv_Pour < @p1" _
+        & " AND (rsv.Passage_Borne_Self & @p2 = @p2 OR rsv.Passage_Borne_Self = 0 OR rsv.Passage_Borne_Self IS NULL)" _
+        & " AND jResto.Precommande_Id IS NULL"
+    Dim Usages As New List(Of Integer)
+    For Each u As String In _Usages.Split(","c)
+      If IsNumeric(u) Then Usages.Add(CInt(u))
+    Next
+    If Usages.Count > 0 Then sSql &= " AND rsv.Passage_Usage = ANY(@p3)"
+    sSql &= " ORDER BY rsv.Passage_Reserv_Pour, p.Precommande_Num, a.Article_Lib"
+    If Not BDD.ExecuteSelectParam(sSql, "Precommande", ds, _DateDebut.Date, _DateFin.Date.AddDays(1), Masque, Usages.ToArray()) Then
+      Throw New Exception(BDD.ErrorMessage)
+    End If
+    Return ds
   End Function
 End Class

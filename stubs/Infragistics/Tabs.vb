@@ -366,6 +366,12 @@ Namespace Infragistics.Win.UltraWinTabControl
             Return t
         End Function
 
+        Public Overloads Function Insert(ByVal index As Integer) As UltraTab
+            Dim t As New UltraTab("", "")
+            Insert(index, t)
+            Return t
+        End Function
+
         Public Overloads Sub Remove(ByVal key As String)
             If Exists(key) Then Remove(Item(key))
         End Sub
