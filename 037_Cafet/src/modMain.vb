@@ -45,11 +45,6 @@ Module modMain
     ''' </summary>
     Public Sub Demarrage()
 
-        ' +++++++++++++++++++++++++++++
-        ' Connexion à la base de donnée
-        '------------------------------
-        ConfigBDD()
-
         ' ++++++++++++++++++++++++++++++++++++
         ' Récupération de la configuration EVROTEC
         '-------------------------------------
@@ -59,6 +54,13 @@ Module modMain
             Application.Exit()
             Exit Sub
         End If
+
+        ' ConfigBDD reads the EVROTEC configuration (local or network database), so it runs once
+        ' that configuration is loaded.
+        ' +++++++++++++++++++++++++++++
+        ' Connexion à la base de donnée
+        '------------------------------
+        ConfigBDD()
 
         ' ++++++++++++++++++++++++++++++++++++++++++++++++++
         ' Récupération des infos de base nécessaires à l'exe

@@ -581,7 +581,7 @@ Public Enum Appli
     APPLI_scolarite = 59
     Appli_Self_Accompagnement = 60
     AppliActivRepas = 61
-    appliCafet = 62
+    appliCafet = Cafeteria
     AppliCareThHand = 63
     Application_Eleve = 64
     AppliCreance = 65
@@ -638,7 +638,7 @@ Public Enum Appli
     Droit = 113
     DroitConstate = 114
     DroitPeage = 115
-    eCafet = 116
+    eCafet = Cafeteria
     Edition = 117
     Elecom = 118
     Eleve = 119
@@ -756,7 +756,7 @@ Public Enum Appli
     TS = 220
     TS911 = 221
     TS_CAFET = Cafeteria
-    TS_CAFETERIA = 222
+    TS_CAFETERIA = Cafeteria
     TS_DEMI_PENSION = 223
     TS_Espace_Num = EspaceNum
     TS_Global = 224
