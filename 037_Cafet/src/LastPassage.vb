@@ -1,3 +1,5 @@
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("VELRELIA.Tests")>
+
 ''' <summary>
 ''' Dernier passage cafétéria du convive pour le repas en cours (depuis la date du repas) :
 ''' l'écran convive propose de le reprendre (TS_PassageHote.DernierPassage).
