@@ -1832,7 +1832,8 @@ CREATE TABLE cft_config (
   config_imprimetva bool DEFAULT false,
   config_pointsfidelite bool DEFAULT false,
   config_pointsfidelitemax int4 DEFAULT 0,
-  config_synchro_sol bool DEFAULT false
+  config_synchro_sol bool DEFAULT false,
+  config_stocks bool DEFAULT false
 );
 CREATE TABLE pro_config (
   config_id numeric PRIMARY KEY,

@@ -860,12 +860,15 @@ CREATE OR REPLACE VIEW hoteself AS
    tsf_hote.hote_cas_particulier, tsf_hote.hote_photo, tsf_hote.hote_naissance, tsf_hote.hote_fiche_bloque, tsf_hote.hote_supprime,
    tsf_hote.hote_cache, tsf_hote.hote_date_sortie, tsf_regime.regime_id, tsf_regime.regime_lib, tsf_division.division_divcod, 
    tsf_etab.etab_id, tsf_etab.etab_nom,
-   tsf_hoteprofil.hoteprofil_self, tsf_hoteprofil.hoteprofil_cafeteria, tsf_hoteprofil.hoteprofil_forfait_module, tsf_hoteprofil.hoteprofil_reserve, tsf_hote.hote_carte_expiration
+   tsf_hoteprofil.hoteprofil_self, tsf_hoteprofil.hoteprofil_cafeteria, tsf_hoteprofil.hoteprofil_forfait_module, tsf_hoteprofil.hoteprofil_reserve, tsf_hote.hote_carte_expiration,
+   tsf_hoteinfos.hoteinfos_nb_points_fidelite, cft_config.config_stocks
  FROM tsf_hote
  LEFT JOIN tsf_regime ON tsf_hote.regime_id = tsf_regime.regime_id
  LEFT JOIN tsf_division ON tsf_hote.division_id = tsf_division.division_id
  JOIN tsf_etab ON tsf_hote.etab_id = tsf_etab.etab_id
  LEFT JOIN tsf_hoteprofil ON tsf_hote.hote_id = tsf_hoteprofil.hote_id
+ LEFT JOIN tsf_hoteinfos ON tsf_hote.hoteinfos_id = tsf_hoteinfos.hoteinfos_id
+ LEFT JOIN cft_config ON tsf_hote.etab_id = cft_config.etab_id
  WHERE tsf_division.division_sortante = false OR tsf_hote.division_id IS NULL;
 
 -- jet_vendu_consomme (V30)
