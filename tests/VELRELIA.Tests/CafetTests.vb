@@ -11,9 +11,11 @@ Public Class CafetTests
     Private Const HOTE As Integer = 9371
     Private Const CARTE As String = "937001"
     Private Const PRIX As Integer = 250
-    Private Shared ReadOnly Repas As Usage = If(Date.Now.Hour < 10, Usage.Petit_Dejeuner, Usage.Dejeuner)
+    ' La caisse en mode « self seul » sert le repas Self à toute heure.
+    Private Shared ReadOnly Repas As Usage = Usage.Self
 
-    ' Démarrage de la caisse comme Demarrage : EVROTEC (un lecteur PIC de la cafétéria, caisse 1),
+    ' Démarrage de la caisse comme Demarrage : EVROTEC (un lecteur PIC de la cafétéria, caisse 1, en
+    ' mode self seul),
     ' données globales, fenêtre principale et son ticket.
     Private Shared Function Demarrer() As DriverPIC.CartePIC
         Dim Dossier As String = Path.Combine(Path.GetTempPath(), "VELRELIACafetTests")
@@ -24,7 +26,7 @@ Public Class CafetTests
         Ts.SetValue("sPortServerBDD", "5432")
         Dim Cfg As New VELRELIA.Config.XMLConfig(Path.Combine(Dossier, "EVROTEC.CFG"))
         For Each kv As String() In {New String() {"sCheminLocal", Dossier}, New String() {"bCheminReseau", "False"},
-                                    New String() {"iPortIpLocal", "5432"},
+                                    New String() {"iPortIpLocal", "5432"}, New String() {"iCFTModeFonctionnement", CStr(CInt(ModeCafet.SelfSeul))},
                                     New String() {"GridPic_NbCarte", "1"}, New String() {"GridPic0_AdressePic", "1"},
                                     New String() {"GridPic0_Application", CStr(CInt(Appli.Cafeteria))}, New String() {"GridPic0_Active", "1"},
                                     New String() {"GridPic0_Borne", "1"}, New String() {"GridPic0_Type", "0"}}
@@ -40,9 +42,11 @@ Public Class CafetTests
         Cafet.modMain.UsageActuel = Repas
         If Cafet.modMain.fMain Is Nothing Then
             Cafet.modMain.fMain = New Cafet.frmMain()
-            ' Le ticket comme InitControls le prépare (InitControls demande aussi sa configuration au
+            ' Le ticket et la liste des passages comme InitControls les prépare (InitControls demande aussi sa configuration au
             ' boîtier TeamBox, absent ici, et le dit dans une boîte modale).
             Cafet.modMain.fMain.ctrlTicket.Init()
+            Cafet.modMain.fMain.ctrlListePassage = New Cafet.TS_ListePassage()
+            Cafet.modMain.fMain.ctrlListePassage.Init()
         End If
         Return CType(Cafet.modMain.Trans.CartesPIC(1), DriverPIC.CartePIC)
     End Function
@@ -54,7 +58,7 @@ Public Class CafetTests
             "INSERT INTO TSC_Compte (Compte_Id, Compte_Cpt_Affect, Compte_Lib) VALUES (9374, '4117', 'Cafet essai'), (9377, '7067', 'Cafet essai')",
             "INSERT INTO TSC_CptAffect (CptAffect_Id, Etab_Id, Compte_Id, CptAffect_Application) VALUES (9374, 1, 9374, 20), (9377, 1, 9377, 20)",
             "INSERT INTO TSC_Tarif (Tarif_Id, Appli_Id, Tarif_Num_Tarif, Tarif_Lib) VALUES (9371, 3, 37, 'Essai cafet')",
-            "INSERT INTO TSC_Prix (Prix_Id, Tarif_Id, Prix_Borne, Prix_Montant, Prix_Usage) VALUES (9371, 9371, 255, 0, " & CInt(Repas) & ")",
+            "INSERT INTO TSC_Prix (Prix_Id, Tarif_Id, Prix_Borne, Prix_Montant, Prix_Usage) VALUES (9371, 9371, 255, 100, " & CInt(Repas) & ")",
             "INSERT INTO TSC_HoteTarif (Tarif_Id, Hote_Id) VALUES (9371, " & HOTE & ")",
             "INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_EleNom, Hote_ElePre, Hote_Carte, Hote_Carte2, Hote_Mode, Hote_Carte_Pass, Hote_Cas_Particulier, Hote_Fiche_Bloque, Hote_Supprime, Hote_Cache) " &
                 "VALUES (" & HOTE & ", 1, 0, 'ESSAI', 'Cafet', " & CARTE & ", '', 0, False, False, False, False, False)",
@@ -123,7 +127,8 @@ Public Class CafetTests
             PrendreArticle()
             Dim Total As Integer = Cafet.modMain.fMain.ctrlTicket.TotalArgent
             Assert.Equal(PRIX, Total)
-            Cafet.modMain.fMain.cmdValider.PerformClick()
+            ' Le bouton Valider (la fenêtre n'est pas montrée ici, PerformClick ne ferait rien).
+            GetType(Cafet.frmMain).GetMethod("cmdValider_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Cafet.modMain.fMain, New Object() {Cafet.modMain.fMain.cmdValider, EventArgs.Empty})
             Assert.True(NbPassages() = 1, Aff.InfoL1 & " / " & Aff.MessageL1 & " / " & Aff.MessageL2)
             Assert.Equal(1, Compter("SELECT COUNT(*) FROM CFT_Conso INNER JOIN TSC_Journal USING (Journal_Id) WHERE Hote_Id = " & HOTE & " AND Article_Id = 9371"))
             Assert.Equal(1000 - PRIX, Journal.GetSoldeCompte(9374, HOTE))
