@@ -41,6 +41,10 @@ Namespace Infragistics.Win
 
         Friend Event Changement As EventHandler
 
+        Public Shadows Function GetEnumerator() As ValueListItemEnumerator
+            Return New ValueListItemEnumerator(Me)
+        End Function
+
         Public Overloads Function Add(ByVal dataValue As Object, ByVal displayText As String) As ValueListItem
             Dim item As New ValueListItem(dataValue, displayText)
             Add(item)
@@ -239,7 +243,7 @@ Namespace Infragistics.Win
         Private ReadOnly _e As IEnumerator
 
         Public Sub New(ByVal items As ValueListItemsCollection)
-            _e = items.GetEnumerator()
+            _e = DirectCast(items, IEnumerable).GetEnumerator()
         End Sub
 
         Public ReadOnly Property Current As Object Implements IEnumerator.Current
