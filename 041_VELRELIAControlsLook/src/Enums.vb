@@ -29,6 +29,7 @@ Public Enum ModeEdit
     DatagridView = Visu
     DblClick = Visu
     Defaut = Visu
+    [Default] = Visu
     Desactive = Visu
     Detail = Visu
     DetailClick = Visu

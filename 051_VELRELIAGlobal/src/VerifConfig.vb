@@ -21,6 +21,10 @@ Public Class VerifConfig
         OK
         Erreur
         Avertissement
+        ' Nom employé par TSResto : un compte non lié (VerifLiaisonCompte en erreur)
+        NonLieALaPersonne = Erreur
+        ' Nom employé par 011 (autre version de l'énumération)
+        CompteHS = Erreur
     End Enum
 
     ''' <summary>

@@ -47,6 +47,13 @@ Public Class FTP_Progress
         OK = 0
         Cancel = 1
         Erreur = 2
+        fichier_inconnu = 3
+        ' Noms employés par TSResto (autre version de l'énumération)
+        ANNULE = Cancel
+        FichierInexistent = fichier_inconnu
+        ERREUR_EXTENSION = 4
+        ERREUR_PARAMETRES = 5
+        DeconnectionServeur = 6
     End Enum
 
     Private Enum SENS_ECHANGE
