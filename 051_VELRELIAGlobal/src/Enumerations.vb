@@ -583,7 +583,7 @@ Public Enum Appli
     APPLI_scolarite = 59
     Appli_Self_Accompagnement = 60
     AppliActivRepas = 61
-    appliCafet = 62
+    appliCafet = Cafeteria
     AppliCareThHand = 63
     Application_Eleve = 64
     AppliCreance = 65
@@ -640,7 +640,7 @@ Public Enum Appli
     Droit = 113
     DroitConstate = 114
     DroitPeage = 115
-    eCafet = 116
+    eCafet = Cafeteria
     Edition = 117
     Elecom = 118
     Eleve = 119
@@ -758,7 +758,7 @@ Public Enum Appli
     TS = 220
     TS911 = 221
     TS_CAFET = Cafeteria
-    TS_CAFETERIA = 222
+    TS_CAFETERIA = Cafeteria
     TS_DEMI_PENSION = 223
     TS_Espace_Num = EspaceNum
     TS_Global = 224
@@ -821,6 +821,9 @@ Public Enum Appli
     EspacePaiementLigneSelf = Self
     FORFAIT_Creance = Elretra
     RepasAnnuel = Self
+    ' Modules lus par 037 Cafet (précommandes, boîtier TeamBox) ; absents de TSF_Appli, ils sont inactifs
+    Precommande = 277
+    TeamBox = 278
 End Enum
 
 ''' <summary>
