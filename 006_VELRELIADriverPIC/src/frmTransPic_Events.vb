@@ -126,6 +126,7 @@ Partial Public Class frmTransPIC
         NewSoldeRepasSelf
         NewSoldeArgentSelf
         RetardMotifLib
+        LogoURL
         ' Noms employés par TSCompta (reçu d'encaissement) : autre version de l'énumération
         strTexte1 = Titre
         strEleNom = Nom
@@ -133,6 +134,10 @@ Partial Public Class frmTransPIC
         uiMontant = MontantTotal
         objEncaiss = InfoEncaiss
         strLibEuro = Monnaie
+        ' Noms employés par TSJet (reçu de carte jetable)
+        CB = Titre
+        TotalTTC = MontantTotal
+        MoyenPaiement = InfoEncaiss
     End Enum
 
     Public Enum ChampsUtilsTicketCB

@@ -2463,3 +2463,11 @@ End Enum
 Public Enum Compte
     SOLDE_REPORTE = -2
 End Enum
+
+''' <summary>
+''' Acteur qui imprime le ticket (nom employé par TSJet, autre version) : sa valeur est le port
+''' passé à DriverPIC.frmTransPIC, 0 pour le port de la configuration.
+''' </summary>
+Public Enum Acteur
+    AutoLavage = 0
+End Enum

@@ -30,6 +30,7 @@ Partial Public Class Journal
         Creances = ELRETRA
         CreanceCLT = ELRETRA
         FactureELRETRA = ELRETRA
+        Credit = CJ
         ET_Encaissement_ELRETRA = ELRETRA
         CREDIT_COMPTE = 4
         CREDIT_COMPTE_HOTE = 5

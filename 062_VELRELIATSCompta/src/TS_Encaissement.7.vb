@@ -8,6 +8,8 @@ Partial Public Class TS_Encaissement
     Public Enum Disposition
         Horizontal
         Vertical
+        ' Nom employé par TSJet (autre version de l'énumération)
+        LineV = Vertical
     End Enum
 
     Private Enum ControleAAjouter

@@ -258,7 +258,7 @@ Partial Public Class frmJet : Inherits FormTS
                     End If
 
                     ' If InsertVente returns False, the form cancels and stays in edit mode.
-                    If Not InsertVente(CType(grdCarte.DataSource, Data.DataTable)) Then
+                    If Not InsertVente(CType(grdCarte.DataSource, System.Data.DataTable)) Then
                         BoutonsFicheCJ.Cancel = True
                         Exit Sub
                     End If
@@ -274,7 +274,7 @@ Partial Public Class frmJet : Inherits FormTS
                         End If
                         ' A sale is recorded only when InsertFicheCJ returns at least one new card
                         ' row.
-                        Dim dtNewCJ As Data.DataTable = InsertFicheCJ()
+                        Dim dtNewCJ As System.Data.DataTable = InsertFicheCJ()
                         If Not dtNewCJ Is Nothing AndAlso dtNewCJ.Rows.Count > 0 Then
                             InsertVente(dtNewCJ)
                         End If
@@ -434,7 +434,7 @@ Partial Public Class frmJet : Inherits FormTS
         End If
     End Sub
 
-    Private Sub cboAppliCarteActive_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cboAppliCarteActive_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboAppliCarteActive.ValueChanged
         ' Deletion is detected by the Validation edit mode, not by CurrentOperation, and it is
         ' tested before the invoicing case.
         If BoutonsFicheCJ.ModeEdit = ControlsLook.ModeEdit.Validation Then

@@ -281,7 +281,7 @@ Partial Public Class frmJet
         ClearMessage()
     End Sub
 
-    Private Sub cboTri_TriChanged()
+    Private Sub cboTri_TriChanged() Handles cboTri.TriChanged
         ' The list is selected again around the current card id, so the same card stays current
         ' after sorting.
         SelectListeCJ(_Jet_Id)
@@ -350,7 +350,7 @@ Partial Public Class frmJet
 
 #Region " Edition "
 
-    Private Sub optEditionCJ_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub optEditionCJ_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles optEditionCJ.ValueChanged
         ' The grid is reset before the label changes, so the Apply button comes back for the new
         ' option.
         Me.InitGridEdition()

@@ -3,9 +3,9 @@ Imports VELRELIA.[Global].Data
 Public Class frmJetConso
     Private _Etab_Id As Integer
 
-    Public ReadOnly Property DateConsommation() As DateTime
+    Public ReadOnly Property DateConsommation() As Date
         Get
-            Dim d1, d2 As DateTime
+            Dim d1, d2 As Date
             d1 = Today
             d2 = dtDateConso.Value
             ' When today is picked, the current time is returned instead of the picked value, so a
