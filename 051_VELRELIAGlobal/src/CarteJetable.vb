@@ -393,7 +393,7 @@ Public Class CarteJetable
         If Bdd.ExecuteSelect(sql, "LastCJ", ds) = False Then
             MessageBox.Show(Bdd.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error) : Return 0
         End If
-        lastCJ = CInt(VELRELIA.Conversion.Convert.SiDbNull(ds.Tables(0).Rows(0)(0), VELRELIA.Conversion.Convert.RetourDbNull.ChaineVide))
+        lastCJ = CInt(VELRELIA.Conversion.Convert.SiDbNull(ds.Tables(0).Rows(0)(0), VELRELIA.Conversion.Convert.RetourDbNull.Zero))
         ' One above the highest used number under the bound, never less than 11. Example: highest
         ' used 250 gives 251; highest used 5 gives 11.
         Return CInt(IIf(lastCJ < 11, 11, lastCJ + 1))

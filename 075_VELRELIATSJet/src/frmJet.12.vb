@@ -678,6 +678,8 @@ Recharge:
     End Sub
 
     Public Overloads Sub ChargeFeuille(ByVal Affiche As Boolean)
+        ' L'onglet affiché à l'ouverture est chargé ici : il ne change pas, SelectedTabChanged ne le charge pas.
+        ChargeTabJet()
         ' With Affiche False the form is left hidden.
         If Affiche Then
             Me.Visible = True
