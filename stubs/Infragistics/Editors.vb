@@ -196,6 +196,30 @@ Namespace Infragistics.Win.UltraWinEditors
             End Set
         End Property
 
+        ''' <summary>Le texte écrit par le code est la valeur de l'éditeur (vide : pas de valeur).</summary>
+        Public Overrides Property Text As String
+            Get
+                Return MyBase.Text
+            End Get
+            Set(ByVal value As String)
+                Dim d As Decimal
+                If _parTexte OrElse String.Equals(value, MyBase.Text) Then MyBase.Text = value : Return
+                _parTexte = True
+                Try
+                    If Decimal.TryParse(value, d) Then
+                        Me.Value = d
+                    ElseIf String.IsNullOrEmpty(value) Then
+                        Me.Value = Nothing
+                    Else
+                        MyBase.Text = value
+                    End If
+                Finally
+                    _parTexte = False
+                End Try
+            End Set
+        End Property
+        Private _parTexte As Boolean
+
         Protected Overridable Function ValeurTypee(ByVal d As Decimal) As Object
             If DecimalPlaces = 0 AndAlso NumericType <> NumericType.Double Then Return CInt(d)
             Return CDbl(d)

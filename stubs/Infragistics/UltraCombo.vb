@@ -136,6 +136,7 @@ Namespace Infragistics.Win.UltraWinGrid
             If t IsNot Nothing Then
                 For Each dc As DataColumn In t.Columns
                     If Not b.Columns.Exists(dc.ColumnName) Then b.Columns.Add(dc.ColumnName).DataType = dc.DataType
+                    b.Columns(dc.ColumnName).DeLaSource = True
                 Next
             ElseIf TypeOf src Is IList AndAlso CType(src, IList).Count > 0 Then
                 ' a list of objects: one column per public property of its items, as a bound list shows them

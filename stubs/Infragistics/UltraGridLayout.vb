@@ -717,9 +717,12 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public ReadOnly Property IsBound As Boolean
             Get
-                Return _dc IsNot Nothing AndAlso Not String.IsNullOrEmpty(_dc.DataPropertyName)
+                Return (_dc IsNot Nothing AndAlso Not String.IsNullOrEmpty(_dc.DataPropertyName)) OrElse DeLaSource
             End Get
         End Property
+
+        ' Colonne d'une liste déroulante (UltraCombo) prise de sa source : liée, sans colonne de grille.
+        Friend Property DeLaSource As Boolean
 
         Friend Property AjouteeParCode As Boolean
         Friend Property DeConception As Boolean

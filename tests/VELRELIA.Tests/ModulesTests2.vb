@@ -106,6 +106,9 @@ Public Class ModulesTests2
         Dim Ktk As Integer = CInt(Appli.KtkReveil)
         Demarrer()
         Executer("INSERT INTO TSF_Appli (Appli_Id, Appli_Lib) SELECT " & Ktk & ", 'KtkReveil' WHERE NOT EXISTS (SELECT 1 FROM TSF_Appli WHERE Appli_Id = " & Ktk & ")")
+        ' Le self est une application installée (la liste des applications des cartes n'en montre pas d'autres).
+        Dim Azip As Object = Valeur("SELECT Appli_Azip FROM TSF_Appli WHERE Appli_Id = 1")
+        Executer("UPDATE TSF_Appli SET Appli_Azip = 'SELF' WHERE Appli_Id = 1 AND COALESCE(Appli_Azip, '') = ''")
         Assert.True(GlobalInit.InitGlobalData("TS", True))
         NettoyerJet()
         Executer("INSERT INTO TSF_JetDistrib (JetDistrib_Id, JetDistrib_Lib, Etab_Id) VALUES (990751, 'Distrib essai', 1)",
@@ -140,6 +143,9 @@ Public Class ModulesTests2
                 Dim cboTarif As Object = Ctrl(Of Control)(f, "cboTarifCJ")
                 cboTarif.Value = "990751;" & CInt(Usage.Dejeuner) & ";0"
                 CType(Ctrl(Of Control)(f, "dtLimiteValidite"), Object).Value = Today.AddMonths(1)
+                For Each n As String In {"txtCarteDebut", "txtCarteFin", "cboFicheEtab", "cboAppli", "cboUsage", "cboTarifCJ", "cboDistributeur", "dtLimiteValidite"}
+                    Console.WriteLine("DBG " & n & "=" & If(CType(Ctrl(Of Control)(f, n), Object).Value, "(Nothing)").ToString)
+                Next
                 Boutons.PerformValiderClick()
                 Application.DoEvents()
                 Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
@@ -163,6 +169,7 @@ Public Class ModulesTests2
             f.Dispose()
             fMain.Dispose()
             NettoyerJet()
+            If IsDBNull(Azip) OrElse CStr(Azip).Trim = "" Then Executer("UPDATE TSF_Appli SET Appli_Azip = NULL WHERE Appli_Id = 1")
         End Try
     End Sub
 
