@@ -281,6 +281,16 @@ Partial Public Class frmJet
     End Sub
 #End Region
 
+#Region "Tri"
+    ''' <summary>
+    ''' Sens du tri en SQL. OrdreTri porte aussi des noms d'une autre version pour les mêmes valeurs
+    ''' (Ascendant, Croissant...) : son ToString peut rendre l'un d'eux au lieu de ASC ou DESC.
+    ''' </summary>
+    Private Function SensTri() As String
+        Return IIf(cboTri.Ordre = OrdreTri.DESC, "DESC", "ASC")
+    End Function
+#End Region
+
 #Region "Historique et Edition"
     Private Sub InitGridHisto()
         grdHistoCJ.Clear()

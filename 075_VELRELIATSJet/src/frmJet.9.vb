@@ -16,8 +16,8 @@ Partial Public Class frmJet
 
         ' StrTri and StrIIF_Montant_Max only feed the query text built just below, which the
         ' next assignment replaces.
-        StrTri = IIf(cboTri.Ordre.ToString = "ASC", "MIN", "MAX")
-        StrIIF_Montant_Max = IIf(cboTri.Ordre.ToString = "ASC", "'2050-12-31 23:59:59'", "'0002-01-01 00:00:00'")
+        StrTri = IIf(SensTri() = "ASC", "MIN", "MAX")
+        StrIIF_Montant_Max = IIf(SensTri() = "ASC", "'2050-12-31 23:59:59'", "'0002-01-01 00:00:00'")
 
         strSQL = " SELECT DISTINCT Jet_Id, Jet_CJ, "
         strSQL &= " COALESCE( " & StrTri & "(Jet_Active), " & StrIIF_Montant_Max & ") AS Jet_Active, "
@@ -53,27 +53,27 @@ Partial Public Class frmJet
         ' order at one end of the list.
         Select Case CInt(cboTri.DataValue)
             Case 0
-                strSQL &= " ORDER BY Jet_CJ " & cboTri.Ordre.ToString & ", Jet_Active " & cboTri.Ordre.ToString
+                strSQL &= " ORDER BY Jet_CJ " & SensTri() & ", Jet_Active " & SensTri()
             Case 1
-                strSQL &= " ORDER BY Jet_Active " & cboTri.Ordre.ToString & ", Jet_CJ " & cboTri.Ordre.ToString
+                strSQL &= " ORDER BY Jet_Active " & SensTri() & ", Jet_CJ " & SensTri()
             Case 3
                 strSQL &= " ORDER BY "
                 strSQL &= " (SELECT Max(Journal_Date_Heure_Action) "
                 strSQL &= "   FROM TSC_Journal"
                 strSQL &= " INNER JOIN TSC_JournalResto ON TSC_Journal.Journal_Id = TSC_JournalResto.Journal_Id"
-                strSQL &= "   WHERE TSC_Journal.Jet_Id = Jet.Jet_id) " & cboTri.Ordre.ToString & ", Jet_CJ " & cboTri.Ordre.ToString
+                strSQL &= "   WHERE TSC_Journal.Jet_Id = Jet.Jet_id) " & SensTri() & ", Jet_CJ " & SensTri()
             Case 2
                 strSQL &= " ORDER BY "
                 strSQL &= " (SELECT MAX(Journal_Date_Heure_Action)"
                 strSQL &= "   FROM TSC_Journal"
                 strSQL &= " INNER JOIN TSC_JournalEncaiss ON TSC_Journal.Journal_Id = TSC_JournalEncaiss.Journal_Id"
-                strSQL &= "   WHERE TSC_Journal.Jet_Id = Jet.Jet_Id) " & cboTri.Ordre.ToString & ", Jet_CJ " & cboTri.Ordre.ToString
+                strSQL &= "   WHERE TSC_Journal.Jet_Id = Jet.Jet_Id) " & SensTri() & ", Jet_CJ " & SensTri()
             Case 4
-                strSQL &= " ORDER BY Jet_Brule " & cboTri.Ordre.ToString & ", Jet_CJ " & cboTri.Ordre.ToString
+                strSQL &= " ORDER BY Jet_Brule " & SensTri() & ", Jet_CJ " & SensTri()
             Case 5
-                strSQL &= " ORDER BY Jet_Purge " & cboTri.Ordre.ToString & ", Jet_CJ " & cboTri.Ordre.ToString
+                strSQL &= " ORDER BY Jet_Purge " & SensTri() & ", Jet_CJ " & SensTri()
             Case 6
-                strSQL &= " ORDER BY Jet_Utilisateur " & cboTri.Ordre.ToString & ", Jet_CJ " & cboTri.Ordre.ToString
+                strSQL &= " ORDER BY Jet_Utilisateur " & SensTri() & ", Jet_CJ " & SensTri()
         End Select
 
         NavBarCJ.Connexion = BDD

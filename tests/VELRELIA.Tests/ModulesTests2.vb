@@ -124,7 +124,9 @@ Public Class ModulesTests2
         Try
             Using t As Timer = FermerBoites(Messages, Sub(dlg)
                                                           If TypeOf dlg Is VELRELIA.TSJet.frmJetVente Then
-                                                              CType(dlg.Controls.Find("cmdVendreCarteEnCours", True)(0), Object).PerformClick()
+                                                              Dim cmd As Control = dlg.Controls.Find("cmdVendreCarteEnCours", True)(0)
+                                                              If Not cmd.Enabled Then Messages.Add("frmJetVente sans la carte en cours") : dlg.Close() : Return
+                                                              CType(cmd, Object).PerformClick()
                                                           Else
                                                               Messages.Add(dlg.GetType.Name)
                                                               dlg.Close()
@@ -152,6 +154,7 @@ Public Class ModulesTests2
                 Assert.Equal(3L, CLng(Valeur("SELECT COUNT(*) FROM TSF_Jet INNER JOIN TSF_Quota ON TSF_Quota.Jet_Id = TSF_Jet.Jet_Id WHERE JetDistrib_Id = 990751 AND Jet_Cj BETWEEN " & Debut & " AND " & (Debut + 2) & " AND Quota_Qte = 1 AND Jet_Active IS NOT NULL")))
 
                 ' La vente de la carte en cours, payée en espèces.
+                Console.WriteLine("DBG Ordre=" & CType(Ctrl(Of Control)(f, "cboTri"), Object).Ordre.ToString & " NavBar=" & CType(Ctrl(Of Control)(f, "NavBarCJ"), Object).RecordCount & " vendu=" & Ctrl(Of Control)(f, "txtVendu").Text & " carte=" & Ctrl(Of Control)(f, "txtCarte").Text)
                 CType(Ctrl(Of Control)(f, "cmdVente"), Object).PerformClick()
                 Application.DoEvents()
                 Dim Encaiss As VELRELIA.TSCompta.TS_Encaissement = Ctrl(Of VELRELIA.TSCompta.TS_Encaissement)(f, "ctrlEncaissement")
