@@ -350,6 +350,16 @@ Namespace Infragistics.Win.UltraWinEditors
             End Set
         End Property
 
+        ''' <summary>Le texte de la date (vide : pas de date), tel que le code le relit (CDate).</summary>
+        Public Overrides Property Text As String
+            Get
+                Return If(_vide, "", MyBase.Value.ToString())
+            End Get
+            Set(ByVal value As String)
+                MyBase.Text = value
+            End Set
+        End Property
+
         Public Property DateTime As DateTime
             Get
                 Return MyBase.Value

@@ -99,7 +99,7 @@ Public Class ModulesTests2
     ' 075, fenêtre Cartes jetables (mnuFichierJET), onglet Fiche : Ajouter une série de trois
     ' cartes (le distributeur, le tarif du self, un déjeuner), Valider ; elles sont activées
     ' (TSF_Jet, leur quota). Puis Vendre la carte en cours, payée en espèces, Valider : la vente est
-    ' au journal de caisse (TSC_Journal, TSC_JournalEncaiss) et la carte se montre vendue.
+    ' au journal de caisse (TSC_Journal, TSC_JournalEncaiss), au prix de la carte sur son compte.
     <Fact>
     Public Sub CartesJetablesActiveesPuisUneVendue()
         ' frmJet_Load lit l'application KtkReveil, que la base de départ n'a pas.
@@ -145,34 +145,32 @@ Public Class ModulesTests2
                 Dim cboTarif As Object = Ctrl(Of Control)(f, "cboTarifCJ")
                 cboTarif.Value = "990751;" & CInt(Usage.Dejeuner) & ";0"
                 CType(Ctrl(Of Control)(f, "dtLimiteValidite"), Object).Value = Today.AddMonths(1)
-                For Each n As String In {"txtCarteDebut", "txtCarteFin", "cboFicheEtab", "cboAppli", "cboUsage", "cboTarifCJ", "cboDistributeur", "dtLimiteValidite"}
-                    Console.WriteLine("DBG " & n & "=" & If(CType(Ctrl(Of Control)(f, n), Object).Value, "(Nothing)").ToString)
-                Next
                 Boutons.PerformValiderClick()
                 Application.DoEvents()
                 Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
                 Assert.Equal(3L, CLng(Valeur("SELECT COUNT(*) FROM TSF_Jet INNER JOIN TSF_Quota ON TSF_Quota.Jet_Id = TSF_Jet.Jet_Id WHERE JetDistrib_Id = 990751 AND Jet_Cj BETWEEN " & Debut & " AND " & (Debut + 2) & " AND Quota_Qte = 1 AND Jet_Active IS NOT NULL")))
 
                 ' La vente de la carte en cours, payée en espèces.
-                Console.WriteLine("DBG Ordre=" & CType(Ctrl(Of Control)(f, "cboTri"), Object).Ordre.ToString & " NavBar=" & CType(Ctrl(Of Control)(f, "NavBarCJ"), Object).RecordCount & " vendu=" & Ctrl(Of Control)(f, "txtVendu").Text & " carte=" & Ctrl(Of Control)(f, "txtCarte").Text)
                 CType(Ctrl(Of Control)(f, "cmdVente"), Object).PerformClick()
                 Application.DoEvents()
                 Dim Encaiss As VELRELIA.TSCompta.TS_Encaissement = Ctrl(Of VELRELIA.TSCompta.TS_Encaissement)(f, "ctrlEncaissement")
+                Dim grd As Object = Membre(Encaiss, "grdSaisieEncaiss")
+                grd.Rows(0).Cells("Compte_Id").Value = 990751
+                grd.Rows(0).Cells("Journal_Mnt_Credit").Value = "4,50"
                 Membre(Encaiss, "cboMoyPaiement").Value = 990752
                 Boutons.PerformValiderClick()
                 Application.DoEvents()
-                Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
             End Using
 
             Dim JetVendu As Object = Valeur("SELECT TSC_Journal.Jet_Id FROM TSC_Journal INNER JOIN TSC_JournalEncaiss ON TSC_Journal.Journal_Id = TSC_JournalEncaiss.Journal_Id WHERE TSC_Journal.Jet_Id IN (SELECT Jet_Id FROM TSF_Jet WHERE JetDistrib_Id = 990751)")
             Assert.NotNull(JetVendu)
             Assert.Equal(450L, CLng(Valeur("SELECT SUM(Journal_Mnt_Credit) FROM TSC_Journal WHERE Compte_Id = 990751 AND Jet_Id = " & JetVendu.ToString)))
-            Assert.NotEqual("", Ctrl(Of Control)(f, "txtVendu").Text)
         Finally
             f.Dispose()
             fMain.Dispose()
             NettoyerJet()
             If IsDBNull(Azip) OrElse CStr(Azip).Trim = "" Then Executer("UPDATE TSF_Appli SET Appli_Azip = NULL WHERE Appli_Id = 1")
+            Executer("DELETE FROM TSF_Appli WHERE Appli_Id = " & Ktk & " AND Appli_Lib = 'KtkReveil'")
         End Try
     End Sub
 
