@@ -128,6 +128,7 @@ Public Enum Acte
     _Vir_depuisCollectivite = 1352
     AccepterHote = 1353
     AccesSelf = Self
+    Resto_Passage = Self
     Achat = 1355
     AcompReglement = 1356
     ACTE_MISEAJOUR = 1357
@@ -148,7 +149,7 @@ Public Enum Acte
     ApprentiEtab = 1372
     ApresSortie = 1373
     Article__Achat_Insertion = 1374
-    ArticleMenuSeul = 1375
+    ArticleMenuSeul = ArticleAVendre
     ATO_CHANGE_DATE_PC = 1376
     AuthentificationSortieDefinitive = 1377
     AutoRgtIamDom = 1378
@@ -169,7 +170,7 @@ Public Enum Acte
     Cloture_ELRETRA = 1392
     Compenser = 1393
     COMPTA_changement_tarif = 1394
-    ConsoArticleAVendre = 1395
+    ConsoArticleAVendre = ArticleAVendre
     Consommation = 1396
     CONSTATATION = 1397
     ConstatationCrée = 1398
@@ -502,9 +503,10 @@ Public Enum Anomalie
     RepasPrisSansRepartResident = 81
     ReservationAutreBorne = 82
     ReservationNonRespecte = 83
-    SC = 84
+    SC = Debit_manuel
     SoldeInsuffisant = Solde_insuffisant
     TarifNonDefini = Tarif_non_defini
+    Modification = Debit_manuel
 End Enum
 
 Public Enum Appli
@@ -658,7 +660,7 @@ Public Enum Appli
     gcoMode_ETABLISSEMENT = 131
     gcoMode_FAMILLE = 132
     GESTIMMO = 133
-    GestionClient = 134
+    GestionClient = GestClef
     Hote = 135
     HoteForfait = 136
     Hotelière = 137
@@ -723,7 +725,7 @@ Public Enum Appli
     Restauration = Self
     Restauration_Aide = Aide
     Resto = Self
-    Resto_Cafet = 190
+    Resto_Cafet = Cafeteria
     Resto_Scolaire = 191
     RONDEAU = 192
     RouteurTicket = 193
@@ -1667,6 +1669,7 @@ Public Enum Droit
     VOIR_JOURNAL_LISTE_ECRITURE = 412
     vueCommerEtens = 413
     vueEleve = 414
+    [Select] = 415
 End Enum
 
 Public Enum EtatCarteJet
@@ -1896,6 +1899,16 @@ Public Enum Mode
     Tva = 77
     Valide = 78
     Vente_Publique = 79
+    NonDefini = 80
+    LibreParametre = Libre
+    Menu = 81
+    Hybride = 82
+    Rapide = 83
+    Tactile = 84
+    TSAvance = 85
+    Normal = 86
+    Recovery = 87
+    [New] = 88
 End Enum
 
 Public Enum ModeCafet
@@ -2280,7 +2293,20 @@ Public Enum TypeHote
     Elelica = 92
     eleNIC75 = 93
     ENFANT_DU_PERSONNEL = Stagiaire
+    NonPrecis = NonDefini
+    Regime = 94
+    Groupe = 95
 End Enum
+
+''' <summary>
+''' Les catégories d'hôtes sous leur numéro (Hote_EleCom), tel que Autorisation.GetListElecom les
+''' met dans ses listes : la clause IN des requêtes et les valeurs des cases à cocher.
+''' </summary>
+Public NotInheritable Class Eleve_Commensal
+    Public Const Eleve As Integer = TypeHote.Eleve
+    Public Const Commensal As Integer = TypeHote.Commensal
+    Public Const Stagiaire As Integer = TypeHote.Stagiaire
+End Class
 
 ''' <summary>Type d'utilisation d'une fiche, tel que frmPronote le lit dans Hote_Elecom (valeurs de TypeHote).</summary>
 Public Enum TypeUtilisation
@@ -2462,6 +2488,39 @@ End Enum
 ''' </summary>
 Public Enum Compte
     SOLDE_REPORTE = -2
+End Enum
+
+' Autres noms (autre version des énumérations) employés par TSResto, qualifiés par Global.
+Public Enum Commensalite
+    Eleve = TypeHote.Eleve
+    Commensal = TypeHote.Commensal
+    Staff = TypeHote.Stagiaire
+    CarteJetable = TypeHote.CarteJetable
+End Enum
+
+Public Enum TypeMode
+    Standard = Mode.Standard
+    Rapide = Mode.Rapide
+    Tactile = Mode.Tactile
+End Enum
+
+Public Enum FonctionCrypto
+    TSAvance = Mode.TSAvance
+    Normal = Mode.Normal
+    Recovery = Mode.Recovery
+End Enum
+
+' Actes du journal sous les noms de TSResto : les consommations de la cafétéria, les passages au
+' self, les encaissements.
+Public Enum ActionResto
+    Restauration = Acte.Cafeteria
+    ConsoSelf = Acte.Self
+    Encaissement = Acte.Encaissement
+End Enum
+
+' Édition des absences du self imprimée pour l'application Self (078 frmSelf).
+Public Enum Priorite
+    Self = Appli.Self
 End Enum
 
 ''' <summary>

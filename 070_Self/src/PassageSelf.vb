@@ -546,7 +546,7 @@ Public Class PassageSelf
         If IsBitTrue(_ExploitSelf.ExploitSelf_Autorisations, 19) Then
             Return True
         Else
-            Return Resto.IsRepasPrevu(_Hote_Id, _Date_Passage, _Usage, _Borne, ConfigGeneral.Config_Semaine_Actuel, IIf(PicUsed.Application = 22, Appli.Cafeteria, Appli.SelfService))
+            Return Resto.IsRepasPrevu(_Hote_Id, _Date_Passage, _Usage, _Borne, ConfigGeneral.Config_Semaine_Actuel, IIf(PicUsed.Application = 22, Appli.Cafeteria, Appli.Self))
         End If
     End Function
     Public Function IsRepasReserv() As Boolean
@@ -568,7 +568,7 @@ Public Class PassageSelf
                         Else
                             ' Bookings are always looked up as self-service, even when iBorne is a
                             ' simulated terminal.
-                            If Reserv.IsRepasReserv(_Hote_Id, _Date_Passage, Appli.SelfService, _Usage, iBorne) Then
+                            If Reserv.IsRepasReserv(_Hote_Id, _Date_Passage, Appli.Self, _Usage, iBorne) Then
                                 ' A found booking marks the meal as reserved unless bit 34 is set.
                                 ' The diner passes either way.
                                 _RepasReserve = Not IsBitTrue(_ExploitSelf.ExploitSelf_Autorisations, 34)
@@ -803,7 +803,7 @@ Public Class PassageSelf
             Dim NumSerieSt As String = NumSerie.ToString
 
             'Request 6851- Prix change - pass the price change without anomalies
-            If _PrixRepas = Nothing OrElse ListAppli(Appli.Caisse).IsActivate Then
+            If _PrixRepas = Nothing OrElse (ListAppli.ContainsKey(Appli.Caisse) AndAlso ListAppli(Appli.Caisse).IsActivate) Then
                 _PrixDernierRepas = GetPrixRepas()
             Else
                 _PrixDernierRepas = _PrixRepas
@@ -820,7 +820,7 @@ Public Class PassageSelf
             ' which is committed and closed here. The later IsOpen test then finds the connection
             ' closed.
             If Not ConfigEVROTEC.Value("bSemiTempsReel", False) Then
-                If Not Resto.SavePassageSelf(_Hote_Id, Acte.Passage, _Usage, _Prix_Montant, _Date_Passage, _Hote_Mode, _Regime_Id, _Borne, _Compte_Id4, _Compte_Id7, GetSoldeArgent(), _Tarif_Num_Tarif.ToString, _Tarif_Lib, iListAnomalie, "", JournalLocal, NumSerieSt, True, _HoteProfil_Forfait_Module, Nothing) Then
+                If Not Resto.SavePassageSelf(_Hote_Id, Acte.Passage, _Usage, _Prix_Montant, _Date_Passage, _Hote_Mode, _Regime_Id, _Borne, _Compte_Id4, _Compte_Id7, GetSoldeArgent(), _Tarif_Num_Tarif.ToString, _Tarif_Lib, iListAnomalie, "", JournalLocal, NumSerieSt, True, _HoteProfil_Forfait_Module) Then
                     _ErreurSauvegarde = True
                     Exit Sub
                 ElseIf Not BDD.ExecuteCommand("COMMIT", False) Then
@@ -860,21 +860,21 @@ Public Class PassageSelf
                                     _ErreurSauvegarde = True
                                     Exit Sub
                                 Else
-                                    Resto.SavePassageSelf(_Hote_Id, Acte.Passage, _Usage, _Prix_Montant, _Date_Passage, _Hote_Mode, _Regime_Id, _Borne, _Compte_Id4, _Compte_Id7, GetSoldeArgent(), _Tarif_Num_Tarif.ToString, _Tarif_Lib, iListAnomalie, "", False, NumSerieSt, True, _HoteProfil_Forfait_Module, Nothing)
+                                    Resto.SavePassageSelf(_Hote_Id, Acte.Passage, _Usage, _Prix_Montant, _Date_Passage, _Hote_Mode, _Regime_Id, _Borne, _Compte_Id4, _Compte_Id7, GetSoldeArgent(), _Tarif_Num_Tarif.ToString, _Tarif_Lib, iListAnomalie, "", False, NumSerieSt, True, _HoteProfil_Forfait_Module)
                                 End If
                             End If
                         Else
-                            Resto.SavePassageSelf(_Hote_Id, Acte.Passage, _Usage, _Prix_Montant, _Date_Passage, _Hote_Mode, _Regime_Id, _Borne, _Compte_Id4, _Compte_Id7, GetSoldeArgent(), _Tarif_Num_Tarif.ToString, _Tarif_Lib, iListAnomalie, "", True, NumSerieSt, True, _HoteProfil_Forfait_Module, Nothing)
+                            Resto.SavePassageSelf(_Hote_Id, Acte.Passage, _Usage, _Prix_Montant, _Date_Passage, _Hote_Mode, _Regime_Id, _Borne, _Compte_Id4, _Compte_Id7, GetSoldeArgent(), _Tarif_Num_Tarif.ToString, _Tarif_Lib, iListAnomalie, "", True, NumSerieSt, True, _HoteProfil_Forfait_Module)
                         End If
                     End If
                 Else
-                    Resto.SavePassageSelf(_Hote_Id, Acte.Passage, _Usage, _Prix_Montant, _Date_Passage, _Hote_Mode, _Regime_Id, _Borne, _Compte_Id4, _Compte_Id7, GetSoldeArgent(), _Tarif_Num_Tarif.ToString, _Tarif_Lib, iListAnomalie, "", True, NumSerieSt, True, _HoteProfil_Forfait_Module, Nothing)
+                    Resto.SavePassageSelf(_Hote_Id, Acte.Passage, _Usage, _Prix_Montant, _Date_Passage, _Hote_Mode, _Regime_Id, _Borne, _Compte_Id4, _Compte_Id7, GetSoldeArgent(), _Tarif_Num_Tarif.ToString, _Tarif_Lib, iListAnomalie, "", True, NumSerieSt, True, _HoteProfil_Forfait_Module)
                 End If
             End If
             ' A pass made with a replacement card marks that card as used for self-service today.
             ' A failure aborts the save before the meal file is written.
             If _CarteRemplace_Carte.Length > 0 Then
-                If Not VELRELIA.Global.Data.MarquerCarteRemplaceCommeUtilisee(Appli.SelfService, _Hote_Id, CInt(_CarteRemplace_Carte), Date.Today) Then
+                If Not VELRELIA.Global.Data.MarquerCarteRemplaceCommeUtilisee(Appli.Self, _Hote_Id, CInt(_CarteRemplace_Carte), Date.Today) Then
                     _ErreurSauvegarde = True
                     Exit Sub
                 ElseIf CInt(_CarteRemplace_Carte) < 65525 Then
@@ -976,32 +976,32 @@ Public Class PassageSelf
         Dim ht As New Hashtable
         ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Usage, rmUsage.GetString(CStr(CInt(UsageActuel))))
         ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.UsageAbrev, rmUsageAbrev.GetString(CStr(CInt(UsageActuel))))
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Eleve_Com, _Hote_TypeHote)
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Hote_Nom, _Hote_EleNom)
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Hote_Prenom, _Hote_ElePre)
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Hote_Divcod, _Division_Divcod)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.EleCom, _Hote_TypeHote)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Nom, _Hote_EleNom)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Prenom, _Hote_ElePre)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Division, _Division_Divcod)
         ' Tickets for commensal diners leave the diet label blank.
         If _Hote_TypeHote = TypeHote.Commensal Then
-            ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Regime_Lib, "")
+            ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Regime, "")
         Else
-            ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Regime_Lib, _Regime_Lib)
+            ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Regime, _Regime_Lib)
         End If
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Hote_Mode, _Hote_Mode)
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Hote_Carte, _Hote_Carte)
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Hote_Carte2, _Hote_Carte2)
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Tarif_Lib, _Tarif_Lib)
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Etablissement_Nom, _Etab_Nom)
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.CompteurTicket, fMain.Compteur.Valeur)
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Borne, _Borne)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Mode, _Hote_Mode)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Carte1, _Hote_Carte)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Carte2, _Hote_Carte2)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Tarif, _Tarif_Lib)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Etablissement, _Etab_Nom)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.NumeroSerie, fMain.Compteur.Valeur)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.BornePassage, _Borne)
         Try
             ' A missing terminal label leaves the field out instead of stopping the print.
-            ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.LibelleBorne, ListLibBorne.GetLibBorne(Appli.SelfService, _Borne, LibBorne.TypeAffichage.AbrevAppliAffichage))
+            ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.LibelleBorne, ListLibBorne.GetLibBorne(Appli.Self, _Borne, LibBorne.TypeAffichage.LibSeul))
         Catch ex As Exception
         End Try
         ' These are the cached balances, which stay 0 until SoldeArgent or SoldeRepas has been
         ' read.
         ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.SoldeRepas, _SoldeRepas)
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.SoldeArgentEuro, AmountToDecimal(_SoldeArgent))
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.SoldeArgent, AmountToDecimal(_SoldeArgent))
         ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.NewSoldeRepas, _NewSoldeRepas)
         ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.NewSoldeArgent, _NewSoldeArgent)
         Trans.ImprimerTicketSelf(_PicUsed.Imprimante, ht)
@@ -1009,8 +1009,8 @@ Public Class PassageSelf
     Public Sub ImprimerTicketCarteInconnue(ByVal NumCarte As String)
         Dim ht As New Hashtable
         ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Usage, rmUsage.GetString(CStr(CInt(UsageActuel))))
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Hote_Carte, NumCarte)
-        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Borne, _Borne)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.Carte1, NumCarte)
+        ht.Add(DriverPIC.frmTransPIC.ChampsUtilsTicket.BornePassage, _Borne)
         Trans.ImprimerTicketCarteInconnue(_PicUsed.Imprimante, ht)
     End Sub
 #End Region
@@ -1091,7 +1091,7 @@ Public Class PassageSelf
     ''' when the cash module is active.
     ''' </summary>
     Private Function ModifSoldeAvecMntMaxAide() As Integer
-        If ListAppli(Appli.Caisse).IsActivate Then
+        If ListAppli.ContainsKey(Appli.Caisse) AndAlso ListAppli(Appli.Caisse).IsActivate Then
             Dim TotalAide As Integer = 0
             Dim MntMaxAide As Integer = 0
             Dim SoldeSupplementaire As Integer = 0
@@ -1121,7 +1121,7 @@ Public Class PassageSelf
     ''' cached.
     ''' </summary>
     Private Function GetSoldeRepas() As Integer
-        If Not bSoldeRepas OrElse ListAppli(Appli.Caisse).IsActivate Then
+        If Not bSoldeRepas OrElse (ListAppli.ContainsKey(Appli.Caisse) AndAlso ListAppli(Appli.Caisse).IsActivate) Then
             _SoldeRepas = Resto.GetNbRepas(_Hote_Id, _Hote_TypeHote, getAppli(), _Usage, _Borne, _SoldeReliquat, _SoldeArgent)
             bSoldeRepas = True
         End If
@@ -1132,13 +1132,13 @@ Public Class PassageSelf
     ''' call. An active cash module also forces a reload each time.
     ''' </summary>
     Private Function GetPrixRepas() As Integer
-        If _PrixRepas = Nothing OrElse ListAppli(Appli.Caisse).IsActivate Then
+        If _PrixRepas = Nothing OrElse (ListAppli.ContainsKey(Appli.Caisse) AndAlso ListAppli(Appli.Caisse).IsActivate) Then
             _PrixRepas = Resto.GetPrixRepas(_Hote_Id, getAppli(), _Usage, _Borne, True, _Prix_Montant)
         End If
         Return _PrixRepas
     End Function
     Private Function getAppli() As Appli
-        Return IIf(_PicUsed.Application = 22, Appli.Cafeteria, Appli.SelfService)
+        Return IIf(_PicUsed.Application = 22, Appli.Cafeteria, Appli.Self)
     End Function
     ''' <summary>
     ''' A read can hold several cards separated by commas. The first card decides which query runs,

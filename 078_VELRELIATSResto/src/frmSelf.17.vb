@@ -314,7 +314,7 @@ Partial Public Class frmSelf
                 If bComptabiliserQuota Then
                     For i = 0 To aBorne.Length - 1
                         iPrixRepas = GetPrixRepas(iEtab, Appli.TSResto, Usage, CInt(aBorne(i)))
-                        If IsQuotaOK(iEtab, Jour, Appli.TSResto, Usage, CInt(aBorne(i)), 0, iPrixRepas) Then
+                        If Journal.IsQuotaOK(iEtab, Jour, Appli.TSResto, Usage, CInt(aBorne(i)), 0, iPrixRepas) Then
                             If sBornePrevu <> "" Then sBornePrevu &= ","
                             sBornePrevu &= aBorne(i)
                         End If
@@ -382,9 +382,9 @@ HoteSuivant:
         cboImprimantePrevision.Charger()
 
         LocalPath = Variables.FilterDir & "\"
-        filtrePrevision.Fichier = LocalPath & CType([Global].Edition.PrevisionRepas, String)
+        filtrePrevision.Fichier = LocalPath & CType(VELRELIA.Edition.Self.PrevisionRepas, String)
 
-        el = New XMLEdit(Variables.EditionDir & "\" & CType([Global].Edition.PrevisionRepas, String))
+        el = New XMLEdit(Variables.EditionDir & "\" & CType(VELRELIA.Edition.Self.PrevisionRepas, String))
         ' Saved selections are read first. The lines below then reset the date to today and clear
         ' options that are disabled or hidden, so a saved choice cannot turn on an unavailable
         ' feature.
