@@ -92,6 +92,11 @@ Public Class PopupTS
         _Traitement.Lancer(New Thread(Traitement), Nothing, False, ProgressBar)
     End Sub
 
+    ''' <summary>Lance Traitement sur un thread avec son paramètre (voir FormTS.StartTraitement).</summary>
+    Public Sub StartTraitement(ByVal Traitement As ParameterizedThreadStart, ByVal Parametre As Object, ByVal ProgressBar As Object)
+        _Traitement.Lancer(New Thread(Traitement), Parametre, True, ProgressBar)
+    End Sub
+
     ''' <summary>Termine le traitement en cours.</summary>
     Public Sub StopTraitement()
         _Traitement.Arreter()
