@@ -513,6 +513,8 @@ Public Class TS_SelectChkOpt
         ' Noms employés par TSCompta (autre version de l'énumération)
         Classique = StyleCheck
         Vertical = StyleCheck
+        ' Nom employé par TSGlobal (frmPhoto : un seul type d'hôte choisi)
+        Premier = StyleOption
     End Enum
 
     Public Enum Selection
@@ -523,6 +525,8 @@ Public Class TS_SelectChkOpt
         ' Noms employés par TSCompta (autre version de l'énumération) : les types d'hôte
         Multiple = Hote
         chkMulti = Hote
+        ' Nom employé par TSGlobal (frmPhoto : la liste des types d'hôte)
+        aucune = Hote
     End Enum
 #End Region
 

@@ -6,6 +6,8 @@ Namespace Infragistics.Win.UltraWinEditors
         Inherits TextBox
         Implements System.ComponentModel.ISupportInitialize
 
+        Public Property ShowOverflowIndicator As Boolean
+
         Private _init As Boolean
         Public Shadows Property BorderStyle As UIElementBorderStyle
 

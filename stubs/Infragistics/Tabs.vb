@@ -25,6 +25,10 @@ Namespace Infragistics.Win.UltraWinTabControl
 
         Public Property ShowPartialTabs As DefaultableBoolean
 
+        Public Property SpaceAfterTabs As DefaultableInteger
+
+        Public Property SpaceBeforeTabs As DefaultableInteger
+
         Public ReadOnly Property Appearances As New AppearancesCollection()
 
         Public Property FirstDisplayedTab As UltraTab
