@@ -101,7 +101,7 @@ Public Class TS_HoteCarteOubliee
         Dim iNumPort As Integer
         Dim iPrinterType As Integer
         Dim isPIC As Boolean
-        Dim port As DriverPIC.Rs232
+        Dim port As VELRELIA.Port.RS232
         Dim strNumTicket As String
         Dim isTicketExists As Boolean
         Dim strMsg As String
@@ -133,7 +133,7 @@ Public Class TS_HoteCarteOubliee
             ' Probe that only checks the COM port can be opened. Any exception leaves isPIC False,
             ' and the port is closed again right after the check.
             Try
-                port = New DriverPIC.Rs232
+                port = New VELRELIA.Port.RS232
                 port.Port = iNumPort
                 port.Open()
                 isPIC = port.IsOpen
