@@ -10,6 +10,8 @@ Public Class CarteJetable
     ''' <summary>
     ''' Minimum gap width used by FindTJ and GetNextNumTJ when picking a free number.
     ''' </summary>
+    ''' <summary>Début de la plage des tickets jetables dans CarteRemplace_Carte (numéro stocké = PLAGE_TJ_DEBUT + numéro du ticket).</summary>
+    Public Const PLAGE_TJ_DEBUT As Integer = 65525
     Private Const TROU_CJ_TJ As Integer = 1000     'Taille du trou entre le numéro de carte recyclée et la première carte de fidélité.
     ''' <summary>
     ''' Supplies the message shown when IsQuotaOK finds a quota used up.

@@ -553,6 +553,9 @@ Public Enum Appli
     _INB_Ref_Periode_ELRETRA = 35
     AC1000ETH = 36
     ACCE = Acces
+    AAV = ArticleAVendre
+    Clef = GestClef
+    Kiosque = Kiosk
     AccesEtab = 37
     ACCESS_PEAGE = 38
     AccesSite = 39
