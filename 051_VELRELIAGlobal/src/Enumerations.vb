@@ -2190,6 +2190,7 @@ Public Enum TypeHote
     Stagiaire = 2
     Jetable = 3
     ' Noms employés par les autres parties (autre version de l'énumération)
+    Elecom2 = Stagiaire
     Accompagnant = 4
     ACI = 5
     Adulte = 6

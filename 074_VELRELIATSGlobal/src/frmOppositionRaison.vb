@@ -27,8 +27,8 @@ Public Class frmOppositionRaison
 
     Private Sub frmOppositionRaison_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        BoutonsOppositionRaison.ModeEdit = ModeEdit.Aucun
-        grdOppositionRaison.ModeEdit = ModeEdit.Aucun
+        BoutonsOppositionRaison.ModeEdit = ControlsLook.ModeEdit.Aucun
+        grdOppositionRaison.ModeEdit = ControlsLook.ModeEdit.Aucun
 
     End Sub
 
@@ -38,7 +38,7 @@ Public Class frmOppositionRaison
 
     Private Sub BoutonsOppositionRaison_AjouterClick() Handles BoutonsOppositionRaison.AjouterClick
 
-        grdOppositionRaison.ModeEdit = ModeEdit.Insert
+        grdOppositionRaison.ModeEdit = ControlsLook.ModeEdit.Insert
         ValideControl(True) ' Affecter toujours avant le AddNew, car si en focus dans une cellule et qu'elle non editable un nouvelle ligne est automatiquement sélectionné
         grdOppositionRaison.Bands(0).AddNew()
         ' Puts the cursor on the label cell of the row just added.
@@ -48,7 +48,7 @@ Public Class frmOppositionRaison
 
     Private Sub BoutonsOppositionRaison_ModifierClick() Handles BoutonsOppositionRaison.ModifierClick
 
-        grdOppositionRaison.ModeEdit = ModeEdit.Update
+        grdOppositionRaison.ModeEdit = ControlsLook.ModeEdit.Update
         ValideControl(True)
 
     End Sub
@@ -75,17 +75,17 @@ Public Class frmOppositionRaison
 
         If IsSaisieValideOppositionRaison() Then
 
-            If BoutonsOppositionRaison.ModeEdit = ModeEdit.Insert Then
+            If BoutonsOppositionRaison.ModeEdit = ControlsLook.ModeEdit.Insert Then
 
                 InsertOppositionRaison()
 
-            ElseIf BoutonsOppositionRaison.ModeEdit = ModeEdit.Update Then
+            ElseIf BoutonsOppositionRaison.ModeEdit = ControlsLook.ModeEdit.Update Then
 
                 UpdateOppositionRaison()
 
             End If
 
-            grdOppositionRaison.ModeEdit = ModeEdit.Aucun
+            grdOppositionRaison.ModeEdit = ControlsLook.ModeEdit.Aucun
             ValideControl(False)
 
         Else
@@ -99,7 +99,7 @@ Public Class frmOppositionRaison
 
     Private Sub BoutonsOppositionRaison_AnnulerClick() Handles BoutonsOppositionRaison.AnnulerClick
 
-        grdOppositionRaison.ModeEdit = ModeEdit.Aucun
+        grdOppositionRaison.ModeEdit = ControlsLook.ModeEdit.Aucun
         ValideControl(False)
         SelectListeOppositionRaison()
 
