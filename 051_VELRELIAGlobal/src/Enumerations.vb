@@ -1730,6 +1730,9 @@ Public Enum Filtre
     Kiosk = 33
     UserFilter = 34
     HoteJet = 35
+    Quota = 36
+    StatBilan = Bilan
+    StatVentilation = Ventilation
 End Enum
 
 Public Enum Frequence

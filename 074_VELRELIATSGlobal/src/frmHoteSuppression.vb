@@ -432,7 +432,7 @@ fin:
 
         BoutonsSuppression.AccesBoutons(VELRELIA.Global.Droit.Suppression_multiple)
         cboEtab.Init()
-        filterHote.Fichier = Variables.FilterDir & "\" & Ressources.Filtre.Fichier_Hote_Suppression_Multiple
+        filterHote.Fichier = Variables.FilterDir & "\" & [Global].Filtre.SuppressionHote
 
         Me.Visible = True
         Me.Focus()
