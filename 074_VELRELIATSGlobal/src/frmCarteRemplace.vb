@@ -207,9 +207,9 @@ Public Class frmCarteRemplace
             sSQL = sSQL & "   TSF_Division.Division_DivCod, TSF_Regime.Regime_Lib, "
 
             sSQL = sSQL & " CASE TSF_Hote.Hote_Mode "
-            sSQL = sSQL & "	WHEN " & HoteMode.Convive & "        THEN '" & rmMode.GetString(HoteMode.Convive) & "' "
-            sSQL = sSQL & "	WHEN " & HoteMode.Invite & "       THEN '" & rmMode.GetString(HoteMode.Invite) & "' "
-            sSQL = sSQL & "	WHEN " & HoteMode.Remplacement & " THEN '" & rmMode.GetString(HoteMode.Remplacement) & "' "
+            sSQL = sSQL & "	WHEN " & VELRELIA.Global.Mode.Argent & "        THEN '" & rmMode.GetString(VELRELIA.Global.Mode.Argent) & "' "
+            sSQL = sSQL & "	WHEN " & VELRELIA.Global.Mode.Forfait & "       THEN '" & rmMode.GetString(VELRELIA.Global.Mode.Forfait) & "' "
+            sSQL = sSQL & "	WHEN " & VELRELIA.Global.Mode.ForfaitModule & " THEN '" & rmMode.GetString(VELRELIA.Global.Mode.ForfaitModule) & "' "
             sSQL = sSQL & " END AS Hote_Mode "
 
             sSQL = sSQL & " FROM TSF_Hote "
@@ -457,9 +457,9 @@ Public Class frmCarteRemplace
         sSQL = sSQL & " 	CarteRemplace_UtiliseAppli, CarteRemplace_Imprimee, "
 
         sSQL = sSQL & " CASE TSF_Hote.Hote_Mode "
-        sSQL = sSQL & "	WHEN " & HoteMode.Convive & "        THEN '" & rmMode.GetString(HoteMode.Convive) & "' "
-        sSQL = sSQL & "	WHEN " & HoteMode.Invite & "       THEN '" & rmMode.GetString(HoteMode.Invite) & "' "
-        sSQL = sSQL & "	WHEN " & HoteMode.Remplacement & " THEN '" & rmMode.GetString(HoteMode.Remplacement) & "' "
+        sSQL = sSQL & "	WHEN " & VELRELIA.Global.Mode.Argent & "        THEN '" & rmMode.GetString(VELRELIA.Global.Mode.Argent) & "' "
+        sSQL = sSQL & "	WHEN " & VELRELIA.Global.Mode.Forfait & "       THEN '" & rmMode.GetString(VELRELIA.Global.Mode.Forfait) & "' "
+        sSQL = sSQL & "	WHEN " & VELRELIA.Global.Mode.ForfaitModule & " THEN '" & rmMode.GetString(VELRELIA.Global.Mode.ForfaitModule) & "' "
         sSQL = sSQL & " END AS Hote_Mode "
 
         sSQL = sSQL & " FROM TSF_Hote "

@@ -937,9 +937,9 @@ Public Class frmGroupe
         ' Each known mode value maps to its label from the Mode resources. Any other value gives
         ' NULL.
         sRequeteSQL &= " CASE H2.Hote_Mode"
-        sRequeteSQL &= "   WHEN " & VELRELIA.Global.Hote.Mode.Interne & " THEN '" & oResources.GetString(CStr(VELRELIA.Global.Hote.Mode.Interne)) & "' "
-        sRequeteSQL &= "   WHEN " & VELRELIA.Global.Hote.Mode.Externe & " THEN '" & oResources.GetString(CStr(VELRELIA.Global.Hote.Mode.Externe)) & "' "
-        sRequeteSQL &= "   WHEN " & VELRELIA.Global.Hote.Mode.SansRepas & " THEN '" & oResources.GetString(CStr(VELRELIA.Global.Hote.Mode.SansRepas)) & "' "
+        sRequeteSQL &= "   WHEN " & VELRELIA.Global.Mode.Argent & " THEN '" & oResources.GetString(CStr(VELRELIA.Global.Mode.Argent)) & "' "
+        sRequeteSQL &= "   WHEN " & VELRELIA.Global.Mode.Forfait & " THEN '" & oResources.GetString(CStr(VELRELIA.Global.Mode.Forfait)) & "' "
+        sRequeteSQL &= "   WHEN " & VELRELIA.Global.Mode.ForfaitModule & " THEN '" & oResources.GetString(CStr(VELRELIA.Global.Mode.ForfaitModule)) & "' "
         sRequeteSQL &= " END AS Hote_Mode,"
         sRequeteSQL &= " (SELECT group_concat(Groupe_Lib) FROM TSF_Groupe"
         sRequeteSQL &= "       INNER JOIN TSF_GroupeHote ON TSF_Groupe.Groupe_Id = TSF_GroupeHote.Groupe_Id "

@@ -281,9 +281,9 @@ Sortie:
         ' Known mode codes become localized labels placed inside single quotes. Any other code
         ' gives a Null Hote_Mode_Lib.
         sSQL &= "CASE TSF_Hote.Hote_Mode "
-        sSQL &= "WHEN " & Data.Mode.Ecran & " THEN '" & rmMode.GetString(Data.Mode.Ecran) & "' "
-        sSQL &= "WHEN " & Data.Mode.ImprimantePDA & " THEN '" & rmMode.GetString(Data.Mode.ImprimantePDA) & "' "
-        sSQL &= "WHEN " & Data.Mode.Transmission & " THEN '" & rmMode.GetString(Data.Mode.Transmission) & "' "
+        sSQL &= "WHEN " & VELRELIA.Global.Mode.Argent & " THEN '" & rmMode.GetString(VELRELIA.Global.Mode.Argent) & "' "
+        sSQL &= "WHEN " & VELRELIA.Global.Mode.Forfait & " THEN '" & rmMode.GetString(VELRELIA.Global.Mode.Forfait) & "' "
+        sSQL &= "WHEN " & VELRELIA.Global.Mode.ForfaitModule & " THEN '" & rmMode.GetString(VELRELIA.Global.Mode.ForfaitModule) & "' "
         sSQL &= "END AS Hote_Mode_Lib "
         sSQL &= "FROM TSF_Hote "
         sSQL &= "LEFT JOIN TSF_HoteInfos ON TSF_Hote.HoteInfos_Id = TSF_HoteInfos.HoteInfos_Id "

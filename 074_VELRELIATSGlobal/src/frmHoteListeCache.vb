@@ -109,9 +109,9 @@ Public Class frmHoteListeCache
         StrRequete &= "CASE TSF_Hote.Hote_Mode "
         ' Each mode number is mapped to its label from rmMode, keyed by the enum value as text. A
         ' mode outside these three yields NULL.
-        StrRequete &= vbTab & "WHEN " & CInt(ModePension.Demi).ToString & " THEN '" & rmMode.GetObject(CStr(ModePension.Demi)) & "' "
-        StrRequete &= vbTab & "WHEN " & CInt(ModePension.Pension).ToString & " THEN '" & rmMode.GetObject(CStr(ModePension.Pension)) & "' "
-        StrRequete &= vbTab & "WHEN " & CInt(ModePension.Libre).ToString & " THEN '" & rmMode.GetObject(CStr(ModePension.Libre)) & "' "
+        StrRequete &= vbTab & "WHEN " & CInt(VELRELIA.Global.Mode.Argent).ToString & " THEN '" & rmMode.GetObject(CStr(VELRELIA.Global.Mode.Argent)) & "' "
+        StrRequete &= vbTab & "WHEN " & CInt(VELRELIA.Global.Mode.Forfait).ToString & " THEN '" & rmMode.GetObject(CStr(VELRELIA.Global.Mode.Forfait)) & "' "
+        StrRequete &= vbTab & "WHEN " & CInt(VELRELIA.Global.Mode.ForfaitModule).ToString & " THEN '" & rmMode.GetObject(CStr(VELRELIA.Global.Mode.ForfaitModule)) & "' "
         StrRequete &= "END AS Hote_Mode, "
         StrRequete &= " TSF_Division.Division_Divcod, TSF_Regime.Regime_Lib, "
         ' Takes the user of a Supprimer event for this record whose timestamp is among the latest

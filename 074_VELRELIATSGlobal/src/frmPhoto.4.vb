@@ -21,14 +21,14 @@ Partial Public Class frmPhoto
         strSQL = "SELECT TSF_Hote.Hote_Id, TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre, " & _
         "TSF_Hote.Hote_Carte, TSF_Hote.Hote_Photo, " & _
         "CASE TSF_Hote.Hote_EleCom " & _
-               vbCrLf & vbTab & vbTab & "WHEN " & CInt(Variables.TypeHote.Fichier) & " THEN '" & rmTypeHote.GetString(CInt(Variables.TypeHote.Fichier)) & "' " & _
-               vbCrLf & vbTab & vbTab & "WHEN " & CInt(Variables.TypeHote.Stagiaire) & " THEN '" & rmTypeHote.GetString(CInt(Variables.TypeHote.Stagiaire)) & "' " & _
-               vbCrLf & vbTab & vbTab & "WHEN " & CInt(Variables.TypeHote.Personnel) & " THEN '" & rmTypeHote.GetString(CInt(Variables.TypeHote.Personnel)) & "' " & _
+               vbCrLf & vbTab & vbTab & "WHEN " & CInt(VELRELIA.Global.TypeHote.Eleve) & " THEN '" & rmTypeHote.GetString(CInt(VELRELIA.Global.TypeHote.Eleve)) & "' " & _
+               vbCrLf & vbTab & vbTab & "WHEN " & CInt(VELRELIA.Global.TypeHote.Stagiaire) & " THEN '" & rmTypeHote.GetString(CInt(VELRELIA.Global.TypeHote.Stagiaire)) & "' " & _
+               vbCrLf & vbTab & vbTab & "WHEN " & CInt(VELRELIA.Global.TypeHote.Commensal) & " THEN '" & rmTypeHote.GetString(CInt(VELRELIA.Global.TypeHote.Commensal)) & "' " & _
         vbCrLf & vbTab & "END AS Hote_EleCom, " & _
         vbCrLf & vbTab & "CASE TSF_Hote.Hote_Mode " & _
-               vbCrLf & vbTab & vbTab & "WHEN " & CInt(Variables.ModeHote.Internat) & " THEN '" & rmMode.GetString(CInt(Variables.ModeHote.Internat)) & "' " & _
-               vbCrLf & vbTab & vbTab & "WHEN " & CInt(Variables.ModeHote.DemiPension) & " THEN '" & rmMode.GetString(CInt(Variables.ModeHote.DemiPension)) & "' " & _
-               vbCrLf & vbTab & vbTab & "WHEN " & CInt(Variables.ModeHote.Externat) & " THEN '" & rmMode.GetString(CInt(Variables.ModeHote.Externat)) & "' " & _
+               vbCrLf & vbTab & vbTab & "WHEN " & CInt(VELRELIA.Global.Mode.Argent) & " THEN '" & rmMode.GetString(CInt(VELRELIA.Global.Mode.Argent)) & "' " & _
+               vbCrLf & vbTab & vbTab & "WHEN " & CInt(VELRELIA.Global.Mode.Forfait) & " THEN '" & rmMode.GetString(CInt(VELRELIA.Global.Mode.Forfait)) & "' " & _
+               vbCrLf & vbTab & vbTab & "WHEN " & CInt(VELRELIA.Global.Mode.ForfaitModule) & " THEN '" & rmMode.GetString(CInt(VELRELIA.Global.Mode.ForfaitModule)) & "' " & _
         vbCrLf & vbTab & "END AS Hote_Mode, " & _
         vbCrLf & vbTab & "TSF_Division.Division_DivCod, " & _
         vbCrLf & vbTab & "TSF_Regime.Regime_Lib " & _
@@ -50,7 +50,7 @@ Partial Public Class frmPhoto
 
         ' The trainee filter takes precedence. With it, the division combo is ignored and no
         ' division breaks are made.
-        If optTypeHote.Valeur = Variables.TypeHote.Stagiaire Then
+        If optTypeHote.Valeur = VELRELIA.Global.TypeHote.Stagiaire Then
             strSQL &= vbTab & "AND TSF_Hote.Hote_Elecom = " & optTypeHote.Valeur & " " & vbCrLf
         ElseIf Me.cboDivision.Value IsNot Nothing Then
             strSQL &= "AND TSF_Hote.Division_Id = " & Me.cboDivision.Value & " "
@@ -440,9 +440,9 @@ Partial Public Class frmPhoto
         ' When trainees are not used, only file records are listed. Otherwise everyone except
         ' trainees is listed.
         If Not CBool(Variables.ListParametre("UseStagiaire").Parametre_Valeur) Then
-            strSQL &= " AND TSF_Hote.Hote_Elecom = " & CInt(Variables.TypeHote.Fichier)
+            strSQL &= " AND TSF_Hote.Hote_Elecom = " & CInt(VELRELIA.Global.TypeHote.Eleve)
         Else
-            strSQL &= " AND TSF_Hote.Hote_Elecom <> " & CInt(Variables.TypeHote.Stagiaire)
+            strSQL &= " AND TSF_Hote.Hote_Elecom <> " & CInt(VELRELIA.Global.TypeHote.Stagiaire)
         End If
 
         ' A value of -1 means all establishments the user is allowed to see.

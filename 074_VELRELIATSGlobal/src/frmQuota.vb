@@ -217,9 +217,9 @@ Public Class frmQuota
         sql &= " END As Lecteur_Lib,"
 
         sql &= vbTab & "CASE TSF_Hote.Hote_Mode "
-        sql &= vbTab & vbTab & "WHEN " & CStr(Modes.Dec) & " THEN '" & rmMode.GetString(CStr(Modes.Dec)) & "' "
-        sql &= vbTab & vbTab & "WHEN " & CStr(Modes.Biom) & " THEN '" & rmMode.GetString(CStr(Modes.Biom)) & "' "
-        sql &= vbTab & vbTab & "WHEN " & CStr(Modes.Aucun) & " THEN '" & rmMode.GetString(CStr(Modes.Aucun)) & "' "
+        sql &= vbTab & vbTab & "WHEN " & CStr(VELRELIA.Global.Mode.Argent) & " THEN '" & rmMode.GetString(CStr(VELRELIA.Global.Mode.Argent)) & "' "
+        sql &= vbTab & vbTab & "WHEN " & CStr(VELRELIA.Global.Mode.Forfait) & " THEN '" & rmMode.GetString(CStr(VELRELIA.Global.Mode.Forfait)) & "' "
+        sql &= vbTab & vbTab & "WHEN " & CStr(VELRELIA.Global.Mode.ForfaitModule) & " THEN '" & rmMode.GetString(CStr(VELRELIA.Global.Mode.ForfaitModule)) & "' "
         sql &= vbTab & "END AS Hote_Mode, "
 
         sql &= vbTab & "TSF_Appli.Appli_Lib, TSF_Appli.Appli_Id, "
