@@ -980,7 +980,7 @@ Public Class frmGroupe
         sRequeteSQL &= "   AND H2.Hote_Fiche_Bloque = False "
 
         If Not CBool(VELRELIA.Global.Variables.ListParametre("UseStagiaire").Parametre_Valeur) Then
-            sRequeteSQL &= " AND H2.Hote_Elecom <> " & VELRELIA.Global.Hote.Type.Stagiaire & " "
+            sRequeteSQL &= " AND H2.Hote_Elecom <> " & VELRELIA.Global.TypeHote.Stagiaire & " "
         End If
 
         'ajout filtre sur visu division en cours
@@ -1369,7 +1369,7 @@ Public Class frmGroupe
         sRequeteSQL &= vbTab & "AND TSF_Hote.Hote_Fiche_Bloque = False "
 
         If Not CBool(VELRELIA.Global.Variables.ListParametre("UseStagiaire").Parametre_Valeur) Then
-            sRequeteSQL &= vbTab & "AND TSF_Hote.Hote_Elecom <> " & VELRELIA.Global.Hote.Type.Stagiaire & " "
+            sRequeteSQL &= vbTab & "AND TSF_Hote.Hote_Elecom <> " & VELRELIA.Global.TypeHote.Stagiaire & " "
         End If
 
         'ajout filtre sur visu division en cours

@@ -157,7 +157,7 @@ Public Class frmHoteListeBloque
 
         ' Trainee records are left out unless the UseStagiaire parameter is on.
         If Variables.ListParametre.Item("UseStagiaire").Parametre_Valeur = False Then
-            Sql = Sql & "	AND TSF_Hote.Hote_Elecom <> " & CStr(Global.VELRELIA.Global.TypeFicheEleve.Stagiaire) & " " 'Modify StagiaireRemplaçant 23/06/2011
+            Sql = Sql & "	AND TSF_Hote.Hote_Elecom <> " & CStr(Global.VELRELIA.Global.TypeHote.Stagiaire) & " " 'Modify StagiaireRemplaçant 23/06/2011
         End If
 
         If ConfigTS.Value("bVisuDivisionSortante", False) = False Then

@@ -70,7 +70,7 @@ Public Class frmTransfertDivision
         ' Receptionnaire entries are always left out. Stagiaire entries are listed only when the
         ' UseStagiaire parameter is true.
         If CBool(ListParametre("UseStagiaire").Parametre_Valeur) = False Then
-            ChaineSQL &= vbTab & "AND TSF_Hote.Hote_Elecom <> " & CInt(GestionCOMStagiaire.SignificationCOM.Stagiaire) & " "
+            ChaineSQL &= vbTab & "AND TSF_Hote.Hote_Elecom <> " & CInt(VELRELIA.Global.TypeHote.Stagiaire) & " "
         End If
         ChaineSQL &= vbTab & "AND TSF_Hote.Etab_Id = " & cboEtabSource.Value & " "
         ChaineSQL &= "ORDER BY Hote_Elenom, Hote_Elepre "
