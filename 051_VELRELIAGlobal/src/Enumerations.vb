@@ -149,7 +149,7 @@ Public Enum Acte
     ApprentiEtab = 1372
     ApresSortie = 1373
     Article__Achat_Insertion = 1374
-    ArticleMenuSeul = 1375
+    ArticleMenuSeul = ArticleAVendre
     ATO_CHANGE_DATE_PC = 1376
     AuthentificationSortieDefinitive = 1377
     AutoRgtIamDom = 1378
@@ -170,7 +170,7 @@ Public Enum Acte
     Cloture_ELRETRA = 1392
     Compenser = 1393
     COMPTA_changement_tarif = 1394
-    ConsoArticleAVendre = 1395
+    ConsoArticleAVendre = ArticleAVendre
     Consommation = 1396
     CONSTATATION = 1397
     ConstatationCrée = 1398
@@ -663,7 +663,7 @@ Public Enum Appli
     gcoMode_ETABLISSEMENT = 131
     gcoMode_FAMILLE = 132
     GESTIMMO = 133
-    GestionClient = 134
+    GestionClient = GestClef
     Hote = 135
     HoteForfait = 136
     Hotelière = 137
