@@ -928,7 +928,7 @@ Public Class frmCarteRemplace
             sSQL = sSQL & " FROM TSC_HoteMajoration"
             sSQL = sSQL & "   INNER JOIN TSC_Majoration ON TSC_HoteMajoration.Majoration_Id = TSC_Majoration.Majoration_Id"
             sSQL = sSQL & " WHERE Hote_Id = " & row.Cells("Hote_Id").Value
-            sSQL = sSQL & "   AND Majoration_Objet = " & Objet.Kiosk
+            sSQL = sSQL & "   AND Majoration_Objet = " & VELRELIA.Global.Majoration.Carte_Distribuee_Kiosk
             sSQL = sSQL & "   AND Appli_Id = " & Appli.Resto
             sSQL = sSQL & "   AND Majoration_Usage = " & Usage.Resto
 
@@ -1152,7 +1152,7 @@ FinUpdate:
         dsData = EditionCarteRemplace()
 
         'Recupere l'etat à afficher
-        iEtat = Etat.CarteRemplace
+        iEtat = VELRELIA.Edition.GeneralTS.CarteRemplace
 
         sTitre = "LISTE DES DEMANDES DE TICKET DE REMPLACEMENT" & vbCrLf
         ' Comparing short date strings tests for the same calendar day, whatever the times.
