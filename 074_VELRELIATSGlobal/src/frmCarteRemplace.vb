@@ -1025,8 +1025,8 @@ Public Class frmCarteRemplace
                 Dim iTarif As Integer
                 Data.GetTarif(row.Cells("Hote_Id").Value, Appli.Resto, Usage.Resto, 1, iTarif)
 
-                Dim iCompteDebiteur As Integer = Data.GetDefaultCompte(row.Cells("Etab_Id").Value, Data.GetCompteAffect(Appli.Resto, row.Cells("Hote_EleCom").Value), CompteParDefaut.Hote)
-                Dim iCompteCrediteur As Integer = Data.GetDefaultCompte(row.Cells("Etab_Id").Value, Data.GetCompteAffect(Appli.Resto, row.Cells("Hote_EleCom").Value), CompteParDefaut.Kiosk)
+                Dim iCompteDebiteur As Integer = Data.GetDefaultCompte(row.Cells("Etab_Id").Value, Data.GetCompteAffect(Appli.Resto, row.Cells("Hote_EleCom").Value), 4)
+                Dim iCompteCrediteur As Integer = Data.GetDefaultCompte(row.Cells("Etab_Id").Value, Data.GetCompteAffect(Appli.Resto, row.Cells("Hote_EleCom").Value), 7)
 
                 If Not Variables.BDD.Open() Then
                     MessageBox.Show(Variables.BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
