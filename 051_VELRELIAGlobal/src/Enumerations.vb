@@ -553,6 +553,9 @@ Public Enum Appli
     _INB_Ref_Periode_ELRETRA = 35
     AC1000ETH = 36
     ACCE = Acces
+    AAV = ArticleAVendre
+    Clef = GestClef
+    Kiosque = Kiosk
     AccesEtab = 37
     ACCESS_PEAGE = 38
     AccesSite = 39
@@ -1730,6 +1733,9 @@ Public Enum Filtre
     Kiosk = 33
     UserFilter = 34
     HoteJet = 35
+    Quota = 36
+    StatBilan = Bilan
+    StatVentilation = Ventilation
 End Enum
 
 Public Enum Frequence
@@ -2190,6 +2196,7 @@ Public Enum TypeHote
     Stagiaire = 2
     Jetable = 3
     ' Noms employés par les autres parties (autre version de l'énumération)
+    Elecom2 = Stagiaire
     Accompagnant = 4
     ACI = 5
     Adulte = 6

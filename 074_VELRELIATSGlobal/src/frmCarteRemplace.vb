@@ -207,9 +207,9 @@ Public Class frmCarteRemplace
             sSQL = sSQL & "   TSF_Division.Division_DivCod, TSF_Regime.Regime_Lib, "
 
             sSQL = sSQL & " CASE TSF_Hote.Hote_Mode "
-            sSQL = sSQL & "	WHEN " & HoteMode.Convive & "        THEN '" & rmMode.GetString(HoteMode.Convive) & "' "
-            sSQL = sSQL & "	WHEN " & HoteMode.Invite & "       THEN '" & rmMode.GetString(HoteMode.Invite) & "' "
-            sSQL = sSQL & "	WHEN " & HoteMode.Remplacement & " THEN '" & rmMode.GetString(HoteMode.Remplacement) & "' "
+            sSQL = sSQL & "	WHEN " & VELRELIA.Global.Mode.Argent & "        THEN '" & rmMode.GetString(VELRELIA.Global.Mode.Argent) & "' "
+            sSQL = sSQL & "	WHEN " & VELRELIA.Global.Mode.Forfait & "       THEN '" & rmMode.GetString(VELRELIA.Global.Mode.Forfait) & "' "
+            sSQL = sSQL & "	WHEN " & VELRELIA.Global.Mode.ForfaitModule & " THEN '" & rmMode.GetString(VELRELIA.Global.Mode.ForfaitModule) & "' "
             sSQL = sSQL & " END AS Hote_Mode "
 
             sSQL = sSQL & " FROM TSF_Hote "
@@ -457,9 +457,9 @@ Public Class frmCarteRemplace
         sSQL = sSQL & " 	CarteRemplace_UtiliseAppli, CarteRemplace_Imprimee, "
 
         sSQL = sSQL & " CASE TSF_Hote.Hote_Mode "
-        sSQL = sSQL & "	WHEN " & HoteMode.Convive & "        THEN '" & rmMode.GetString(HoteMode.Convive) & "' "
-        sSQL = sSQL & "	WHEN " & HoteMode.Invite & "       THEN '" & rmMode.GetString(HoteMode.Invite) & "' "
-        sSQL = sSQL & "	WHEN " & HoteMode.Remplacement & " THEN '" & rmMode.GetString(HoteMode.Remplacement) & "' "
+        sSQL = sSQL & "	WHEN " & VELRELIA.Global.Mode.Argent & "        THEN '" & rmMode.GetString(VELRELIA.Global.Mode.Argent) & "' "
+        sSQL = sSQL & "	WHEN " & VELRELIA.Global.Mode.Forfait & "       THEN '" & rmMode.GetString(VELRELIA.Global.Mode.Forfait) & "' "
+        sSQL = sSQL & "	WHEN " & VELRELIA.Global.Mode.ForfaitModule & " THEN '" & rmMode.GetString(VELRELIA.Global.Mode.ForfaitModule) & "' "
         sSQL = sSQL & " END AS Hote_Mode "
 
         sSQL = sSQL & " FROM TSF_Hote "
@@ -928,7 +928,7 @@ Public Class frmCarteRemplace
             sSQL = sSQL & " FROM TSC_HoteMajoration"
             sSQL = sSQL & "   INNER JOIN TSC_Majoration ON TSC_HoteMajoration.Majoration_Id = TSC_Majoration.Majoration_Id"
             sSQL = sSQL & " WHERE Hote_Id = " & row.Cells("Hote_Id").Value
-            sSQL = sSQL & "   AND Majoration_Objet = " & Objet.Kiosk
+            sSQL = sSQL & "   AND Majoration_Objet = " & VELRELIA.Global.Majoration.Carte_Distribuee_Kiosk
             sSQL = sSQL & "   AND Appli_Id = " & Appli.Resto
             sSQL = sSQL & "   AND Majoration_Usage = " & Usage.Resto
 
@@ -1025,8 +1025,8 @@ Public Class frmCarteRemplace
                 Dim iTarif As Integer
                 Data.GetTarif(row.Cells("Hote_Id").Value, Appli.Resto, Usage.Resto, 1, iTarif)
 
-                Dim iCompteDebiteur As Integer = Data.GetDefaultCompte(row.Cells("Etab_Id").Value, Data.GetCompteAffect(Appli.Resto, row.Cells("Hote_EleCom").Value), CompteParDefaut.Hote)
-                Dim iCompteCrediteur As Integer = Data.GetDefaultCompte(row.Cells("Etab_Id").Value, Data.GetCompteAffect(Appli.Resto, row.Cells("Hote_EleCom").Value), CompteParDefaut.Kiosk)
+                Dim iCompteDebiteur As Integer = Data.GetDefaultCompte(row.Cells("Etab_Id").Value, Data.GetCompteAffect(Appli.Resto, row.Cells("Hote_EleCom").Value), 4)
+                Dim iCompteCrediteur As Integer = Data.GetDefaultCompte(row.Cells("Etab_Id").Value, Data.GetCompteAffect(Appli.Resto, row.Cells("Hote_EleCom").Value), 7)
 
                 If Not Variables.BDD.Open() Then
                     MessageBox.Show(Variables.BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -1152,7 +1152,7 @@ FinUpdate:
         dsData = EditionCarteRemplace()
 
         'Recupere l'etat à afficher
-        iEtat = Etat.CarteRemplace
+        iEtat = VELRELIA.Edition.GeneralTS.CarteRemplace
 
         sTitre = "LISTE DES DEMANDES DE TICKET DE REMPLACEMENT" & vbCrLf
         ' Comparing short date strings tests for the same calendar day, whatever the times.
