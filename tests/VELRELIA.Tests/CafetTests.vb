@@ -75,6 +75,8 @@ Public Class CafetTests
     End Sub
 
     Private Shared Sub Nettoyer()
+        ' Un passage relance la lecture des cartes de la caisse, dont la fenêtre n'est pas affichée ici.
+        If Cafet.modMain.fMain IsNot Nothing Then Cafet.modMain.fMain.tmrScrut.Stop()
         Dim BDD = Variables.BDD
         For Each s As String In {
             "DELETE FROM CFT_Conso WHERE Journal_Id IN (SELECT Journal_Id FROM TSC_Journal WHERE Hote_Id = " & HOTE & ")",
