@@ -9,7 +9,7 @@ Imports Infragistics.Win.UltraWinGrid
 ' onglets de la fiche de l'hôte comme frmHote les charge.
 Public Class ModulesTests
 
-    Private Shared Sub Demarrer()
+    Friend Shared Sub Demarrer()
         Dim Dossier As String = Path.Combine(Path.GetTempPath(), "VELRELIAModulesTests")
         Directory.CreateDirectory(Dossier)
         Dim Cfg As New VELRELIA.Config.XMLConfig(Path.Combine(Dossier, "TS.CFG"))
@@ -29,7 +29,7 @@ Public Class ModulesTests
     ''' Relève et ferme les boîtes de message ; les autres boîtes (choix de l'impression...) sont
     ''' fermées sans choix, sauf celles que Mener conduit.
     ''' </summary>
-    Private Shared Function FermerBoites(ByVal Messages As List(Of String), Optional ByVal Mener As Action(Of Form) = Nothing) As Timer
+    Friend Shared Function FermerBoites(ByVal Messages As List(Of String), Optional ByVal Mener As Action(Of Form) = Nothing) As Timer
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
@@ -50,7 +50,7 @@ Public Class ModulesTests
     End Function
 
     ''' <summary>Comme AfficherForm (072) : fille MDI de la fenêtre principale, ChargeFeuille, à sa taille.</summary>
-    Private Shared Sub Ouvrir(ByVal fMain As Form, ByVal frm As VELRELIA.Forms.FormTS)
+    Friend Shared Sub Ouvrir(ByVal fMain As Form, ByVal frm As VELRELIA.Forms.FormTS)
         fMain.IsMdiContainer = True
         fMain.Size = New Size(1024, 768)
         fMain.Show()
@@ -63,18 +63,18 @@ Public Class ModulesTests
         Application.DoEvents()
     End Sub
 
-    Private Shared Function Ctrl(Of T As Control)(ByVal f As Control, ByVal Nom As String) As T
+    Friend Shared Function Ctrl(Of T As Control)(ByVal f As Control, ByVal Nom As String) As T
         Return CType(f.Controls.Find(Nom, True)(0), T)
     End Function
 
-    Private Shared Function Valeur(ByVal sql As String) As Object
+    Friend Shared Function Valeur(ByVal sql As String) As Object
         Dim ds As DataSet = Nothing
         Assert.True(Variables.BDD.ExecuteSelect(sql, "t", ds), Variables.BDD.ErrorMessage)
         If ds.Tables(0).Rows.Count = 0 Then Return Nothing
         Return ds.Tables(0).Rows(0)(0)
     End Function
 
-    Private Shared Sub Executer(ByVal ParamArray Sql() As String)
+    Friend Shared Sub Executer(ByVal ParamArray Sql() As String)
         For Each s As String In Sql
             Assert.True(Variables.BDD.ExecuteCommandParam(s), Variables.BDD.ErrorMessage)
         Next

@@ -8,83 +8,13 @@ Imports Infragistics.Win.UltraWinGrid
 ' la base locale : les fenêtres comme 072 les ouvre (AfficherForm : création, ChargeFeuille).
 Public Class ModulesTests2
 
-    Private Shared Sub Demarrer()
-        Dim Dossier As String = Path.Combine(Path.GetTempPath(), "VELRELIAModulesTests2")
-        Directory.CreateDirectory(Dossier)
-        Dim Cfg As New VELRELIA.Config.XMLConfig(Path.Combine(Dossier, "TS.CFG"))
-        Cfg.SetValue("sCheminLocal", Dossier)
-        Cfg.SetValue("sIpServerBDD", "127.0.0.1")
-        Cfg.SetValue("sPortServerBDD", "5432")
-        Variables._ConfigDir = Dossier
-        Assert.True(GlobalInit.InitGlobalConfigTS())
-        Assert.True(GlobalInit.InitConnexionBDD(False), Variables.BDD.ErrorMessage)
-        Variables.User_Id = 1
-        Variables.User_Nom = "admin"
-        Assert.True(GlobalInit.InitGlobalData("TS", True))
-        GlobalInit.InitGlobalDroit()
-    End Sub
-
-    ''' <summary>
-    ''' Relève et ferme les boîtes de message ; les autres boîtes modales sont menées par Mener, ou
-    ''' fermées sans choix.
-    ''' </summary>
-    Private Shared Function FermerBoites(ByVal Messages As List(Of String), Optional ByVal Mener As Action(Of Form) = Nothing) As Timer
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                   If Not f.Visible OrElse Not f.Modal Then Continue For
-                                   If f.GetType.Name.Contains("MessageBox") Then
-                                       Messages.Add(String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
-                                       f.Close()
-                                   ElseIf Mener IsNot Nothing Then
-                                       Mener(f)
-                                   Else
-                                       Messages.Add(f.GetType.Name)
-                                       f.Close()
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        Return t
-    End Function
-
-    ''' <summary>Comme AfficherForm (072) : fille MDI de la fenêtre principale, ChargeFeuille.</summary>
-    Private Shared Sub Ouvrir(ByVal fMain As Form, ByVal frm As VELRELIA.Forms.FormTS)
-        fMain.IsMdiContainer = True
-        fMain.Size = New Size(1024, 768)
-        fMain.Show()
-        frm.MdiParent = fMain
-        frm.ChargeFeuille()
-        frm.WindowState = FormWindowState.Normal
-        frm.Location = New Point(0, 0)
-        frm.Size = New Size(1000, 700)
-        Application.DoEvents()
-    End Sub
-
-    Private Shared Function Ctrl(Of T As Control)(ByVal f As Control, ByVal Nom As String) As T
-        Return CType(f.Controls.Find(Nom, True)(0), T)
-    End Function
-
-    Private Shared Function Valeur(ByVal sql As String) As Object
-        Dim ds As DataSet = Nothing
-        Assert.True(Variables.BDD.ExecuteSelect(sql, "t", ds), Variables.BDD.ErrorMessage)
-        If ds.Tables(0).Rows.Count = 0 Then Return Nothing
-        Return ds.Tables(0).Rows(0)(0)
-    End Function
-
-    Private Shared Sub Executer(ByVal ParamArray Sql() As String)
-        For Each s As String In Sql
-            Assert.True(Variables.BDD.ExecuteCommandParam(s), Variables.BDD.ErrorMessage)
-        Next
-    End Sub
-
     Private Shared Function Membre(ByVal Objet As Object, ByVal Nom As String) As Object
         Return Objet.GetType().GetProperty(Nom, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).GetValue(Objet)
     End Function
 
     Private Shared Sub NettoyerJet()
         Dim Pieces As String = "SELECT Journal_Piece FROM TSC_Journal WHERE Jet_Id IN (SELECT Jet_Id FROM TSF_Jet WHERE JetDistrib_Id = 990751)"
-        Executer("DELETE FROM TSC_JournalEncaiss WHERE Journal_Id IN (SELECT Journal_Id FROM TSC_Journal WHERE Journal_Piece IN (" & Pieces & "))",
+        ModulesTests.Executer("DELETE FROM TSC_JournalEncaiss WHERE Journal_Id IN (SELECT Journal_Id FROM TSC_Journal WHERE Journal_Piece IN (" & Pieces & "))",
                  "DELETE FROM TSC_Journal WHERE Journal_Piece IN (" & Pieces & ")",
                  "DELETE FROM TSF_Quota WHERE Jet_Id IN (SELECT Jet_Id FROM TSF_Jet WHERE JetDistrib_Id = 990751)",
                  "DELETE FROM TSF_Jet WHERE JetDistrib_Id = 990751",
@@ -104,14 +34,14 @@ Public Class ModulesTests2
     Public Sub CartesJetablesActiveesPuisUneVendue()
         ' frmJet_Load lit l'application KtkReveil, que la base de départ n'a pas.
         Dim Ktk As Integer = CInt(Appli.KtkReveil)
-        Demarrer()
-        Executer("INSERT INTO TSF_Appli (Appli_Id, Appli_Lib) SELECT " & Ktk & ", 'KtkReveil' WHERE NOT EXISTS (SELECT 1 FROM TSF_Appli WHERE Appli_Id = " & Ktk & ")")
+        ModulesTests.Demarrer()
+        ModulesTests.Executer("INSERT INTO TSF_Appli (Appli_Id, Appli_Lib) SELECT " & Ktk & ", 'KtkReveil' WHERE NOT EXISTS (SELECT 1 FROM TSF_Appli WHERE Appli_Id = " & Ktk & ")")
         ' Le self est une application installée (la liste des applications des cartes n'en montre pas d'autres).
-        Dim Azip As Object = Valeur("SELECT Appli_Azip FROM TSF_Appli WHERE Appli_Id = 1")
-        Executer("UPDATE TSF_Appli SET Appli_Azip = 'SELF' WHERE Appli_Id = 1 AND COALESCE(Appli_Azip, '') = ''")
+        Dim Azip As Object = ModulesTests.Valeur("SELECT Appli_Azip FROM TSF_Appli WHERE Appli_Id = 1")
+        ModulesTests.Executer("UPDATE TSF_Appli SET Appli_Azip = 'SELF' WHERE Appli_Id = 1 AND COALESCE(Appli_Azip, '') = ''")
         Assert.True(GlobalInit.InitGlobalData("TS", True))
         NettoyerJet()
-        Executer("INSERT INTO TSF_JetDistrib (JetDistrib_Id, JetDistrib_Lib, Etab_Id) VALUES (990751, 'Distrib essai', 1)",
+        ModulesTests.Executer("INSERT INTO TSF_JetDistrib (JetDistrib_Id, JetDistrib_Lib, Etab_Id) VALUES (990751, 'Distrib essai', 1)",
                  "INSERT INTO TSC_Tarif (Tarif_Id, Appli_Id, Tarif_Num_Tarif, Tarif_Lib, Tarif_CJ) VALUES (990751, 1, 99, 'CJ essai', true)",
                  "INSERT INTO TSC_Prix (Prix_Id, Tarif_Id, Prix_Borne, Prix_Montant, Prix_Usage) VALUES (990751, 990751, 0, 450, " & CInt(Usage.Dejeuner) & ")",
                  "INSERT INTO TSC_Compte (Compte_Id, Compte_Cpt_Affect, Compte_Lib, Compte_Bloque) VALUES (990751, '4119', 'Self jetables', false), (990752, '5311', 'Caisse', false)",
@@ -122,7 +52,7 @@ Public Class ModulesTests2
         Dim fMain As New Form
         Dim f As New VELRELIA.TSJet.frmJet
         Try
-            Using t As Timer = FermerBoites(Messages, Sub(dlg)
+            Using t As Timer = ModulesTests.FermerBoites(Messages, Sub(dlg)
                                                           If TypeOf dlg Is VELRELIA.TSJet.frmJetVente Then
                                                               Dim cmd As Control = dlg.Controls.Find("cmdVendreCarteEnCours", True)(0)
                                                               If Not cmd.Enabled Then Messages.Add("frmJetVente sans la carte en cours") : dlg.Close() : Return
@@ -132,28 +62,28 @@ Public Class ModulesTests2
                                                               dlg.Close()
                                                           End If
                                                       End Sub)
-                Ouvrir(fMain, f)
-                Ctrl(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(f, "tabJet").Tabs("Fiche").Selected = True
+                ModulesTests.Ouvrir(fMain, f)
+                ModulesTests.Ctrl(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(f, "tabJet").Tabs("Fiche").Selected = True
                 Application.DoEvents()
-                Dim Boutons As TS_BoutonsEditDetail = Ctrl(Of TS_BoutonsEditDetail)(f, "BoutonsFicheCJ")
+                Dim Boutons As TS_BoutonsEditDetail = ModulesTests.Ctrl(Of TS_BoutonsEditDetail)(f, "BoutonsFicheCJ")
                 Boutons.PerformAjouterClick()
                 Application.DoEvents()
-                Dim Debut As Integer = CInt(Ctrl(Of Control)(f, "txtCarteDebut").Text)
-                Ctrl(Of Control)(f, "txtCarteFin").Text = (Debut + 2).ToString
-                CType(Ctrl(Of Control)(f, "cboDistributeur"), Object).Value = 990751
-                CType(Ctrl(Of Control)(f, "cboUsage"), Object).Value = CInt(Usage.Dejeuner).ToString
-                Dim cboTarif As Object = Ctrl(Of Control)(f, "cboTarifCJ")
+                Dim Debut As Integer = CInt(ModulesTests.Ctrl(Of Control)(f, "txtCarteDebut").Text)
+                ModulesTests.Ctrl(Of Control)(f, "txtCarteFin").Text = (Debut + 2).ToString
+                CType(ModulesTests.Ctrl(Of Control)(f, "cboDistributeur"), Object).Value = 990751
+                CType(ModulesTests.Ctrl(Of Control)(f, "cboUsage"), Object).Value = CInt(Usage.Dejeuner).ToString
+                Dim cboTarif As Object = ModulesTests.Ctrl(Of Control)(f, "cboTarifCJ")
                 cboTarif.Value = "990751;" & CInt(Usage.Dejeuner) & ";0"
-                CType(Ctrl(Of Control)(f, "dtLimiteValidite"), Object).Value = Today.AddMonths(1)
+                CType(ModulesTests.Ctrl(Of Control)(f, "dtLimiteValidite"), Object).Value = Today.AddMonths(1)
                 Boutons.PerformValiderClick()
                 Application.DoEvents()
                 Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
-                Assert.Equal(3L, CLng(Valeur("SELECT COUNT(*) FROM TSF_Jet INNER JOIN TSF_Quota ON TSF_Quota.Jet_Id = TSF_Jet.Jet_Id WHERE JetDistrib_Id = 990751 AND Jet_Cj BETWEEN " & Debut & " AND " & (Debut + 2) & " AND Quota_Qte = 1 AND Jet_Active IS NOT NULL")))
+                Assert.Equal(3L, CLng(ModulesTests.Valeur("SELECT COUNT(*) FROM TSF_Jet INNER JOIN TSF_Quota ON TSF_Quota.Jet_Id = TSF_Jet.Jet_Id WHERE JetDistrib_Id = 990751 AND Jet_Cj BETWEEN " & Debut & " AND " & (Debut + 2) & " AND Quota_Qte = 1 AND Jet_Active IS NOT NULL")))
 
                 ' La vente de la carte en cours, payée en espèces.
-                CType(Ctrl(Of Control)(f, "cmdVente"), Object).PerformClick()
+                CType(ModulesTests.Ctrl(Of Control)(f, "cmdVente"), Object).PerformClick()
                 Application.DoEvents()
-                Dim Encaiss As VELRELIA.TSCompta.TS_Encaissement = Ctrl(Of VELRELIA.TSCompta.TS_Encaissement)(f, "ctrlEncaissement")
+                Dim Encaiss As VELRELIA.TSCompta.TS_Encaissement = ModulesTests.Ctrl(Of VELRELIA.TSCompta.TS_Encaissement)(f, "ctrlEncaissement")
                 Dim grd As Object = Membre(Encaiss, "grdSaisieEncaiss")
                 grd.Rows(0).Cells("Compte_Id").Value = 990751
                 grd.Rows(0).Cells("Journal_Mnt_Credit").Value = "4,50"
@@ -162,15 +92,15 @@ Public Class ModulesTests2
                 Application.DoEvents()
             End Using
 
-            Dim JetVendu As Object = Valeur("SELECT TSC_Journal.Jet_Id FROM TSC_Journal INNER JOIN TSC_JournalEncaiss ON TSC_Journal.Journal_Id = TSC_JournalEncaiss.Journal_Id WHERE TSC_Journal.Jet_Id IN (SELECT Jet_Id FROM TSF_Jet WHERE JetDistrib_Id = 990751)")
+            Dim JetVendu As Object = ModulesTests.Valeur("SELECT TSC_Journal.Jet_Id FROM TSC_Journal INNER JOIN TSC_JournalEncaiss ON TSC_Journal.Journal_Id = TSC_JournalEncaiss.Journal_Id WHERE TSC_Journal.Jet_Id IN (SELECT Jet_Id FROM TSF_Jet WHERE JetDistrib_Id = 990751)")
             Assert.NotNull(JetVendu)
-            Assert.Equal(450L, CLng(Valeur("SELECT SUM(Journal_Mnt_Credit) FROM TSC_Journal WHERE Compte_Id = 990751 AND Jet_Id = " & JetVendu.ToString)))
+            Assert.Equal(450L, CLng(ModulesTests.Valeur("SELECT SUM(Journal_Mnt_Credit) FROM TSC_Journal WHERE Compte_Id = 990751 AND Jet_Id = " & JetVendu.ToString)))
         Finally
             f.Dispose()
             fMain.Dispose()
             NettoyerJet()
-            If IsDBNull(Azip) OrElse CStr(Azip).Trim = "" Then Executer("UPDATE TSF_Appli SET Appli_Azip = NULL WHERE Appli_Id = 1")
-            Executer("DELETE FROM TSF_Appli WHERE Appli_Id = " & Ktk & " AND Appli_Lib = 'KtkReveil'")
+            If IsDBNull(Azip) OrElse CStr(Azip).Trim = "" Then ModulesTests.Executer("UPDATE TSF_Appli SET Appli_Azip = NULL WHERE Appli_Id = 1")
+            ModulesTests.Executer("DELETE FROM TSF_Appli WHERE Appli_Id = " & Ktk & " AND Appli_Lib = 'KtkReveil'")
         End Try
     End Sub
 

@@ -9,91 +9,20 @@ Imports Infragistics.Win.UltraWinGrid
 ' ChargeFeuille), les onglets de la fiche de l'hôte comme frmHote les charge.
 Public Class ModulesTests3
 
-    Private Shared Sub Demarrer()
-        Dim Dossier As String = Path.Combine(Path.GetTempPath(), "VELRELIAModulesTests3")
-        Directory.CreateDirectory(Dossier)
-        Dim Cfg As New VELRELIA.Config.XMLConfig(Path.Combine(Dossier, "TS.CFG"))
-        Cfg.SetValue("sCheminLocal", Dossier)
-        Cfg.SetValue("sIpServerBDD", "127.0.0.1")
-        Cfg.SetValue("sPortServerBDD", "5432")
-        Variables._ConfigDir = Dossier
-        Assert.True(GlobalInit.InitGlobalConfigTS())
-        Assert.True(GlobalInit.InitConnexionBDD(False), Variables.BDD.ErrorMessage)
-        Variables.User_Id = 1
-        Variables.User_Nom = "admin"
-        Assert.True(GlobalInit.InitGlobalData("TS", True))
-        GlobalInit.InitGlobalDroit()
-    End Sub
-
-    ''' <summary>
-    ''' Relève et ferme les boîtes de message ; les autres boîtes modales sont menées par Mener, ou
-    ''' fermées sans choix.
-    ''' </summary>
-    Private Shared Function FermerBoites(ByVal Messages As List(Of String), Optional ByVal Mener As Action(Of Form) = Nothing) As Timer
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                   If Not f.Visible OrElse Not f.Modal Then Continue For
-                                   If f.GetType.Name.Contains("MessageBox") Then
-                                       Messages.Add(String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
-                                       f.Close()
-                                   ElseIf Mener IsNot Nothing Then
-                                       Mener(f)
-                                   Else
-                                       Messages.Add(f.GetType.Name)
-                                       f.Close()
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        Return t
-    End Function
-
-    ''' <summary>Comme AfficherForm (072) : fille MDI de la fenêtre principale, ChargeFeuille, à sa taille.</summary>
-    Private Shared Sub Ouvrir(ByVal fMain As Form, ByVal frm As VELRELIA.Forms.FormTS)
-        fMain.IsMdiContainer = True
-        fMain.Size = New Size(1024, 768)
-        fMain.Show()
-        frm.Size = New Size(1, 1)
-        frm.MdiParent = fMain
-        frm.ChargeFeuille()
-        frm.WindowState = FormWindowState.Normal
-        frm.Location = New Point(0, 0)
-        frm.Size = If(frm.MaximumSize.IsEmpty, New Size(1000, 700), frm.MaximumSize)
-        Application.DoEvents()
-    End Sub
-
-    Private Shared Function Ctrl(Of T As Control)(ByVal f As Control, ByVal Nom As String) As T
-        Return CType(f.Controls.Find(Nom, True)(0), T)
-    End Function
-
-    Private Shared Function Valeur(ByVal sql As String) As Object
-        Dim ds As DataSet = Nothing
-        Assert.True(Variables.BDD.ExecuteSelect(sql, "t", ds), Variables.BDD.ErrorMessage)
-        If ds.Tables(0).Rows.Count = 0 Then Return Nothing
-        Return ds.Tables(0).Rows(0)(0)
-    End Function
-
-    Private Shared Sub Executer(ByVal ParamArray Sql() As String)
-        For Each s As String In Sql
-            Assert.True(Variables.BDD.ExecuteCommandParam(s), Variables.BDD.ErrorMessage)
-        Next
-    End Sub
-
     ' 011, onglet Articles à vendre de la fiche (frmHote) : Ajouter, deux cahiers dans la saisie de
     ' la vente (frmHoteConso) ; la vente est enregistrée (ART_Conso, TSC_Journal) et l'historique
     ' la montre.
     <Fact>
     Public Sub ArticleVenduAUnHoteSurSaFiche()
-        Demarrer()
+        ModulesTests.Demarrer()
         Dim Nettoyer As String() = {"DELETE FROM ART_Conso WHERE Article_Id = 990301", _
                                     "DELETE FROM TSC_Journal WHERE Hote_Id = 990301", _
                                     "DELETE FROM ART_Article WHERE Article_Id = 990301", _
                                     "DELETE FROM TSC_CptAffect WHERE CptAffect_Id IN (990301, 990302)", _
                                     "DELETE FROM TSC_Compte WHERE Compte_Id IN (990301, 990302)", _
                                     "DELETE FROM TSF_Hote WHERE Hote_Id = 990301"}
-        Executer(Nettoyer)
-        Executer("INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre) VALUES (990301, 1, 0, 0, 'ZZARTICLE', 'Un')", _
+        ModulesTests.Executer(Nettoyer)
+        ModulesTests.Executer("INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre) VALUES (990301, 1, 0, 0, 'ZZARTICLE', 'Un')", _
                  "INSERT INTO ART_Article (Article_Id, Article_Code, Article_Nom, Article_Prix_Vente, Article_Prix_Revient, Tva_Id) VALUES (990301, 'ZZ301', 'Cahier', 250, 100, NULL)", _
                  "INSERT INTO TSC_Compte (Compte_Id, Compte_Cpt_Affect, Compte_Lib) VALUES (990301, '4110', 'Élèves'), (990302, '7060', 'Ventes')", _
                  "INSERT INTO TSC_CptAffect (CptAffect_Id, Etab_Id, Compte_Id, CptAffect_Application) VALUES (990301, 1, 990301, " & CInt(CompteAffecte.ArticleAVendreEleves) & "), (990302, 1, 990302, " & CInt(CompteAffecte.ArticleAVendreEleves) & ")")
@@ -101,11 +30,11 @@ Public Class ModulesTests3
         Dim fHote As New Form With {.Size = New Size(620, 600)}
         Dim Onglet As New VELRELIA.TSArticleAVendre.TS_HoteArticleAVendre
         Try
-            Using t As Timer = FermerBoites(Messages, Sub(f)
+            Using t As Timer = ModulesTests.FermerBoites(Messages, Sub(f)
                                                           If TypeOf f Is VELRELIA.Forms.frmHoteConso Then
-                                                              Dim grd As DataGridView = Ctrl(Of DataGridView)(f, "grdArticle")
+                                                              Dim grd As DataGridView = ModulesTests.Ctrl(Of DataGridView)(f, "grdArticle")
                                                               grd.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Article_Code").Value) = "ZZ301").Cells("Nb_Article").Value = 2
-                                                              Ctrl(Of Button)(f, "cmdOk").PerformClick()
+                                                              ModulesTests.Ctrl(Of Button)(f, "cmdOk").PerformClick()
                                                           Else
                                                               Messages.Add(f.GetType.Name)
                                                               f.Close()
@@ -121,18 +50,18 @@ Public Class ModulesTests3
                 Application.DoEvents()
                 Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
 
-                Ctrl(Of TS_BoutonsEditDetail)(Onglet, "BoutonsArticleAVendreHistorique").PerformAjouterClick()
+                ModulesTests.Ctrl(Of TS_BoutonsEditDetail)(Onglet, "BoutonsArticleAVendreHistorique").PerformAjouterClick()
                 Application.DoEvents()
             End Using
 
             Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
-            Assert.Equal(2L, CLng(Valeur("SELECT COUNT(*) FROM ART_Conso WHERE Article_Id = 990301 AND Conso_Prix_Vente = 250")))
-            Assert.Equal(500L, CLng(Valeur("SELECT SUM(Journal_Mnt_Debit) FROM TSC_Journal WHERE Hote_Id = 990301")))
-            Assert.True(Ctrl(Of TS_Grid)(Onglet, "grdArticleAVendreHistorique").Rows.Count > 0)
+            Assert.Equal(2L, CLng(ModulesTests.Valeur("SELECT COUNT(*) FROM ART_Conso WHERE Article_Id = 990301 AND Conso_Prix_Vente = 250")))
+            Assert.Equal(500L, CLng(ModulesTests.Valeur("SELECT SUM(Journal_Mnt_Debit) FROM TSC_Journal WHERE Hote_Id = 990301")))
+            Assert.True(ModulesTests.Ctrl(Of TS_Grid)(Onglet, "grdArticleAVendreHistorique").Rows.Count > 0)
         Finally
             Onglet.Dispose()
             fHote.Dispose()
-            Executer(Nettoyer)
+            ModulesTests.Executer(Nettoyer)
         End Try
     End Sub
 
@@ -141,27 +70,27 @@ Public Class ModulesTests3
     ' (SND_Sondage, SND_SondageReponse).
     <Fact>
     Public Sub SondageEnregistreAvecSesReponses()
-        Demarrer()
+        ModulesTests.Demarrer()
         Dim Nettoyer As String() = {"DELETE FROM SND_SondageReponse WHERE Sondage_Id IN (SELECT Sondage_Id FROM SND_Sondage WHERE Sondage_Titre = 'ZZSONDAGE')", _
                                     "DELETE FROM SND_Sondage WHERE Sondage_Titre = 'ZZSONDAGE'"}
-        Executer(Nettoyer)
+        ModulesTests.Executer(Nettoyer)
         Dim Messages As New List(Of String)
         Dim fMain As New Form
         Dim fSondage As New VELRELIA.TSSondage.frmSondage
         Try
-            Using t As Timer = FermerBoites(Messages)
-                Ouvrir(fMain, fSondage)
+            Using t As Timer = ModulesTests.FermerBoites(Messages)
+                ModulesTests.Ouvrir(fMain, fSondage)
                 fSondage.AfficheConfig()
                 Application.DoEvents()
                 Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
 
-                Dim Boutons As TS_BoutonsEditDetail = Ctrl(Of TS_BoutonsEditDetail)(fSondage, "BoutonsSondage")
-                Dim grd As TS_Grid = Ctrl(Of TS_Grid)(fSondage, "grdSondage")
+                Dim Boutons As TS_BoutonsEditDetail = ModulesTests.Ctrl(Of TS_BoutonsEditDetail)(fSondage, "BoutonsSondage")
+                Dim grd As TS_Grid = ModulesTests.Ctrl(Of TS_Grid)(fSondage, "grdSondage")
                 Boutons.PerformAjouterClick()
                 Application.DoEvents()
                 Dim Ligne As UltraGridRow = grd.Rows(grd.Rows.Count - 1)
                 ' Le titre se tape dans la cellule que l'ajout a mise en saisie.
-                Ctrl(Of DataGridView)(grd, "grd").EditingControl.Text = "ZZSONDAGE"
+                ModulesTests.Ctrl(Of DataGridView)(grd, "grd").EditingControl.Text = "ZZSONDAGE"
                 Ligne.Cells("Sondage_Question").Value = "Le menu vous plaît-il ?"
                 Ligne.Cells("Sondage_DateDebut").Value = Today
                 Ligne.Cells("Sondage_DateFin").Value = Today.AddDays(7)
@@ -174,12 +103,12 @@ Public Class ModulesTests3
             End Using
 
             Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
-            Assert.Equal("Le menu vous plaît-il ?", CStr(Valeur("SELECT Sondage_Question FROM SND_Sondage WHERE Sondage_Titre = 'ZZSONDAGE'")))
-            Assert.Equal("Non,Oui", CStr(Valeur("SELECT STRING_AGG(SondageReponse_Lib, ',' ORDER BY SondageReponse_Lib) FROM SND_SondageReponse WHERE Sondage_Id IN (SELECT Sondage_Id FROM SND_Sondage WHERE Sondage_Titre = 'ZZSONDAGE')")))
+            Assert.Equal("Le menu vous plaît-il ?", CStr(ModulesTests.Valeur("SELECT Sondage_Question FROM SND_Sondage WHERE Sondage_Titre = 'ZZSONDAGE'")))
+            Assert.Equal("Non,Oui", CStr(ModulesTests.Valeur("SELECT STRING_AGG(SondageReponse_Lib, ',' ORDER BY SondageReponse_Lib) FROM SND_SondageReponse WHERE Sondage_Id IN (SELECT Sondage_Id FROM SND_Sondage WHERE Sondage_Titre = 'ZZSONDAGE')")))
         Finally
             fSondage.Dispose()
             fMain.Dispose()
-            Executer(Nettoyer)
+            ModulesTests.Executer(Nettoyer)
         End Try
     End Sub
 
@@ -188,15 +117,15 @@ Public Class ModulesTests3
     ' (TSC_Caution) au débit du moyen de paiement et au crédit du compte des cautions (TSC_Journal).
     <Fact>
     Public Sub CautionDeposeeSurUnHoteDuBail()
-        Demarrer()
+        ModulesTests.Demarrer()
         Dim Nettoyer As String() = {"DELETE FROM TSC_JournalEncaiss WHERE Journal_Id IN (SELECT Journal_Id FROM TSC_Journal WHERE Caution_Id = 990501)", _
                                     "DELETE FROM TSC_Journal WHERE Caution_Id = 990501", _
                                     "DELETE FROM BAI_HoteBail WHERE Bail_Id = 990501", "DELETE FROM TSC_Caution WHERE Caution_Id = 990501", _
                                     "DELETE FROM BAI_Bail WHERE Bail_Id = 990501", "DELETE FROM TSF_Hote WHERE Hote_Id = 990501", _
                                     "DELETE FROM TSC_CptAffect WHERE CptAffect_Id = 990502", "DELETE FROM TSC_CompteEtab WHERE Compte_Id = 990501", _
                                     "DELETE FROM TSC_MoyPaiement WHERE MoyPaiement_Id = 990501", "DELETE FROM TSC_Compte WHERE Compte_Id IN (990501, 990502)"}
-        Executer(Nettoyer)
-        Executer("INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre) VALUES (990501, 1, 0, 0, 'ZZBAIL', 'Un')", _
+        ModulesTests.Executer(Nettoyer)
+        ModulesTests.Executer("INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre) VALUES (990501, 1, 0, 0, 'ZZBAIL', 'Un')", _
                  "INSERT INTO BAI_Bail (Bail_Id, Bail_Lib, Bail_Usage, Bail_Capacite) VALUES (990501, 'ZZ Chambre 1', -1, 2)", _
                  "INSERT INTO TSC_Caution (Caution_Id, Appli_Id, Hote_Id, Caution_Date_Enreg, Caution_Usage, Caution_Encaisse, Caution_Rendue) VALUES (990501, 14, 990501, now(), -1, False, False)", _
                  "INSERT INTO BAI_HoteBail (Bail_Id, Hote_Id, Caution_Id) VALUES (990501, 990501, 990501)", _
@@ -208,15 +137,15 @@ Public Class ModulesTests3
         Dim fMain As New Form
         Dim fBail As New VELRELIA.TSBail.frmBail
         Try
-            Using t As Timer = FermerBoites(Messages)
-                Ouvrir(fMain, fBail)
+            Using t As Timer = ModulesTests.FermerBoites(Messages)
+                ModulesTests.Ouvrir(fMain, fBail)
                 fBail.AfficheConfig()
-                Ctrl(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(fBail, "tabBail").Tabs("Affectations").Selected = True
+                ModulesTests.Ctrl(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(fBail, "tabBail").Tabs("Affectations").Selected = True
                 Application.DoEvents()
-                Ctrl(Of Infragistics.Win.UltraWinGrid.UltraCombo)(fBail, "cboBailAffecte").Value = 990501
+                ModulesTests.Ctrl(Of Infragistics.Win.UltraWinGrid.UltraCombo)(fBail, "cboBailAffecte").Value = 990501
                 Application.DoEvents()
                 Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
-                Dim grd As TS_Grid = Ctrl(Of TS_Grid)(fBail, "grdAffectation")
+                Dim grd As TS_Grid = ModulesTests.Ctrl(Of TS_Grid)(fBail, "grdAffectation")
                 Assert.Equal(1, grd.Rows.Count)
                 grd.Rows(0).Selected = True
             End Using
@@ -228,9 +157,9 @@ Public Class ModulesTests3
                                               If Not f.Visible Then Continue For
                                               If TypeOf f Is VELRELIA.TSBail.frmDeposeCaution Then
                                                   Try
-                                                      Ctrl(Of Infragistics.Win.UltraWinEditors.UltraNumericEditor)(f, "txtMontant").Value = 150
-                                                      Ctrl(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(f, "cboMoyPaiement").Value = 990501
-                                                      Ctrl(Of TS_BoutonOk)(f, "cmdOk").PerformClick()
+                                                      ModulesTests.Ctrl(Of Infragistics.Win.UltraWinEditors.UltraNumericEditor)(f, "txtMontant").Value = 150
+                                                      ModulesTests.Ctrl(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(f, "cboMoyPaiement").Value = 990501
+                                                      ModulesTests.Ctrl(Of TS_BoutonOk)(f, "cmdOk").PerformClick()
                                                   Catch ex As Exception
                                                       Messages.Add(ex.Message)
                                                       f.Close()
@@ -249,20 +178,20 @@ Public Class ModulesTests3
                                       End Sub
             Reponses.Start()
             Try
-                Ctrl(Of Button)(fBail, "cmdCaution").PerformClick()
+                ModulesTests.Ctrl(Of Button)(fBail, "cmdCaution").PerformClick()
                 Application.DoEvents()
             Finally
                 Reponses.Dispose()
             End Try
 
             Assert.Equal({"Oui"}, Messages.ToArray)
-            Assert.True(CBool(Valeur("SELECT Caution_Encaisse FROM TSC_Caution WHERE Caution_Id = 990501")))
-            Assert.Equal(15000L, CLng(Valeur("SELECT Journal_Mnt_Debit FROM TSC_Journal WHERE Caution_Id = 990501 AND Compte_Id = 990501")))
-            Assert.Equal(15000L, CLng(Valeur("SELECT Journal_Mnt_Credit FROM TSC_Journal WHERE Caution_Id = 990501 AND Compte_Id = 990502")))
+            Assert.True(CBool(ModulesTests.Valeur("SELECT Caution_Encaisse FROM TSC_Caution WHERE Caution_Id = 990501")))
+            Assert.Equal(15000L, CLng(ModulesTests.Valeur("SELECT Journal_Mnt_Debit FROM TSC_Journal WHERE Caution_Id = 990501 AND Compte_Id = 990501")))
+            Assert.Equal(15000L, CLng(ModulesTests.Valeur("SELECT Journal_Mnt_Credit FROM TSC_Journal WHERE Caution_Id = 990501 AND Compte_Id = 990502")))
         Finally
             fBail.Dispose()
             fMain.Dispose()
-            Executer(Nettoyer)
+            ModulesTests.Executer(Nettoyer)
         End Try
     End Sub
 
