@@ -75,8 +75,12 @@ Public Class CafetTests
     End Sub
 
     Private Shared Sub Nettoyer()
-        ' Un passage relance la lecture des cartes de la caisse, dont la fenêtre n'est pas affichée ici.
-        If Cafet.modMain.fMain IsNot Nothing Then Cafet.modMain.fMain.tmrScrut.Stop()
+        ' Un passage relance les minuteries de la caisse, dont la fenêtre n'est pas affichée ici.
+        If Cafet.modMain.fMain IsNot Nothing Then
+            For Each Minuterie As Timer In {Cafet.modMain.fMain.tmrScrut, Cafet.modMain.fMain.tmrRepas, Cafet.modMain.fMain.tmrReconnect, Cafet.modMain.fMain.tmrCloseMessage}
+                Minuterie.Stop()
+            Next
+        End If
         Dim BDD = Variables.BDD
         For Each s As String In {
             "DELETE FROM CFT_Conso WHERE Journal_Id IN (SELECT Journal_Id FROM TSC_Journal WHERE Hote_Id = " & HOTE & ")",
