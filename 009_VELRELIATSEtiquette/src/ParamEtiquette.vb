@@ -272,6 +272,52 @@ Public Class ParamEtiquette
 
 #Region "Fonctions/Sub"
     ''' <summary>
+    ''' Lit les réglages du fichier NomFichier s'il existe, complète ce qui lui manque (tables,
+    ''' lignes par défaut), puis les expose par les propriétés. Save réécrit ce même fichier.
+    ''' </summary>
+    Public Sub New(ByVal NomFichier As String)
+        Me._NomFichier = NomFichier
+        Me.dsEtiquette = New DataSet
+        If IO.File.Exists(NomFichier) Then
+            Me.dsEtiquette.ReadXml(NomFichier)
+        End If
+
+        ' Valeurs reprises par InitDataManquantes quand le fichier n'en a pas : celles des
+        ' contrôles de l'écran (police 9, photo 16 x 20, code-barre 5 x 1,2 stocké fois dix).
+        Me._PoliceCarte = 9
+        Me._PoliceAdresse = 9
+        Me._PoliceImpressionCarte = 9
+        Me._TaillePhoto = New Size(16, 20)
+        Me._LargeurCodeBarreImpressionCarte = 50
+        Me._HauteurCodeBarreImpressionCarte = 12
+        InitDataSet()
+        InitDataManquantes()
+
+        ' Relu d'un fichier, chaque valeur est du texte.
+        Dim SepDecimal As Char = VELRELIA.Environnement.Environnement.GetDecimalSeparator
+        With Me.dsEtiquette
+            Me._ListeChampsCarte = GetListeChamps(.Tables("ChampsCarte"))
+            Me._ListeChampsAdresse = GetListeChamps(.Tables("ChampsAdresse"))
+            Me._ListeChampsImpressionCarte = GetListeChamps(.Tables("ChampsImpressionCarte"))
+            Me._PoliceCarte = CInt(.Tables("PoliceCarte").Rows(0)("Taille"))
+            Me._PoliceAdresse = CInt(.Tables("PoliceAdresse").Rows(0)("Taille"))
+            Me._PoliceImpressionCarte = CInt(.Tables("PoliceImpressionCarte").Rows(0)("Taille"))
+            Me._TaillePhoto = New Size(CInt(.Tables("InfoPhoto").Rows(0)("Largeur")), CInt(.Tables("InfoPhoto").Rows(0)("Hauteur")))
+            Me._ConserverProportionPhoto = CBool(.Tables("InfoPhoto").Rows(0)("ConserverProportion"))
+            Me._FormatCarte = CStr(.Tables("FormatCarte").Rows(0)("Valeur"))
+            Me._CarteVELRELIA = New ConfigEtiquetteCarte(.Tables("CarteVELRELIA").Rows(0))
+            Me._CartePerso = New ConfigEtiquetteCarte(.Tables("CartePerso").Rows(0))
+            Me._Adresse = New ConfigEtiquetteCarte(.Tables("Adresse").Rows(0))
+            Me._ImpressionCarte = New ConfigEtiquetteCarte(.Tables("ImpressionCarte").Rows(0))
+            If Not IsDBNull(.Tables("LogoEtabImpressionCarte").Rows(0)("Chemin")) Then
+                Me._LogoEtabImpressionCarte = CStr(.Tables("LogoEtabImpressionCarte").Rows(0)("Chemin"))
+            End If
+            Me._LargeurCodeBarreImpressionCarte = CSng(CStr(.Tables("CadreCodeBarreImpressionCarte").Rows(0)("Largeur")).Replace("."c, SepDecimal).Replace(",", SepDecimal))
+            Me._HauteurCodeBarreImpressionCarte = CSng(CStr(.Tables("CadreCodeBarreImpressionCarte").Rows(0)("Hauteur")).Replace("."c, SepDecimal).Replace(",", SepDecimal))
+        End With
+    End Sub
+
+    ''' <summary>
     ''' Save writes every setting back into the dataset, then replaces the whole file. The three
     ''' field lists and the four layouts must not be Nothing, because their Count and members
     ''' are read without checks.
@@ -486,12 +532,12 @@ Public Class ParamEtiquette
         'Valeurs par défaut
         If dsEtiquette.Tables("CarteVELRELIA").Rows.Count = 0 Then
             dr = dsEtiquette.Tables("CarteVELRELIA").NewRow()
-            dr("EspaceH") = 0.5
-            dr("EspaceV") = 0.35
-            dr("Hauteur") = 3.0
-            dr("Largeur") = 4.5
-            dr("MargeH") = 0.7
-            dr("MargeV") = 1.45
+            dr("EspaceH") = 5
+            dr("EspaceV") = 3.5
+            dr("Hauteur") = 30
+            dr("Largeur") = 45
+            dr("MargeH") = 7
+            dr("MargeV") = 14.5
             ' 4.0 and 8.0 go into Integer columns and are stored as 4 and 8: four labels per
             ' row and eight per column.
             dr("QuantiteH") = 4.0
@@ -679,3 +725,22 @@ Public Enum ChampsEtiquetteImpressionCarte
     HoteMemo_Memo2
 End Enum
 #End Region
+
+''' <summary>
+''' Les champs disponibles d'une étiquette : le code de chaque membre de l'énumération T, dans
+''' son ordre.
+''' </summary>
+Public Class lstChamps(Of T)
+    Inherits ArrayList
+    Public Sub New()
+        For Each Champ As Integer In [Enum].GetValues(GetType(T))
+            Me.Add(Champ)
+        Next
+    End Sub
+End Class
+Public Class lstChampsCarte
+    Inherits lstChamps(Of ChampsEtiquetteCarte)
+End Class
+Public Class lstChampsAdresse
+    Inherits lstChamps(Of ChampsEtiquetteAdresse)
+End Class

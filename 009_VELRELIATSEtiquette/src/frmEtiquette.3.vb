@@ -341,12 +341,12 @@ Partial Public Class frmEtiquette
         ' Values are the Tri keys and the text comes from resources. GetObject returns Nothing for
         ' a missing key.
         vlTri.ValueListItems.Add(Tri.Nom, rm.GetObject(Tri.Nom))
-        vlTri.ValueListItems.Add(Tri.Chambre, rm.GetObject(Tri.Chambre))
-        vlTri.ValueListItems.Add(Tri.Groupe, rm.GetObject(Tri.Groupe))
+        vlTri.ValueListItems.Add(Tri.Division, rm.GetObject(Tri.Division))
+        vlTri.ValueListItems.Add(Tri.NumCarte, rm.GetObject(Tri.NumCarte))
 
         cboTriCarte.ValueList = vlTri
-        ' Room is the default sort.
-        cboTriCarte.DataValue = Tri.Chambre
+        ' The division is the default sort.
+        cboTriCarte.DataValue = Tri.Division
     End Sub
 
 #End Region
@@ -391,6 +391,23 @@ Partial Public Class frmEtiquette
         End Select
         ' ModeSaisie is updated last, after the previews have been redrawn.
         ModeSaisie = Saisie
+    End Sub
+
+    ''' <summary>
+    ''' Same tab locking as ModeControlAdresse, for whichever label tab is selected: only the
+    ''' selected page stays usable while editing, and its controls follow Saisie.
+    ''' </summary>
+    Private Sub ModeControlCarte(ByVal Saisie As Boolean)
+        For Each onglet As Infragistics.Win.UltraWinTabControl.UltraTab In tabCarte.Tabs
+            onglet.Enabled = onglet.Selected OrElse Not Saisie
+        Next
+
+        Select Case tabCarte.SelectedTab.Key
+            Case "MiseEnPage"
+                ModeControlMiseEnPage(Saisie)
+            Case "Configuration"
+                ModeControlConfiguration(Saisie)
+        End Select
     End Sub
 
     ''' <summary>

@@ -115,9 +115,9 @@ Partial Public Class frmEtiquette
         ' Mode codes are turned into labels in the current language. A mode not listed here comes
         ' back as NULL.
         sSql &= "CASE TSF_Hote.Hote_Mode "
-        sSql &= "WHEN " & [Global].Variables.Modes.ABoard & " THEN '" & rmMode.GetObject(CStr([Global].Variables.Modes.ABoard)) & "' "
-        sSql &= "WHEN " & [Global].Variables.Modes.ExternePrestation & " THEN '" & rmMode.GetObject(CStr([Global].Variables.Modes.ExternePrestation)) & "' "
-        sSql &= "WHEN " & [Global].Variables.Modes.Externe & " THEN '" & rmMode.GetObject(CStr([Global].Variables.Modes.Externe)) & "' "
+        sSql &= "WHEN " & [Global].Mode.Forfait & " THEN '" & rmMode.GetObject(CStr([Global].Mode.Forfait)) & "' "
+        sSql &= "WHEN " & [Global].Mode.ForfaitModule & " THEN '" & rmMode.GetObject(CStr([Global].Mode.ForfaitModule)) & "' "
+        sSql &= "WHEN " & [Global].Mode.Argent & " THEN '" & rmMode.GetObject(CStr([Global].Mode.Argent)) & "' "
         sSql &= "END AS Hote_Mode "
 
 
@@ -130,15 +130,15 @@ Partial Public Class frmEtiquette
             sSql = "SELECT TSF_Hote.Hote_Id, Hote_Elenom, Hote_Elepre, Hote_Carte, "
             sSql &= "Hote_Elecom As Hote_Elecom_Id,"
             sSql &= "CASE Hote_Elecom "
-            sSql &= "WHEN " & [Global].Variables.TypesHote.Hebergé & " THEN '" & rmTypeHote.GetString(CStr([Global].Variables.TypesHote.Hebergé)) & "' "
-            sSql &= "WHEN " & [Global].Variables.TypesHote.Prestation & " THEN '" & rmTypeHote.GetString(CStr([Global].Variables.TypesHote.Prestation)) & "' "
-            sSql &= "WHEN " & [Global].Variables.TypesHote.Personnel & " THEN '" & rmTypeHote.GetString(CStr([Global].Variables.TypesHote.Personnel)) & "' "
+            sSql &= "WHEN " & [Global].TypeHote.Eleve & " THEN '" & rmTypeHote.GetString(CStr([Global].TypeHote.Eleve)) & "' "
+            sSql &= "WHEN " & [Global].TypeHote.Stagiaire & " THEN '" & rmTypeHote.GetString(CStr([Global].TypeHote.Stagiaire)) & "' "
+            sSql &= "WHEN " & [Global].TypeHote.Commensal & " THEN '" & rmTypeHote.GetString(CStr([Global].TypeHote.Commensal)) & "' "
             sSql &= "END AS Hote_Elecom, "
 
             sSql &= "CASE Hote_Mode "
-            sSql &= "WHEN " & [Global].Variables.Modes.ABoard & " THEN '" & rmMode.GetString(CStr([Global].Variables.Modes.ABoard)) & "' "
-            sSql &= "WHEN " & [Global].Variables.Modes.ExternePrestation & " THEN '" & rmMode.GetString(CStr([Global].Variables.Modes.ExternePrestation)) & "' "
-            sSql &= "WHEN " & [Global].Variables.Modes.Externe & " THEN '" & rmMode.GetString(CStr([Global].Variables.Modes.Externe)) & "' "
+            sSql &= "WHEN " & [Global].Mode.Forfait & " THEN '" & rmMode.GetString(CStr([Global].Mode.Forfait)) & "' "
+            sSql &= "WHEN " & [Global].Mode.ForfaitModule & " THEN '" & rmMode.GetString(CStr([Global].Mode.ForfaitModule)) & "' "
+            sSql &= "WHEN " & [Global].Mode.Argent & " THEN '" & rmMode.GetString(CStr([Global].Mode.Argent)) & "' "
             sSql &= "END AS Hote_Mode, "
             ' The empty Bareme_Lib column keeps a column with that name in the list data.
             sSql &= " Division_Divcod, Regime_Lib, '' As Bareme_Lib "
@@ -167,29 +167,29 @@ Partial Public Class frmEtiquette
             ' characters run Monday to Sunday, so breakfast on Monday and Wednesday only gives
             ' "L-M----". With no usage rows the inner CASE yields NULL, and the result is
             ' "-------".
-            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Variables.Applications.Carte & " AND HotePlageHoraireUsage.Usage = " & [Global].Variables.Usages.Petit_Dejeuner & " AND HotePlageHoraireUsage.Lundi    WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'L' ELSE '-' END || "
-            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Variables.Applications.Carte & " AND HotePlageHoraireUsage.Usage = " & [Global].Variables.Usages.Petit_Dejeuner & " AND HotePlageHoraireUsage.Mardi    WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'M' ELSE '-' END || "
-            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Variables.Applications.Carte & " AND HotePlageHoraireUsage.Usage = " & [Global].Variables.Usages.Petit_Dejeuner & " AND HotePlageHoraireUsage.Mercredi WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'M' ELSE '-' END || "
-            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Variables.Applications.Carte & " AND HotePlageHoraireUsage.Usage = " & [Global].Variables.Usages.Petit_Dejeuner & " AND HotePlageHoraireUsage.Jeudi    WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'J' ELSE '-' END || "
-            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Variables.Applications.Carte & " AND HotePlageHoraireUsage.Usage = " & [Global].Variables.Usages.Petit_Dejeuner & " AND HotePlageHoraireUsage.Vendredi WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'V' ELSE '-' END || "
-            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Variables.Applications.Carte & " AND HotePlageHoraireUsage.Usage = " & [Global].Variables.Usages.Petit_Dejeuner & " AND HotePlageHoraireUsage.Samedi   WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'S' ELSE '-' END || "
-            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Variables.Applications.Carte & " AND HotePlageHoraireUsage.Usage = " & [Global].Variables.Usages.Petit_Dejeuner & " AND HotePlageHoraireUsage.Dimanche WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'D' ELSE '-' END As PetitDejeuner, "
+            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Appli.Self & " AND HotePlageHoraireUsage.Usage = " & [Global].Usage.Petit_Dejeuner & " AND HotePlageHoraireUsage.Lundi    WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'L' ELSE '-' END || "
+            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Appli.Self & " AND HotePlageHoraireUsage.Usage = " & [Global].Usage.Petit_Dejeuner & " AND HotePlageHoraireUsage.Mardi    WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'M' ELSE '-' END || "
+            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Appli.Self & " AND HotePlageHoraireUsage.Usage = " & [Global].Usage.Petit_Dejeuner & " AND HotePlageHoraireUsage.Mercredi WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'M' ELSE '-' END || "
+            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Appli.Self & " AND HotePlageHoraireUsage.Usage = " & [Global].Usage.Petit_Dejeuner & " AND HotePlageHoraireUsage.Jeudi    WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'J' ELSE '-' END || "
+            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Appli.Self & " AND HotePlageHoraireUsage.Usage = " & [Global].Usage.Petit_Dejeuner & " AND HotePlageHoraireUsage.Vendredi WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'V' ELSE '-' END || "
+            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Appli.Self & " AND HotePlageHoraireUsage.Usage = " & [Global].Usage.Petit_Dejeuner & " AND HotePlageHoraireUsage.Samedi   WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'S' ELSE '-' END || "
+            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Appli.Self & " AND HotePlageHoraireUsage.Usage = " & [Global].Usage.Petit_Dejeuner & " AND HotePlageHoraireUsage.Dimanche WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'D' ELSE '-' END As PetitDejeuner, "
 
-            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Variables.Applications.Carte & " AND HotePlageHoraireUsage.Usage = " & [Global].Variables.Usages.Dejeuner & " AND HotePlageHoraireUsage.Lundi    WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'L' ELSE '-' END || "
-            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Variables.Applications.Carte & " AND HotePlageHoraireUsage.Usage = " & [Global].Variables.Usages.Dejeuner & " AND HotePlageHoraireUsage.Mardi    WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'M' ELSE '-' END || "
-            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Variables.Applications.Carte & " AND HotePlageHoraireUsage.Usage = " & [Global].Variables.Usages.Dejeuner & " AND HotePlageHoraireUsage.Mercredi WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'M' ELSE '-' END || "
-            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Variables.Applications.Carte & " AND HotePlageHoraireUsage.Usage = " & [Global].Variables.Usages.Dejeuner & " AND HotePlageHoraireUsage.Jeudi    WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'J' ELSE '-' END || "
-            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Variables.Applications.Carte & " AND HotePlageHoraireUsage.Usage = " & [Global].Variables.Usages.Dejeuner & " AND HotePlageHoraireUsage.Vendredi WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'V' ELSE '-' END || "
-            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Variables.Applications.Carte & " AND HotePlageHoraireUsage.Usage = " & [Global].Variables.Usages.Dejeuner & " AND HotePlageHoraireUsage.Samedi   WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'S' ELSE '-' END || "
-            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Variables.Applications.Carte & " AND HotePlageHoraireUsage.Usage = " & [Global].Variables.Usages.Dejeuner & " AND HotePlageHoraireUsage.Dimanche WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'D' ELSE '-' END As Dejeuner, "
+            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Appli.Self & " AND HotePlageHoraireUsage.Usage = " & [Global].Usage.Dejeuner & " AND HotePlageHoraireUsage.Lundi    WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'L' ELSE '-' END || "
+            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Appli.Self & " AND HotePlageHoraireUsage.Usage = " & [Global].Usage.Dejeuner & " AND HotePlageHoraireUsage.Mardi    WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'M' ELSE '-' END || "
+            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Appli.Self & " AND HotePlageHoraireUsage.Usage = " & [Global].Usage.Dejeuner & " AND HotePlageHoraireUsage.Mercredi WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'M' ELSE '-' END || "
+            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Appli.Self & " AND HotePlageHoraireUsage.Usage = " & [Global].Usage.Dejeuner & " AND HotePlageHoraireUsage.Jeudi    WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'J' ELSE '-' END || "
+            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Appli.Self & " AND HotePlageHoraireUsage.Usage = " & [Global].Usage.Dejeuner & " AND HotePlageHoraireUsage.Vendredi WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'V' ELSE '-' END || "
+            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Appli.Self & " AND HotePlageHoraireUsage.Usage = " & [Global].Usage.Dejeuner & " AND HotePlageHoraireUsage.Samedi   WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'S' ELSE '-' END || "
+            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Appli.Self & " AND HotePlageHoraireUsage.Usage = " & [Global].Usage.Dejeuner & " AND HotePlageHoraireUsage.Dimanche WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'D' ELSE '-' END As Dejeuner, "
 
-            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Variables.Applications.Carte & " AND HotePlageHoraireUsage.Usage = " & [Global].Variables.Usages.Diner & " AND HotePlageHoraireUsage.Lundi    WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'L' ELSE '-' END || "
-            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Variables.Applications.Carte & " AND HotePlageHoraireUsage.Usage = " & [Global].Variables.Usages.Diner & " AND HotePlageHoraireUsage.Mardi    WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'M' ELSE '-' END || "
-            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Variables.Applications.Carte & " AND HotePlageHoraireUsage.Usage = " & [Global].Variables.Usages.Diner & " AND HotePlageHoraireUsage.Mercredi WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'M' ELSE '-' END || "
-            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Variables.Applications.Carte & " AND HotePlageHoraireUsage.Usage = " & [Global].Variables.Usages.Diner & " AND HotePlageHoraireUsage.Jeudi    WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'J' ELSE '-' END || "
-            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Variables.Applications.Carte & " AND HotePlageHoraireUsage.Usage = " & [Global].Variables.Usages.Diner & " AND HotePlageHoraireUsage.Vendredi WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'V' ELSE '-' END || "
-            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Variables.Applications.Carte & " AND HotePlageHoraireUsage.Usage = " & [Global].Variables.Usages.Diner & " AND HotePlageHoraireUsage.Samedi   WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'S' ELSE '-' END || "
-            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Variables.Applications.Carte & " AND HotePlageHoraireUsage.Usage = " & [Global].Variables.Usages.Diner & " AND HotePlageHoraireUsage.Dimanche WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'D' ELSE '-' END As Diner "
+            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Appli.Self & " AND HotePlageHoraireUsage.Usage = " & [Global].Usage.Diner & " AND HotePlageHoraireUsage.Lundi    WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'L' ELSE '-' END || "
+            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Appli.Self & " AND HotePlageHoraireUsage.Usage = " & [Global].Usage.Diner & " AND HotePlageHoraireUsage.Mardi    WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'M' ELSE '-' END || "
+            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Appli.Self & " AND HotePlageHoraireUsage.Usage = " & [Global].Usage.Diner & " AND HotePlageHoraireUsage.Mercredi WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'M' ELSE '-' END || "
+            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Appli.Self & " AND HotePlageHoraireUsage.Usage = " & [Global].Usage.Diner & " AND HotePlageHoraireUsage.Jeudi    WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'J' ELSE '-' END || "
+            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Appli.Self & " AND HotePlageHoraireUsage.Usage = " & [Global].Usage.Diner & " AND HotePlageHoraireUsage.Vendredi WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'V' ELSE '-' END || "
+            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Appli.Self & " AND HotePlageHoraireUsage.Usage = " & [Global].Usage.Diner & " AND HotePlageHoraireUsage.Samedi   WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'S' ELSE '-' END || "
+            sSql &= " CASE(SUM(CASE HotePlageHoraireUsage.Appli_Id = " & [Global].Appli.Self & " AND HotePlageHoraireUsage.Usage = " & [Global].Usage.Diner & " AND HotePlageHoraireUsage.Dimanche WHEN True THEN 1 WHEN False THEN 0 END) > 0)::boolean WHEN True THEN 'D' ELSE '-' END As Diner "
         End If
 
         sSql &= "FROM TSF_Hote INNER JOIN TSF_HoteInfos ON TSF_Hote.HoteInfos_Id = TSF_HoteInfos.HoteInfos_Id "
@@ -238,11 +238,11 @@ Partial Public Class frmEtiquette
         ' apply it to the first key only, with names ascending as the tie-break. ORDER BY must
         ' stay after GROUP BY.
         Select Case CInt(cboTriCarte.DataValue)
-            Case ETriCom.Nom
+            Case Tri.Nom
                 sSql &= "ORDER BY Hote_Elenom " & cboTriCarte.Ordre.ToString & ", Hote_Elepre " & cboTriCarte.Ordre.ToString & " "
-            Case ETriCom.Com
+            Case Tri.Division
                 sSql &= "ORDER BY Division_Divcod " & cboTriCarte.Ordre.ToString & ", Hote_Elenom, Hote_Elepre "
-            Case ETriCom.Carte
+            Case Tri.NumCarte
                 sSql &= "ORDER BY Hote_Carte " & cboTriCarte.Ordre.ToString & ", Hote_Elenom, Hote_Elepre "
         End Select
 

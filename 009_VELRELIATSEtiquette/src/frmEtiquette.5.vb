@@ -14,6 +14,16 @@ Partial Public Class frmEtiquette
     ' ############# Configuration d'une étiquette ############
     ' ########################################################
 
+    ''' <summary>
+    ''' Les trois piles de texte d'une carte imprimée : à gauche sous le logo, au milieu depuis le
+    ''' bas, à droite sous la photo.
+    ''' </summary>
+    Private Enum ColonneImpressionCarte
+        Gauche
+        Milieu
+        Droite
+    End Enum
+
 #End Region
 
 #Region "Fonctions privés - Impression"
@@ -58,7 +68,7 @@ Partial Public Class frmEtiquette
             posX = posXinit
             SiField = True
 
-            If champ = ChampsEtiquetteCarte.Texte Then
+            If champ = ChampsEtiquetteCarte.SautLigne Then
                 valeur = String.Empty
             Else
                 ' DBNull becomes an empty string. A free-text field never reads the row.
@@ -66,21 +76,21 @@ Partial Public Class frmEtiquette
             End If
 
             Select Case champ
-                Case ChampsEtiquetteCarte.NomElePre
+                Case ChampsEtiquetteCarte.Hote_Elenom
                     ftUtilise = ft
                     br = Brushes.Blue
                     SiField = False
 
-                Case ChampsEtiquetteCarte.Sexe
+                Case ChampsEtiquetteCarte.Hote_Elepre
                     ftUtilise = ft2
                     br = Brushes.Black
                     SiField = False
 
-                Case ChampsEtiquetteCarte.DateNaiss
+                Case ChampsEtiquetteCarte.Hote_Carte
                     ftUtilise = ft
                     br = Brushes.Green
 
-                Case ChampsEtiquetteCarte.Texte
+                Case ChampsEtiquetteCarte.SautLigne
                     ftUtilise = ft2
                     br = Brushes.Black
                     SiField = False
@@ -197,7 +207,7 @@ Partial Public Class frmEtiquette
 
             SiField = True
 
-            If champ = ChampsEtiquetteAdresse.Texte Then
+            If champ = ChampsEtiquetteAdresse.SautLigne Then
                 valeur = String.Empty
             Else
                 valeur = SiDbNull(row(libelle), RetourDbNull.ChaineVide)
@@ -225,13 +235,13 @@ Partial Public Class frmEtiquette
                         valeur &= " " & SiDbNull(row(ChampsEtiquetteAdresse.HoteInfos_Erepre_Bis.ToString()), RetourDbNull.ChaineVide)
                     End If
 
-                Case ChampsEtiquetteAdresse.HoteInfos_Erelcp
+                Case ChampsEtiquetteAdresse.HoteInfos_Erecld
                     ftUtilise = ftbase
                     If cfgEtiquette.ListeChampsAdresse.IndexOf(CStr(ChampsEtiquetteAdresse.HoteInfos_Erelcom)) > 0 Then
                         valeur &= " " & SiDbNull(row(ChampsEtiquetteAdresse.HoteInfos_Erelcom.ToString()), RetourDbNull.ChaineVide)
                     End If
 
-                Case ChampsEtiquetteAdresse.HoteInfos_Erelcp_Bis
+                Case ChampsEtiquetteAdresse.HoteInfos_Erecld_Bis
                     ftUtilise = ftbase
                     If cfgEtiquette.ListeChampsAdresse.IndexOf(CStr(ChampsEtiquetteAdresse.HoteInfos_Erelcom_Bis)) > 0 Then
                         valeur &= " " & SiDbNull(row(ChampsEtiquetteAdresse.HoteInfos_Erelcom_Bis.ToString()), RetourDbNull.ChaineVide)
@@ -243,7 +253,7 @@ Partial Public Class frmEtiquette
                     ' empty.
                     valeur = "Division: " & SiDbNull(row(ChampsEtiquetteAdresse.Division_Divcod.ToString()), RetourDbNull.ChaineVide)
 
-                Case ChampsEtiquetteAdresse.Texte
+                Case ChampsEtiquetteAdresse.SautLigne
                     ftUtilise = ftbase
                     valeur = String.Empty
 
@@ -439,44 +449,44 @@ Partial Public Class frmEtiquette
             ' current date.
             If bApercuEcran Then
                 Select Case champ
-                    Case ChampsEtiquetteImpressionCarte.NomEle
+                    Case ChampsEtiquetteImpressionCarte.Hote_Elenom
                         valeur = "NOM"
-                    Case ChampsEtiquetteImpressionCarte.PrenomEle
+                    Case ChampsEtiquetteImpressionCarte.Hote_Elepre
                         valeur = "Prénom"
-                    Case ChampsEtiquetteImpressionCarte.Division
+                    Case ChampsEtiquetteImpressionCarte.Division_Divcod
                         valeur = "Division"
-                    Case ChampsEtiquetteImpressionCarte.DateNaiss
+                    Case ChampsEtiquetteImpressionCarte.Hote_Carte
                         valeur = "12345"
-                    Case ChampsEtiquetteImpressionCarte.IdeNNE
+                    Case ChampsEtiquetteImpressionCarte.Hote_Carte_Codee
                         valeur = "12312345"
-                    Case ChampsEtiquetteImpressionCarte.Ide_Hote_Carte
+                    Case ChampsEtiquetteImpressionCarte.Hote_Carte2
                         valeur = "1234567890AB"
-                    Case ChampsEtiquetteImpressionCarte.Ide_Hote_Carte2
+                    Case ChampsEtiquetteImpressionCarte.Hote_Carte2_CB
                         valeur = "1234567890AB"
-                    Case ChampsEtiquetteImpressionCarte.NomEtab
+                    Case ChampsEtiquetteImpressionCarte.Etab_Nom
                         valeur = "Etablissement"
-                    Case ChampsEtiquetteImpressionCarte.Libelle_Mode
+                    Case ChampsEtiquetteImpressionCarte.Hote_Mode
                         valeur = "Mode"
-                    Case ChampsEtiquetteImpressionCarte.Libelle_Qualite
+                    Case ChampsEtiquetteImpressionCarte.Regime_Lib
                         valeur = "Qualité"
-                    Case ChampsEtiquetteImpressionCarte.Date_Naissance
+                    Case ChampsEtiquetteImpressionCarte.Hote_Naissance
                         valeur = "Date naiss."
-                    Case ChampsEtiquetteImpressionCarte.Application_SrvCode
+                    Case ChampsEtiquetteImpressionCarte.HoteInfos_Identifiant
                         valeur = "Identifiant"
-                    Case ChampsEtiquetteImpressionCarte.Identifiant_Siecle
+                    Case ChampsEtiquetteImpressionCarte.HoteInfos_Elenoet
                         valeur = "Id.Siècle"
-                    Case ChampsEtiquetteImpressionCarte.ANNEE_SCOLAIRE
+                    Case ChampsEtiquetteImpressionCarte.AnneeScolaire
                         valeur = VELRELIA.[Global].Data.GetAnneeScolaire(Now)
-                    Case ChampsEtiquetteImpressionCarte.Memo1
+                    Case ChampsEtiquetteImpressionCarte.HoteMemo_Memo1
                         valeur = "Mémo 1"
-                    Case ChampsEtiquetteImpressionCarte.Memo2
+                    Case ChampsEtiquetteImpressionCarte.HoteMemo_Memo2
                         valeur = "Mémo 2"
                 End Select
             Else
                 ' This field reads the "Hote_Carte2" column instead of a column named after the
                 ' enum member. Every other field needs a column with the member's exact name, or
                 ' the row indexer throws.
-                If champ = ChampsEtiquetteImpressionCarte.Ide_Hote_Carte2 Then
+                If champ = ChampsEtiquetteImpressionCarte.Hote_Carte2_CB Then
                     valeur = SiDbNull(row("Hote_Carte2"), RetourDbNull.ChaineVide)
                 Else
                     valeur = SiDbNull(row(libelle), RetourDbNull.ChaineVide)
@@ -484,21 +494,21 @@ Partial Public Class frmEtiquette
             End If
 
             Select Case champ
-                Case ChampsEtiquetteImpressionCarte.NomEle
+                Case ChampsEtiquetteImpressionCarte.Hote_Elenom
                     ftUtilisee = ft
 
-                Case ChampsEtiquetteImpressionCarte.PrenomEle
+                Case ChampsEtiquetteImpressionCarte.Hote_Elepre
                     ftUtilisee = ftLibelle
 
-                Case ChampsEtiquetteImpressionCarte.Division
+                Case ChampsEtiquetteImpressionCarte.Division_Divcod
                     ftUtilisee = ft
 
-                Case ChampsEtiquetteImpressionCarte.DateNaiss
+                Case ChampsEtiquetteImpressionCarte.Hote_Carte
 
                     ftUtilisee = ftLibelle
                     colonne = ColonneImpressionCarte.Milieu
 
-                Case ChampsEtiquetteImpressionCarte.IdeNNE
+                Case ChampsEtiquetteImpressionCarte.Hote_Carte_Codee
                     If valeur.Length > 0 Then
                         ' This is Code 39 with asterisk start and stop characters. The number is
                         ' left-padded to 8 digits, so "1234" becomes "*00001234*". An empty value
@@ -522,11 +532,11 @@ Partial Public Class frmEtiquette
                     ftUtilisee = New Font(ftCodeBarre.FontFamily, taillePolice - 1, ftCodeBarre.Style)
                     colonne = ColonneImpressionCarte.Milieu
 
-                Case ChampsEtiquetteImpressionCarte.Ide_Hote_Carte
+                Case ChampsEtiquetteImpressionCarte.Hote_Carte2
                     ftUtilisee = ftLibelle
                     colonne = ColonneImpressionCarte.Milieu
 
-                Case ChampsEtiquetteImpressionCarte.Ide_Hote_Carte2
+                Case ChampsEtiquetteImpressionCarte.Hote_Carte2_CB
                     If valeur.Length > 0 Then
                         valeur = "*" & valeur & "*"
                     End If
@@ -542,32 +552,32 @@ Partial Public Class frmEtiquette
                     ftUtilisee = New Font(ftCodeNumerique.FontFamily, taillePolice - 1, ftCodeNumerique.Style)
                     colonne = ColonneImpressionCarte.Milieu
 
-                Case ChampsEtiquetteImpressionCarte.Libelle_Mode
+                Case ChampsEtiquetteImpressionCarte.Hote_Mode
                     ftUtilisee = ftLibelle
 
-                Case ChampsEtiquetteImpressionCarte.Libelle_Qualite
-                    ftUtilisee = ftLibelle
-                    colonne = ColonneImpressionCarte.Milieu
-
-                Case ChampsEtiquetteImpressionCarte.Date_Naissance
+                Case ChampsEtiquetteImpressionCarte.Regime_Lib
                     ftUtilisee = ftLibelle
                     colonne = ColonneImpressionCarte.Milieu
 
-                Case ChampsEtiquetteImpressionCarte.Application_SrvCode
+                Case ChampsEtiquetteImpressionCarte.Hote_Naissance
+                    ftUtilisee = ftLibelle
+                    colonne = ColonneImpressionCarte.Milieu
+
+                Case ChampsEtiquetteImpressionCarte.HoteInfos_Identifiant
                     ftUtilisee = ftLibelle
 
-                Case ChampsEtiquetteImpressionCarte.Identifiant_Siecle
+                Case ChampsEtiquetteImpressionCarte.HoteInfos_Elenoet
                     ftUtilisee = ftLibelle
 
-                Case ChampsEtiquetteImpressionCarte.ANNEE_SCOLAIRE
+                Case ChampsEtiquetteImpressionCarte.AnneeScolaire
                     ftUtilisee = ftLibelle
                     colonne = ColonneImpressionCarte.Droite
 
-                Case ChampsEtiquetteImpressionCarte.Memo1
+                Case ChampsEtiquetteImpressionCarte.HoteMemo_Memo1
                     ftUtilisee = ftLibelle
                     colonne = ColonneImpressionCarte.Droite
 
-                Case ChampsEtiquetteImpressionCarte.Memo2
+                Case ChampsEtiquetteImpressionCarte.HoteMemo_Memo2
                     ftUtilisee = ftLibelle
                     colonne = ColonneImpressionCarte.Droite
 
@@ -674,7 +684,7 @@ Partial Public Class frmEtiquette
             End Select
 
             Select Case champ
-                Case ChampsEtiquetteImpressionCarte.IdeNNE, ChampsEtiquetteImpressionCarte.Ide_Hote_Carte2
+                Case ChampsEtiquetteImpressionCarte.Hote_Carte_Codee, ChampsEtiquetteImpressionCarte.Hote_Carte2_CB
                     ' The barcode glyphs are stretched vertically so their height matches
                     ' hauteurCodeBarre. The scale also applies to coordinates, so the Y position
                     ' is divided by the same ratio. For example, a bar height of 20 with a font

@@ -47,7 +47,7 @@ Partial Public Class frmEtiquette
 					Else
 						' The plural suffix depends on lstDiv.Count, which includes every
 						' entry of the list.
-						strDivision = rmChampsEtiquetteCarte.GetObject(CInt(ChampsEtiquetteCarte.Hote_Division).ToString) & IIf(lstDiv.Count > 1, "s: ", ": ")
+						strDivision = rmChampsEtiquetteCarte.GetObject(CInt(ChampsEtiquetteCarte.Division_Divcod).ToString) & IIf(lstDiv.Count > 1, "s: ", ": ")
 					End If
 					strDivision += sdiv
 				End If
@@ -258,19 +258,19 @@ Partial Public Class frmEtiquette
 			' row sits at 4 + 2 * 15 = 34.
 			Dim cY As Integer = 4 + (colonneCarte - 1) * 15
 			Select Case CType(lstChampsSelectCarte.Items(indexCarte).Code, ChampsEtiquetteCarte)
-				Case ChampsEtiquetteCarte.Hote_Nom
+				Case ChampsEtiquetteCarte.Hote_Elenom
 					With lblApercuNomCarte
 						.Size = New Size(15 * 12, 15)
 						.Location = New Point(decY, cY)
 						.Visible = True
 					End With
-				Case ChampsEtiquetteCarte.Hote_Prenom
+				Case ChampsEtiquetteCarte.Hote_Elepre
 					With lblApercuPrenomCarte
 						.Size = New Size(15 * 12, 15)
 						.Location = New Point(decY, cY)
 						.Visible = True
 					End With
-				Case ChampsEtiquetteCarte.Hote_Division
+				Case ChampsEtiquetteCarte.Division_Divcod
 					With lblApercuDivisionCarte
 						.Size = New Size(65, 15)
 						.Location = New Point(decY, cY)
@@ -316,7 +316,7 @@ Partial Public Class frmEtiquette
 						.Location = New Point(decY + 65, cY)
 						.Visible = True
 					End With
-				Case ChampsEtiquetteCarte.Hote_Qual
+				Case ChampsEtiquetteCarte.Regime_Lib
 					With lblApercuQualiteCarte
 						.Size = New Size(65, 15)
 						.Location = New Point(decY, cY)
@@ -327,7 +327,7 @@ Partial Public Class frmEtiquette
 						.Location = New Point(decY + 65, cY)
 						.Visible = True
 					End With
-				Case ChampsEtiquetteCarte.Hote_Ne
+				Case ChampsEtiquetteCarte.Hote_Naissance
 					With lblApercuNeCarte
 						.Size = New Size(65, 15)
 						.Location = New Point(decY, cY)
@@ -338,19 +338,19 @@ Partial Public Class frmEtiquette
 						.Location = New Point(decY + 65, cY)
 						.Visible = True
 					End With
-				Case ChampsEtiquetteCarte.Hote_Memo1
+				Case ChampsEtiquetteCarte.HoteMemo_Memo1
 					With lblApercuMemo1Carte
 						.Size = New Size(15 * 12, 15)
 						.Location = New Point(decY, cY)
 						.Visible = True
 					End With
-				Case ChampsEtiquetteCarte.Hote_Memo2
+				Case ChampsEtiquetteCarte.HoteMemo_Memo2
 					With lblApercuMemo2Carte
 						.Size = New Size(15 * 12, 15)
 						.Location = New Point(decY, cY)
 						.Visible = True
 					End With
-				Case ChampsEtiquetteCarte.Hote_Identifiant
+				Case ChampsEtiquetteCarte.HoteInfos_Identifiant
 					With lblApercuIdentifiantCarte
 						.Size = New Size(65, 15)
 						.Location = New Point(decY, cY)
@@ -361,7 +361,7 @@ Partial Public Class frmEtiquette
 						.Location = New Point(decY + 65, cY)
 						.Visible = True
 					End With
-				Case ChampsEtiquetteCarte.Hote_AInfo
+				Case ChampsEtiquetteCarte.HoteInfos_Annexe
 					With lblApercuAutreInfoCarte
 						.Size = New Size(65, 15)
 						.Location = New Point(decY, cY)
@@ -372,7 +372,7 @@ Partial Public Class frmEtiquette
 						.Location = New Point(decY + 65, cY)
 						.Visible = True
 					End With
-				Case ChampsEtiquetteCarte.Hote_ElenoetCode
+				Case ChampsEtiquetteCarte.HoteInfos_Elenoet
 					With lblApercuElenoet
 						.Size = New Size(65, 15)
 						.Location = New Point(decY, cY)
@@ -383,7 +383,7 @@ Partial Public Class frmEtiquette
 						.Location = New Point(decY + 65, cY)
 						.Visible = True
 					End With
-				Case ChampsEtiquetteCarte.Hote_AnneeScolaire
+				Case ChampsEtiquetteCarte.AnneeScolaire
 					With lblApercuAnneeScolaire
 						.Size = New Size(65, 15)
 						.Location = New Point(decY, cY)
@@ -394,7 +394,7 @@ Partial Public Class frmEtiquette
 						.Location = New Point(decY + 65, cY)
 						.Visible = True
 					End With
-				Case ChampsEtiquetteCarte.Hote_PtDej
+				Case ChampsEtiquetteCarte.PetitDejeuner
 					With lblApercuPetitDejeuner
 						.Size = New Size(65, 15)
 						.Location = New Point(decY, cY)
@@ -405,7 +405,7 @@ Partial Public Class frmEtiquette
 						.Location = New Point(decY + 65, cY)
 						.Visible = True
 					End With
-				Case ChampsEtiquetteCarte.Hote_Dej
+				Case ChampsEtiquetteCarte.Dejeuner
 					With lblApercuDejeuner
 						.Size = New Size(65, 15)
 						.Location = New Point(decY, cY)
@@ -416,7 +416,7 @@ Partial Public Class frmEtiquette
 						.Location = New Point(decY + 65, cY)
 						.Visible = True
 					End With
-				Case ChampsEtiquetteCarte.Hote_Diner
+				Case ChampsEtiquetteCarte.Diner
 					With lblApercuDiner
 						.Size = New Size(65, 15)
 						.Location = New Point(decY, cY)

@@ -215,7 +215,7 @@ Partial Public Class frmEtiquette
             intTop = 4 + (intNumLigne - 1) * 15
 
             Select Case CInt(lstChampsSelectCarte.Items(intIndex).Code)
-                Case Adresse.Adresse_ErreNom
+                Case ChampsEtiquetteAdresse.Hote_Elenom
                     lblApercuErenom.Left = intLeft
                     ' If the first name was placed first, the last name takes its row. The first
                     ' name is then moved right of the last name's width, whichever came first.
@@ -224,7 +224,7 @@ Partial Public Class frmEtiquette
                     lblApercuErepre.Left = intLeft + lblApercuErenom.Width
                     intNumLigne = IIf(lblApercuErepre.Visible, intNumLigne - 1, intNumLigne)
 
-                Case Adresse.Adresse_ErrePre
+                Case ChampsEtiquetteAdresse.Hote_Elepre
                     lblApercuErepre.Left = IIf(lblApercuErenom.Visible, intLeft + lblApercuErenom.Width, intLeft)
                     lblApercuErepre.Top = IIf(lblApercuErenom.Visible, lblApercuErenom.Location.Y, intTop)
                     lblApercuErepre.Visible = True
@@ -232,41 +232,41 @@ Partial Public Class frmEtiquette
 
                 ' Nom1 and Nom2 share one label, so if both are selected the later one sets its
                 ' position and text.
-                Case Adresse.Adresse_Nom1, Adresse.Adresse_Nom2
+                Case ChampsEtiquetteAdresse.HoteInfos_Erenom, ChampsEtiquetteAdresse.HoteInfos_Erenom_Bis
                     lblApercuNomResp.Left = intLeft
                     lblApercuNomResp.Top = IIf(lblApercuPrenomResp.Visible, lblApercuPrenomResp.Location.Y, intTop)
                     lblApercuNomResp.Visible = True
                     lblApercuPrenomResp.Left = intLeft + lblApercuNomResp.Width
                     intNumLigne = IIf(lblApercuPrenomResp.Visible, intNumLigne - 1, intNumLigne)
-                    lblApercuNomResp.Text = "NomResp" & IIf(CInt(lstChampsSelectCarte.Items(intIndex).Code) = Adresse.Adresse_Nom1, "1", "2")
+                    lblApercuNomResp.Text = "NomResp" & IIf(CInt(lstChampsSelectCarte.Items(intIndex).Code) = ChampsEtiquetteAdresse.HoteInfos_Erenom, "1", "2")
 
-                Case Adresse.Adresse_Prenom1, Adresse.Adresse_Prenom2
+                Case ChampsEtiquetteAdresse.HoteInfos_Erepre, ChampsEtiquetteAdresse.HoteInfos_Erepre_Bis
                     lblApercuPrenomResp.Left = IIf(lblApercuNomResp.Visible, intLeft + lblApercuNomResp.Width, intLeft)
                     lblApercuPrenomResp.Top = IIf(lblApercuNomResp.Visible, lblApercuNomResp.Location.Y, intTop)
                     lblApercuPrenomResp.Visible = True
                     intNumLigne = IIf(lblApercuNomResp.Visible, intNumLigne - 1, intNumLigne)
-                    lblApercuPrenomResp.Text = "PrénomResp" & IIf(CInt(lstChampsSelectCarte.Items(intIndex).Code) = Adresse.Adresse_Prenom1, "1", "2")
+                    lblApercuPrenomResp.Text = "PrénomResp" & IIf(CInt(lstChampsSelectCarte.Items(intIndex).Code) = ChampsEtiquetteAdresse.HoteInfos_Erepre, "1", "2")
 
-                Case Adresse.Adresse_SousGroupe
+                Case ChampsEtiquetteAdresse.Division_Divcod
                     lblApercuDivision.Location = New Point(intLeft, intTop)
                     lblApercuDivision.Visible = True
 
-                Case Adresse.Adresse_Adr1, Adresse.Adresse_AdrResp1
+                Case ChampsEtiquetteAdresse.HoteInfos_Ereadr1, ChampsEtiquetteAdresse.HoteInfos_Ereadr1_Bis
                     lblApercuAdr1.Location = New Point(intLeft, intTop)
                     lblApercuAdr1.Visible = True
 
-                Case Adresse.Adresse_Adr2, Adresse.Adresse_AdrResp2
+                Case ChampsEtiquetteAdresse.HoteInfos_Ereadr2, ChampsEtiquetteAdresse.HoteInfos_Ereadr2_Bis
                     lblApercuAdr2.Location = New Point(intLeft, intTop)
                     lblApercuAdr2.Visible = True
 
-                Case Adresse.Adresse_CodePostal, Adresse.Adresse_CodePostal2
+                Case ChampsEtiquetteAdresse.HoteInfos_Erecld, ChampsEtiquetteAdresse.HoteInfos_Erecld_Bis
                     lblApercuCP.Left = intLeft
                     lblApercuCP.Top = IIf(lblApercuVille.Visible, lblApercuVille.Location.Y, intTop)
                     lblApercuCP.Visible = True
                     lblApercuVille.Left = intLeft + lblApercuCP.Width
                     intNumLigne = IIf(lblApercuVille.Visible, intNumLigne - 1, intNumLigne)
 
-                Case Adresse.Adresse_Ville, Adresse.Adresse_Ville2
+                Case ChampsEtiquetteAdresse.HoteInfos_Erelcom, ChampsEtiquetteAdresse.HoteInfos_Erelcom_Bis
                     lblApercuVille.Left = IIf(lblApercuCP.Visible, intLeft + lblApercuCP.Width, intLeft)
                     lblApercuVille.Top = IIf(lblApercuCP.Visible, lblApercuCP.Location.Y, intTop)
                     lblApercuVille.Visible = True
@@ -336,6 +336,62 @@ Partial Public Class frmEtiquette
         End Select
         cmdDefautCarteTS.Visible = False
         optFormatCarte.Visible = False
+    End Sub
+
+    Private Sub ChargeTabPageEditionImpressionCarte()
+        InitTriCarte()
+        SelectPrinterCarte.Charger()
+        ' The filter file is FilterDir\TS27.
+        filtreCarte.Fichier = VELRELIA.[Global].Variables.FilterDir & "\" & "TS" & CInt([Global].Filtre.EtiquetteImpressionCarte)
+        MaxColLine()
+    End Sub
+
+    Private Sub ChargeTabPageMiseEnPageImpressionCarte()
+        ' Same binding as the address layout, with the card-print fields.
+        lstChampsDispoCarte.DataSource = Nothing
+        lstChampsSelectCarte.DataSource = Nothing
+
+        lstChampsDispoCarte.Items.Clear()
+        lstChampsSelectCarte.Items.Clear()
+
+        lstChampsDispoCarte.DisplayMember = "Libelle"
+        lstChampsDispoCarte.ValueMember = "Code"
+        lstChampsDispoCarte.DataSource = SetListeChamps(New lstChamps(Of ChampsEtiquetteImpressionCarte), rmChampsEtiquetteImpressionCarte)
+
+        lstChampsSelectCarte.DisplayMember = "Libelle"
+        lstChampsSelectCarte.ValueMember = "Code"
+        lstChampsSelectCarte.DataSource = SetListeChamps(cfgEtiquette.ListeChampsImpressionCarte, rmChampsEtiquetteImpressionCarte)
+
+        txtTaillePoliceCarte.Value = cfgEtiquette.PoliceImpressionCarte
+        txtLogoEtab.Value = cfgEtiquette.LogoEtabImpressionCarte
+        ' The barcode sizes are stored times ten (SaveMiseEnPageCarte).
+        txtImpressionCarteLargeurCodeBarre.Value = cfgEtiquette.LargeurCodeBarreImpressionCarte / 10
+        txtImpressionCarteHauteurCodeBarre.Value = cfgEtiquette.HauteurCodeBarreImpressionCarte / 10
+        ApercuImpressionCarte()
+    End Sub
+
+    ''' <summary>
+    ''' Draws the card with the selected fields and sample values into imgApercu, scaled to its
+    ''' width.
+    ''' </summary>
+    Private Sub ApercuImpressionCarte()
+        Dim bmp As New Bitmap(imgApercu.Width, imgApercu.Height)
+        Using g As Graphics = Graphics.FromImage(bmp)
+            PrintEtiquetteImpressionCarte(g, Nothing, 0, 0, True)
+        End Using
+        imgApercu.Image = bmp
+    End Sub
+
+    Private Sub ChargeTabPageConfigurationImpressionCarte()
+        ' Same tenths scaling as InitConfigurationCarte, here read from the ImpressionCarte block.
+        txtEspaceHCarte.Text = cfgEtiquette.ImpressionCarte.EspaceH / 10
+        txtEspaceVCarte.Text = cfgEtiquette.ImpressionCarte.EspaceV / 10
+        txtHauteurCarte.Text = cfgEtiquette.ImpressionCarte.Hauteur / 10
+        txtLargeurCarte.Text = cfgEtiquette.ImpressionCarte.Largeur / 10
+        txtMargeHCarte.Text = cfgEtiquette.ImpressionCarte.MargeH / 10
+        txtMargeVCarte.Text = cfgEtiquette.ImpressionCarte.MargeV / 10
+        txtQuantiteHCarte.Text = cfgEtiquette.ImpressionCarte.QuantiteH
+        txtQuantiteVCarte.Text = cfgEtiquette.ImpressionCarte.QuantiteV
     End Sub
 
 #End Region
