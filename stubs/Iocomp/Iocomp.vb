@@ -214,6 +214,8 @@ Namespace Iocomp.Classes
 
         Public Sub New()
             Me.DoubleBuffered = True
+            ' The screens lay arrows and labels over their drawings with a transparent background.
+            Me.SetStyle(ControlStyles.SupportsTransparentBackColor, True)
             Me.Value.Changed = AddressOf Me.SurValeur
         End Sub
 
