@@ -15,6 +15,7 @@ Namespace Infragistics.Win.UltraWinTabControl
         Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
             _init = False
             _precedent = SelectedTab
+            PoserControlesPartages()
         End Sub
 
         Public Property UseHotTracking As DefaultableBoolean
@@ -182,7 +183,17 @@ Namespace Infragistics.Win.UltraWinTabControl
             If Not _enConstruction Then SignalerChangement()
         End Sub
 
+        ''' <summary>The shared controls stand on the selected page, as they do on every page.</summary>
+        Private Sub PoserControlesPartages()
+            Dim t As UltraTab = SelectedTab
+            If t Is Nothing OrElse t.TabPage Is Nothing Then Return
+            For Each c As Control In SharedControls
+                If c.Parent IsNot t.TabPage Then t.TabPage.Controls.Add(c)
+            Next
+        End Sub
+
         Private Sub SignalerChangement()
+            PoserControlesPartages()
             Dim t As UltraTab = SelectedTab
             If t Is _precedent Then Return
             Dim p As UltraTab = _precedent
