@@ -730,6 +730,31 @@ Namespace Infragistics.Win.Printing
         Public Sub New(ByVal container As System.ComponentModel.IContainer)
             If container IsNot Nothing Then container.Add(Me)
         End Sub
+
+        ''' <summary>
+        ''' The pages that the document's own BeginPrint and PrintPage handlers draw, on A4 images
+        ''' of 100 points an inch, as the preview lays them out itself.
+        ''' </summary>
+        Public Function DessinerPages() As List(Of Bitmap)
+            Dim Pages As New List(Of Bitmap)
+            Dim Debut As New PrintEventArgs()
+            OnBeginPrint(Debut)
+            If Debut.Cancel Then Return Pages
+            Dim Suite As Boolean = True
+            While Suite
+                Dim Page As New Bitmap(827, 1169)
+                Page.SetResolution(100, 100)
+                Using g As Graphics = Graphics.FromImage(Page)
+                    g.Clear(Color.White)
+                    Dim e As New PrintPageEventArgs(g, New Rectangle(100, 100, 627, 969), New Rectangle(0, 0, 827, 1169), DefaultPageSettings)
+                    OnPrintPage(e)
+                    Suite = e.HasMorePages AndAlso Not e.Cancel
+                End Using
+                Pages.Add(Page)
+            End While
+            OnEndPrint(New PrintEventArgs())
+            Return Pages
+        End Function
     End Class
 
     Public Class UltraPrintPreviewDialog
@@ -742,6 +767,38 @@ Namespace Infragistics.Win.Printing
         Public Event Printing As PrintingEventHandler
 
         Public ReadOnly Property PreviewSettings As New PreviewSettings()
+
+        ''' <summary>
+        ''' The pages shown once the dialog is up, where no printer is installed (the framework's
+        ''' preview needs one to lay out a page); Nothing until then.
+        ''' </summary>
+        Public ReadOnly Property Pages As List(Of Bitmap)
+
+        Private ReadOnly Property SansImprimante As Boolean
+            Get
+                Return TypeOf Me.Document Is UltraPrintDocument AndAlso PrinterSettings.InstalledPrinters.Count = 0
+            End Get
+        End Property
+
+        Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+            _Pages = Nothing
+            If SansImprimante Then Me.PrintPreviewControl.Visible = False
+            MyBase.OnLoad(e)
+        End Sub
+
+        ' Drawn once shown, after the caller's Activated handler has run, as the preview does.
+        Protected Overrides Sub OnShown(ByVal e As EventArgs)
+            MyBase.OnShown(e)
+            If Not SansImprimante Then Return
+            Dim Vue As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoScroll = True, .BackColor = Color.Gray}
+            Dim Dessinees As List(Of Bitmap) = CType(Me.Document, UltraPrintDocument).DessinerPages()
+            For Each Page As Bitmap In Dessinees
+                Vue.Controls.Add(New PictureBox With {.Image = Page, .SizeMode = PictureBoxSizeMode.Zoom, .Size = New Size(413, 584), .Margin = New Padding(10)})
+            Next
+            Me.Controls.Add(Vue)
+            Vue.BringToFront()
+            _Pages = Dessinees
+        End Sub
 
     End Class
 
