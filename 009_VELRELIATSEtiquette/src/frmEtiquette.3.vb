@@ -345,8 +345,10 @@ Partial Public Class frmEtiquette
         vlTri.ValueListItems.Add(Tri.NumCarte, rm.GetObject(Tri.NumCarte))
 
         cboTriCarte.ValueList = vlTri
-        ' The division is the default sort.
+        ' The division is the default sort, ascending (the sort button only swaps the two
+        ' directions).
         cboTriCarte.DataValue = Tri.Division
+        cboTriCarte.Ordre = OrdreTri.Croissant
     End Sub
 
 #End Region

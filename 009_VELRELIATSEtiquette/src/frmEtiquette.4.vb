@@ -219,7 +219,7 @@ Partial Public Class frmEtiquette
         sSql &= " AND TSF_Hote.Etab_Id IN (" & [Global].Autorisation.GetListEtab() & ") "
         ' The series, range and single-person filters built above begin with AND, so they append
         ' directly after the WHERE conditions.
-        sSql &= sFiltreCarte
+        sSql &= sFiltreCarte & " "
 
         If bUsage Then
             ' The usage join gives one row per time slot, so rows are folded back to one per
@@ -237,13 +237,15 @@ Partial Public Class frmEtiquette
         ' A name sort applies the chosen direction to both name fields. Division and card sorts
         ' apply it to the first key only, with names ascending as the tie-break. ORDER BY must
         ' stay after GROUP BY.
+        ' OrdreTri has several names for each direction, so its SQL word is written out here.
+        Dim sOrdre As String = CStr(IIf(cboTriCarte.Ordre = OrdreTri.DESC, "DESC", "ASC"))
         Select Case CInt(cboTriCarte.DataValue)
             Case Tri.Nom
-                sSql &= "ORDER BY Hote_Elenom " & cboTriCarte.Ordre.ToString & ", Hote_Elepre " & cboTriCarte.Ordre.ToString & " "
+                sSql &= "ORDER BY Hote_Elenom " & sOrdre & ", Hote_Elepre " & sOrdre & " "
             Case Tri.Division
-                sSql &= "ORDER BY Division_Divcod " & cboTriCarte.Ordre.ToString & ", Hote_Elenom, Hote_Elepre "
+                sSql &= "ORDER BY Division_Divcod " & sOrdre & ", Hote_Elenom, Hote_Elepre "
             Case Tri.NumCarte
-                sSql &= "ORDER BY Hote_Carte " & cboTriCarte.Ordre.ToString & ", Hote_Elenom, Hote_Elepre "
+                sSql &= "ORDER BY Hote_Carte " & sOrdre & ", Hote_Elenom, Hote_Elepre "
         End Select
 
         dsHote = New DataSet
