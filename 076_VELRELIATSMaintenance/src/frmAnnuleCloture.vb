@@ -35,7 +35,7 @@ Public Class frmAnnuleCloture
 
     Private Sub cboEtab_RowSelected(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowSelectedEventArgs) Handles cboEtab.RowSelected
 
-        Dim dateBFM As DateTime
+        Dim dateBFM As Date
 
         ' A cleared selection also raises RowSelected; it leaves the date and OK unchanged.
         If Me.cboEtab.SelectedRow Is Nothing Then Exit Sub
@@ -113,10 +113,10 @@ Public Class frmAnnuleCloture
                         MessageBox.Show(Variables.BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Else
                         'On mémorise l'évèn pour la clôture supprimée
-                        Dim dtNouveauBfm As New DateTime
+                        Dim dtNouveauBfm As New Date
                         ' txtDate was filled with ToShortDateString, so this reads it back in the
                         ' same current culture.
-                        dtNouveauBfm = CType(Me.txtDate.Text, DateTime)
+                        dtNouveauBfm = CType(Me.txtDate.Text, Date)
 
                         sRaison = ""
                         ' The establishment name is added to the event text only when the combo

@@ -138,7 +138,7 @@ Public Class frmArchivage
         Dim sSql, sMsg As String
         Dim ds As DataSet = New DataSet
         Dim ds2 As DataSet
-        Dim dtReference As DateTime
+        Dim dtReference As Date
 
         Cursor.Current = Curseur(Curseurs.Sablier)
 
@@ -480,7 +480,7 @@ Terminer:
     ''' row spanning the date survives in both. Example: a poll running from D-10 to D+10 is kept in
     ''' the archive (start D-10 is not &gt;= D) and in the live base (end D+10 is not &lt; D).
     ''' </summary>
-    Private Function DeleteArchive(ByVal dtReference As DateTime, ByVal Compare As SigneCompare) As Boolean
+    Private Function DeleteArchive(ByVal dtReference As Date, ByVal Compare As SigneCompare) As Boolean
         Dim sSql As String
         Dim ds As DataSet
         ' Both sides compare against the date part only (ToShortDateString), so the cut is at
@@ -857,7 +857,7 @@ Terminer:
     ''' Selects hosts in outgoing divisions that have no journal entry after the reference date,
     ''' then deletes their journal rows before the host rows. An empty selection skips both deletes.
     ''' </summary>
-    Private Function DeleteSortant(ByVal dtReference As DateTime) As Boolean
+    Private Function DeleteSortant(ByVal dtReference As Date) As Boolean
         Dim sSql As String
         Dim ds As DataSet
         Dim strHote_Id As String
@@ -914,10 +914,10 @@ Terminer:
     ''' under one new piece number, with Abs(Solde) in opposite amount positions so the piece nets
     ''' to zero. Rows whose sums cancel are skipped without using a piece number.
     ''' </summary>
-    Private Function InsertCompteArchive(ByVal dsArchive As DataSet, ByVal dtReference As DateTime) As Boolean
+    Private Function InsertCompteArchive(ByVal dsArchive As DataSet, ByVal dtReference As Date) As Boolean
         Dim dsRes As DataSet = New DataSet
         InsertCompteArchive = False
-        Dim dtOneSecond As DateTime
+        Dim dtOneSecond As Date
         Dim Solde As Integer
         Dim JournalPiece_Id, Nbre_a_inserer As Integer
         Dim drow As DataRow
@@ -1070,7 +1070,7 @@ Terminer:
     ''' listed pieces are then attached to it. A NULL Etab_Id turns the establishment filter into
     ''' True, so such a row matches every establishment.
     ''' </summary>
-    Private Function UpdateBE(ByVal dtBe As DataTable, ByVal lstPieces As String, ByVal dtReference As DateTime) As Boolean
+    Private Function UpdateBE(ByVal dtBe As DataTable, ByVal lstPieces As String, ByVal dtReference As Date) As Boolean
 
         Dim ds As DataSet = Nothing
         Dim sSql As String
@@ -1135,7 +1135,7 @@ Terminer:
     ''' Same pattern as UpdateBE, applied to TSC_Fqe and the Fqe_Id of journal rows. Only rows whose
     ''' Fqe_Id is still Null are changed.
     ''' </summary>
-    Private Function UpdateFQE(ByVal dtFqe As DataTable, ByVal lstPieces As String, ByVal dtReference As DateTime) As Boolean
+    Private Function UpdateFQE(ByVal dtFqe As DataTable, ByVal lstPieces As String, ByVal dtReference As Date) As Boolean
 
         Dim ds As DataSet = Nothing
         Dim sSql As String
@@ -1194,7 +1194,7 @@ Terminer:
     ''' <summary>
     ''' Same pattern for TSC_Bfm. Etab_Id is written into the SQL as it stands, with no Null branch.
     ''' </summary>
-    Private Function UpdateBFM(ByVal dtBfm As DataTable, ByVal lstPieces As String, ByVal dtReference As DateTime) As Boolean
+    Private Function UpdateBFM(ByVal dtBfm As DataTable, ByVal lstPieces As String, ByVal dtReference As Date) As Boolean
 
         Dim ds As DataSet = Nothing
         Dim sSql As String
@@ -1255,7 +1255,7 @@ Terminer:
     ''' purge. They are linked to the BE, FQE and BFM records carried over from the archive, in
     ''' batches of 101 pieces.
     ''' </summary>
-    Private Function UpdateComptaCJ(ByVal dsArchive As DataSet, ByVal dtReference As DateTime) As Boolean
+    Private Function UpdateComptaCJ(ByVal dsArchive As DataSet, ByVal dtReference As Date) As Boolean
         Dim sSql, lstPieces As String
         Dim ds As DataSet = New DataSet
         Dim nBoucle As Integer

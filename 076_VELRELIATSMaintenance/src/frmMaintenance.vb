@@ -158,8 +158,8 @@ Public Class frmMaintenance
     End Sub
 
     ' Retourne vrai si dtDate est dans les x premieres semaines de l'annee scolaire
-    Private Function IsDansLesXPremieresSemainesAnneeScolaire(ByVal dtDate As DateTime, ByVal iNbSemaines As Integer) As Boolean
-        Dim dtDateDeb As DateTime
+    Private Function IsDansLesXPremieresSemainesAnneeScolaire(ByVal dtDate As Date, ByVal iNbSemaines As Integer) As Boolean
+        Dim dtDateDeb As Date
         dtDateDeb = Data.GetDateDebutAnneeScolaire(dtDate)
         ' The start is compared by date only, but the end by full date and time. With 12 weeks and
         ' a start at midnight, the window ends exactly 84 days later at midnight.

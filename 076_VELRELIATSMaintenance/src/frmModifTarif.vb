@@ -18,11 +18,11 @@ Public Class frmModifTarif
 
 	Private Sub cboEtab_RowSelected(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowSelectedEventArgs) Handles cboEtab.RowSelected
 		If Not (Me.cboAppli.SelectedRow Is Nothing) Then
-			Dim DateMinBFM As DateTime = [Global].Data.GetLastDateBFM(CInt(Me.cboEtab.Value))
+			Dim DateMinBFM As Date = [Global].Data.GetLastDateBFM(CInt(Me.cboEtab.Value))
 			' With no BFM, the returned date equals the DateTime default value.
 			If DateMinBFM = Nothing Then
 				' Aucun BFM pour cet établissement, mise à la date min des journaux
-				Dim DateMin As DateTime = GetDateMin()
+				Dim DateMin As Date = GetDateMin()
 				Me.dtDateDebut.MinDate = DateMin.ToShortDateString
 				Me.dtDateFin.MinDate = DateMin.ToShortDateString
 				Me.dtDateDebut.Value = DateMin.ToShortDateString
@@ -180,7 +180,7 @@ Public Class frmModifTarif
 		Return True
 	End Function
 
-	Private Function GetDateMin() As DateTime
+	Private Function GetDateMin() As Date
 		Dim SQL As String
 
 		SQL = "SELECT Min(TSC_Journal.Journal_Date_Heure_Action) AS MinDate "
