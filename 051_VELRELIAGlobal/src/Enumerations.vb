@@ -720,7 +720,7 @@ Public Enum Appli
     Poscaf = 184
     prestation = 185
     Pret = 186
-    PRO = 187
+    PRO = Cafeteria
     repas = 188
     Reserv = Reservation
     Reservation_Externe = 189
@@ -755,7 +755,7 @@ Public Enum Appli
     TousAppli = 214
     tousTS = 215
     TP = 216
-    TR = 217
+    TR = Self
     TransPIC = 218
     TransTicketSA = 219
     TS = 220
