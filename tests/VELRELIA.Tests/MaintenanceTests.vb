@@ -187,4 +187,102 @@ Public Class MaintenanceTests
         End Try
     End Sub
 
+    ' Passage au self d'un hôte (pièce 99076x) : la ligne du repas (tarif 97, borne 1) au débit de
+    ' l'hôte, et sa contrepartie au crédit ; avec une aide, la ligne de l'aide au débit.
+    Private Shared Function PassageSelf(ByVal Hote_Id As Integer, ByVal Montant As Integer, ByVal Aide_Id As Integer, ByVal MontantAide As Integer) As String()
+        ModulesTests.Executer("INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre) VALUES (" & Hote_Id & ", 1, 0, 0, 'ZZMAINT', 'Un')")
+        Dim Lignes As New List(Of String)
+        Lignes.Add("(NextId('TSC_Journal'), " & Hote_Id & ", " & Hote_Id & ", 97, 'ZZ tarif', " & CInt(Usage.Dejeuner) & ", " & CInt(Acte.Self) & ", " & Montant & ", NULL, NULL, now() - interval '1 minute')")
+        Lignes.Add("(NextId('TSC_Journal'), NULL, " & Hote_Id & ", 97, 'ZZ tarif', " & CInt(Usage.Dejeuner) & ", " & CInt(Acte.Self) & ", NULL, " & Montant + MontantAide & ", NULL, now() - interval '1 minute')")
+        If Aide_Id <> 0 Then Lignes.Add("(NextId('TSC_Journal'), " & Hote_Id & ", " & Hote_Id & ", 97, 'ZZ tarif', " & CInt(Usage.Dejeuner) & ", " & CInt(Acte.Self) & ", " & MontantAide & ", NULL, " & Aide_Id & ", now() - interval '1 minute')")
+        ModulesTests.Executer("INSERT INTO TSC_Journal (Journal_Id, Hote_Id, Journal_Piece, Journal_Num_Tarif, Journal_Lib_Tarif, Journal_Usage, Journal_Acte, Journal_Mnt_Debit, Journal_Mnt_Credit, Aide_Id, Journal_Date_Heure_Action) VALUES " & String.Join(", ", Lignes), _
+                              "INSERT INTO TSC_JournalResto (JournalResto_Id, Journal_Id, JournalResto_Borne, JournalResto_Mnt_Tarif) SELECT NextId('TSC_JournalResto'), Journal_Id, 1, " & Montant & " FROM TSC_Journal WHERE Journal_Piece = " & Hote_Id & " AND Hote_Id IS NOT NULL AND Aide_Id IS NULL")
+        Return {"DELETE FROM TSC_JournalResto WHERE Journal_Id IN (SELECT Journal_Id FROM TSC_Journal WHERE Journal_Piece = " & Hote_Id & ")", _
+                "DELETE FROM TSC_Journal WHERE Journal_Piece = " & Hote_Id, "DELETE FROM TSF_Hote WHERE Hote_Id = " & Hote_Id}
+    End Function
+
+    ''' <summary>
+    ''' Le self est une application installée (Appli_Azip, comme ModulesTests2) : les listes des
+    ''' applications des outils le montrent. Rend ce qui remet la base comme avant.
+    ''' </summary>
+    Private Shared Function SelfInstalle() As String
+        Dim Azip As Object = ModulesTests.Valeur("SELECT Appli_Azip FROM TSF_Appli WHERE Appli_Id = 1")
+        ModulesTests.Executer("UPDATE TSF_Appli SET Appli_Azip = 'SELF' WHERE Appli_Id = 1 AND COALESCE(Appli_Azip, '') = ''")
+        Assert.True(GlobalInit.InitGlobalData("TS", True))
+        Return If(IsDBNull(Azip) OrElse CStr(Azip).Trim = "", "UPDATE TSF_Appli SET Appli_Azip = NULL WHERE Appli_Id = 1", "SELECT 1")
+    End Function
+
+    Private Shared Function Montants(ByVal Piece As Integer) As String
+        Return CStr(ModulesTests.Valeur("SELECT string_agg(COALESCE(Journal_Mnt_Debit::text, '-') || '/' || COALESCE(Journal_Mnt_Credit::text, '-'), ' ' ORDER BY Journal_Id) FROM TSC_Journal WHERE Journal_Piece = " & Piece))
+    End Function
+
+    ' Appliquer les tarifs (frmModifTarif) : le self, le déjeuner, la période jusqu'à ce jour ; le
+    ' repas passé au tarif 97 prend son prix actuel (4,00 au lieu de 3,00), au débit, au crédit et
+    ' dans la ligne du restaurant ; le rapport le dit.
+    <Fact>
+    Public Sub TarifActuelAppliqueAuxPassagesNonClotures()
+        ModulesTests.Demarrer()
+        Dim Nettoyer As New List(Of String)({"DELETE FROM TSC_Prix WHERE Tarif_Id = 990765", "DELETE FROM TSC_Tarif WHERE Tarif_Id = 990765"})
+        Nettoyer.Add(SelfInstalle())
+        Dim Passage() As String = {"DELETE FROM TSC_JournalResto WHERE Journal_Id IN (SELECT Journal_Id FROM TSC_Journal WHERE Journal_Piece = 990765)", "DELETE FROM TSC_Journal WHERE Journal_Piece = 990765", "DELETE FROM TSF_Hote WHERE Hote_Id = 990765"}
+        ModulesTests.Executer(Passage)
+        ModulesTests.Executer(Nettoyer.ToArray)
+        ModulesTests.Executer("INSERT INTO TSC_Tarif (Tarif_Id, Appli_Id, Tarif_Num_Tarif, Tarif_Lib) VALUES (990765, " & CInt(Appli.Self) & ", 97, 'ZZ tarif')", _
+                              "INSERT INTO TSC_Prix (Prix_Id, Tarif_Id, Prix_Borne, Prix_Montant, Prix_Usage) VALUES (990765, 990765, 1, 400, " & CInt(Usage.Dejeuner) & ")")
+        PassageSelf(990765, 300, 0, 0)
+        Dim Messages As New List(Of String)
+        Dim f As New VELRELIA.TSMaintenance.frmModifTarif
+        Try
+            Using t As Timer = Repondre(Messages)
+                f.Show()
+                Application.DoEvents()
+                ModulesTests.Ctrl(Of Infragistics.Win.UltraWinGrid.UltraCombo)(f, "cboAppli").Value = CInt(Appli.Self)
+                ModulesTests.Ctrl(Of VELRELIA.ControlsLook.TS_ComboEtab)(f, "cboEtab").Value = 1
+                ModulesTests.Ctrl(Of Infragistics.Win.UltraWinGrid.UltraCombo)(f, "cboUsage").Value = CInt(Usage.Dejeuner)
+                Application.DoEvents()
+                Cliquer(f, "cmdOk")
+            End Using
+            Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+            Assert.Equal("400/- -/400", Montants(990765))
+            Assert.Equal(400L, CLng(ModulesTests.Valeur("SELECT JournalResto_Mnt_Tarif FROM TSC_JournalResto WHERE Journal_Id IN (SELECT Journal_Id FROM TSC_Journal WHERE Journal_Piece = 990765)")))
+            Assert.Contains("Modification tarif.97 (4", LireRapport())
+        Finally
+            f.Dispose()
+            ModulesTests.Executer(Passage)
+            ModulesTests.Executer(Nettoyer.ToArray)
+        End Try
+    End Sub
+
+    ' Appliquer les aides (frmModifAide) : l'aide passée à 4,50 (au lieu de 5,00) ; la ligne de
+    ' l'aide prend le nouveau montant, l'écart passe au débit de l'hôte.
+    <Fact>
+    Public Sub MontantActuelDesAidesApplique()
+        ModulesTests.Demarrer()
+        Dim Passage() As String = {"DELETE FROM TSC_JournalResto WHERE Journal_Id IN (SELECT Journal_Id FROM TSC_Journal WHERE Journal_Piece = 990766)", "DELETE FROM TSC_Journal WHERE Journal_Piece = 990766", "DELETE FROM TSF_Hote WHERE Hote_Id = 990766"}
+        ModulesTests.Executer(Passage)
+        Dim Remettre As String = SelfInstalle()
+        ModulesTests.Executer("DELETE FROM AID_Aide WHERE Aide_Id = 990766", "INSERT INTO AID_Aide (Aide_Id, Aide_Usage, Aide_Mnt_Aide) VALUES (990766, " & CInt(Usage.Dejeuner) & ", 450)")
+        PassageSelf(990766, 300, 990766, 500)
+        Dim Messages As New List(Of String)
+        Dim f As New VELRELIA.TSMaintenance.frmModifAide
+        Try
+            Using t As Timer = Repondre(Messages)
+                f.Show()
+                Application.DoEvents()
+                ModulesTests.Ctrl(Of Infragistics.Win.UltraWinGrid.UltraCombo)(f, "cboAppli").Value = CInt(Appli.Self)
+                ModulesTests.Ctrl(Of VELRELIA.ControlsLook.TS_ComboEtab)(f, "cboEtab").Value = 1
+                ModulesTests.Ctrl(Of Infragistics.Win.UltraWinGrid.UltraCombo)(f, "cboUsage").Value = CInt(Usage.Dejeuner)
+                Application.DoEvents()
+                Cliquer(f, "cmdOk")
+            End Using
+            Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+            Assert.Equal("350/- -/800 450/-", Montants(990766))
+            Assert.Contains("Modification aide. (4", LireRapport())
+        Finally
+            f.Dispose()
+            ModulesTests.Executer(Passage)
+            ModulesTests.Executer("DELETE FROM AID_Aide WHERE Aide_Id = 990766", Remettre)
+        End Try
+    End Sub
+
 End Class
