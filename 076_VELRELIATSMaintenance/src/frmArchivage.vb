@@ -398,8 +398,10 @@ Public Class frmArchivage
         MessageBox.Show("Archivage des données " & cboAnneeArchive.Text & " terminé.", _
              Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
-' Single exit for success and failure. The cursor and the controls are always restored here.
+' Single exit for success and failure. The cursor, the controls and the connection to the live
+' base (left on template1 or the archive when a step fails) are always restored here.
 Terminer:
+        InitConnexionBDD(IpBDD, PortBDD, False, GetDBName())
         Cursor.Current = Curseur(Curseurs.Normal)
         ModeControl(True)
     End Sub
@@ -1570,7 +1572,7 @@ Terminer:
         frmTS.StopAnnulation()
 
         Try
-            Dim proc As Process = Process.Start(AppDir & "\BIN\SauveTS.exe ", sParams)
+            Dim proc As Process = Process.Start(AppDir & "\BIN\SauveTS.exe", sParams)
             proc.WaitForExit()
 
         Catch ex As Exception

@@ -285,4 +285,50 @@ Public Class MaintenanceTests
         End Try
     End Sub
 
+    ' Archiver l'année (frmArchivage) : Oui à l'avertissement ; la base est d'abord sauvegardée par
+    ' BIN\SauveTS.exe -save (sCheminLocal\Temp\Av_Archive_*.backup, et son rapport) ; d'autres postes restent
+    ' connectés à la base (ceux des autres essais, les connexions gardées du pool) et le serveur
+    ' n'est pas redémarré ici : l'archivage s'arrête en le disant, sans créer d'archive.
+    <Fact>
+    Public Sub ArchivageArreteTantQueDesPostesSontConnectes()
+        ModulesTests.Demarrer()
+        Dim Nettoyer() As String = {"DELETE FROM TSC_Journal WHERE Hote_Id = 990767", "DELETE FROM TSF_Hote WHERE Hote_Id = 990767"}
+        ModulesTests.Executer(Nettoyer)
+        ModulesTests.Executer("INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre) VALUES (990767, 1, 0, 0, 'ZZARCHIVE', 'Un')", _
+                              "INSERT INTO TSC_Journal (Journal_Id, Hote_Id, Journal_Piece, Journal_Mnt_Debit, Journal_Date_Heure_Action) VALUES (NextId('TSC_Journal'), 990767, 990767, 100, '2020-10-01 12:00')")
+        ' Le programme de sauvegarde de l'installation (sCheminLocal\BIN) : celui de la suite ;
+        ' lancé par un chemin à barres inverses, Mono trouve ses bibliothèques par MONO_PATH.
+        Dim sBin As String = Path.GetDirectoryName(GetType(MaintenanceTests).Assembly.Location)
+        Process.Start("ln", "-sfn """ & sBin & """ """ & Path.Combine(Variables.AppDir, "BIN") & """").WaitForExit()
+        Dim sMonoPath As String = Environment.GetEnvironmentVariable("MONO_PATH")
+        Environment.SetEnvironmentVariable("MONO_PATH", sBin)
+        Dim sTemp As String = Path.Combine(Variables.AppDir, "Temp")
+        If Directory.Exists(sTemp) Then
+            For Each s As String In Directory.GetFiles(sTemp, "save_Av_Archive_*.txt")
+                File.Delete(s)
+            Next
+        End If
+        Dim Messages As New List(Of String)
+        Dim f As New VELRELIA.TSMaintenance.frmArchivage
+        Try
+            Using t As Timer = Repondre(Messages)
+                f.Show()
+                Application.DoEvents()
+                Dim sAnnee As String = ModulesTests.Ctrl(Of Label)(f, "lblAnneeArchive").Text
+                Assert.Matches("^\d{4}/\d{4}$", sAnnee)
+                Cliquer(f, "cmdArchiver")
+                Assert.Equal(0L, CLng(ModulesTests.Valeur("SELECT COUNT(*) FROM pg_database WHERE datname = 'Archive_" & sAnnee & "'")))
+            End Using
+            Assert.True(Messages.Count = 2, String.Join(" | ", Messages))
+            Assert.Contains("archiver l'année scolaire", Messages(0))
+            Assert.Contains("utilisateurs sont connectés à la base", Messages(1))
+            Assert.Contains("Sauvegarde terminée", File.ReadAllText(Directory.GetFiles(sTemp, "save_Av_Archive_*.txt").Single))
+            Assert.True(ModulesTests.Ctrl(Of Control)(f, "cmdArchiver").Enabled)
+        Finally
+            f.Dispose()
+            Environment.SetEnvironmentVariable("MONO_PATH", sMonoPath)
+            ModulesTests.Executer(Nettoyer)
+        End Try
+    End Sub
+
 End Class
