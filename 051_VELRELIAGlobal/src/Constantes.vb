@@ -93,6 +93,17 @@ Public Class Constantes
     ' ### Carte
     Public Const CARTE_REMPLACE_IMPRIMEE As Integer = 11
 
+    ' ### Editeur RTF
+    ''' <summary>
+    ''' Chemin de l'éditeur RTF sous sCheminLocal, et suffixes des modèles des lettres de prêt de
+    ''' clés (EditionDir\704_Attestation.rtf... que relisent les éditions de la gestion des clés).
+    ''' </summary>
+    Public Const DEFAULT_OBJECT_CHEMIN_EDITEUR_RTF As String = "\Bin\EditeurRTF.exe"
+    Public Const REPORT_ATTESTATION_NON_VISA_RTF As String = "_Attestation.rtf"
+    Public Const REPORT_ATTESTATION_VISA_RTF As String = "_AttestationVisa.rtf"
+    Public Const REPORT_RESTITUTION_NON_VISA_RTF As String = "_Restitution.rtf"
+    Public Const REPORT_RESTITUTION_VISA_RTF As String = "_RestitutionVisa.rtf"
+
     ' ### Synchro Serveur
     Public Const DELAI_SYNCHRO_CENTRALE As Integer = 30
 
