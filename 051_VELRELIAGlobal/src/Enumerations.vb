@@ -851,6 +851,7 @@ End Enum
 Public Enum Applications
     TS = Appli.TS
     TSmartTheque = 273
+    Gestion_Clefs = Appli.GestClef
 End Enum
 
 ''' <summary>
