@@ -10,6 +10,11 @@ Public Enum GestClef
     HoteListeSimplifieDetenteurs                    = 703
     LettrePretClef                                  = 704
     ''' <summary>
+    ''' Autre nom de LettrePretClef (Operation.CreationHote dans 073) : le numéro des modèles RTF
+    ''' des lettres de prêt, EditionDir\704_Attestation.rtf...
+    ''' </summary>
+    CreationHote                                    = LettrePretClef
+    ''' <summary>
     ''' 705 is skipped, so this member takes 706.
     ''' </summary>
     HoteListePortesOuvertes                         = 706
