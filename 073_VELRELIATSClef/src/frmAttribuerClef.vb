@@ -380,7 +380,7 @@ Public Class frmAttribuerClef
             DefaultEditor = Nothing
             DefaultEditor = New UltraWinEditors.DefaultEditorOwnerSettings
 
-            DefaultEditor.DataType = GetType(DateTime)
+            DefaultEditor.DataType = GetType(Date)
             DefaultEditor.MaskInput = "dd/mm/yy"
 
             ' Both date editors are built from the same settings object.

@@ -88,7 +88,7 @@ Partial Public Class frmClef
             ' here.
             sSQL &= " NextId('GCL_Clef'),"
             sSQL &= iClefId & ","
-            sSQL &= Constantes.EtatClef.Active & ")"
+            sSQL &= EtatClef.Active & ")"
 
             If Not BDD.ExecuteInsert(sSQL, False) Then
                 MessageBox.Show(BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -17,7 +17,7 @@ Partial Public Class frmClef
 
 #Region " Windows Form Designer generated code "
 
-   Private Sub tabClef_SelectedTabChanged(ByVal sender As System.Object, ByVal e As Infragistics.Win.UltraWinTabControl.SelectedTabChangedEventArgs) Handles tabClef.SelectedTabChanged
+   Private Sub tabClef_SelectedTabChanged(ByVal sender As System.Object, ByVal e As Infragistics.Win.UltraWinTabControl.SelectedTabChangedEventArgs)
       ' Si premier accés, lancement du thread de chargement
       If tabClef.SelectedTab.Tag Is Nothing Or tabClef.SelectedTab.Tag = False Then
          ' Tab content is loaded only while the selected tab's Tag is unset or not True. Whatever
@@ -94,7 +94,7 @@ Partial Public Class frmClef
       If grdHoteClef.Selected.Rows.Count > 0 Then
          ' A double-click with no selected row does nothing. Otherwise the configuration view
          ' opens on that key.
-         AfficheConfig("Clef", CInt(grdHoteClef.Selected.Rows(0).Cells("FamilleClef_Id").Value))
+         AfficheConfig("Cle", CInt(grdHoteClef.Selected.Rows(0).Cells("FamilleClef_Id").Value))
       End If
    End Sub
 
@@ -160,7 +160,7 @@ Partial Public Class frmClef
    '--------------------------------------------------------------
    Private Sub grdClefClef_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdClefClef.DoubleClick
       If grdClefClef.Selected.Rows.Count > 0 Then
-         AfficheConfig("Clef", CInt(grdClefClef.Selected.Rows(0).Cells("FamilleClef_Id").Value))
+         AfficheConfig("Cle", CInt(grdClefClef.Selected.Rows(0).Cells("FamilleClef_Id").Value))
       End If
    End Sub
 
@@ -262,7 +262,7 @@ Partial Public Class frmClef
 
    Private Sub grdPorteClef_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdPorteClef.DoubleClick
       If grdPorteClef.Selected.Rows.Count > 0 Then
-         AfficheConfig("Clef", CInt(grdPorteClef.Selected.Rows(0).Cells("FamilleClef_Id").Value))
+         AfficheConfig("Cle", CInt(grdPorteClef.Selected.Rows(0).Cells("FamilleClef_Id").Value))
       End If
    End Sub
 

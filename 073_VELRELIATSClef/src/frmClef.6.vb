@@ -159,6 +159,17 @@ Partial Public Class frmClef
         Me.ModeSaisie = Saisie
     End Sub
 
+    ''' <summary>
+    ''' Saisie de la configuration : seuls l'onglet Configuration et son sous-onglet sélectionné
+    ''' restent accessibles.
+    ''' </summary>
+    Private Sub ModeControlConfig(ByVal Saisie As Boolean)
+        For Each myTab As Infragistics.Win.UltraWinTabControl.UltraTab In Me.tabConfig.Tabs
+            myTab.Enabled = myTab.Selected OrElse Not Saisie
+        Next myTab
+        ModeControlClef(Saisie)
+    End Sub
+
     Private Sub ChargeTabClef()
         Me.tabClef.SelectedTab.Tag = True
         Select Case Me.tabClef.SelectedTab.Key

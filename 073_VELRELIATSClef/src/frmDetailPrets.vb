@@ -118,12 +118,12 @@ Public Class frmDetailPrets
         cmdFermer.Enabled = False
         RaiseEvent ModeSaisieChanged(True)
         grdClef.Bands(0).AddNew()
-        grdClef.Rows(grdClef.Rows.Count - 1).Cells("Pret_Debut").Value = DateTime.Now.ToString
+        grdClef.Rows(grdClef.Rows.Count - 1).Cells("Pret_Debut").Value = Date.Now.ToString
         ' Only the new row gets the list of available families. The column keeps the full list
         ' from ModifGridClef, so existing rows still show their labels.
         grdClef.Rows(grdClef.Rows.Count - 1).Cells("FamilleClef_Id").ValueList = ListFamilleDispo()
         grdClef.Rows(grdClef.Rows.Count - 1).Cells("FamilleClef_Id").Style = Infragistics.Win.UltraWinGrid.ColumnStyle.DropDownList
-        grdClef.Rows(grdClef.Rows.Count - 1).Cells("Pret_Debut").Value = DateTime.Now.ToString
+        grdClef.Rows(grdClef.Rows.Count - 1).Cells("Pret_Debut").Value = Date.Now.ToString
         ' The start date is prefilled with the current time, so focus goes to the end date.
         grdClef.CellFocus(grdClef.Rows.Count - 1, "Pret_Fin")
     End Sub
@@ -387,7 +387,7 @@ Public Class frmDetailPrets
     Private Function IsSaisieValideDetailPret() As Boolean
         For Each row As Infragistics.Win.UltraWinGrid.UltraGridRow In grdClef.Rows
             If Not IsDBNull(row.Cells("Pret_Debut").Value) Then
-                If row.Cells("Pret_Debut").Value > DateTime.Now Then
+                If row.Cells("Pret_Debut").Value > Date.Now Then
                     grdClef.CellFocus(row.Cells("Pret_Debut"), "La date de début ne peut être supérieure à la date courante.")
                     Return False
                 End If
