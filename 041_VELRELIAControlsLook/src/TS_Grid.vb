@@ -39,7 +39,7 @@ Partial Public Class TS_Grid
     Private _UnSelectRow As Boolean
     Private _ColToSearch As String
     Private RowDefaultColor As Color
-    Private IndexRowActive As ArrayList
+    Private IndexRowActive As New ArrayList
     Private CouleurBord, CouleurPyjama0, CouleurPyjama1, BackColorBand2, BackColor2Band2 As Color
     Private filter As VELRELIA.ControlsLook.UltraWinGrid.HeaderCheckBox
     Private SelectColonne As String
