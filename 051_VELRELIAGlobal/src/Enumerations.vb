@@ -2197,6 +2197,8 @@ Public Enum TypeHote
     Jetable = 3
     ' Noms employés par les autres parties (autre version de l'énumération)
     Elecom2 = Stagiaire
+    HoteBoursier = Eleve
+    HotePayeur = Stagiaire
     Accompagnant = 4
     ACI = 5
     Adulte = 6
