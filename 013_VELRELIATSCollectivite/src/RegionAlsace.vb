@@ -70,7 +70,7 @@ Public Class RegionAlsace
             byteArrayResultat = Convert.FromBase64String(resultat.value)
             myZipFileName = "tarifs_etab_" & Date.Now.ToString("yyyyMMddHHmmss") & ".zip"
             myZipFilePath = VELRELIA.Global.Variables.AppDir & "\Temp\" & myZipFileName
-            File.WriteAllBytes(myZipFilePath, byteArrayResultat)
+            System.IO.File.WriteAllBytes(myZipFilePath, byteArrayResultat)
 
             'Decompresser
             unzipper = New ZIP()
@@ -81,7 +81,7 @@ Public Class RegionAlsace
             tarifsDs = New DataSet()
             ' If tarifs_region.xml is missing after extraction, a failure is returned and the
             ' downloaded zip stays in Temp.
-            If File.Exists(xmlFilePath) Then
+            If System.IO.File.Exists(xmlFilePath) Then
                 ' The file is read before anything is deleted, so an unreadable file leaves the
                 ' current region tariffs in place.
                 tarifsDs.ReadXml(xmlFilePath)
@@ -97,8 +97,8 @@ Public Class RegionAlsace
                 End If
 
                 'Supprimer les fichiers temporaires
-                File.Delete(xmlFilePath)
-                File.Delete(myZipFilePath)
+                System.IO.File.Delete(xmlFilePath)
+                System.IO.File.Delete(myZipFilePath)
                 resultat.message = "Tarifs Région importés avec succès."
                 Return resultat
             Else
@@ -171,8 +171,8 @@ Public Class RegionAlsace
 
             'Créer un dossier Consos/Tarif
             consosFolder = VELRELIA.Global.Variables.AppDir + "\Temp\consos_etab_" & Date.Now.ToString("yyyyMMddHHmmss")
-            If File.Exists(consosFolder) Then
-                File.Delete(consosFolder)
+            If System.IO.File.Exists(consosFolder) Then
+                System.IO.File.Delete(consosFolder)
             End If
             Directory.CreateDirectory(consosFolder)
 
@@ -192,8 +192,8 @@ Public Class RegionAlsace
             zipper = New ZIP()
             zipFile = consosFolder & ".zip"
 
-            If File.Exists(zipFile) Then
-                File.Delete(zipFile)
+            If System.IO.File.Exists(zipFile) Then
+                System.IO.File.Delete(zipFile)
             End If
 
             ' The archive holds tarif.xml, hote.xml and passage.xml, with the last two built over
@@ -201,7 +201,7 @@ Public Class RegionAlsace
             zipper.ZipFolder(consosFolder, zipFile)
 
             'Convertir le zip en chaine de caractère
-            zipChaine = Convert.ToBase64String(File.ReadAllBytes(zipFile))
+            zipChaine = Convert.ToBase64String(System.IO.File.ReadAllBytes(zipFile))
 
             'Envoyer la requete
             Net.ServicePointManager.Expect100Continue = False
@@ -342,8 +342,8 @@ Public Class RegionAlsace
             Throw New Exception(VELRELIA.Global.Variables.BDD.ErrorMessage)
         End If
 
-        If File.Exists(xmlFile) Then
-            File.Delete(xmlFile)
+        If System.IO.File.Exists(xmlFile) Then
+            System.IO.File.Delete(xmlFile)
         End If
         ' The schema is written with the data, so an empty result still produces a file describing
         ' its columns.
@@ -399,8 +399,8 @@ Public Class RegionAlsace
             Throw New Exception(VELRELIA.Global.Variables.BDD.ErrorMessage)
         End If
 
-        If File.Exists(xmlFile) Then
-            File.Delete(xmlFile)
+        If System.IO.File.Exists(xmlFile) Then
+            System.IO.File.Delete(xmlFile)
         End If
         ds.WriteXml(xmlFile, XmlWriteMode.WriteSchema)
 
@@ -472,8 +472,8 @@ Public Class RegionAlsace
             Throw New Exception(VELRELIA.Global.Variables.BDD.ErrorMessage)
         End If
 
-        If File.Exists(xmlFile) Then
-            File.Delete(xmlFile)
+        If System.IO.File.Exists(xmlFile) Then
+            System.IO.File.Delete(xmlFile)
         End If
         ds.WriteXml(xmlFile, XmlWriteMode.WriteSchema)
     End Sub

@@ -23,8 +23,8 @@ Partial Public Class frmCollectivite
         Try
             AnneeParam = -1
             ' The message below uses a year computed here, not AnneeParam.
-            If CollectiviteValraZo.IsApplicationInscriptionsRequise(AnneeParam, True) Then
-                If CollectiviteValraZo.AppliquerInscriptionsAnneeSuivanteValraZo(AnneeParam) Then
+            If [Global].CollectiviteValraZo.IsApplicationInscriptionsRequise(AnneeParam, True) Then
+                If [Global].CollectiviteValraZo.AppliquerInscriptionsAnneeSuivanteValraZo(AnneeParam) Then
                     SelectConfig([Global].CollectiviteSpecificite.ValraZo)
                 End If
 
@@ -63,7 +63,7 @@ Partial Public Class frmCollectivite
 
             Annee = -1  'Annee en cours
 
-            If CollectiviteValraZo.RazDossiersValraZo(Annee) Then
+            If [Global].CollectiviteValraZo.RazDossiersValraZo(Annee) Then
                 SelectConfig([Global].CollectiviteSpecificite.ValraZo)
             End If
 

@@ -497,7 +497,7 @@ Partial Public Class frmCollectivite
             ' The end date is moved to the next day at midnight so the whole last day is included,
             ' e.g. a period of 1 Apr to 31 Jul is passed as 1 Apr and 1 Aug. The blocking label,
             ' pupil list and flag filled by GetRepasPris are not used afterwards.
-            donnees = CollectiviteValraZo.GetRepasPris(cboEditionEtabValraZo.Value, Me.tsPeriodeEditionValraZo.DateDebut.Date, Me.tsPeriodeEditionValraZo.DateFin.AddDays(1).Date _
+            donnees = [Global].CollectiviteValraZo.GetRepasPris(cboEditionEtabValraZo.Value, Me.tsPeriodeEditionValraZo.DateDebut.Date, Me.tsPeriodeEditionValraZo.DateFin.AddDays(1).Date _
                                                         , sBloquageRepasProduit_NonTraites_Libelle, sBloquageRepasProduit_NonTraites_ElevesConcernes _
                                                         , bBloquageRepasProduit_NonTraites)
         Else
@@ -519,7 +519,7 @@ Partial Public Class frmCollectivite
             ' The two flags are passed ByRef, so values set by GetExplicationRepasPris reach the
             ' caller's report parameters. The end date is made exclusive in the same way as for
             ' the meal counts.
-            donnees = CollectiviteValraZo.GetExplicationRepasPris(cboEditionEtabValraZo.Value, Me.tsPeriodeEditionValraZo.DateDebut.Date, Me.tsPeriodeEditionValraZo.DateFin.AddDays(1).Date _
+            donnees = [Global].CollectiviteValraZo.GetExplicationRepasPris(cboEditionEtabValraZo.Value, Me.tsPeriodeEditionValraZo.DateDebut.Date, Me.tsPeriodeEditionValraZo.DateFin.AddDays(1).Date _
                                                         , bTypeNombre_2_DRRNC_Supprime, bTypeNombre_4_PsgMultHorsDRRNC_Supprime)
         Else
             MessageBox.Show("L'établissement sélectionné n'est pas lié à RENMEMEX.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
