@@ -339,20 +339,23 @@ Public Class MaintenanceTests
         End Sub
     End Class
 
-    ' Appliquer les informations actuelles des fiches (frmRecalculTout) : un déjeuner passé au self
-    ' (débit manuel de frmSelf) avant que l'hôte ait son tarif ; l'hôte choisi dans la sélection,
-    ' Oui à la confirmation ; la base est sauvegardée, puis le passage prend le tarif de l'hôte.
-    <Fact>
-    Public Sub InformationsActuellesDesFichesAppliqueesAuxPassages()
-        ModulesTests.Demarrer()
-        Dim Nettoyer As New List(Of String)({ _
-            "DELETE FROM TSC_JournalResto WHERE Journal_Id IN (SELECT Journal_Id FROM TSC_Journal WHERE Hote_Id = 990771)", _
-            "DELETE FROM TSC_Journal WHERE Hote_Id = 990771", "DELETE FROM TSC_HoteCompteSolde WHERE Hote_Id = 990771", _
-            "DELETE FROM TSC_HoteTarif WHERE Hote_Id = 990771", "DELETE FROM TSF_HoteProfil WHERE Hote_Id = 990771", "DELETE FROM TSF_Hote WHERE Hote_Id = 990771", "DELETE FROM TSF_HoteInfos WHERE HoteInfos_Id = 990771", _
-            "DELETE FROM TSC_Prix WHERE Tarif_Id = 990771", "DELETE FROM TSC_Tarif WHERE Tarif_Id = 990771", _
-            "DELETE FROM TSC_CptAffect WHERE CptAffect_Id IN (990771, 990772)", "DELETE FROM TSC_Compte WHERE Compte_Id IN (990771, 990772)"})
-        ModulesTests.Executer(Nettoyer.ToArray)
-        Nettoyer.Add(SelfInstalle())
+    Private Shared ReadOnly NettoyerRecalcul() As String = { _
+        "DELETE FROM TSC_JournalResto WHERE Journal_Id IN (SELECT Journal_Id FROM TSC_Journal WHERE Hote_Id = 990771)", _
+        "DELETE FROM TSC_Journal WHERE Hote_Id = 990771", "DELETE FROM TSC_HoteCompteSolde WHERE Hote_Id = 990771", _
+        "DELETE FROM TSC_HoteTarif WHERE Hote_Id = 990771", "DELETE FROM TSF_HoteProfil WHERE Hote_Id = 990771", "DELETE FROM TSF_Hote WHERE Hote_Id = 990771", "DELETE FROM TSF_HoteInfos WHERE HoteInfos_Id = 990771", _
+        "DELETE FROM TSC_Prix WHERE Tarif_Id = 990771", "DELETE FROM TSC_Tarif WHERE Tarif_Id = 990771", _
+        "DELETE FROM TSC_CptAffect WHERE CptAffect_Id IN (990771, 990772)", "DELETE FROM TSC_Compte WHERE Compte_Id IN (990771, 990772)"}
+
+    Private Const LigneResto As String = "SELECT COALESCE(JournalResto_Mnt_Tarif || ' ' || JournalResto_Lib_Tarif, '') FROM TSC_JournalResto WHERE Journal_Id IN (SELECT Journal_Id FROM TSC_Journal WHERE Hote_Id = 990771)"
+
+    ''' <summary>
+    ''' Un déjeuner passé au self (débit manuel de frmSelf) par l'hôte 990771 avant qu'il ait son
+    ''' tarif (96, 4,00), qu'il reçoit ensuite ; puis l'outil, ouvert comme frmMaintenance l'ouvre,
+    ''' mené : le self, l'établissement, le déjeuner, l'hôte dans la sélection, OK, Oui ; la base est
+    ''' sauvegardée (BIN\SauveTS.exe, avec MONO_PATH comme pour l'archivage) avant le traitement.
+    ''' Rend les messages relevés ; le rapport reste ouvert.
+    ''' </summary>
+    Private Shared Function RecalculerUnDejeuner(ByVal f As VELRELIA.Forms.PopupTS) As List(Of String)
         ModulesTests.Executer("INSERT INTO TSC_Compte (Compte_Id, Compte_Cpt_Affect, Compte_Lib) VALUES (990771, '4111', 'Self élèves'), (990772, '7061', 'Repas élèves')", _
                               "INSERT INTO TSC_CptAffect (CptAffect_Id, Etab_Id, Compte_Id, CptAffect_Application) VALUES (990771, 1, 990771, " & CInt(CompteAffecte.SelfEleves) & "), (990772, 1, 990772, " & CInt(CompteAffecte.SelfEleves) & ")", _
                               "INSERT INTO TSF_HoteInfos (HoteInfos_Id) VALUES (990771)", _
@@ -361,62 +364,93 @@ Public Class MaintenanceTests
                               "INSERT INTO TSC_Tarif (Tarif_Id, Appli_Id, Tarif_Num_Tarif, Tarif_Lib) VALUES (990771, 1, 96, 'ZZ recalcul')", _
                               "INSERT INTO TSC_Prix (Prix_Id, Tarif_Id, Prix_Borne, Prix_Montant, Prix_Usage) VALUES (990771, 990771, 1, 400, " & CInt(Usage.Dejeuner) & ")")
         Dim Messages As New List(Of String)
-        Dim fMain As New FenetrePrincipale With {.IsMdiContainer = True}
-        Dim sMonoPath As String = Environment.GetEnvironmentVariable("MONO_PATH")
-        Dim f As VELRELIA.TSMaintenance.frmRecalculTout = Nothing
-        Try
-            Using t As Timer = Repondre(Messages)
-                ' Le déjeuner, passé comme frmSelf le passe.
-                Dim fSelf As New VELRELIA.TSResto.frmSelf
-                ModulesTests.Ouvrir(fMain, fSelf)
-                fSelf.DMM = Nothing
-                fSelf.DMM.Values = {"990771"}
-                fSelf.DMM.Date_Action = Date.Now.AddMinutes(-5)
-                fSelf.DMM.Usage = Usage.Dejeuner
-                fSelf.DMM.Borne = 1
-                fSelf.DMM.Nombre = 1
-                fSelf.DMM.Detail = "Essai recalcul"
-                GetType(VELRELIA.TSResto.frmSelf).GetMethod("DebitManuelCollectif", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(fSelf, Nothing)
-                fSelf.Dispose()
-            End Using
-            Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
-            Dim sLigneResto As String = "SELECT COALESCE(JournalResto_Mnt_Tarif || ' ' || JournalResto_Lib_Tarif, '') FROM TSC_JournalResto WHERE Journal_Id IN (SELECT Journal_Id FROM TSC_Journal WHERE Hote_Id = 990771)"
-            Assert.NotEqual("400 ZZ recalcul", CStr(ModulesTests.Valeur(sLigneResto)))
-            ModulesTests.Executer("INSERT INTO TSC_HoteTarif (Tarif_Id, Hote_Id) VALUES (990771, 990771)")
+        Using t As Timer = Repondre(Messages)
+            Dim fSelf As New VELRELIA.TSResto.frmSelf
+            ModulesTests.Ouvrir(CType(Variables.fMain, Form), fSelf)
+            fSelf.DMM = Nothing
+            fSelf.DMM.Values = {"990771"}
+            fSelf.DMM.Date_Action = Date.Now.AddMinutes(-5)
+            fSelf.DMM.Usage = Usage.Dejeuner
+            fSelf.DMM.Borne = 1
+            fSelf.DMM.Nombre = 1
+            fSelf.DMM.Detail = "Essai recalcul"
+            GetType(VELRELIA.TSResto.frmSelf).GetMethod("DebitManuelCollectif", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(fSelf, Nothing)
+            fSelf.Dispose()
+        End Using
+        Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+        Assert.NotEqual("400 ZZ recalcul", CStr(ModulesTests.Valeur(LigneResto)))
+        ModulesTests.Executer("INSERT INTO TSC_HoteTarif (Tarif_Id, Hote_Id) VALUES (990771, 990771)")
 
-            ' La sauvegarde d'avant le traitement : BIN\SauveTS.exe, lancé comme l'archivage le lance.
-            Dim sBin As String = Path.GetDirectoryName(GetType(MaintenanceTests).Assembly.Location)
-            Process.Start("ln", "-sfn """ & sBin & """ """ & Path.Combine(Variables.AppDir, "BIN") & """").WaitForExit()
-            Environment.SetEnvironmentVariable("MONO_PATH", sBin)
-            Variables.fMain = fMain
-            f = New VELRELIA.TSMaintenance.frmRecalculTout
-            Using t As Timer = Repondre(Messages, Sub(Boite)
-                                                      If Boite.GetType.Name <> "frmHoteSelect" Then Messages.Add(Boite.GetType.Name) : Boite.Close() : Exit Sub
-                                                      Dim grd As DataGridView = Boite.Controls.OfType(Of DataGridView)().First()
-                                                      If grd.DataSource Is Nothing Then Exit Sub
-                                                      For Each r As DataRowView In CType(grd.DataSource, DataView)
-                                                          If CInt(r("Hote_Id")) = 990771 Then r("Selection") = True : r.EndEdit()
-                                                      Next
-                                                      Boite.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
-                                                  End Sub)
-                f.Show()
-                Application.DoEvents()
-                ModulesTests.Ctrl(Of Infragistics.Win.UltraWinGrid.UltraCombo)(f, "cboAppli").Value = CInt(Appli.Self)
-                ModulesTests.Ctrl(Of VELRELIA.ControlsLook.TS_ComboEtab)(f, "cboEtab").Value = 1
-                ModulesTests.Ctrl(Of Infragistics.Win.UltraWinGrid.UltraCombo)(f, "cboUsage").Value = CInt(Usage.Dejeuner)
-                Cliquer(f, "cmdSelectHote")
-                Cliquer(f, "cmdOk")
-            End Using
+        Dim sBin As String = Path.GetDirectoryName(GetType(MaintenanceTests).Assembly.Location)
+        Process.Start("ln", "-sfn """ & sBin & """ """ & Path.Combine(Variables.AppDir, "BIN") & """").WaitForExit()
+        Environment.SetEnvironmentVariable("MONO_PATH", sBin)
+        Using t As Timer = Repondre(Messages, Sub(Boite)
+                                                  If Boite.GetType.Name <> "frmHoteSelect" Then Messages.Add(Boite.GetType.Name) : Boite.Close() : Exit Sub
+                                                  Dim grd As DataGridView = Boite.Controls.OfType(Of DataGridView)().First()
+                                                  If grd.DataSource Is Nothing Then Exit Sub
+                                                  For Each r As DataRowView In CType(grd.DataSource, DataView)
+                                                      If CInt(r("Hote_Id")) = 990771 Then r("Selection") = True : r.EndEdit()
+                                                  Next
+                                                  Boite.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+                                              End Sub)
+            f.Show()
+            Application.DoEvents()
+            ModulesTests.Ctrl(Of Infragistics.Win.UltraWinGrid.UltraCombo)(f, "cboAppli").Value = CInt(Appli.Self)
+            ModulesTests.Ctrl(Of VELRELIA.ControlsLook.TS_ComboEtab)(f, "cboEtab").Value = 1
+            ModulesTests.Ctrl(Of Infragistics.Win.UltraWinGrid.UltraCombo)(f, "cboUsage").Value = CInt(Usage.Dejeuner)
+            Cliquer(f, "cmdSelectHote")
+            Cliquer(f, "cmdOk")
+        End Using
+        Return Messages
+    End Function
+
+    ' Appliquer les informations actuelles des fiches (frmRecalculTout) : le passage prend le tarif
+    ' actuel de l'hôte (libellé, prix) ; le rapport compte le passage.
+    <Fact>
+    Public Sub InformationsActuellesDesFichesAppliqueesAuxPassages()
+        ModulesTests.Demarrer()
+        ModulesTests.Executer(NettoyerRecalcul)
+        Dim Remettre As String = SelfInstalle()
+        Dim sMonoPath As String = Environment.GetEnvironmentVariable("MONO_PATH")
+        Variables.fMain = New FenetrePrincipale
+        Dim f As New VELRELIA.TSMaintenance.frmRecalculTout
+        Try
+            Dim Messages As List(Of String) = RecalculerUnDejeuner(f)
             Assert.True(Messages.Count = 1, String.Join(" | ", Messages))
-            ' La ligne du restaurant du passage prend le tarif actuel de l'hôte (libellé, prix).
-            Assert.Equal("400 ZZ recalcul", CStr(ModulesTests.Valeur(sLigneResto)))
+            Assert.Equal("400 ZZ recalcul", CStr(ModulesTests.Valeur(LigneResto)))
             Assert.Contains("Nombre de passages total : 1", LireRapport())
         Finally
-            If f IsNot Nothing Then f.Dispose()
-            fMain.Dispose()
+            f.Dispose()
+            CType(Variables.fMain, Form).Dispose()
             Variables.fMain = Nothing
             Environment.SetEnvironmentVariable("MONO_PATH", sMonoPath)
-            ModulesTests.Executer(Nettoyer.ToArray)
+            ModulesTests.Executer(NettoyerRecalcul)
+            ModulesTests.Executer(Remettre)
+        End Try
+    End Sub
+
+    ' Recalculer les prix des passages (frmRecalculPassageModeTarif) : le passage prend le tarif
+    ' actuel de l'hôte ; le rapport le compte parmi les passages modifiés.
+    <Fact>
+    Public Sub ModeEtTarifActuelsAppliquesAuxPassages()
+        ModulesTests.Demarrer()
+        ModulesTests.Executer(NettoyerRecalcul)
+        Dim Remettre As String = SelfInstalle()
+        Dim sMonoPath As String = Environment.GetEnvironmentVariable("MONO_PATH")
+        Variables.fMain = New FenetrePrincipale
+        Dim f As New VELRELIA.TSMaintenance.frmRecalculPassageModeTarif
+        Try
+            Dim Messages As List(Of String) = RecalculerUnDejeuner(f)
+            Assert.True(Messages.Count = 1, String.Join(" | ", Messages))
+            Assert.Equal("400 ZZ recalcul", CStr(ModulesTests.Valeur(LigneResto)))
+            Assert.Contains("Nombre de passages modifiés : 1", LireRapport())
+        Finally
+            f.Dispose()
+            CType(Variables.fMain, Form).Dispose()
+            Variables.fMain = Nothing
+            Environment.SetEnvironmentVariable("MONO_PATH", sMonoPath)
+            ModulesTests.Executer(NettoyerRecalcul)
+            ModulesTests.Executer(Remettre)
         End Try
     End Sub
 
