@@ -2407,7 +2407,7 @@ Public Enum Usage
     Nimporte = 69
     NoirEtBlancA3 = A3
     NoirEtBlancA4 = A4
-    None = 70
+    None = Tous
     NonSpecifie = 71
     NotDef = 72
     Pdej = Petit_Dejeuner
