@@ -355,7 +355,8 @@ Public Class MaintenanceTests
     ''' sauvegardée (BIN\SauveTS.exe, avec MONO_PATH comme pour l'archivage) avant le traitement.
     ''' Rend les messages relevés ; le rapport reste ouvert.
     ''' </summary>
-    Private Shared Function RecalculerUnDejeuner(ByVal f As VELRELIA.Forms.PopupTS) As List(Of String)
+    Private Shared Function RecalculerUnDejeuner(ByVal f As VELRELIA.Forms.PopupTS, Optional ByVal TarifAvantLePassage As Boolean = False, Optional ByVal ApresLePassage As String = "SELECT 1") As List(Of String)
+        If TarifAvantLePassage Then ModulesTests.Executer("INSERT INTO TSC_HoteTarif (Tarif_Id, Hote_Id) VALUES (990771, 990771)")
         ModulesTests.Executer("INSERT INTO TSC_Compte (Compte_Id, Compte_Cpt_Affect, Compte_Lib) VALUES (990771, '4111', 'Self élèves'), (990772, '7061', 'Repas élèves')", _
                               "INSERT INTO TSC_CptAffect (CptAffect_Id, Etab_Id, Compte_Id, CptAffect_Application) VALUES (990771, 1, 990771, " & CInt(CompteAffecte.SelfEleves) & "), (990772, 1, 990772, " & CInt(CompteAffecte.SelfEleves) & ")", _
                               "INSERT INTO TSF_HoteInfos (HoteInfos_Id) VALUES (990771)", _
@@ -378,8 +379,11 @@ Public Class MaintenanceTests
             fSelf.Dispose()
         End Using
         Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
-        Assert.NotEqual("400 ZZ recalcul", CStr(ModulesTests.Valeur(LigneResto)))
-        ModulesTests.Executer("INSERT INTO TSC_HoteTarif (Tarif_Id, Hote_Id) VALUES (990771, 990771)")
+        If Not TarifAvantLePassage Then
+            Assert.NotEqual("400 ZZ recalcul", CStr(ModulesTests.Valeur(LigneResto)))
+            ModulesTests.Executer("INSERT INTO TSC_HoteTarif (Tarif_Id, Hote_Id) VALUES (990771, 990771)")
+        End If
+        ModulesTests.Executer(ApresLePassage)
 
         Dim sBin As String = Path.GetDirectoryName(GetType(MaintenanceTests).Assembly.Location)
         Process.Start("ln", "-sfn """ & sBin & """ """ & Path.Combine(Variables.AppDir, "BIN") & """").WaitForExit()
@@ -453,5 +457,43 @@ Public Class MaintenanceTests
             ModulesTests.Executer(Remettre)
         End Try
     End Sub
+
+    ' Recalculer les aides aux repas (frmRecalculAide) : un déjeuner à 4,00 passé avant que l'hôte
+    ' ait droit à une aide de 1,50 (AID_HoteAide) ; l'aide est ajoutée au passage (la ligne de
+    ' l'aide, sa source), le débit de l'hôte baisse d'autant.
+    <Fact>
+    Public Sub AideAppliqueeAuxRepasDejaPasses()
+        ModulesTests.Demarrer()
+        Dim Aide() As String = {"DELETE FROM AID_HoteAide WHERE Hote_Id = 990771", "DELETE FROM AID_Aide WHERE Aide_Id = 990771", "DELETE FROM AID_Source WHERE Source_Id = 990771", "DELETE FROM TSC_Compte WHERE Compte_Id = 990773"}
+        ModulesTests.Executer(NettoyerRecalcul)
+        ModulesTests.Executer(Aide)
+        Dim Remettre As String = SelfInstalle()
+        Dim sMonoPath As String = Environment.GetEnvironmentVariable("MONO_PATH")
+        Variables.fMain = New FenetrePrincipale
+        Dim f As New VELRELIA.TSMaintenance.frmRecalculAide
+        Try
+            ModulesTests.Executer("INSERT INTO TSC_Compte (Compte_Id, Compte_Cpt_Affect, Compte_Lib) VALUES (990773, '4411', 'Aide essai')", _
+                                  "INSERT INTO AID_Source (Source_Id, Source_Lib, Compte_Id) VALUES (990771, 'Source essai', 990773)", _
+                                  "INSERT INTO AID_Aide (Aide_Id, Source_Id, Aide_Usage, Aide_Mnt_Aide) VALUES (990771, 990771, " & CInt(Usage.Dejeuner) & ", 150)")
+            Dim Messages As List(Of String) = RecalculerUnDejeuner(f, True, "INSERT INTO AID_HoteAide (Hote_Id, Aide_Id, HoteAide_Date_Debut) VALUES (990771, 990771, CURRENT_DATE - 30)")
+            Dim sRapport As String = LireRapport()
+            Assert.True(Messages.Count = 1, String.Join(" | ", Messages) & sRapport)
+            ' Crédit du repas (compte produit), débit de l'hôte, débit de l'aide (compte de la source).
+            Assert.Equal("-/400/-/990772 250/-/-/990771 150/-/990771/990773", Montants990771())
+            Assert.Contains("Nombre de passages modifiés : 1", sRapport)
+        Finally
+            f.Dispose()
+            CType(Variables.fMain, Form).Dispose()
+            Variables.fMain = Nothing
+            Environment.SetEnvironmentVariable("MONO_PATH", sMonoPath)
+            ModulesTests.Executer(NettoyerRecalcul)
+            ModulesTests.Executer(Aide)
+            ModulesTests.Executer(Remettre)
+        End Try
+    End Sub
+
+    Private Shared Function Montants990771() As String
+        Return CStr(ModulesTests.Valeur("SELECT string_agg(COALESCE(Journal_Mnt_Debit::text, '-') || '/' || COALESCE(Journal_Mnt_Credit::text, '-') || '/' || COALESCE(Aide_Id::text, '-') || '/' || COALESCE(Compte_Id::text, '-'), ' ' ORDER BY Journal_Id) FROM TSC_Journal WHERE Hote_Id = 990771"))
+    End Function
 
 End Class
