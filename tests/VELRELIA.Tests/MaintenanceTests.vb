@@ -321,7 +321,7 @@ Public Class MaintenanceTests
             End Using
             Assert.True(Messages.Count = 2, String.Join(" | ", Messages))
             Assert.Contains("archiver l'année scolaire", Messages(0))
-            Assert.Contains("utilisateurs sont connectés à la base", Messages(1))
+            Assert.Matches("Restauration impossible :\s+\d+ utilisateurs? (est|sont) connectés? à la base", Messages(1))
             Assert.Contains("Sauvegarde terminée", File.ReadAllText(Directory.GetFiles(sTemp, "save_Av_Archive_*.txt").Single))
             Assert.True(ModulesTests.Ctrl(Of Control)(f, "cmdArchiver").Enabled)
         Finally
