@@ -605,6 +605,9 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public ReadOnly Property DataChanged As Boolean
             Get
+                ' a row of a child band: its row of the child table was changed
+                Dim dr As DataRow = TryCast(_listObject, DataRow)
+                If _ligne Is Nothing AndAlso dr IsNot Nothing Then Return dr.RowState = DataRowState.Modified OrElse dr.RowState = DataRowState.Added
                 If _ligne Is Nothing Then Return False
                 Dim drv As DataRowView = TryCast(_ligne.DataBoundItem, DataRowView)
                 If drv IsNot Nothing AndAlso (drv.IsEdit OrElse drv.IsNew OrElse drv.Row.RowState = DataRowState.Modified OrElse drv.Row.RowState = DataRowState.Added) Then Return True
