@@ -13,7 +13,8 @@ Public Class ClefTests
     Private Shared Sub Preparer()
         ModulesTests.Demarrer()
         Nettoyer()
-        ModulesTests.Executer("INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre) VALUES (990731, 1, 0, 0, 'ZZCLEF', 'Un')",
+        ModulesTests.Executer("INSERT INTO TSF_HoteInfos (HoteInfos_Id, HoteInfos_EreAdr1, HoteInfos_EreCld, HoteInfos_EreLCom) VALUES (990731, '1 rue des Clés', '67000', 'STRASBOURG')",
+                 "INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre, HoteInfos_Id) VALUES (990731, 1, 0, 0, 'ZZCLEF', 'Un', 990731)",
                  "INSERT INTO GCL_Batiment (Batiment_Id, Etab_Id, Batiment_Lib) VALUES (990731, 1, 'Bât essai')",
                  "INSERT INTO GCL_Porte (Porte_Id, Batiment_Id, Porte_Lib) VALUES (990731, 990731, 'Porte essai'), (990732, 990731, 'Porte essai 2')",
                  "INSERT INTO GCL_CategorieClef (CategorieClef_Id, CategorieClef_Lib) VALUES (990731, 'Cat essai')",
@@ -33,7 +34,7 @@ Public Class ClefTests
                  "DELETE FROM GCL_Batiment WHERE Batiment_Lib LIKE 'Bât essai%'",
                  "DELETE FROM GCL_CategorieClef WHERE CategorieClef_Lib LIKE 'Cat essai%'",
                  "DELETE FROM GCL_FournisseurClef WHERE FournisseurClef_Lib LIKE 'Fourn essai%'",
-                 "DELETE FROM TSF_Hote WHERE Hote_Id = 990731")
+                 "DELETE FROM TSF_Hote WHERE Hote_Id = 990731", "DELETE FROM TSF_HoteInfos WHERE HoteInfos_Id = 990731")
     End Sub
 
     ' Onglet Hôte : l'hôte qui détient une clé, la clé, la porte qu'elle ouvre.
@@ -312,7 +313,8 @@ Public Class ClefTests
     End Sub
 
     ' Onglet Clés de la fiche (TS_HoteClef, comme frmHote le charge) : les clés de l'hôte, la clé
-    ' échue marquée, les portes de la clé choisie.
+    ' échue marquée, les portes de la clé choisie ; Attestation : la lettre (modèles RTF 704 de
+    ' EditionDir, écrits par l'éditeur RTF) est montrée dans l'aperçu avec la clé.
     <Fact>
     Public Sub ClefsDeLaFicheDeLHote()
         Preparer()
@@ -321,6 +323,9 @@ Public Class ClefTests
         Dim fHote As New Form With {.Size = New Size(620, 600)}
         Dim Onglet As New VELRELIA.TSClef.TS_HoteClef
         Try
+            For Each Modele As String In {"_Attestation", "_AttestationVisa"}
+                System.IO.File.WriteAllText(Variables.EditionDir & "\704" & Modele & ".rtf", "{\rtf1 " & Modele & "}")
+            Next
             Using t As Timer = ModulesTests.FermerBoites(Messages)
                 fHote.Controls.Add(Onglet)
                 fHote.Show()
@@ -331,14 +336,94 @@ Public Class ClefTests
                 Onglet.ChargeClef()
                 Application.DoEvents()
                 Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+                Dim grd As TS_Grid = ModulesTests.Ctrl(Of TS_Grid)(Onglet, "grdHoteClef")
+                Assert.Equal({"Clé essai"}, Textes(grd, "FamilleClef_Lib"))
+                Assert.True(CBool(grd.Rows(0).Cells("Expire").Value))
+                Assert.Equal({"Porte essai"}, Textes(ModulesTests.Ctrl(Of TS_Grid)(Onglet, "grdHotePorte"), "Porte_Lib"))
+                ModulesTests.Ctrl(Of Infragistics.Win.Misc.UltraButton)(Onglet, "cmdEditionHoteClefAttestation").PerformClick()
+                Application.DoEvents()
             End Using
-            Dim grd As TS_Grid = ModulesTests.Ctrl(Of TS_Grid)(Onglet, "grdHoteClef")
-            Assert.Equal({"Clé essai"}, Textes(grd, "FamilleClef_Lib"))
-            Assert.True(CBool(grd.Rows(0).Cells("Expire").Value))
-            Assert.Equal({"Porte essai"}, Textes(ModulesTests.Ctrl(Of TS_Grid)(Onglet, "grdHotePorte"), "Porte_Lib"))
+            Assert.True(Messages.Count = 1 AndAlso Messages(0) = "frmCrystal", String.Join(" | ", Messages))
+            Assert.Contains("Clé essai", System.IO.File.ReadAllText(Variables.EditionDir & "\704.xml"))
         Finally
             Onglet.Dispose()
             fHote.Dispose()
+            Nettoyer()
+        End Try
+    End Sub
+
+    ' Onglet Edition, Hôtes : la liste des porteurs et de leurs clés, Imprimer ; l'aperçu
+    ' (frmCrystal) montre le prêt écrit dans EditionDir\701.xml.
+    <Fact>
+    Public Sub ListeDesPorteursImprimee()
+        Preparer()
+        ModulesTests.Executer("INSERT INTO GCL_Pret (Clef_Id, Hote_Id, Pret_Debut) VALUES (990731, 990731, CURRENT_DATE)")
+        Dim Messages As New List(Of String)
+        Dim fMain As New Form
+        Dim f As New VELRELIA.TSClef.frmClef
+        Dim Apercu As String = ""
+        Variables.fMain = New With {.ProgressBar = New ProgressBar}
+        Try
+            Using t As Timer = ModulesTests.FermerBoites(Messages, Sub(dlg)
+                                                                      If TypeOf dlg Is VELRELIA.Crystal.frmCrystal Then Apercu = System.IO.File.ReadAllText(Variables.EditionDir & "\701.xml")
+                                                                      Messages.Add(dlg.GetType.Name)
+                                                                      dlg.Close()
+                                                                  End Sub)
+                ModulesTests.Ouvrir(fMain, f)
+                f.AfficheEdit()
+                Application.DoEvents()
+                ModulesTests.Ctrl(Of UltraTabControl)(f, "tabEdition").Tabs("Hote").Selected = True
+                Application.DoEvents()
+                CType(ModulesTests.Ctrl(Of Control)(f, "optEditionHote"), Object).Value = "HoteListeClefsDetenues"
+                ModulesTests.Ctrl(Of TS_BoutonPrint)(f, "cmdEditionHoteImprimer").PerformClick()
+                For i As Integer = 1 To 50
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(100)
+                    If Messages.Contains("frmCrystal") Then Exit For
+                Next
+            End Using
+            Assert.Equal({"frmCrystal"}, Messages.Where(Function(m) m <> "frmStopTraitement").ToArray)
+            Assert.Contains("Clé essai", Apercu)
+        Finally
+            Variables.fMain = Nothing
+            f.Dispose()
+            fMain.Dispose()
+            Nettoyer()
+        End Try
+    End Sub
+
+    ' Onglet Edition, Prêts : Détail du prêt choisi (frmAttribuerClef sur sa clé), Modifier, la
+    ' date de retour, Valider ; elle est enregistrée (GCL_Pret), le début du prêt reste.
+    <Fact>
+    Public Sub DateDeRetourDuPretModifiee()
+        Preparer()
+        ModulesTests.Executer("INSERT INTO GCL_Pret (Clef_Id, Hote_Id, Pret_Debut) VALUES (990731, 990731, CURRENT_DATE - 3)")
+        Dim Messages As New List(Of String)
+        Dim fMain As New Form
+        Dim f As New VELRELIA.TSClef.frmClef
+        Try
+            Using t As Timer = ModulesTests.FermerBoites(Messages, Sub(dlg)
+                                                                      If Not TypeOf dlg Is VELRELIA.TSClef.frmAttribuerClef Then Messages.Add(dlg.GetType.Name) : dlg.Close() : Return
+                                                                      Dim grd As TS_Grid = ModulesTests.Ctrl(Of TS_Grid)(dlg, "grdClefsDetenues")
+                                                                      Dim Boutons As TS_BoutonsEditDetail = ModulesTests.Ctrl(Of TS_BoutonsEditDetail)(dlg, "BoutonsAttribuerClef")
+                                                                      Boutons.PerformModifierClick()
+                                                                      Ligne(grd, "Clef_Id", 990731).ChildBands(0).Rows(0).Cells("Pret_Fin").Value = Today.AddDays(10)
+                                                                      grd.UpdateData()
+                                                                      Boutons.PerformValiderClick()
+                                                                      dlg.Close()
+                                                                  End Sub)
+                ModulesTests.Ouvrir(fMain, f)
+                f.AfficheEdit("Pret", 990731)
+                Application.DoEvents()
+                ModulesTests.Ctrl(Of Infragistics.Win.Misc.UltraButton)(f, "cmdEditionPretDetailPret").PerformClick()
+                Application.DoEvents()
+                Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+            End Using
+            Assert.Equal(Today.AddDays(10), CDate(ModulesTests.Valeur("SELECT Pret_Fin FROM GCL_Pret WHERE Hote_Id = 990731 AND Clef_Id = 990731")))
+            Assert.Equal(Today.AddDays(-3), CDate(ModulesTests.Valeur("SELECT Pret_Debut FROM GCL_Pret WHERE Hote_Id = 990731 AND Clef_Id = 990731")))
+        Finally
+            f.Dispose()
+            fMain.Dispose()
             Nettoyer()
         End Try
     End Sub
