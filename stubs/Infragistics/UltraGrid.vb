@@ -964,7 +964,9 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public Function Delete(ByVal displayPrompt As Boolean) As Boolean
             If _ligne Is Nothing OrElse _ligne.Index < 0 OrElse _ligne.IsNewRow Then Return False
-            _grid.Rows.Lignes.Remove(_ligne)
+            ' a bound row leaves its list, and the grid follows (Mono's grid would only drop its own row)
+            Dim drv As DataRowView = TryCast(_ligne.DataBoundItem, DataRowView)
+            If drv IsNot Nothing Then drv.Delete() Else _grid.Rows.Lignes.Remove(_ligne)
             Return True
         End Function
 
