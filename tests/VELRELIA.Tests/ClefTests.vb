@@ -110,8 +110,9 @@ Public Class ClefTests
         End Try
     End Sub
 
-    ' Onglet Clé, Prêter des clés (frmAttribuerHote) : l'hôte passé aux porteurs, Valider ; il a le
-    ' premier exemplaire libre de la famille, l'autre reste libre.
+    ' Onglet Clé, Prêter des clés (frmAttribuerHote) : le porteur rendu aux hôtes, un autre hôte
+    ' passé aux porteurs, Valider ; la clé rendue est le premier exemplaire libre, le nouveau
+    ' porteur l'a.
     <Fact>
     Public Sub FamilleDeClefPreteeAUnHote()
         Preparer()
@@ -123,6 +124,8 @@ Public Class ClefTests
         Try
             Using t As Timer = ModulesTests.FermerBoites(Messages, Sub(dlg)
                                                                       If Not TypeOf dlg Is VELRELIA.TSClef.frmAttribuerHote Then Messages.Add(dlg.GetType.Name) : dlg.Close() : Return
+                                                                      Ligne(ModulesTests.Ctrl(Of TS_Grid)(dlg, "grdPorteurs"), "Hote_Id", 990731)
+                                                                      ModulesTests.Ctrl(Of Button)(dlg, "cmdSupprimer").PerformClick()
                                                                       Ligne(ModulesTests.Ctrl(Of TS_Grid)(dlg, "grdHotes"), "Hote_Id", 990733)
                                                                       ModulesTests.Ctrl(Of Button)(dlg, "cmdAjouter").PerformClick()
                                                                       ModulesTests.Ctrl(Of TS_BoutonsEditDetail)(dlg, "BoutonsAttribuerHote").PerformValiderClick()
@@ -136,8 +139,8 @@ Public Class ClefTests
                 Application.DoEvents()
                 Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
             End Using
-            Assert.Equal(990732L, CLng(ModulesTests.Valeur("SELECT Clef_Id FROM GCL_Pret WHERE Hote_Id = 990733")))
-            Assert.Equal({"Deux", "Un"}, ModulesTests.Ctrl(Of TS_Grid)(f, "grdClefHote").Rows.Cast(Of UltraGridRow).Select(Function(r) CStr(r.Cells("Hote_Elepre").Value)).OrderBy(Function(x) x).ToArray)
+            Assert.Equal("990731", CStr(ModulesTests.Valeur("SELECT string_agg(Hote_Id || ':' || Clef_Id, ',') FROM GCL_Pret WHERE Hote_Id IN (990731, 990733)")).Replace("990733:", ""))
+            Assert.Equal({"Deux"}, Textes(ModulesTests.Ctrl(Of TS_Grid)(f, "grdClefHote"), "Hote_Elepre"))
         Finally
             f.Dispose()
             fMain.Dispose()
@@ -422,6 +425,42 @@ Public Class ClefTests
             Assert.Equal(Today.AddDays(10), CDate(ModulesTests.Valeur("SELECT Pret_Fin FROM GCL_Pret WHERE Hote_Id = 990731 AND Clef_Id = 990731")))
             Assert.Equal(Today.AddDays(-3), CDate(ModulesTests.Valeur("SELECT Pret_Debut FROM GCL_Pret WHERE Hote_Id = 990731 AND Clef_Id = 990731")))
         Finally
+            f.Dispose()
+            fMain.Dispose()
+            Nettoyer()
+        End Try
+    End Sub
+
+    ' Onglet Configuration, Clés : Supprimer une famille dont une clé est prêtée, Oui ; la
+    ' suppression est refusée (le message le dit) et la famille reste.
+    <Fact>
+    Public Sub FamilleEnPretNonSupprimee()
+        Preparer()
+        ModulesTests.Executer("INSERT INTO GCL_Pret (Clef_Id, Hote_Id, Pret_Debut) VALUES (990731, 990731, CURRENT_DATE)")
+        Dim Messages As New List(Of String)
+        Dim fMain As New Form
+        Dim f As New VELRELIA.TSClef.frmClef
+        ' La personne répond Oui à la confirmation ; les autres messages sont relevés.
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each Boite As Form In Application.OpenForms.Cast(Of Form).Where(Function(b) b.Visible AndAlso b.Modal).ToList()
+                                   Dim Oui As Button = Boite.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Yes" OrElse b.Text = "Oui")
+                                   If Oui IsNot Nothing Then Oui.PerformClick() : Continue For
+                                   Messages.Add(String.Join(" ", Boite.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                                   Boite.Close()
+                               Next
+                           End Sub
+        Try
+            t.Start()
+            ModulesTests.Ouvrir(fMain, f)
+            f.AfficheConfig("Cle", 990731)
+            Application.DoEvents()
+            ModulesTests.Ctrl(Of TS_BoutonsEditDetail)(f, "BoutonsConfigClef").PerformSupprimerClick()
+            Application.DoEvents()
+            Assert.Contains("des clés de ce type sont actuellement en prêt", String.Join(" | ", Messages))
+            Assert.Equal(2L, CLng(ModulesTests.Valeur("SELECT COUNT(*) FROM GCL_Clef WHERE FamilleClef_Id = 990731")))
+        Finally
+            t.Dispose()
             f.Dispose()
             fMain.Dispose()
             Nettoyer()
