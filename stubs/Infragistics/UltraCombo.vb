@@ -83,6 +83,8 @@ Namespace Infragistics.Win.UltraWinGrid
                 Dim dm As String = DisplayMember
                 _enLiaison = True
                 Try
+                    ' the same list again (DataBind after the caller added to it): the list box binds it anew
+                    If src IsNot Nothing AndAlso MyBase.DataSource Is src Then MyBase.DataSource = Nothing
                     MyBase.DataSource = src
                     If src IsNot Nothing Then
                         If Not String.IsNullOrEmpty(dm) Then MyBase.DisplayMember = dm
