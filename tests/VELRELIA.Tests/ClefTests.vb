@@ -134,6 +134,7 @@ Public Class ClefTests
                 ModulesTests.Ouvrir(fMain, f)
                 ModulesTests.Ctrl(Of UltraTabControl)(f, "tabClef").Tabs("Cle").Selected = True
                 Application.DoEvents()
+                Assert.Equal("Toutes les catégories", ModulesTests.Ctrl(Of UltraCombo)(f, "cboCategorie").Text)
                 Ligne(ModulesTests.Ctrl(Of TS_Grid)(f, "grdClefClef"), "FamilleClef_Id", 990731)
                 ModulesTests.Ctrl(Of Infragistics.Win.Misc.UltraButton)(f, "cmdAttribuerHote").PerformClick()
                 Application.DoEvents()
