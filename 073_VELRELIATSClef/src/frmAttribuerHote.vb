@@ -41,8 +41,6 @@ Public Class frmAttribuerHote
     _ModeModif = ModeModif
   End Sub
 
-  Public Event ModeSaisieChanged(ByVal Saisie As Boolean)
-
 #Region "Evènements"
 
   Private Sub frmAttribuerHote_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -71,21 +69,18 @@ Public Class frmAttribuerHote
   Private Sub BoutonsAttribuerHote_ModifierClick() Handles BoutonsAttribuerHote.ModifierClick
     cmdAjouter.Visible = True
     cmdSupprimer.Visible = True
-    RaiseEvent ModeSaisieChanged(True)
   End Sub
 
   Private Sub BoutonsAttribuerHote_ValiderClick() Handles BoutonsAttribuerHote.ValiderClick
     If BoutonsAttribuerHote.ModeEdit = ModeEdit.Enabled Then UpdateAttributionsHote()
     cmdAjouter.Visible = False
     cmdSupprimer.Visible = False
-    RaiseEvent ModeSaisieChanged(False)
     SelectListesHote()
   End Sub
 
   Private Sub BoutonsAttribuerHote_AnnulerClick() Handles BoutonsAttribuerHote.AnnulerClick
     cmdAjouter.Visible = False
     cmdSupprimer.Visible = False
-    RaiseEvent ModeSaisieChanged(False)
     SelectListesHote()
   End Sub
 
