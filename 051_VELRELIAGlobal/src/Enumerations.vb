@@ -2306,6 +2306,8 @@ Public Enum TypeHote
     NonPrecis = NonDefini
     Regime = 94
     Groupe = 95
+    Service = 96
+    Receptionnaire = 97
 End Enum
 
 ''' <summary>
@@ -2539,4 +2541,12 @@ End Enum
 ''' </summary>
 Public Enum Acteur
     AutoLavage = 0
+End Enum
+
+''' <summary>
+''' Bits of TSF_ExploitSelf.ExploitSelf_Autorisations that the host record (074) reads by name. The self's
+''' configuration (078 frmSelf) sets bits 1 to 34 and none of these: they stay off.
+''' </summary>
+Public Enum ExploitSelfAutorisations
+    ReservNonModif = 35
 End Enum
