@@ -136,6 +136,9 @@ Public Class frmHoteSelect
         End Set
     End Property
 
+    ''' <summary>L'application pour laquelle on choisit les hôtes (l'opposition de TSGlobal.frmHoteOpposition).</summary>
+    Public Property Appli As Integer
+
     ''' <summary>Les identifiants des hôtes cochés, séparés par des virgules.</summary>
     Public ReadOnly Property Valeur() As String
         Get
