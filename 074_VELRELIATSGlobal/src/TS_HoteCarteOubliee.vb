@@ -194,7 +194,7 @@ Public Class TS_HoteCarteOubliee
             End If
 
             'Impression du Ticket de remplacement
-            objTick = New frmTransPIC(PrinterMode.ModeDestockageCJ, Appli.exeCentrale)
+            objTick = New frmTransPIC(0, Appli.Kiosk)
             objTick.ImprimerCarteJetable(0, datas)
             objTick.FermerPortRS232()
 

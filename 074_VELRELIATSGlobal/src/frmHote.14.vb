@@ -319,7 +319,7 @@ Partial Public Class frmHote
                                 If cboMode.Value = VELRELIA.Global.Mode.Prestation Then		' Si ce mode est de type prestataire
                                     ' Asks for confirmation when the new mode is Mode.Prestation
                                     ' and the RENMEMEX application is not activated.
-                                    If Not VELRELIA.Global.Variables.ListAppli.Item(VELRELIA.Global.enumAppliTS.RENMEMEX).IsActivate() Then	' Si l'appli RENMEMEX n'est pas activée
+                                    If Not VELRELIA.Global.Variables.ListAppli.Item(VELRELIA.Global.Appli.DroitConstates).IsActivate() Then	' Si l'appli RENMEMEX n'est pas activée
                                         If MessageBox.Show("Cet hôte utilise une qualité liée à RENMEMEX (" & cboRegime.Text & ") à la prestation." & vbCrLf & "Vous êtes sur le point de le basculer en mode Forfait alors que le module Droits Constatés n'est pas activé dans votre installation LorbeVo." & vbCrLf & "Etes-vous sûr de vouloir le basculer en mode Forfait ?", Application.ProductName, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then Return False
                                     End If
                                 End If

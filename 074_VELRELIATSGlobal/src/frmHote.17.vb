@@ -327,7 +327,7 @@ Partial Public Class frmHote
             value = CInt(rowTemp.Item("HoteProfil_Photocopie"))
 
             If value <> 0 Then
-                If IsBitTrue(value, EnumPhotocop.Photocop) = True Then
+                If Photocop.IsPhotocopAutorise(value) = True Then
                     imgPhotocop.Visible = True
                 End If
             End If
@@ -454,10 +454,10 @@ Partial Public Class frmHote
 
         Select Case tabConfiguration.SelectedTab.Key
             Case "Opposition"
-                AccesTab(Acces.Consult, tabConfiguration.Tabs.Item("Opposition"))
-                BoutonsOpposition.AccesBoutons(Acces.Consult)
-                lnkPropagerOpposition.AccesBoutons(Acces.Consult)
-                AccesControl(Acces.Consult, cmdNettoyerOpposition)
+                AccesTab(Droit.lecture, tabConfiguration.Tabs.Item("Opposition"))
+                BoutonsOpposition.AccesBoutons(Droit.lecture)
+                lnkPropagerOpposition.AccesBoutons(Droit.lecture)
+                AccesControl(Droit.lecture, cmdNettoyerOpposition)
 
                 BoutonsOpposition.ModeEdit = ControlsLook.ModeEdit.Consult
                 grdOpposition.ModeEdit = ControlsLook.ModeEdit.Consult
@@ -467,10 +467,10 @@ Partial Public Class frmHote
                 SelectListeOpposition()
 
             Case "Quota"
-                AccesTab(Acces.Consult, tabConfiguration.Tabs.Item("Quota"))
-                BoutonsQuota.AccesBoutons(Acces.Consult)
-                lnkPropagerQuota.AccesBoutons(Acces.Consult)
-                AccesControl(Acces.Consult, cmdNettoyerQuota)
+                AccesTab(Droit.lecture, tabConfiguration.Tabs.Item("Quota"))
+                BoutonsQuota.AccesBoutons(Droit.lecture)
+                lnkPropagerQuota.AccesBoutons(Droit.lecture)
+                AccesControl(Droit.lecture, cmdNettoyerQuota)
 
                 BoutonsQuota.ModeEdit = ControlsLook.ModeEdit.Consult
                 grdQuota.ModeEdit = ControlsLook.ModeEdit.Consult
@@ -480,8 +480,8 @@ Partial Public Class frmHote
                 SelectListeQuota()
 
             Case "Majoration"
-                AccesTab(MENU_HOTE_Majoration, tabConfiguration.Tabs.Item("Majoration"))
-                BoutonsMajoration.AccesBoutons(MENU_HOTE_Majoration)
+                AccesTab(Droit.mnuConfigMajoration, tabConfiguration.Tabs.Item("Majoration"))
+                BoutonsMajoration.AccesBoutons(Droit.mnuConfigMajoration)
 
                 BoutonsMajoration.ModeEdit = ControlsLook.ModeEdit.Consult
                 grdMajoration.ModeEdit = ControlsLook.ModeEdit.Consult
@@ -490,9 +490,9 @@ Partial Public Class frmHote
                 SelectListeMajorationHistorique()
 
             Case "Planning"
-                AccesTab(Acces.Consult, tabConfiguration.Tabs.Item("Planning"))
-                BoutonsPlanningPresence.AccesBoutons(Acces.Consult)
-                lnkPropagerPlanning.AccesBoutons(Acces.Consult)
+                AccesTab(Droit.lecture, tabConfiguration.Tabs.Item("Planning"))
+                BoutonsPlanningPresence.AccesBoutons(Droit.lecture)
+                lnkPropagerPlanning.AccesBoutons(Droit.lecture)
 
                 BoutonsPlanningPresence.ModeEdit = ControlsLook.ModeEdit.Consult
 
@@ -524,7 +524,7 @@ Partial Public Class frmHote
                 SelectPlanning()
 
             Case "RIB"
-                AccesTab(Acces.Administrateur, tabConfiguration.Tabs.Item("RIB"))
+                AccesTab(Droit.Administrateur, tabConfiguration.Tabs.Item("RIB"))
                 ' The control gets the host, the lock state and the establishment before
                 ' ChargeRib, which loads with these values.
                 ctrlHoteRib.Hote_Id = _Hote_Id
@@ -533,14 +533,14 @@ Partial Public Class frmHote
                 ctrlHoteRib.ChargeRib()
 
             Case "Message"
-                BoutonsMessage.AccesBoutons(MENU_HOTE_Messagerie)
+                BoutonsMessage.AccesBoutons(Droit.mnuFichierMessage)
                 BoutonsMessage.ModeEdit = ControlsLook.ModeEdit.Consult
                 grdMessage.ModeEdit = ControlsLook.ModeEdit.Consult
                 SelectListeMessage()
 
             Case "EspaceNum"
-                AccesTab(MENU_HOTE_Messagerie, tabConfiguration.Tabs.Item("EspaceNum"))
-                BoutonsEspaceNum.AccesBoutons(MENU_HOTE_Messagerie)
+                AccesTab(Droit.mnuFichierMessage, tabConfiguration.Tabs.Item("EspaceNum"))
+                BoutonsEspaceNum.AccesBoutons(Droit.mnuFichierMessage)
                 SelectListeEspaceNum()
         End Select
 

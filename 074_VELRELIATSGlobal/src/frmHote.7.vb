@@ -413,7 +413,7 @@ Partial Public Class frmHote
     End Sub
     Private Sub grdOpposition_CellChange(ByVal sender As Object, ByVal e As CellEventArgs) Handles grdOpposition.CellChange
         If e.Cell.Column.Key.ToUpper = "Appli_Id".ToUpper Then
-            Dim _UsageDefaut As Integer = Variables.ConfigTS.Value("iDefautUsage", TypeDefaut.Aucun)
+            Dim _UsageDefaut As Integer = Variables.ConfigTS.Value("iDefautUsage", VELRELIA.Global.Usage.Tous)
             Dim _AppliId As Integer
 
             ' Appli_Id is found from the text shown in the cell by an exact match in the
@@ -435,7 +435,7 @@ Partial Public Class frmHote
     End Sub
 
     Private Sub BoutonsOpposition_AjouterClick() Handles BoutonsOpposition.AjouterClick
-        Dim _UsageDefaut As Integer = Variables.ConfigTS.Value("iDefautUsage", TypeDefaut.Aucun)
+        Dim _UsageDefaut As Integer = Variables.ConfigTS.Value("iDefautUsage", VELRELIA.Global.Usage.Tous)
 
         grdOpposition.ModeEdit = ModeEdit.Ajout
         ValideControlHote(True)

@@ -91,9 +91,9 @@ Partial Public Class frmHote
         Try
             ' Falls back to C:\VELRELIA when sCheminLocal is not configured.
             Dim Path As String = ConfigTS.Value("sCheminLocal", "C:\VELRELIA") & "\Bin\EditeurRTF.exe"
-            ' The template file is named after the numeric value of
-            ' EnumEdition.DonneesEspaceNum, e.g. value n opens EditionDir\n.rtf.
-            VELRELIA.IO.File.OpenRTF(Path, EditionDir & "\" & CInt(EnumEdition.DonneesEspaceNum) & ".rtf")
+            ' The template of the login letter that EspaceNum prints (ETATS.Paiement_Internet),
+            ' EditionDir\<number>.rtf.
+            VELRELIA.IO.File.OpenRTF(Path, EditionDir & "\" & CInt(Variables.ETATS.Paiement_Internet) & ".rtf")
         Catch ex As Exception
             MessageBox.Show(ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

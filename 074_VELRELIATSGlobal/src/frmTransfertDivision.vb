@@ -66,7 +66,7 @@ Public Class frmTransfertDivision
                     "FROM TSF_Hote " & _
                     vbTab & "LEFT JOIN TSF_Division ON TSF_Hote.Division_Id = TSF_Division.Division_Id " & _
                     "WHERE TSF_Hote.Hote_Supprime = False " & _
-                    vbTab & "AND TSF_Hote.Hote_Elecom <> " & CInt(GestionCOMStagiaire.SignificationCOM.Receptionnaire) & " "
+                    vbTab & "AND TSF_Hote.Hote_Elecom <> " & CInt(VELRELIA.Global.TypeHote.Receptionnaire) & " "
         ' Receptionnaire entries are always left out. Stagiaire entries are listed only when the
         ' UseStagiaire parameter is true.
         If CBool(ListParametre("UseStagiaire").Parametre_Valeur) = False Then
