@@ -214,6 +214,7 @@ Namespace Iocomp.Classes
 
         Public Sub New()
             Me.DoubleBuffered = True
+            Me.SetStyle(ControlStyles.SupportsTransparentBackColor, True)
             Me.Value.Changed = AddressOf Me.SurValeur
         End Sub
 
