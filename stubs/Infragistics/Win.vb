@@ -183,6 +183,8 @@ Namespace Infragistics.Win
                 Return _bold.ToString()
             End Get
             Set(ByVal value As String)
+                ' a resource the form's .resx does not hold reads as Nothing: the default
+                If String.IsNullOrEmpty(value) Then value = DefaultableBoolean.Default.ToString()
                 Bold = CType([Enum].Parse(GetType(DefaultableBoolean), value, True), DefaultableBoolean)
             End Set
         End Property
