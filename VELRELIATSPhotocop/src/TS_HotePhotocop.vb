@@ -10,6 +10,7 @@ Public Class TS_HotePhotocop
     Public Event ModeSaisieChanged(ByVal Saisie As Boolean)
 
     Private clsTarif As New VELRELIA.TSCompta.HoteTarif
+    Private rmLibelle As New System.Resources.ResourceManager("VELRELIA.Ressources.Libelle_TSCompta", GetType(VELRELIA.Ressources.Ressources).Assembly)
     Private HoteProfil_Id As Integer = -1
     ''' <summary>Les bits du profil que l'onglet ne montre pas restent tels quels.</summary>
     Private HoteProfil_Photocopie As Integer
@@ -27,6 +28,8 @@ Public Class TS_HotePhotocop
     ''' <summary>Charge le profil, le tarif et l'historique de l'hôte en cours.</summary>
     Public Sub ChargePhotocopie()
         clsTarif.Hote_Id = Hote_Id
+        clsTarif.rmLibelle = rmLibelle
+        clsTarif.ctrlName = "TS_HotePhotocop"
         clsTarif.Appli_Id = Appli.Photocopie
         SelectProfil()
         clsTarif.SelectComboTarif(cboPhotocopTarif)
