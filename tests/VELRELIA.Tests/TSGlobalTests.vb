@@ -1,0 +1,234 @@
+Imports Xunit
+Imports VELRELIA.Global
+Imports VELRELIA.ControlsLook
+Imports VELRELIA.TSGlobal
+Imports Infragistics.Win.UltraWinEditors
+Imports Infragistics.Win.UltraWinGrid
+Imports Infragistics.Win.UltraWinTabControl
+
+' 074 : la fiche de l'hôte et les données de référence de TS, menées comme une personne le ferait,
+' sur la base locale, les fenêtres ouvertes comme 072 les ouvre (ModulesTests.Ouvrir).
+Public Class TSGlobalTests
+
+    ''' <summary>
+    ''' La fenêtre principale (072 frmMain, pas encore dans la construction) pour ce que les fenêtres
+    ''' de 074 lui demandent par Variables.fMain : son menu, sa barre de progression, les rappels.
+    ''' </summary>
+    Public Class FenetreTS
+        Inherits Form
+        Public MenuTS As New Infragistics.Win.UltraWinToolbars.UltraToolbarsManager
+        Public ProgressBar As New TS_StatusProgressBar(New Infragistics.Win.UltraWinStatusBar.UltraStatusPanel)
+        Public Appels As New List(Of String)
+        Public Sub New()
+            For Each Cle As String In {"mnuFichierStat", "mnuComptaTransfert", "mnuComptaRembours", "mnuComptaPrelevement", "mnuEditIndividuel"}
+                MenuTS.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool(Cle))
+            Next
+        End Sub
+        Public Sub ChargeHote(ByVal Hote_EleCom As TypeHote, ByVal EtabId As Integer, ByVal HoteId As Integer)
+            Appels.Add("ChargeHote " & HoteId)
+        End Sub
+        Public Sub RefreshHote()
+            Appels.Add("RefreshHote")
+        End Sub
+        Public Sub InitDivision()
+            Appels.Add("InitDivision")
+        End Sub
+    End Class
+
+    Private Shared Azip As Object
+
+    Private Shared Sub Fixtures()
+        ModulesTests.Demarrer()
+        ' Le self est une application installée : la fiche ouvre son onglet après l'ajout d'un hôte.
+        Azip = ModulesTests.Valeur("SELECT Appli_Azip FROM TSF_Appli WHERE Appli_Id = 1")
+        ModulesTests.Executer("UPDATE TSF_Appli SET Appli_Azip = 'SELF' WHERE Appli_Id = 1 AND COALESCE(Appli_Azip, '') = ''")
+        Assert.True(GlobalInit.InitGlobalData("TS", True))
+        Variables.fMain = Nothing
+        ModulesTests.Executer("DELETE FROM TSF_HoteProfil WHERE Hote_Id IN (SELECT Hote_Id FROM TSF_Hote WHERE Hote_EleNom LIKE 'ZZGLOB%')", _
+                              "DELETE FROM TSF_Hote WHERE Hote_EleNom LIKE 'ZZGLOB%'", _
+                              "DELETE FROM TSF_Division WHERE Division_Id IN (990501, 990502)", "DELETE FROM TSF_Regime WHERE Regime_Id = 990501", _
+                              "INSERT INTO TSF_Niveau (Niveau_Id, Niveau_Lib) SELECT 10, 'ZZNIV' WHERE NOT EXISTS (SELECT 1 FROM TSF_Niveau WHERE Niveau_Id = 10)", _
+                              "INSERT INTO TSF_Division (Division_Id, Etab_Id, Division_Divcod, Division_Lib, Niveau_Id, Division_Sortante) VALUES (990501, 1, 'ZZ6A', 'Sixième A', 10, false), (990502, 1, 'ZZ6B', 'Sixième B', 10, false)", _
+                              "INSERT INTO TSF_Regime (Regime_Id, Regime_Lib) VALUES (990501, 'ZZDemi-pensionnaire')")
+    End Sub
+
+    Private Shared Sub Nettoyer()
+        If IsDBNull(Azip) OrElse CStr(Azip).Trim = "" Then ModulesTests.Executer("UPDATE TSF_Appli SET Appli_Azip = NULL WHERE Appli_Id = 1")
+        ModulesTests.Executer("DELETE FROM TSF_HoteProfil WHERE Hote_Id IN (SELECT Hote_Id FROM TSF_Hote WHERE Hote_EleNom LIKE 'ZZGLOB%')", _
+                              "DELETE FROM TSF_Hote WHERE Hote_EleNom LIKE 'ZZGLOB%'", _
+                              "DELETE FROM TSF_Division WHERE Division_Id IN (990501, 990502)", "DELETE FROM TSF_Regime WHERE Regime_Id = 990501", _
+                              "DELETE FROM TSF_Niveau WHERE Niveau_Lib = 'ZZNIV'")
+    End Sub
+
+    ''' <summary>Le contrôle que la fenêtre déclare sous ce nom (ses champs WithEvents).</summary>
+    Private Shared Function Champ(Of T)(ByVal f As Object, ByVal Nom As String) As T
+        Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic
+        Dim Type As Type = f.GetType
+        Do
+            Dim p As Reflection.PropertyInfo = Type.GetProperty(Nom, Flags Or Reflection.BindingFlags.DeclaredOnly)
+            If p IsNot Nothing Then Return CType(p.GetValue(f), T)
+            Dim c As Reflection.FieldInfo = Type.GetField(Nom, Flags Or Reflection.BindingFlags.DeclaredOnly)
+            If c IsNot Nothing Then Return CType(c.GetValue(f), T)
+            Type = Type.BaseType
+        Loop
+    End Function
+
+    ''' <summary>Répond Oui aux questions (boîtes de message) et relève les autres boîtes, fermées.</summary>
+    Private Shared Function RepondreOui(ByVal Messages As List(Of String)) As Timer
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each b As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                   If Not b.Visible OrElse Not b.Modal Then Continue For
+                                   Messages.Add(b.GetType.Name & ": " & String.Join(" ", Textes(b)))
+                                   Dim Oui As Button = AllButtons(b).FirstOrDefault(Function(x) x.Text.Replace("&", "") = "Oui")
+                                   If Oui IsNot Nothing Then Oui.PerformClick() Else b.Close()
+                               Next
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
+    Private Shared Function Textes(ByVal c As Control) As IEnumerable(Of String)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x.Text}.Concat(Textes(x)))
+    End Function
+
+    Private Shared Function AllButtons(ByVal c As Control) As IEnumerable(Of Button)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) If(TypeOf x Is Button, {CType(x, Button)}.Concat(AllButtons(x)), AllButtons(x)))
+    End Function
+
+    Private Shared Function Hote(ByVal Id As Integer, ByVal Nom As String) As String
+        Return "INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Division_Id, Regime_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre, Hote_Carte, Hote_Supprime, Hote_Cache, Hote_Fiche_Bloque) VALUES (" & Id & ", 1, 990501, 990501, 0, " & CInt(Mode.Argent) & ", '" & Nom & "', 'Bob', " & Id & ", false, false, false); " & _
+               "INSERT INTO TSF_HoteProfil (HoteProfil_Id, Hote_Id) VALUES (" & Id & ", " & Id & ")"
+    End Function
+
+    Private Shared Sub Clic(ByVal f As Object, ByVal Nom As String)
+        CallByName(Champ(Of Object)(f, Nom), "PerformClick", CallType.Method)
+        Application.DoEvents()
+    End Sub
+
+    ' Fichier > Élèves : la fiche s'ouvre ; Ajouter, nom, prénom, division, qualité, mode, Valider :
+    ' l'élève est écrit (TSF_Hote, son profil), et la fiche rappelle de configurer ses repas.
+    <Fact>
+    Public Sub FicheHoteCreeUnEleve()
+        Fixtures()
+        Dim Messages As New List(Of String)
+        Dim fMain As New FenetreTS
+        Variables.fMain = fMain
+        Dim f As New frmHote
+        Try
+            Using t As Timer = RepondreOui(Messages)
+                f.Hote_EleCom = TypeHote.Eleve
+                ModulesTests.Ouvrir(fMain, f)
+                Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+                Clic(f, "cmdAjouterHote")
+                Champ(Of UltraTextEditor)(f, "txtEleNom").Text = "ZZGLOBNOM"
+                Champ(Of UltraTextEditor)(f, "txtElePre").Text = "Alice"
+                Champ(Of TS_ComboEtab)(f, "cboEtab").Value = 1
+                Champ(Of TS_ComboDivision)(f, "cboDivision").Value = 990501
+                Champ(Of UltraCombo)(f, "cboRegime").Value = 990501
+                Champ(Of UltraCombo)(f, "cboMode").Value = CInt(Mode.Argent)
+                Application.DoEvents()
+                Clic(f, "cmdValiderHote")
+                Assert.Equal(1L, CLng(ModulesTests.Valeur("SELECT COUNT(*) FROM TSF_Hote WHERE Hote_EleNom = 'ZZGLOBNOM' AND Hote_ElePre = 'Alice' AND Division_Id = 990501 AND Hote_EleCom = 0")))
+                Assert.Equal(1L, CLng(ModulesTests.Valeur("SELECT COUNT(*) FROM TSF_HoteProfil INNER JOIN TSF_Hote USING (Hote_Id) WHERE Hote_EleNom = 'ZZGLOBNOM'")))
+                Assert.Contains(Messages, Function(m) m.Contains("pensez à"))
+            End Using
+        Finally
+            f.Dispose()
+            fMain.Dispose()
+            Nettoyer()
+        End Try
+    End Sub
+
+    ' Fichier > Panier : les hôtes mis au panier sont listés ; Vider le panier le vide.
+    <Fact>
+    Public Sub PanierListeEtVide()
+        Fixtures()
+        ModulesTests.Executer(Hote(990515, "ZZGLOBPANIER"))
+        Dim Messages As New List(Of String)
+        Dim fMain As New FenetreTS
+        Variables.fMain = fMain
+        Dim f As New frmPanier
+        Dim Ancien As Panier = Variables.Panier
+        Try
+            Variables.Panier = New Panier(System.IO.Path.Combine(System.IO.Path.GetTempPath(), "VELRELIATSGlobalPanier.xml"))
+            Variables.Panier.ViderPanier()
+            Variables.Panier.AddToPanier("990515")
+            Using t As Timer = RepondreOui(Messages)
+                ModulesTests.Ouvrir(fMain, f)
+                Dim grd As TS_Grid = Champ(Of TS_Grid)(f, "grdPanier")
+                Assert.Equal(1, grd.Rows.Count)
+                Assert.Equal("ZZGLOBPANIER", CStr(grd.Rows(0).Cells("Hote_EleNom").Value))
+                Clic(f, "cmdViderPanier")
+            End Using
+            Assert.Equal(0, Variables.Panier.GetTaillePanier())
+        Finally
+            Variables.Panier = Ancien
+            f.Dispose()
+            fMain.Dispose()
+            Nettoyer()
+        End Try
+    End Sub
+
+    ' Module > Photos, Trombinoscope : la division choisie montre une vignette par élève.
+    <Fact>
+    Public Sub TrombinoscopeDUneDivision()
+        Fixtures()
+        ModulesTests.Executer(Hote(990516, "ZZGLOBPHOTO"))
+        Dim Messages As New List(Of String)
+        Dim fMain As New FenetreTS
+        Variables.fMain = fMain
+        Dim f As New frmPhoto
+        Try
+            Using t As Timer = ModulesTests.FermerBoites(Messages)
+                ModulesTests.Ouvrir(fMain, f)
+                f.AfficheTrombinoscope()
+                Application.DoEvents()
+                Champ(Of UltraCombo)(f, "cboDivision").Value = 990501
+                Application.DoEvents()
+                Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+            End Using
+            Assert.Contains(Champ(Of Panel)(f, "pnlTrombinoscope").Controls.OfType(Of VELRELIA.ControlsLook.TS_PhotoHote), Function(v) v.Hote_Id = 990516)
+        Finally
+            f.Dispose()
+            fMain.Dispose()
+            Nettoyer()
+        End Try
+    End Sub
+
+    ' Onglet Photocopies de la fiche (TSPhotocop) : Modifier, admis aux photocopieurs, Valider :
+    ' le profil est écrit ; admis sans tarif photocopie, un tarif est requis.
+    <Fact>
+    Public Sub OngletPhotocopiesAdmetLHote()
+        Fixtures()
+        ModulesTests.Executer(Hote(990517, "ZZGLOBCOPIE"))
+        Dim Messages As New List(Of String)
+        Dim fHote As New Form With {.Size = New Size(620, 600)}
+        Dim Onglet As New VELRELIA.TSPhotocop.TS_HotePhotocop
+        Try
+            Using t As Timer = ModulesTests.FermerBoites(Messages)
+                fHote.Controls.Add(Onglet)
+                fHote.Show()
+                Onglet.Hote_Id = 990517
+                Onglet.Etab_Id = 1
+                Onglet.ChargePhotocopie()
+                Assert.False(Onglet.IsTarifRequis(990517))
+                Dim Boutons As TS_BoutonsEditDetail = Champ(Of TS_BoutonsEditDetail)(Onglet, "BoutonsPhotocop")
+                Boutons.PerformModifierClick()
+                Champ(Of CheckBox)(Onglet, "chkPhotocop").Checked = True
+                Champ(Of NumericUpDown)(Onglet, "numMntNegatif").Value = 2.5D
+                Boutons.PerformValiderClick()
+                Application.DoEvents()
+                Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+            End Using
+            Assert.Equal(1, CInt(ModulesTests.Valeur("SELECT HoteProfil_Photocopie FROM TSF_HoteProfil WHERE Hote_Id = 990517")))
+            Assert.Equal(250, CInt(ModulesTests.Valeur("SELECT HoteProfil_Photocopie_MntNegatif FROM TSF_HoteProfil WHERE Hote_Id = 990517")))
+            Assert.True(Onglet.IsTarifRequis(990517))
+        Finally
+            Onglet.Dispose()
+            fHote.Dispose()
+            Nettoyer()
+        End Try
+    End Sub
+
+End Class
