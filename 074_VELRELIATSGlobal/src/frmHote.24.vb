@@ -115,6 +115,8 @@ Partial Public Class frmHote
         DateFinAnneeSco = DateDebutAnneeSco.AddYears(1).AddDays(-1)
 
         ' Le tri et les listes d'abord : choisir l'établissement du filtre recharge la liste des hôtes.
+        ' Les ordres de tri de la liste (Liste.ListeTriHote) : le designer laisse la liste vide.
+        If cboTri.ValueList.ValueListItems.Count = 0 Then cboTri.ValueList = Liste.ListeTriHote()
         If cboTri.DataValue Is Nothing Then cboTri.DataValue = CInt(TriHote.Nom)
         SelectListeRegime()
         SelectListeMode()
