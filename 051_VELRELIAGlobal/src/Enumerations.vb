@@ -719,7 +719,7 @@ Public Enum Appli
     PondusPlus = 183
     Poscaf = 184
     prestation = 185
-    Pret = 186
+    Pret = GestClef
     PRO = 187
     repas = 188
     Reserv = Reservation
