@@ -101,15 +101,21 @@ Public Class TSGlobalTests
                "INSERT INTO TSF_HoteProfil (HoteProfil_Id, Hote_Id) VALUES (" & Id & ", " & Id & ")"
     End Function
 
+    ''' <summary>La cellule en saisie de la grille est quittée, comme par un clic ailleurs.</summary>
+    Private Shared Sub QuitterCellule(ByVal grd As TS_Grid)
+        Champ(Of DataGridView)(grd, "grd").EndEdit()
+    End Sub
+
     Private Shared Sub Clic(ByVal f As Object, ByVal Nom As String)
         CallByName(Champ(Of Object)(f, Nom), "PerformClick", CallType.Method)
         Application.DoEvents()
     End Sub
 
     ' Fichier > Élèves : la fiche s'ouvre ; Ajouter, nom, prénom, division, qualité, mode, Valider :
-    ' l'élève est écrit (TSF_Hote, son profil), et la fiche rappelle de configurer ses repas.
+    ' l'élève est écrit (TSF_Hote, son profil), et la fiche rappelle de configurer ses repas ;
+    ' Modifier sa division, Valider : la fiche change.
     <Fact>
-    Public Sub FicheHoteCreeUnEleve()
+    Public Sub FicheHoteCreeEtModifieUnEleve()
         Fixtures()
         Dim Messages As New List(Of String)
         Dim fMain As New FenetreTS
@@ -132,7 +138,15 @@ Public Class TSGlobalTests
                 Assert.Equal(1L, CLng(ModulesTests.Valeur("SELECT COUNT(*) FROM TSF_Hote WHERE Hote_EleNom = 'ZZGLOBNOM' AND Hote_ElePre = 'Alice' AND Division_Id = 990501 AND Hote_EleCom = 0")))
                 Assert.Equal(1L, CLng(ModulesTests.Valeur("SELECT COUNT(*) FROM TSF_HoteProfil INNER JOIN TSF_Hote USING (Hote_Id) WHERE Hote_EleNom = 'ZZGLOBNOM'")))
                 Assert.Contains(Messages, Function(m) m.Contains("pensez à"))
+                ' Onglet Identité, Modifier : la division change, Valider.
+                Champ(Of UltraTabControl)(f, "tabHote").Tabs("Identite").Selected = True
+                Application.DoEvents()
+                Clic(f, "cmdModifierHote")
+                Champ(Of TS_ComboDivision)(f, "cboDivision").Value = 990502
+                Application.DoEvents()
+                Clic(f, "cmdValiderHote")
             End Using
+            Assert.Equal(1L, CLng(ModulesTests.Valeur("SELECT COUNT(*) FROM TSF_Hote WHERE Hote_EleNom = 'ZZGLOBNOM' AND Division_Id = 990502")))
         Finally
             f.Dispose()
             fMain.Dispose()
@@ -227,6 +241,105 @@ Public Class TSGlobalTests
         Finally
             Onglet.Dispose()
             fHote.Dispose()
+            Nettoyer()
+        End Try
+    End Sub
+
+    ' Fiche de l'hôte, Organiser > Cacher la fiche (Oui) : la fiche est cachée, et la liste des
+    ' fiches cachées (frmHoteListeCache, Visualiser) la montre.
+    <Fact>
+    Public Sub FicheCacheeListeeParmiLesCachees()
+        Fixtures()
+        ModulesTests.Executer(Hote(990511, "ZZGLOBCACHE"))
+        Dim Messages As New List(Of String)
+        Dim fMain As New FenetreTS
+        Variables.fMain = fMain
+        Dim f As New frmHote
+        Dim l As New frmHoteListeCache
+        Try
+            Using t As Timer = RepondreOui(Messages)
+                f.Hote_EleCom = TypeHote.Eleve
+                ModulesTests.Ouvrir(fMain, f)
+                f.ChargeHote(1, 990511)
+                Application.DoEvents()
+                Assert.Equal(990511, f.Hote_Id)
+                Champ(Of UltraTabControl)(f, "tabGeneral").Tabs("InfosFiche").Selected = True
+                Application.DoEvents()
+                Clic(f, "cmdInfoFicheCacher")
+                Assert.True(CBool(ModulesTests.Valeur("SELECT Hote_Cache FROM TSF_Hote WHERE Hote_Id = 990511")), String.Join(" | ", Messages))
+
+                ModulesTests.Ouvrir(fMain, l)
+                ' La personne affiche la liste (Visualiser).
+                Clic(l, "cmdVisualiser")
+                Dim grd As TS_SelectGrid = Champ(Of TS_SelectGrid)(l, "grdHote")
+                Assert.Contains(grd.Rows.Cast(Of UltraGridRow), Function(r) CInt(r.Cells("Hote_Id").Value) = 990511)
+            End Using
+        Finally
+            l.Dispose()
+            f.Dispose()
+            fMain.Dispose()
+            Nettoyer()
+        End Try
+    End Sub
+
+    ' Fiche de l'hôte, Supprimer (Oui) : un hôte sans mouvement est effacé.
+    <Fact>
+    Public Sub FicheSupprimee()
+        Fixtures()
+        ModulesTests.Executer(Hote(990512, "ZZGLOBSUPPR"))
+        Dim Messages As New List(Of String)
+        Dim fMain As New FenetreTS
+        Variables.fMain = fMain
+        Dim f As New frmHote
+        Try
+            Using t As Timer = RepondreOui(Messages)
+                f.Hote_EleCom = TypeHote.Eleve
+                ModulesTests.Ouvrir(fMain, f)
+                f.ChargeHote(1, 990512)
+                Application.DoEvents()
+                Assert.Equal(990512, f.Hote_Id)
+                Champ(Of UltraTabControl)(f, "tabHote").Tabs("Identite").Selected = True
+                Champ(Of Button)(f, "cmdSupprimerHote").PerformClick()
+            End Using
+            Assert.Equal(0L, CLng(ModulesTests.Valeur("SELECT COUNT(*) FROM TSF_Hote WHERE Hote_Id = 990512 AND NOT Hote_Supprime")))
+        Finally
+            f.Dispose()
+            fMain.Dispose()
+            Nettoyer()
+        End Try
+    End Sub
+
+    ' Fichier > Divisions : Ajouter une ligne (code, libellé), Valider : la division est écrite.
+    <Fact>
+    Public Sub DivisionAjoutee()
+        Fixtures()
+        ModulesTests.Executer("DELETE FROM TSF_Division WHERE Division_Divcod = 'ZZ5C'")
+        Dim Messages As New List(Of String)
+        Dim fMain As New FenetreTS
+        Variables.fMain = fMain
+        Dim f As New frmDivision
+        Try
+            Using t As Timer = ModulesTests.FermerBoites(Messages)
+                ModulesTests.Ouvrir(fMain, f)
+                Dim Boutons As TS_BoutonsEditDetail = Champ(Of TS_BoutonsEditDetail)(f, "BoutonsDivision")
+                Boutons.PerformAjouterClick()
+                Application.DoEvents()
+                Dim grd As TS_Grid = Champ(Of TS_Grid)(f, "grdDivision")
+                QuitterCellule(grd)
+                Dim Ligne As UltraGridRow = grd.Rows(grd.Rows.Count - 1)
+                Ligne.Cells("Division_Divcod").Value = "ZZ5C"
+                Ligne.Cells("Division_Lib").Value = "Cinquième C"
+                grd.UpdateData()
+                Boutons.PerformValiderClick()
+                Application.DoEvents()
+                Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+            End Using
+            Assert.Equal(1L, CLng(ModulesTests.Valeur("SELECT COUNT(*) FROM TSF_Division WHERE Division_Divcod = 'ZZ5C' AND Etab_Id = 1")))
+            Assert.Contains("InitDivision", fMain.Appels)
+        Finally
+            f.Dispose()
+            fMain.Dispose()
+            ModulesTests.Executer("DELETE FROM TSF_Division WHERE Division_Divcod = 'ZZ5C'")
             Nettoyer()
         End Try
     End Sub
