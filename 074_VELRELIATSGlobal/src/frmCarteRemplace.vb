@@ -468,7 +468,7 @@ Public Class frmCarteRemplace
         sSQL = sSQL & "	  LEFT  JOIN TSF_Regime ON TSF_Hote.Regime_Id = TSF_Regime.Regime_Id "
         sSQL = sSQL & " WHERE TSF_Hote.Hote_Supprime = False "
         ' Trainees are listed only when the UseStagiaire parameter is on.
-        If Not ListParametre("UseStagiaire").Parametre_Valeur Then
+        If Not CBool(ListParametre("UseStagiaire").Parametre_Valeur) Then
             sSQL = sSQL & " AND TSF_Hote.Hote_Elecom <> " & CommunauteHote.Stagiaire & " "
         End If
         ' Hosts without a division are kept explicitly. The LEFT JOIN gives them a Null
@@ -497,7 +497,7 @@ Public Class frmCarteRemplace
             sSQL = sSQL & " AND TSF_Hote.Hote_Supprime = False "
             sSQL = sSQL & " AND TSF_Hote.Hote_Cache = False "
             sSQL = sSQL & " AND TSF_Hote.Hote_Fiche_Bloque = False "
-            If Not ListParametre("UseStagiaire").Parametre_Valeur Then
+            If Not CBool(ListParametre("UseStagiaire").Parametre_Valeur) Then
                 sSQL = sSQL & " AND TSF_Hote.Hote_Elecom <> " & CommunauteHote.Stagiaire & " "
             End If
 
@@ -560,7 +560,7 @@ Public Class frmCarteRemplace
         band.Columns("CarteRemplace_Emploi_Lib").Hidden = True
         band.Columns("CarteRemplace_Imprimee").Hidden = True
         ' The surcharge column is shown only when the UseMajoration parameter is on.
-        band.Columns("Mnt_Majoration").Hidden = Not ListParametre("UseMajoration").Parametre_Valeur
+        band.Columns("Mnt_Majoration").Hidden = Not CBool(ListParametre("UseMajoration").Parametre_Valeur)
 
         '**** Pour gérer les anciens libellés, l'on utilise la colonne de code ****
         band.Columns("CarteRemplace_Emploi").Hidden = True

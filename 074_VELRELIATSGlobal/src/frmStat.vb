@@ -308,7 +308,7 @@ Public Class frmStat
         If Bloque Then Sql &= "	AND TSF_Hote.Hote_Fiche_Bloque = " & True & " "
         If Cache Then Sql &= "	AND TSF_Hote.Hote_Cache = " & True & " "
         'Pas de stagiaires dans l'intérêt de la comptabilité
-        If Not ListParametre("UseStagiaire").Parametre_Valeur Then
+        If Not CBool(ListParametre("UseStagiaire").Parametre_Valeur) Then
             Sql &= "	AND TSF_Hote.Hote_Elecom <> " & VELRELIA.Global.TypeHote.Stagiaire & " "
         End If
         ' When leaving classes are hidden, residents without a class are still counted. That is
