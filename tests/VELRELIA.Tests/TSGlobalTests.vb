@@ -344,4 +344,30 @@ Public Class TSGlobalTests
         End Try
     End Sub
 
+    ' Fichier > Statistiques, Bilan des fiches : une ligne par type d'hôte, les élèves comptés.
+    <Fact>
+    Public Sub StatistiquesBilanDesFiches()
+        Fixtures()
+        ModulesTests.Executer(Hote(990514, "ZZGLOBSTAT"))
+        Dim Messages As New List(Of String)
+        Dim fMain As New FenetreTS
+        Variables.fMain = fMain
+        Dim f As New frmStat
+        Try
+            Using t As Timer = ModulesTests.FermerBoites(Messages)
+                ModulesTests.Ouvrir(fMain, f)
+                Champ(Of Infragistics.Win.UltraWinEditors.UltraOptionSet)(f, "optBilan").Value = "Hote"
+                Champ(Of TS_BoutonAppliquer)(f, "cmdAppliquerBilan").PerformClick()
+                Application.DoEvents()
+                Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+            End Using
+            Dim grd As TS_Grid = Champ(Of TS_Grid)(f, "grdBilan")
+            Assert.True(CLng(grd.Rows(0).Cells("NbFiche").Value) >= 1)
+        Finally
+            f.Dispose()
+            fMain.Dispose()
+            Nettoyer()
+        End Try
+    End Sub
+
 End Class
