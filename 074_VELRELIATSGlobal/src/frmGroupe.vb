@@ -148,9 +148,9 @@ Public Class frmGroupe
 
         ' Valider : enregistrer sans partir
         If IsSaisieValideGroupe() Then
-            ' Modification is the mode Ajouter sets and Edit the mode Modifier sets. InsertGroupe
-            ' writes only the last grid row; UpdateGroupe writes every changed row.
-            If BoutonsGroupe.ModeEdit = ModeEdit.Modification Then
+            ' The buttons' mode: Ajout after Ajouter, Modif after Modifier. InsertGroupe writes only
+            ' the last grid row; UpdateGroupe writes every changed row.
+            If BoutonsGroupe.ModeEdit = ModeEdit.Ajout Then
                 Call InsertGroupe()
             ElseIf BoutonsGroupe.ModeEdit = ModeEdit.Edit Then
                 Call UpdateGroupe()
