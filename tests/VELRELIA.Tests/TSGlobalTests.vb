@@ -370,4 +370,36 @@ Public Class TSGlobalTests
         End Try
     End Sub
 
+    ' Fichier > Groupes : Ajouter une ligne (libellé), Valider : le groupe est écrit.
+    <Fact>
+    Public Sub GroupeAjoute()
+        Fixtures()
+        ModulesTests.Executer("DELETE FROM TSF_Groupe WHERE Groupe_Lib = 'ZZGLOB groupe'")
+        Dim Messages As New List(Of String)
+        Dim fMain As New FenetreTS
+        Variables.fMain = fMain
+        Dim f As New frmGroupe
+        Try
+            Using t As Timer = ModulesTests.FermerBoites(Messages)
+                ModulesTests.Ouvrir(fMain, f)
+                Dim Boutons As TS_BoutonsEditDetail = Champ(Of TS_BoutonsEditDetail)(f, "BoutonsGroupe")
+                Boutons.PerformAjouterClick()
+                Application.DoEvents()
+                Dim grd As TS_Grid = Champ(Of TS_Grid)(f, "grdGroupe")
+                QuitterCellule(grd)
+                grd.Rows(grd.Rows.Count - 1).Cells("Groupe_Lib").Value = "ZZGLOB groupe"
+                grd.UpdateData()
+                Boutons.PerformValiderClick()
+                Application.DoEvents()
+                Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+            End Using
+            Assert.Equal(1L, CLng(ModulesTests.Valeur("SELECT COUNT(*) FROM TSF_Groupe WHERE Groupe_Lib = 'ZZGLOB groupe'")))
+        Finally
+            f.Dispose()
+            fMain.Dispose()
+            ModulesTests.Executer("DELETE FROM TSF_Groupe WHERE Groupe_Lib = 'ZZGLOB groupe'")
+            Nettoyer()
+        End Try
+    End Sub
+
 End Class
