@@ -106,6 +106,12 @@ Public Class TSGlobalTests
         Champ(Of DataGridView)(grd, "grd").EndEdit()
     End Sub
 
+    ''' <summary>La personne coche la ligne de l'hôte dans une grille de sélection.</summary>
+    Private Shared Sub Cocher(ByVal grd As TS_SelectGrid, ByVal Hote_Id As Integer)
+        QuitterCellule(grd)
+        grd.Rows.Cast(Of UltraGridRow).First(Function(r) CInt(r.Cells("Hote_Id").Value) = Hote_Id).Cells("B_SELECT").Value = True
+    End Sub
+
     Private Shared Sub Clic(ByVal f As Object, ByVal Nom As String)
         CallByName(Champ(Of Object)(f, Nom), "PerformClick", CallType.Method)
         Application.DoEvents()
@@ -398,6 +404,37 @@ Public Class TSGlobalTests
             f.Dispose()
             fMain.Dispose()
             ModulesTests.Executer("DELETE FROM TSF_Groupe WHERE Groupe_Lib = 'ZZGLOB groupe'")
+            Nettoyer()
+        End Try
+    End Sub
+
+    ' Spécial > Transfert de division : l'hôte coché, la division choisie, Appliquer : l'hôte
+    ' change de division.
+    <Fact>
+    Public Sub TransfertDeDivision()
+        Fixtures()
+        ModulesTests.Executer(Hote(990513, "ZZGLOBTRANS"))
+        Dim Messages As New List(Of String)
+        Dim fMain As New FenetreTS
+        Variables.fMain = fMain
+        Dim f As New frmTransfertDivision
+        Try
+            Using t As Timer = RepondreOui(Messages)
+                ModulesTests.Ouvrir(fMain, f)
+                Champ(Of TS_ComboEtab)(f, "cboEtabSource").Value = 1
+                Champ(Of TS_ComboEtab)(f, "cboEtabDestination").Value = 1
+                Application.DoEvents()
+                Cocher(Champ(Of TS_SelectGrid)(f, "grdHote"), 990513)
+                Dim grdDivision As TS_Grid = Champ(Of TS_Grid)(f, "grdDivision")
+                ' La personne clique sur la division de destination : elle seule est choisie.
+                grdDivision.Selected.Rows.Clear()
+                grdDivision.Rows.Cast(Of UltraGridRow).First(Function(r) CInt(r.Cells("Division_Id").Value) = 990502).Selected = True
+                Clic(f, "cmdAppliquer")
+            End Using
+            Assert.True(990502 = CInt(ModulesTests.Valeur("SELECT Division_Id FROM TSF_Hote WHERE Hote_Id = 990513")), String.Join(" | ", Messages))
+        Finally
+            f.Dispose()
+            fMain.Dispose()
             Nettoyer()
         End Try
     End Sub
