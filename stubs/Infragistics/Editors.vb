@@ -718,7 +718,13 @@ Namespace Infragistics.Win.UltraWinEditors
                 Dim i As ValueListItem = Items.Chercher(value)
                 If i Is Nothing Then
                     SelectedIndex = -1
-                    If MyBase.DropDownStyle <> ComboBoxStyle.DropDownList Then Text = If(value Is Nothing OrElse value Is DBNull.Value, "", value.ToString())
+                    If MyBase.DropDownStyle <> ComboBoxStyle.DropDownList Then
+                        Try
+                            Text = If(value Is Nothing OrElse value Is DBNull.Value, "", value.ToString())
+                        Catch ex As ArgumentOutOfRangeException
+                            ' Mono's ComboBox compares the text past the end of a shorter item and throws: no item is chosen
+                        End Try
+                    End If
                 Else
                     MyBase.SelectedItem = i
                 End If
