@@ -119,10 +119,12 @@ Public Class ControlsTests
             grd.Bands(0).Columns("Hote_Id").Hidden = True
             grd.Bands(0).Columns("Hote_Nom").Header.Caption = "Nom"
             grd.Bands(0).SortedColumns.Add("Hote_Nom", False)
+            ' Seule la boîte ouverte par le clic compte (un autre test peut laisser une fenêtre ouverte).
+            Dim Avant As New List(Of Form)(Application.OpenForms.Cast(Of Form))
             Dim t As New Timer With {.Interval = 100}
             AddHandler t.Tick, Sub()
                                    For Each fr As Form In Application.OpenForms
-                                       If fr Is f OrElse fr.AcceptButton Is Nothing Then Continue For
+                                       If Avant.Contains(fr) OrElse fr.AcceptButton Is Nothing Then Continue For
                                        t.Stop()
                                        ' La boîte d'enregistrement propose le nom de la grille sans « grd ».
                                        Dim Nom As Control = fr.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.Text = "Hotes.xls")
