@@ -1960,19 +1960,32 @@ Public Enum OppositionGenererPar
     Panier = 4
 End Enum
 
-Public Enum OrdreTri
-    ASC = 0
-    DESC = 1
-    ' Noms employés par les autres parties (autre version de l'énumération)
-    Alphabetique = 2
-    Ascendant = ASC
-    Aucun = 3
-    Croissant = ASC
-    Decroissant = DESC
-    Descendant = DESC
-    Décroissant = DESC
-    None = 4
-End Enum
+' Sens de tri : son texte (ToString) est le mot SQL du sens (ASC, DESC), quel que soit le nom
+' employé par les autres parties (autre version de l'énumération).
+Public Structure OrdreTri
+    Private ReadOnly Valeur As Integer
+    Private Shared ReadOnly Noms() As String = {"ASC", "DESC", "Alphabetique", "Aucun", "None"}
+    Public Shared ReadOnly ASC As New OrdreTri(0), DESC As New OrdreTri(1), Alphabetique As New OrdreTri(2), Aucun As New OrdreTri(3), None As New OrdreTri(4)
+    Public Shared ReadOnly Ascendant As OrdreTri = ASC, Croissant As OrdreTri = ASC, Decroissant As OrdreTri = DESC, Descendant As OrdreTri = DESC, Décroissant As OrdreTri = DESC
+    Private Sub New(ByVal v As Integer)
+        Valeur = v
+    End Sub
+    Public Overrides Function ToString() As String
+        Return Noms(Valeur)
+    End Function
+    Public Shared Operator =(ByVal a As OrdreTri, ByVal b As OrdreTri) As Boolean
+        Return a.Valeur = b.Valeur
+    End Operator
+    Public Shared Operator <>(ByVal a As OrdreTri, ByVal b As OrdreTri) As Boolean
+        Return a.Valeur <> b.Valeur
+    End Operator
+    Public Shared Widening Operator CType(ByVal o As OrdreTri) As Integer
+        Return o.Valeur
+    End Operator
+    Public Shared Narrowing Operator CType(ByVal v As Integer) As OrdreTri
+        Return New OrdreTri(v)
+    End Operator
+End Structure
 
 Public Enum RappelFamille
     RemiseOrdre = 1
