@@ -237,15 +237,13 @@ Partial Public Class frmEtiquette
         ' A name sort applies the chosen direction to both name fields. Division and card sorts
         ' apply it to the first key only, with names ascending as the tie-break. ORDER BY must
         ' stay after GROUP BY.
-        ' OrdreTri has several names for each direction, so its SQL word is written out here.
-        Dim sOrdre As String = CStr(IIf(cboTriCarte.Ordre = OrdreTri.DESC, "DESC", "ASC"))
         Select Case CInt(cboTriCarte.DataValue)
             Case Tri.Nom
-                sSql &= "ORDER BY Hote_Elenom " & sOrdre & ", Hote_Elepre " & sOrdre & " "
+                sSql &= "ORDER BY Hote_Elenom " & cboTriCarte.Ordre.ToString & ", Hote_Elepre " & cboTriCarte.Ordre.ToString & " "
             Case Tri.Division
-                sSql &= "ORDER BY Division_Divcod " & sOrdre & ", Hote_Elenom, Hote_Elepre "
+                sSql &= "ORDER BY Division_Divcod " & cboTriCarte.Ordre.ToString & ", Hote_Elenom, Hote_Elepre "
             Case Tri.NumCarte
-                sSql &= "ORDER BY Hote_Carte " & sOrdre & ", Hote_Elenom, Hote_Elepre "
+                sSql &= "ORDER BY Hote_Carte " & cboTriCarte.Ordre.ToString & ", Hote_Elenom, Hote_Elepre "
         End Select
 
         dsHote = New DataSet

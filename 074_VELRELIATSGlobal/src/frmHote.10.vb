@@ -61,7 +61,7 @@ Partial Public Class frmHote
 				' The chosen order (ascending or descending) applies only to the first sort
 				' key. The tie-breaking name columns are always ascending. The same holds in
 				' every case below.
-				sSQL &= "ORDER BY TSF_Hote.Hote_EleNom " & If(cboTri.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_ElePre "
+				sSQL &= "ORDER BY TSF_Hote.Hote_EleNom " & cboTri.Ordre.ToString & ", TSF_Hote.Hote_ElePre "
 
 			Case 2 'Prenom Nom
 				sSQL = "SELECT TSF_Hote.Hote_Id, TSF_Hote.Hote_Carte "
@@ -81,7 +81,7 @@ Partial Public Class frmHote
 					sSQL &= "	AND TSF_Hote.Etab_Id IN (" & Autorisation.GetListEtab() & ") "
 				End If
 				If filterHote.Checked Then sSQL &= filterHote.WhereValue & " "
-				sSQL &= "ORDER BY TSF_Hote.Hote_ElePre " & If(cboTri.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom "
+				sSQL &= "ORDER BY TSF_Hote.Hote_ElePre " & cboTri.Ordre.ToString & ", TSF_Hote.Hote_EleNom "
 
 			Case 3 'Division
 				sSQL = "SELECT TSF_Hote.Hote_Id, TSF_Hote.Hote_Carte "
@@ -101,7 +101,7 @@ Partial Public Class frmHote
 					sSQL &= "	AND TSF_Hote.Etab_Id IN (" & Autorisation.GetListEtab() & ") "
 				End If
 				If filterHote.Checked Then sSQL &= filterHote.WhereValue & " "
-				sSQL &= "ORDER BY Division_Divcod " & If(cboTri.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
+				sSQL &= "ORDER BY Division_Divcod " & cboTri.Ordre.ToString & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
 
 			Case 4 ' Carte
 				sSQL = "SELECT TSF_Hote.Hote_Id, TSF_Hote.Hote_Carte "
@@ -121,7 +121,7 @@ Partial Public Class frmHote
 					sSQL &= "	AND TSF_Hote.Etab_Id IN (" & Autorisation.GetListEtab() & ") "
 				End If
 				If filterHote.Checked Then sSQL &= filterHote.WhereValue & " "
-				sSQL &= "ORDER BY TSF_Hote.Hote_Carte " & If(cboTri.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
+				sSQL &= "ORDER BY TSF_Hote.Hote_Carte " & cboTri.Ordre.ToString & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
 
 			Case 5 ' Régime
 				sSQL = "SELECT TSF_Hote.Hote_Id, TSF_Hote.Hote_Carte "
@@ -141,7 +141,7 @@ Partial Public Class frmHote
 					sSQL &= "	AND TSF_Hote.Etab_Id IN (" & Autorisation.GetListEtab() & ") "
 				End If
 				If filterHote.Checked Then sSQL &= filterHote.WhereValue & " "
-				sSQL &= "ORDER BY TSF_Hote.Regime_Id " & If(cboTri.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
+				sSQL &= "ORDER BY TSF_Hote.Regime_Id " & cboTri.Ordre.ToString & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
 
 			Case 6 ' mode
 				sSQL = "SELECT TSF_Hote.Hote_Id, TSF_Hote.Hote_Carte "
@@ -161,7 +161,7 @@ Partial Public Class frmHote
 					sSQL &= "	AND TSF_Hote.Etab_Id IN (" & Autorisation.GetListEtab() & ") "
 				End If
 				If filterHote.Checked Then sSQL &= filterHote.WhereValue & " "
-				sSQL &= "ORDER BY TSF_Hote.Hote_Mode " & If(cboTri.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
+				sSQL &= "ORDER BY TSF_Hote.Hote_Mode " & cboTri.Ordre.ToString & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
 
 			Case 7 ' oppositions
 				' This case returns NbOppositions instead of Hote_Carte. The LEFT JOIN keeps
@@ -188,7 +188,7 @@ Partial Public Class frmHote
 				' The name columns are grouped because the ORDER BY below sorts on them after
 				' the count.
 				sSQL &= "GROUP BY TSF_Hote.Hote_Id, TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
-				sSQL &= "ORDER BY NbOppositions " & If(cboTri.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
+				sSQL &= "ORDER BY NbOppositions " & cboTri.Ordre.ToString & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
 
 			Case 8 ' Nom de la mere
 				sSQL = "SELECT TSF_Hote.Hote_Id, TSF_Hote.Hote_Carte "
@@ -211,7 +211,7 @@ Partial Public Class frmHote
 					sSQL &= "	AND TSF_Hote.Etab_Id IN (" & Autorisation.GetListEtab() & ") "
 				End If
 				If filterHote.Checked Then sSQL &= filterHote.WhereValue & " "
-				sSQL &= "ORDER BY TSF_HoteInfos.HoteInfos_EreNom " & If(cboTri.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
+				sSQL &= "ORDER BY TSF_HoteInfos.HoteInfos_EreNom " & cboTri.Ordre.ToString & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
 
 			Case 9 ' Nom du pere
 				sSQL = "SELECT TSF_Hote.Hote_Id, TSF_Hote.Hote_Carte "
@@ -232,7 +232,7 @@ Partial Public Class frmHote
 					sSQL &= "	AND TSF_Hote.Etab_Id IN (" & Autorisation.GetListEtab() & ") "
 				End If
 				If filterHote.Checked Then sSQL &= filterHote.WhereValue & " "
-				sSQL &= "ORDER BY TSF_HoteInfos.HoteInfos_EreNom_Bis " & If(cboTri.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
+				sSQL &= "ORDER BY TSF_HoteInfos.HoteInfos_EreNom_Bis " & cboTri.Ordre.ToString & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
 
 		End Select
 

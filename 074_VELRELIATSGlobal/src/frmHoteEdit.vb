@@ -335,13 +335,13 @@ Public Class frmHoteEdit
         ' keys.
         Select Case CType(triSimple.DataValue, Tri)
             Case Tri.Division
-                strTri = "ORDER BY TSF_Division.Division_Divcod " & If(triSimple.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
+                strTri = "ORDER BY TSF_Division.Division_Divcod " & triSimple.Ordre.ToString & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
             Case Tri.Carte
-                strTri = "ORDER BY TSF_Hote.Hote_Carte " & If(triSimple.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
+                strTri = "ORDER BY TSF_Hote.Hote_Carte " & triSimple.Ordre.ToString & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
             Case Tri.Bareme
-                strTri = "ORDER BY TSC_Bareme.Bareme_Lib " & If(triSimple.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
+                strTri = "ORDER BY TSC_Bareme.Bareme_Lib " & triSimple.Ordre.ToString & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
             Case Else
-                strTri = "ORDER BY TSF_Hote.Hote_EleNom " & If(triSimple.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_ElePre "
+                strTri = "ORDER BY TSF_Hote.Hote_EleNom " & triSimple.Ordre.ToString & ", TSF_Hote.Hote_ElePre "
         End Select
         tsql += strTri
         If Not BDD.ExecuteSelect(tsql, "EditionSimple", ds) Then
@@ -405,11 +405,11 @@ Public Class frmHoteEdit
 
         Select Case CType(triDetail.DataValue, Tri)
             Case Tri.Division
-                strTri = "ORDER BY TSF_Division.Division_Divcod " & If(triDetail.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
+                strTri = "ORDER BY TSF_Division.Division_Divcod " & triDetail.Ordre.ToString & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
             Case Tri.Carte
-                strTri = "ORDER BY TSF_Hote.Hote_Carte " & If(triDetail.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
+                strTri = "ORDER BY TSF_Hote.Hote_Carte " & triDetail.Ordre.ToString & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
             Case Else
-                strTri = "ORDER BY TSF_Hote.Hote_EleNom " & If(triDetail.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_ElePre "
+                strTri = "ORDER BY TSF_Hote.Hote_EleNom " & triDetail.Ordre.ToString & ", TSF_Hote.Hote_ElePre "
         End Select
         tsql += strTri
         If Not BDD.ExecuteSelect(tsql, "EditionDetail", ds) Then
@@ -463,11 +463,11 @@ Public Class frmHoteEdit
 
         Select Case CType(triRedoublant.DataValue, Tri)
             Case Tri.Division
-                strTri = "ORDER BY TSF_Division.Division_Divcod " & If(triRedoublant.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
+                strTri = "ORDER BY TSF_Division.Division_Divcod " & triRedoublant.Ordre.ToString & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
             Case Tri.Carte
-                strTri = "ORDER BY TSF_Hote.Hote_Carte " & If(triRedoublant.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
+                strTri = "ORDER BY TSF_Hote.Hote_Carte " & triRedoublant.Ordre.ToString & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
             Case Else
-                strTri = "ORDER BY TSF_Hote.Hote_EleNom " & If(triRedoublant.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_ElePre "
+                strTri = "ORDER BY TSF_Hote.Hote_EleNom " & triRedoublant.Ordre.ToString & ", TSF_Hote.Hote_ElePre "
         End Select
         tsql += strTri
         If Not BDD.ExecuteSelect(tsql, "EditionRedoublant", ds) Then
@@ -539,11 +539,11 @@ Public Class frmHoteEdit
 
         Select Case CType(comboTri.DataValue, Tri)
             Case Tri.Division
-                strTri = "ORDER BY TSF_Division.Division_Divcod " & If(comboTri.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
+                strTri = "ORDER BY TSF_Division.Division_Divcod " & comboTri.Ordre.ToString & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
             Case Tri.Carte
-                strTri = "ORDER BY TSF_Hote.Hote_Carte " & If(comboTri.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
+                strTri = "ORDER BY TSF_Hote.Hote_Carte " & comboTri.Ordre.ToString & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
             Case Else
-                strTri = "ORDER BY TSF_Hote.Hote_EleNom " & If(comboTri.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_ElePre "
+                strTri = "ORDER BY TSF_Hote.Hote_EleNom " & comboTri.Ordre.ToString & ", TSF_Hote.Hote_ElePre "
         End Select
         tsql += strTri
         If Not BDD.ExecuteSelect(tsql, "EditionLibre", ds) Then
@@ -594,11 +594,11 @@ Public Class frmHoteEdit
 
         Select Case CType(triSimpleCodeBarre.DataValue, Tri)
             Case Tri.Division
-                strTri = "ORDER BY TSF_Division.Division_Divcod " & If(triSimpleCodeBarre.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
+                strTri = "ORDER BY TSF_Division.Division_Divcod " & triSimpleCodeBarre.Ordre.ToString & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
             Case Tri.Carte
-                strTri = "ORDER BY Hote_Carte " & If(triSimpleCodeBarre.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
+                strTri = "ORDER BY Hote_Carte " & triSimpleCodeBarre.Ordre.ToString & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
             Case Else
-                strTri = "ORDER BY TSF_Hote.Hote_EleNom " & If(triSimpleCodeBarre.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_ElePre "
+                strTri = "ORDER BY TSF_Hote.Hote_EleNom " & triSimpleCodeBarre.Ordre.ToString & ", TSF_Hote.Hote_ElePre "
         End Select
         tsql += strTri
         If Not BDD.ExecuteSelect(tsql, "EditionSimpleCodeBarre", ds) Then
@@ -649,11 +649,11 @@ Public Class frmHoteEdit
 
         Select Case CType(triBiometrie.DataValue, Tri)
             Case Tri.Division
-                strTri = "ORDER BY TSF_Division.Division_Divcod " & If(triBiometrie.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
+                strTri = "ORDER BY TSF_Division.Division_Divcod " & triBiometrie.Ordre.ToString & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
             Case Tri.Carte
-                strTri = "ORDER BY Hote_Carte " & If(triBiometrie.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
+                strTri = "ORDER BY Hote_Carte " & triBiometrie.Ordre.ToString & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
             Case Else
-                strTri = "ORDER BY TSF_Hote.Hote_EleNom " & If(triBiometrie.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_ElePre "
+                strTri = "ORDER BY TSF_Hote.Hote_EleNom " & triBiometrie.Ordre.ToString & ", TSF_Hote.Hote_ElePre "
         End Select
         tsql += strTri
         If Not BDD.ExecuteSelect(tsql, "EditionBiometrie", ds) Then
@@ -791,11 +791,11 @@ Public Class frmHoteEdit
 
         Select Case CType(triJourPassage.DataValue, Tri)
             Case Tri.Division
-                strOrder = "ORDER BY TSF_Division.Division_Divcod " & If(triJourPassage.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
+                strOrder = "ORDER BY TSF_Division.Division_Divcod " & triJourPassage.Ordre.ToString & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
             Case Tri.Carte
-                strOrder = "ORDER BY Hote_Carte " & If(triJourPassage.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
+                strOrder = "ORDER BY Hote_Carte " & triJourPassage.Ordre.ToString & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
             Case Else
-                strOrder = "ORDER BY TSF_Hote.Hote_EleNom " & If(triJourPassage.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_ElePre "
+                strOrder = "ORDER BY TSF_Hote.Hote_EleNom " & triJourPassage.Ordre.ToString & ", TSF_Hote.Hote_ElePre "
         End Select
         tsql = tsql & strOrder
 
@@ -1024,11 +1024,11 @@ Public Class frmHoteEdit
         End If
         Select Case CType(triJourPassage.DataValue, Tri)
             Case Tri.Division
-                strTri = "ORDER BY TSF_Division.Division_Divcod " & If(triJourPassage.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
+                strTri = "ORDER BY TSF_Division.Division_Divcod " & triJourPassage.Ordre.ToString & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
             Case Tri.Carte
-                strTri = "ORDER BY Hote_Carte " & If(triJourPassage.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
+                strTri = "ORDER BY Hote_Carte " & triJourPassage.Ordre.ToString & ", TSF_Hote.Hote_EleNom, TSF_Hote.Hote_ElePre "
             Case Else
-                strTri = "ORDER BY TSF_Hote.Hote_EleNom " & If(triJourPassage.Ordre = VELRELIA.Global.OrdreTri.DESC, "DESC", "ASC") & ", TSF_Hote.Hote_ElePre "
+                strTri = "ORDER BY TSF_Hote.Hote_EleNom " & triJourPassage.Ordre.ToString & ", TSF_Hote.Hote_ElePre "
         End Select
         tsql += strTri
         If Not BDD.ExecuteSelect(tsql, "Hote", dsGrille) Then
