@@ -347,13 +347,16 @@ Partial Public Class frmCollectivite
         '
         'BoutonsConfigValraZo
         '
-        Me.BoutonsConfigValraZo.Location = New System.Drawing.Point(8, 30)
+        Me.BoutonsConfigValraZo.Ajout = False
+        Me.BoutonsConfigValraZo.Modification = True
+        Me.BoutonsConfigValraZo.Suppression = False
+        Me.BoutonsConfigValraZo.Location = New System.Drawing.Point(898, 64)
         Me.BoutonsConfigValraZo.Name = "BoutonsConfigValraZo"
-        Me.BoutonsConfigValraZo.Size = New System.Drawing.Size(300, 30)
+        Me.BoutonsConfigValraZo.Size = New System.Drawing.Size(78, 97)
         '
         'cmdTestConnexionServiceValraZo
         '
-        Me.cmdTestConnexionServiceValraZo.Location = New System.Drawing.Point(320, 32)
+        Me.cmdTestConnexionServiceValraZo.Location = New System.Drawing.Point(8, 32)
         Me.cmdTestConnexionServiceValraZo.Name = "cmdTestConnexionServiceValraZo"
         Me.cmdTestConnexionServiceValraZo.Size = New System.Drawing.Size(200, 26)
         Me.cmdTestConnexionServiceValraZo.Text = "Tester la connexion"
@@ -362,7 +365,7 @@ Partial Public Class frmCollectivite
         '
         Me.grdConfigValraZo.Location = New System.Drawing.Point(8, 64)
         Me.grdConfigValraZo.Name = "grdConfigValraZo"
-        Me.grdConfigValraZo.Size = New System.Drawing.Size(968, 130)
+        Me.grdConfigValraZo.Size = New System.Drawing.Size(880, 130)
         '
         'grpConfigValraZo
         '
@@ -850,13 +853,16 @@ Partial Public Class frmCollectivite
         '
         Me.grdHistoCollectivite.Location = New System.Drawing.Point(8, 96)
         Me.grdHistoCollectivite.Name = "grdHistoCollectivite"
-        Me.grdHistoCollectivite.Size = New System.Drawing.Size(968, 400)
+        Me.grdHistoCollectivite.Size = New System.Drawing.Size(880, 400)
         '
         'BoutonsHistoSupprimer
         '
-        Me.BoutonsHistoSupprimer.Location = New System.Drawing.Point(8, 504)
+        Me.BoutonsHistoSupprimer.Ajout = False
+        Me.BoutonsHistoSupprimer.Modification = False
+        Me.BoutonsHistoSupprimer.Suppression = True
+        Me.BoutonsHistoSupprimer.Location = New System.Drawing.Point(898, 96)
         Me.BoutonsHistoSupprimer.Name = "BoutonsHistoSupprimer"
-        Me.BoutonsHistoSupprimer.Size = New System.Drawing.Size(300, 30)
+        Me.BoutonsHistoSupprimer.Size = New System.Drawing.Size(78, 97)
         '
         'cmdDebitManuelMultiple
         '
@@ -891,13 +897,16 @@ Partial Public Class frmCollectivite
         '
         'BoutonsConfigAlsace
         '
-        Me.BoutonsConfigAlsace.Location = New System.Drawing.Point(8, 30)
+        Me.BoutonsConfigAlsace.Ajout = False
+        Me.BoutonsConfigAlsace.Modification = True
+        Me.BoutonsConfigAlsace.Suppression = False
+        Me.BoutonsConfigAlsace.Location = New System.Drawing.Point(898, 64)
         Me.BoutonsConfigAlsace.Name = "BoutonsConfigAlsace"
-        Me.BoutonsConfigAlsace.Size = New System.Drawing.Size(300, 30)
+        Me.BoutonsConfigAlsace.Size = New System.Drawing.Size(78, 97)
         '
         'cmdTestConnexionServiceAlsace
         '
-        Me.cmdTestConnexionServiceAlsace.Location = New System.Drawing.Point(320, 32)
+        Me.cmdTestConnexionServiceAlsace.Location = New System.Drawing.Point(8, 32)
         Me.cmdTestConnexionServiceAlsace.Name = "cmdTestConnexionServiceAlsace"
         Me.cmdTestConnexionServiceAlsace.Size = New System.Drawing.Size(200, 26)
         Me.cmdTestConnexionServiceAlsace.Text = "Tester la connexion"
@@ -906,7 +915,7 @@ Partial Public Class frmCollectivite
         '
         Me.grdConfigAlsace.Location = New System.Drawing.Point(8, 64)
         Me.grdConfigAlsace.Name = "grdConfigAlsace"
-        Me.grdConfigAlsace.Size = New System.Drawing.Size(968, 300)
+        Me.grdConfigAlsace.Size = New System.Drawing.Size(880, 300)
         '
         'tabPageTarifsAlsace
         '
@@ -930,13 +939,16 @@ Partial Public Class frmCollectivite
         '
         'BoutonsTarifsAlsace
         '
-        Me.BoutonsTarifsAlsace.Location = New System.Drawing.Point(8, 30)
+        Me.BoutonsTarifsAlsace.Ajout = False
+        Me.BoutonsTarifsAlsace.Modification = True
+        Me.BoutonsTarifsAlsace.Suppression = False
+        Me.BoutonsTarifsAlsace.Location = New System.Drawing.Point(898, 114)
         Me.BoutonsTarifsAlsace.Name = "BoutonsTarifsAlsace"
-        Me.BoutonsTarifsAlsace.Size = New System.Drawing.Size(300, 30)
+        Me.BoutonsTarifsAlsace.Size = New System.Drawing.Size(78, 97)
         '
         'cmdTelechargerTarifsAlsace
         '
-        Me.cmdTelechargerTarifsAlsace.Location = New System.Drawing.Point(320, 32)
+        Me.cmdTelechargerTarifsAlsace.Location = New System.Drawing.Point(8, 32)
         Me.cmdTelechargerTarifsAlsace.Name = "cmdTelechargerTarifsAlsace"
         Me.cmdTelechargerTarifsAlsace.Size = New System.Drawing.Size(240, 26)
         Me.cmdTelechargerTarifsAlsace.Text = "Télécharger les tarifs Région"
@@ -966,7 +978,7 @@ Partial Public Class frmCollectivite
         '
         Me.grdTarifsAlsace.Location = New System.Drawing.Point(8, 114)
         Me.grdTarifsAlsace.Name = "grdTarifsAlsace"
-        Me.grdTarifsAlsace.Size = New System.Drawing.Size(968, 420)
+        Me.grdTarifsAlsace.Size = New System.Drawing.Size(880, 420)
         '
         'tabPAgeExportAlsace
         '
