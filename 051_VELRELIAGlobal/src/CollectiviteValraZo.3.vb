@@ -10,9 +10,9 @@ Partial Public Class CollectiviteValraZo
 
 #Region "Déclarations"
     ' Fichiers de configuration
-    Protected Shared FICHIER_REGIME_ELEVE As String
-    Protected Shared FICHIER_TYPE_JUST_QF As String
-    Protected Shared FICHIER_TRANCHE_TARIF As String
+    Protected Shared FICHIER_REGIME_ELEVE As String = ""
+    Protected Shared FICHIER_TYPE_JUST_QF As String = ""
+    Protected Shared FICHIER_TRANCHE_TARIF As String = ""
 #End Region
 
 
