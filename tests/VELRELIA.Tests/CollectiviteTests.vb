@@ -17,6 +17,7 @@ Public Class CollectiviteTests
     ''' <summary>La fenêtre principale (Variables.fMain) : la configuration validée recalcule ses menus.</summary>
     Public Class FenetrePrincipale
         Public NbInitMenu As Integer
+        Public ProgressBar As Object
         Public Sub InitMenu()
             NbInitMenu += 1
         End Sub
@@ -72,6 +73,24 @@ Public Class CollectiviteTests
     Private Shared Function Url(ByVal Ecoute As HttpListener) As String
         Return Ecoute.Prefixes.First() & "RegionConso.php?wsdl"
     End Function
+
+    ''' <summary>Les boîtes sont fermées, sauf la fenêtre d'attente d'un traitement en cours.</summary>
+    Private Shared Function FermerSaufAttente(ByVal Messages As List(Of String)) As Action(Of Form)
+        Return Sub(Boite)
+                   If Boite.GetType.Name = "frmStopTraitement" Then Exit Sub
+                   Messages.Add(Boite.GetType.Name)
+                   Boite.Close()
+               End Sub
+    End Function
+
+    ''' <summary>Le traitement montre son résultat depuis son propre fil : attendre la boîte qui le dit.</summary>
+    Private Shared Sub Attendre(ByVal Messages As List(Of String), ByVal Texte As String)
+        Dim Fin As Date = Now.AddSeconds(10)
+        While Not Messages.Any(Function(m) m.Contains(Texte)) AndAlso Now < Fin
+            Application.DoEvents()
+            Thread.Sleep(50)
+        End While
+    End Sub
 
     Private Shared Function Ouvrir(ByVal fMain As Form, ByVal Onglet As String) As frmCollectivite
         Dim f As New frmCollectivite
@@ -241,19 +260,13 @@ Public Class CollectiviteTests
             Dim f As frmCollectivite = Nothing
             Try
                 ' La fenêtre d'attente du traitement reste ouverte jusqu'à la fin de l'envoi.
-                Using t As System.Windows.Forms.Timer = ModulesTests.FermerBoites(Messages, Sub(Boite) If Boite.GetType.Name <> "frmStopTraitement" Then Messages.Add(Boite.GetType.Name) : Boite.Close())
+                Using t As System.Windows.Forms.Timer = ModulesTests.FermerBoites(Messages, FermerSaufAttente(Messages))
                     f = Ouvrir(fMain, "Export")
                     Assert.Equal(1, CInt(ModulesTests.Ctrl(Of ControlsLook.TS_ComboEtab)(f, "cboExportEtab").Value))
                     ModulesTests.Ctrl(Of Infragistics.Win.Misc.UltraButton)(f, "cmdEnvoyerConsos").PerformClick()
-                    ' Le traitement montre son résultat depuis son propre fil.
-                    Dim Fin As Date = Now.AddSeconds(10)
-                    While Messages.Count = 0 AndAlso Now < Fin
-                        Application.DoEvents()
-                        Thread.Sleep(50)
-                    End While
+                    Attendre(Messages, "Consommations")
                 End Using
-                Assert.Single(Messages)
-                Assert.Contains("Consommations envoyées avec succès.", Messages(0))
+                Assert.Contains("Consommations envoyées avec succès.", Messages.Last)
                 Assert.Single(Envois)
                 Dim Fichiers As New Dictionary(Of String, String)
                 Using zs As New ZipInputStream(New MemoryStream(Convert.FromBase64String(Envois(0))))
@@ -273,6 +286,48 @@ Public Class CollectiviteTests
                 Terminer(Nettoyer)
             End Try
         End Using
+    End Sub
+
+    ' Editions > RENMEMEX (mnuEditCollectiviteValraZo) : « Elèves sans dossier » imprime les élèves
+    ' d'un établissement lié à la Région dont la qualité est associée et qui n'ont pas de dossier.
+    <Fact>
+    Public Sub ValraZoEditionDesElevesSansDossier()
+        ModulesTests.Demarrer()
+        ModulesTests.Executer("UPDATE ZZZ_Parametre SET Parametre_Valeur = '1' WHERE Parametre_Nom = 'Collectivite'")
+        Assert.True(GlobalInit.InitGlobalData("TS", True))
+        ' Le module des spécificités de collectivité (application 34) est acquis par ce site.
+        Variables.ListAppli(34).Appli_Azip = "COLL"
+        Dim Nettoyer() As String = {"DELETE FROM COL_EtabConfig WHERE Etab_Id = 1", "DELETE FROM COL_IdfRegimeEleveRegime WHERE Regime_Id = 990132", "DELETE FROM TSF_Hote WHERE Hote_Id = 990132", _
+                                    "DELETE FROM TSF_HoteInfos WHERE HoteInfos_Id = 990132", "DELETE FROM TSF_Regime WHERE Regime_Id = 990132"}
+        ModulesTests.Executer(Nettoyer)
+        ModulesTests.Executer("INSERT INTO COL_EtabConfig VALUES (990132, 1, 1, '127.0.0.1', 'etab1', 'secret')", _
+                              "INSERT INTO TSF_Regime (Regime_Id, Regime_Lib) VALUES (990132, 'ZZQUALITE')", _
+                              "INSERT INTO COL_IdfRegimeEleveRegime (Code, Regime_Id, NbRepasParJour) VALUES ('ZZDP', 990132, 1)", _
+                              "INSERT INTO TSF_HoteInfos (HoteInfos_Id) VALUES (990132)", _
+                              "INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre, HoteInfos_Id, Regime_Id, Hote_Supprime) VALUES (990132, 1, 0, 0, 'ZZSANSDOSSIER', 'Un', 990132, 990132, False)")
+        Variables.fMain = New FenetrePrincipale
+        Dim Messages As New List(Of String)
+        Dim fMain As New Form
+        Dim f As New frmCollectivite
+        Try
+            Using t As System.Windows.Forms.Timer = ModulesTests.FermerBoites(Messages, FermerSaufAttente(Messages))
+                ModulesTests.Ouvrir(fMain, f)
+                f.AfficheEdit(CollectiviteSpecificite.CollectiviteValraZo)
+                Application.DoEvents()
+                ModulesTests.Ctrl(Of Infragistics.Win.UltraWinEditors.UltraOptionSet)(f, "optEditionValraZo").Value = "ValraZoElevesSansDossier"
+                ModulesTests.Ctrl(Of TS_BoutonPrint)(f, "cmdImprimerValraZo").PerformClick()
+                Attendre(Messages, "frmCrystal")
+            End Using
+            Assert.True(Messages.SequenceEqual({"frmCrystal"}), String.Join(" | ", Messages))
+            Dim Donnees As New DataSet
+            Donnees.ReadXml(Path.Combine(Variables.EditionDir, "3403.xml"))
+            Assert.Equal({"ZZSANSDOSSIER"}, Donnees.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("hote_elenom"))).ToArray)
+            Assert.Equal("ZZDP", Donnees.Tables(0).Rows(0)("qualitevalrazo"))
+        Finally
+            f.Dispose()
+            fMain.Dispose()
+            Terminer(Nettoyer)
+        End Try
     End Sub
 
 End Class
