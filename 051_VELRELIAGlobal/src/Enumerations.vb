@@ -720,7 +720,7 @@ Public Enum Appli
     Poscaf = 184
     prestation = 185
     Pret = 186
-    PRO = 187
+    PRO = Cafeteria
     repas = 188
     Reserv = Reservation
     Reservation_Externe = 189
@@ -755,7 +755,7 @@ Public Enum Appli
     TousAppli = 214
     tousTS = 215
     TP = 216
-    TR = 217
+    TR = Self
     TransPIC = 218
     TransTicketSA = 219
     TS = 220
@@ -851,6 +851,7 @@ End Enum
 Public Enum Applications
     TS = Appli.TS
     TSmartTheque = 273
+    Gestion_Clefs = Appli.GestClef
 End Enum
 
 ''' <summary>
@@ -2406,7 +2407,7 @@ Public Enum Usage
     Nimporte = 69
     NoirEtBlancA3 = A3
     NoirEtBlancA4 = A4
-    None = 70
+    None = Tous
     NonSpecifie = 71
     NotDef = 72
     Pdej = Petit_Dejeuner
