@@ -31,6 +31,17 @@ Public Class CollectiviteTests
         Directory.CreateDirectory(Path.Combine(Variables.AppDir, "Temp"))
     End Sub
 
+    ''' <summary>
+    ''' Le site avec la spécificité RENMEMEX (bit 1), et le module des spécificités de collectivité
+    ''' (application 34) acquis.
+    ''' </summary>
+    Private Shared Sub DemarrerValraZo()
+        ModulesTests.Demarrer()
+        ModulesTests.Executer("UPDATE ZZZ_Parametre SET Parametre_Valeur = '1' WHERE Parametre_Nom = 'Collectivite'")
+        Assert.True(GlobalInit.InitGlobalData("TS", True))
+        Variables.ListAppli(34).Appli_Azip = "COLL"
+    End Sub
+
     Private Shared Sub Terminer(ByVal ParamArray Sql() As String)
         ModulesTests.Executer(Sql)
         ModulesTests.Executer("UPDATE ZZZ_Parametre SET Parametre_Valeur = '0' WHERE Parametre_Nom = 'Collectivite'")
@@ -292,11 +303,7 @@ Public Class CollectiviteTests
     ' d'un établissement lié à la Région dont la qualité est associée et qui n'ont pas de dossier.
     <Fact>
     Public Sub ValraZoEditionDesElevesSansDossier()
-        ModulesTests.Demarrer()
-        ModulesTests.Executer("UPDATE ZZZ_Parametre SET Parametre_Valeur = '1' WHERE Parametre_Nom = 'Collectivite'")
-        Assert.True(GlobalInit.InitGlobalData("TS", True))
-        ' Le module des spécificités de collectivité (application 34) est acquis par ce site.
-        Variables.ListAppli(34).Appli_Azip = "COLL"
+        DemarrerValraZo()
         Dim Nettoyer() As String = {"DELETE FROM COL_EtabConfig WHERE Etab_Id = 1", "DELETE FROM COL_IdfRegimeEleveRegime WHERE Regime_Id = 990132", "DELETE FROM TSF_Hote WHERE Hote_Id = 990132", _
                                     "DELETE FROM TSF_HoteInfos WHERE HoteInfos_Id = 990132", "DELETE FROM TSF_Regime WHERE Regime_Id = 990132"}
         ModulesTests.Executer(Nettoyer)
@@ -327,6 +334,34 @@ Public Class CollectiviteTests
             f.Dispose()
             fMain.Dispose()
             Terminer(Nettoyer)
+        End Try
+    End Sub
+
+    ' Configuration > RENMEMEX, « Tester la connexion » : la ligne de l'établissement désigne un
+    ' serveur SFTP où rien ne répond ; l'erreur de connexion est montrée avec son détail.
+    <Fact>
+    Public Sub ValraZoTestDeConnexionSftpSansServeur()
+        DemarrerValraZo()
+        ModulesTests.Executer("DELETE FROM COL_EtabConfig WHERE Etab_Id = 1", "INSERT INTO COL_EtabConfig VALUES (990133, 1, 1, 'sftp://127.0.0.1/depot', 'etab1', 'secret')")
+        Dim Messages As New List(Of String)
+        Dim fMain As New Form
+        Dim f As New frmCollectivite
+        Try
+            Using t As System.Windows.Forms.Timer = ModulesTests.FermerBoites(Messages)
+                ModulesTests.Ouvrir(fMain, f)
+                f.AfficheConfig(CollectiviteSpecificite.CollectiviteValraZo)
+                Application.DoEvents()
+                Assert.Equal("sftp://127.0.0.1/depot", ModulesTests.Ctrl(Of TS_Grid)(f, "grdConfigValraZo").Rows(0).Cells("EtabConfig_Url").Text)
+                ModulesTests.Ctrl(Of Infragistics.Win.Misc.UltraButton)(f, "cmdTestConnexionServiceValraZo").PerformClick()
+                Attendre(Messages, "Erreur")
+            End Using
+            Assert.Single(Messages)
+            Assert.Contains("Erreur de connexion, vérifiez les informations saisies.", Messages(0))
+            Assert.Contains("Détail :", Messages(0))
+        Finally
+            f.Dispose()
+            fMain.Dispose()
+            Terminer("DELETE FROM COL_EtabConfig WHERE Etab_Id = 1")
         End Try
     End Sub
 
