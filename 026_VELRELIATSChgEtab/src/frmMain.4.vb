@@ -210,7 +210,7 @@ Partial Public Class frmMain
                     ' A per-type source account is written only when its id is above zero.
                     ' Otherwise the cell keeps the value it was loaded with.
                     Select Case CInt(Row.Cells("Hote_Elecom").Value)
-                        Case Conversion.TypeHote.Eleve
+                        Case [Global].TypeHote.Eleve
                             If Cpt_Self_Elv_Source > 0 Then
                                 Row.Cells("Cpt_Self").Value = Cpt_Self_Elv_Source
                             End If
@@ -227,7 +227,7 @@ Partial Public Class frmMain
                                 Row.Cells("Cpt_Acces").Value = Cpt_Acces_Elv_Source
                             End If
 
-                        Case Conversion.TypeHote.Commensal
+                        Case [Global].TypeHote.Commensal
                             If Cpt_Self_Com_Source > 0 Then
                                 Row.Cells("Cpt_Self").Value = Cpt_Self_Com_Source
                             End If
@@ -244,7 +244,7 @@ Partial Public Class frmMain
                                 Row.Cells("Cpt_Acces").Value = Cpt_Acces_Com_Source
                             End If
 
-                        Case Conversion.TypeHote.Stagiaire
+                        Case [Global].TypeHote.Stagiaire
                             If Cpt_Self_Stg_Source > 0 Then
                                 Row.Cells("Cpt_Self").Value = Cpt_Self_Stg_Source
                             End If

@@ -201,7 +201,7 @@ Module modMain
 
         Try
             Application.DoEvents()
-            DataBase.SaveBDDDansTemp(Nothing)
+            [Global].DataBase.SaveBDDDansTemp(Nothing)
             bSaveDBOk = True
         Catch ex As Exception
             MessageBox.Show(ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
