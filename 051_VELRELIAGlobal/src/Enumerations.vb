@@ -556,8 +556,8 @@ Public Enum Appli
     AAV = ArticleAVendre
     Clef = GestClef
     Kiosque = Kiosk
-    AccesEtab = 37
-    ACCESS_PEAGE = 38
+    AccesEtab = Acces
+    ACCESS_PEAGE = Acces
     AccesSite = 39
     Accueil = 40
     Accès = Acces
@@ -1257,7 +1257,7 @@ Public Enum Droit
     CarteRemplace = Gestion_CarteRemplace
     CarteSpeciale = 215
     Categorie = 216
-    ChangementEtab = 217
+    ChangementEtab = Importation_Donnees
     CJ_Bruler = 218
     CJ_Consommer = 219
     CJ_Gestion_Activite_Recette = Carte_Jetable_Encaissement
