@@ -46,6 +46,13 @@ Namespace Infragistics.Win.UltraWinGrid
             Invalidate()
         End Sub
 
+        ' Between BeginUpdate and EndUpdate the grid is not painted (a treatment's thread may be
+        ' binding it meanwhile).
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            If _miseAJour > 0 Then Exit Sub
+            MyBase.OnPaint(e)
+        End Sub
+
         Public Function GetRow(ByVal child As ChildRow) As UltraGridRow
             Dim r As RowsCollection = Rows
             If r.Count = 0 Then Return Nothing
@@ -212,6 +219,11 @@ Namespace Infragistics.Win.UltraWinGrid
         End Sub
 
         Private Sub Lier()
+            ' A treatment's thread (StartTraitement) binds the grid on the window's thread.
+            If IsHandleCreated AndAlso InvokeRequired Then
+                Invoke(New MethodInvoker(AddressOf Lier))
+                Exit Sub
+            End If
             _liaisonFaite = False
             _filtrees.Clear()
             Dim src As Object = _dataSource
@@ -961,7 +973,12 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public Function Delete(ByVal displayPrompt As Boolean) As Boolean
             If _ligne Is Nothing OrElse _ligne.Index < 0 OrElse _ligne.IsNewRow Then Return False
-            _grid.Rows.Lignes.Remove(_ligne)
+            ' a bound row's record is deleted from the source (the grid drops its row)
+            If TypeOf _ligne.DataBoundItem Is DataRowView Then
+                CType(_ligne.DataBoundItem, DataRowView).Delete()
+            Else
+                _grid.Rows.Lignes.Remove(_ligne)
+            End If
             Return True
         End Function
 

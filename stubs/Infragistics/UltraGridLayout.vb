@@ -920,6 +920,11 @@ Namespace Infragistics.Win.UltraWinGrid
         Friend Sub Appliquer()
             If _dc Is Nothing OrElse _dc.DataGridView Is Nothing Then Return
             Dim g As DataGridView = _dc.DataGridView
+            ' A treatment's thread (StartTraitement) sets the column on the window's thread.
+            If g.IsHandleCreated AndAlso g.InvokeRequired Then
+                g.Invoke(New MethodInvoker(AddressOf Appliquer))
+                Return
+            End If
             If (_style = ColumnStyle.Button AndAlso Not TypeOf _dc Is DataGridViewButtonColumn) OrElse
                (_valueList IsNot Nothing AndAlso Not TypeOf _dc Is DataGridViewComboBoxColumn AndAlso _style <> ColumnStyle.Button) Then
                 Remplacer(g)
