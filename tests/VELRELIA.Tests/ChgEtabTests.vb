@@ -30,13 +30,12 @@ Public Class ChgEtabTests
         Return t
     End Function
 
-    ' Léa, de l'établissement 1, est inscrite dans un second établissement (même nom), Tom non ; on
-    ' choisit les deux établissements et le solde Self, Visualiser n'apparie que Léa, on la coche, Exécuter, Oui :
-    ' les soldes demandent le mot de passe du service technique (refusé ici : ils restent), la base
-    ' est sauvegardée (BIN\SauveTS.exe), puis sa carte, son INE et son responsable passent sur sa
-    ' nouvelle fiche, et la fiche d'origine garde la trace du transfert.
-    <Fact>
-    Public Sub HoteTransfereVersSaFicheDuNouvelEtablissement()
+    ''' <summary>
+    ''' Léa (902601, carte 4242, INE, responsable, 15,00 sur le compte Self élèves) et Tom dans
+    ''' l'établissement 1 ; Léa seule, sans rien, dans le second établissement (9026) ; puis, comme
+    ''' Sub Main, les données et les établissements chargés.
+    ''' </summary>
+    Private Shared Sub Preparer()
         ModulesTests.Demarrer()
         ModulesTests.Executer(Nettoyer)
         ModulesTests.Executer( _
@@ -48,9 +47,18 @@ Public Class ChgEtabTests
             "INSERT INTO TSC_Compte (Compte_Id, Compte_Cpt_Affect, Compte_Lib) VALUES (902601, '4111', 'Self élèves'), (902602, '4111', 'Self élèves')", _
             "INSERT INTO TSC_CptAffect (CptAffect_Id, Etab_Id, Compte_Id, CptAffect_Application) VALUES (902601, 1, 902601, " & CInt(CompteAffecte.SelfEleves) & "), (902602, 9026, 902602, " & CInt(CompteAffecte.SelfEleves) & ")", _
             "INSERT INTO TSC_Journal (Journal_Id, Hote_Id, Compte_Id, Journal_Piece, Journal_Acte, Journal_Mnt_Credit, Journal_Date_Heure_Action) VALUES (NextId('TSC_Journal'), 902601, 902601, 902601, 1, 1500, now())")
-        ' Comme Sub Main : les établissements, puis la fenêtre.
         Assert.True(GlobalInit.InitGlobalData("TSChgEtab"))
         GlobalInit.InitEtab(True)
+    End Sub
+
+    ' Léa, de l'établissement 1, est inscrite dans un second établissement (même nom), Tom non ; on
+    ' choisit les deux établissements et le solde Self, Visualiser n'apparie que Léa, on la coche, Exécuter, Oui :
+    ' les soldes demandent le mot de passe du service technique (refusé ici : ils restent), la base
+    ' est sauvegardée (BIN\SauveTS.exe), puis sa carte, son INE et son responsable passent sur sa
+    ' nouvelle fiche, et la fiche d'origine garde la trace du transfert.
+    <Fact>
+    Public Sub HoteTransfereVersSaFicheDuNouvelEtablissement()
+        Preparer()
         ' Le programme de sauvegarde de l'installation (sCheminLocal\BIN) : celui de la suite.
         Dim sBin As String = Path.GetDirectoryName(GetType(ChgEtabTests).Assembly.Location)
         Process.Start("ln", "-sfn """ & sBin & """ """ & Path.Combine(Variables.AppDir, "BIN") & """").WaitForExit()
@@ -90,6 +98,33 @@ Public Class ChgEtabTests
             Next
             f.Dispose()
             Environment.SetEnvironmentVariable("MONO_PATH", sMonoPath)
+            ModulesTests.Executer(Nettoyer)
+            GlobalInit.InitEtab(True)
+        End Try
+    End Sub
+
+    ' Le solde Self de Léa (15,00) passe sur sa fiche du second établissement (dans le programme,
+    ' après le mot de passe du service technique) : Update_Solde dans la transaction du transfert,
+    ' une pièce de virement débite le compte Self de l'établissement 1 et crédite celui du second.
+    <Fact>
+    Public Sub SoldeSelfVireAuCompteDuNouvelEtablissement()
+        Preparer()
+        Dim f As New VELRELIA.TSChgEtab.frmMain
+        Dim BDD = Variables.BDD
+        Try
+            f.Show()
+            Application.DoEvents()
+            ModulesTests.Ctrl(Of TS_ComboEtab)(f, "cboEtabSource").Value = 1
+            ModulesTests.Ctrl(Of TS_ComboEtab)(f, "cboEtabDest").Value = 9026
+            ModulesTests.Ctrl(Of CheckBox)(f, "chkSoldeSelf").Checked = True
+            Assert.True(BDD.Open() AndAlso BDD.BeginTransaction(), BDD.ErrorMessage)
+            Assert.True(CBool(GetType(VELRELIA.TSChgEtab.frmMain).GetMethod("Update_Solde", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, New Object() {902601, 902602, 0, 0, 0, 0})))
+            Assert.True(BDD.CommitTransaction() AndAlso BDD.Close(), BDD.ErrorMessage)
+            Assert.Equal("0 1500", CStr(ModulesTests.Valeur("SELECT string_agg(HoteCompteSolde_Solde::text, ' ' ORDER BY Hote_Id) FROM TSC_HoteCompteSolde WHERE (Hote_Id, Compte_Id) IN ((902601, 902601), (902602, 902602))")))
+            Assert.Equal("902601:902601:1500/- 902601:0:-/1500 902602:0:1500/- 902602:902602:-/1500", CStr(ModulesTests.Valeur( _
+                "SELECT string_agg(Hote_Id || ':' || Compte_Id || ':' || COALESCE(Journal_Mnt_Debit::text, '-') || '/' || COALESCE(Journal_Mnt_Credit::text, '-'), ' ' ORDER BY Journal_Id) FROM TSC_Journal WHERE Journal_Acte = " & CInt(Acte.OD) & " AND Hote_Id IN (902601, 902602)")))
+        Finally
+            f.Dispose()
             ModulesTests.Executer(Nettoyer)
             GlobalInit.InitEtab(True)
         End Try
