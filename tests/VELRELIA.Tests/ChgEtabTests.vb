@@ -14,14 +14,23 @@ Public Class ChgEtabTests
         "DELETE FROM TSC_Compte WHERE Compte_Id IN (902601, 902602, 902603)", "DELETE FROM TSF_EtabConfig WHERE Etab_Id = 9026", _
         "DELETE FROM TSF_Etab WHERE Etab_Id = 9026", "DELETE FROM TSF_EtabInfos WHERE EtabInfos_Id = 902601"}
 
-    ''' <summary>Relève le texte des fenêtres modales (boîtes de message de Mono ou de 056) et répond Oui aux questions, ou les ferme.</summary>
+    ''' <summary>
+    ''' Relève le texte des fenêtres modales (boîtes de message de Mono ou de 056, lignes de l'édition)
+    ''' et répond Oui aux questions, ou les ferme.
+    ''' </summary>
     Private Shared Function Repondre(ByVal Messages As List(Of String)) As Timer
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                                    If Not f.Visible OrElse Not f.Modal OrElse f.GetType.Name = "frmStopTraitement" Then Continue For
                                    Dim Texte As Reflection.FieldInfo = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-                                   Messages.Add(If(Texte Is Nothing, String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)), CStr(Texte.GetValue(f))))
+                                   If Texte IsNot Nothing Then
+                                       Messages.Add(CStr(Texte.GetValue(f)))
+                                   ElseIf TypeOf f Is VELRELIA.Crystal.frmCrystal Then
+                                       Messages.Add(String.Join(vbLf, CType(f, VELRELIA.Crystal.frmCrystal).Pages.SelectMany(Function(p) p).Select(Function(l) String.Join(" | ", l.Cellules))))
+                                   Else
+                                       Messages.Add(String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                                   End If
                                    Dim Oui As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Oui" OrElse b.Text.Replace("&", "") = "Yes")
                                    If Oui IsNot Nothing Then Oui.PerformClick() Else f.Close()
                                Next
@@ -98,6 +107,36 @@ Public Class ChgEtabTests
             Next
             f.Dispose()
             Environment.SetEnvironmentVariable("MONO_PATH", sMonoPath)
+            ModulesTests.Executer(Nettoyer)
+            GlobalInit.InitEtab(True)
+        End Try
+    End Sub
+
+    ' Après Visualiser, la liste des personnes jamais transférées s'imprime (édition 5500) : Léa,
+    ' appariée, y est ; Tom, sans fiche dans le second établissement, non.
+    <Fact>
+    Public Sub ListeDesJamaisTransfereesImprimee()
+        Preparer()
+        Dim Messages As New List(Of String)
+        Dim f As New VELRELIA.TSChgEtab.frmMain
+        Try
+            Using t As Timer = Repondre(Messages)
+                f.Show()
+                Application.DoEvents()
+                ModulesTests.Ctrl(Of TS_ComboEtab)(f, "cboEtabSource").Value = 1
+                ModulesTests.Ctrl(Of TS_ComboEtab)(f, "cboEtabDest").Value = 9026
+                ModulesTests.Ctrl(Of TS_BoutonAppliquer)(f, "cmdVisualiser").PerformClick()
+                Application.DoEvents()
+                Assert.True(ModulesTests.Ctrl(Of Button)(f, "cmdPrintJamaisTransferes").Enabled)
+                ModulesTests.Ctrl(Of Button)(f, "cmdPrintJamaisTransferes").PerformClick()
+                Application.DoEvents()
+            End Using
+            Assert.True(Messages.Count = 1, String.Join(" | ", Messages))
+            Assert.Contains("Personnes jamais transférées", Messages(0))
+            Assert.Contains("ZZCHGETAB", Messages(0))
+            Assert.DoesNotContain("Tom", Messages(0))
+        Finally
+            f.Dispose()
             ModulesTests.Executer(Nettoyer)
             GlobalInit.InitEtab(True)
         End Try
