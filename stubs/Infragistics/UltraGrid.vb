@@ -617,6 +617,9 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public ReadOnly Property DataChanged As Boolean
             Get
+                ' a row of a child band: its row of the child table was changed
+                Dim dr As DataRow = TryCast(_listObject, DataRow)
+                If _ligne Is Nothing AndAlso dr IsNot Nothing Then Return dr.RowState = DataRowState.Modified OrElse dr.RowState = DataRowState.Added
                 If _ligne Is Nothing Then Return False
                 Dim drv As DataRowView = TryCast(_ligne.DataBoundItem, DataRowView)
                 If drv IsNot Nothing AndAlso (drv.IsEdit OrElse drv.IsNew OrElse drv.Row.RowState = DataRowState.Modified OrElse drv.Row.RowState = DataRowState.Added) Then Return True
@@ -973,12 +976,9 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public Function Delete(ByVal displayPrompt As Boolean) As Boolean
             If _ligne Is Nothing OrElse _ligne.Index < 0 OrElse _ligne.IsNewRow Then Return False
-            ' a bound row's record is deleted from the source (the grid drops its row)
-            If TypeOf _ligne.DataBoundItem Is DataRowView Then
-                CType(_ligne.DataBoundItem, DataRowView).Delete()
-            Else
-                _grid.Rows.Lignes.Remove(_ligne)
-            End If
+            ' a bound row leaves its list, and the grid follows (Mono's grid would only drop its own row)
+            Dim drv As DataRowView = TryCast(_ligne.DataBoundItem, DataRowView)
+            If drv IsNot Nothing Then drv.Delete() Else _grid.Rows.Lignes.Remove(_ligne)
             Return True
         End Function
 
