@@ -46,6 +46,13 @@ Namespace Infragistics.Win.UltraWinGrid
             Invalidate()
         End Sub
 
+        ' Between BeginUpdate and EndUpdate the grid is not painted (a treatment's thread may be
+        ' binding it meanwhile).
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            If _miseAJour > 0 Then Exit Sub
+            MyBase.OnPaint(e)
+        End Sub
+
         Public Function GetRow(ByVal child As ChildRow) As UltraGridRow
             Dim r As RowsCollection = Rows
             If r.Count = 0 Then Return Nothing
@@ -212,6 +219,11 @@ Namespace Infragistics.Win.UltraWinGrid
         End Sub
 
         Private Sub Lier()
+            ' A treatment's thread (StartTraitement) binds the grid on the window's thread.
+            If IsHandleCreated AndAlso InvokeRequired Then
+                Invoke(New MethodInvoker(AddressOf Lier))
+                Exit Sub
+            End If
             _liaisonFaite = False
             _filtrees.Clear()
             Dim src As Object = _dataSource
