@@ -25,6 +25,9 @@ Public Class VerifConfig
         NonLieALaPersonne = Erreur
         ' Nom employé par 011 (autre version de l'énumération)
         CompteHS = Erreur
+        ' Noms employés par 072 TS (frmVerifConfig)
+        NotOk = Erreur
+        Avert = Avertissement
     End Enum
 
     ''' <summary>
