@@ -52,6 +52,9 @@ Public Class FTP_Progress
         ANNULE = Cancel
         FichierInexistent = fichier_inconnu
         ERREUR_EXTENSION = 4
+        ' Noms employés par 072 TS (frmOptions, test FTP)
+        [STOP] = Cancel
+        KO = Erreur
         ERREUR_PARAMETRES = 5
         DeconnectionServeur = 6
     End Enum
