@@ -6,6 +6,8 @@ Partial Public Class frmKiosk
     Public Enum KskAppli
         ELRETRA
         TS
+        ' Nom employé par 072 TS (Comptabilité > Valider les chèques des bornes)
+        appliCompta = TS
     End Enum
 
 #Region "Modifier Grid Monnayeur"

@@ -16,7 +16,21 @@ Partial Public Class frmPrelevement
     Public Enum PrelevAppli
         ELRETRA = 0
         TS = 1
+        ' Nom employé par 072 TS
+        unique = TS
     End Enum
+
+    ''' <summary>
+    ''' Programme pour lequel la fenêtre prélève (072 TS : PrelevAppli.unique, avant son chargement).
+    ''' </summary>
+    Public Property PrelevementAppli() As PrelevAppli
+        Get
+            Return _PrelevementAppli
+        End Get
+        Set(ByVal value As PrelevAppli)
+            _PrelevementAppli = value
+        End Set
+    End Property
 
     ''' <summary>
     ''' Debtors that can be charged. Returns Nothing after showing the error when the query fails.
