@@ -432,6 +432,24 @@ Partial Public Class frmEncaiss
         Next
         Me.tabEncaiss.SelectedTab.Tag = True
     End Sub
+
+    ''' <summary>
+    ''' Nouvel encaissement pour l'hôte chargé (072/005 fMain.Encaiss), prérempli du numéro de chèque,
+    ''' du moyen de paiement et du code banque comme le lit BoutonsEncaissSimple_AjouterClick.
+    ''' </summary>
+    Public Sub AjoutEncaiss(Optional ByVal sNumChq As String = "", Optional ByVal iMoyenPaiement As Integer = -99, Optional ByVal sCodeBanque As String = "")
+        BoutonsEncaissSimple.Tag = New Object() {sNumChq, iMoyenPaiement, sCodeBanque}
+        BoutonsEncaissSimple.PerformAjouterClick()
+    End Sub
+
+    ''' <summary>
+    ''' Recharge l'onglet affiché et marque les autres à recharger (fMain.InitEncaiss, après un
+    ''' encaissement fait ailleurs).
+    ''' </summary>
+    Public Sub InitEncaiss()
+        ResetTab()
+        ChargeTabEncaiss()
+    End Sub
 #End Region
 
 End Class
