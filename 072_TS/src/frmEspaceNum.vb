@@ -489,7 +489,7 @@ Public Class frmEspaceNum
         Dim req As String = "SELECT DISTINCT Reserv_Fin, Reserv_Elecom "
         req += "   FROM RSV_Reserv "
         req += " WHERE Appli_Id = " & CInt(Appli.Hote)
-        req += "   AND Reserv_Usage = " & TypeHoteRSV.RSV_Billet_Reserv_Email_MDP
+        req += "   AND Reserv_Usage = " & Usage.MANGER
         req += "   AND Reserv_Borne_Reserv = " & BorneResIp
         Dim reservDS As New DataSet
         If Variables.BDD.ExecuteSelect(req, "Liste", reservDS) _

@@ -1049,7 +1049,7 @@ Partial Public Class frmMain
                     If Collectivite.IsSpecificiteUtilisee(CollectiviteSpecificite.CollectiviteValraZo) Then
                         Dim idCatTarif As Integer = -1
                         Try
-                            idCatTarif = CollectiviteValraZo.GetConfigTarif()
+                            idCatTarif = VELRELIA.Global.CollectiviteValraZo.GetConfigTarif()
                         Catch
                         End Try
                         Try
@@ -1058,7 +1058,7 @@ Partial Public Class frmMain
                             ' right is granted. A value below 1 counts as not configured, and that
                             ' includes the -1 left when GetConfigTarif throws.
                             If idCatTarif < 1 AndAlso Autorisation.AccesMenu(Droit.mnuConfigCollectiviteValraZo, e.Tool) AndAlso MessageBox.Show("Une configuration par défaut va s'appliquer pour le module RENMEMEX de la Région Ile de France." & vbCrLf & "Voulez-vous continuer ?", Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
-                                CollectiviteValraZo.AutoConfigurer()
+                                VELRELIA.Global.CollectiviteValraZo.AutoConfigurer()
                                 MessageBox.Show("Certaines parties de la configuration sont à réaliser manuellement, comme l'association de vos qualités avec celles attendues par la Région par exemple." & vbCrLf & "La fenêtre du module RENMEMEX de la Région Ile de France va s'ouvrir pour vous permettre de finaliser cette configuration.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 fCollectivite = AfficherForm(fCollectivite, GetType(frmCollectivite))
                                 fCollectivite.AfficheConfig(CollectiviteSpecificite.CollectiviteValraZo)

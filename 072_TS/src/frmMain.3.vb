@@ -493,6 +493,17 @@ Start:
         Me.MenuTS.Enabled = Not bSaisie
     End Sub
 
+    ''' <summary>
+    ''' Type de la fiche hôte active (074 frmHote : majorations de la fiche), TypeHote.Vide quand la
+    ''' fenêtre active n'est pas une fiche hôte.
+    ''' </summary>
+    Public ReadOnly Property HoteElecom() As TypeHote
+        Get
+            If IsInstance(FormActive) AndAlso FormActive.Name = "frmHote" Then Return FormActive.Hote_EleCom
+            Return TypeHote.Vide
+        End Get
+    End Property
+
     Public Sub RechargeHote()
 
         'Si l'utilisateur a sélectionné plusieurs formulaires de recherche dans les onglets

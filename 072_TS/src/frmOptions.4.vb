@@ -252,7 +252,7 @@ Partial Public Class frmOptions
 
         ' Clears errors from a previous attempt so that only the current failure is shown.
         ErrorProvider.Clear()
-        If Not Validate.IsValidIP(txtIpServerBDD.Text) Then
+        If Not VELRELIA.Validation.Validate.IsValidIP(txtIpServerBDD.Text) Then
             ErrorProvider.SetIconAlignment(lblTitreIpServerBDD, ErrorIconAlignment.TopLeft)
             ErrorProvider.SetError(lblTitreIpServerBDD, "Adresse IP non valide")
             txtIpServerBDD.Focus()

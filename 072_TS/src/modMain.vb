@@ -215,7 +215,7 @@ Module modMain
         Try
             'Choix du chemin de sauvegarde du package
             Dim cheminpatch As String
-            cheminpatch = FolderBrowserDialog(fMain, "Indiquez le chemin où vous voulez placer le package à créer", "")
+            cheminpatch = VELRELIA.Global.Controls.FolderBrowserDialog(fMain, "Indiquez le chemin où vous voulez placer le package à créer", "")
             ' An empty path means the folder choice was cancelled. The form is closed and nothing
             ' is created.
             If cheminpatch = "" Then
