@@ -688,13 +688,16 @@ Public Enum Appli
     Light = 156
     LorbeVo = Self
     meteo = 157
-    Module_Annexe = 158
-    Module_Bail = 159
-    Module_Compta = 160
-    Module_Maintenance = 161
-    Module_Resa = 162
-    Module_Restaurant = 163
-    Module_Retard = 164
+    ' Modules des onglets de démarrage de 072 (OngletStart) : les applications de TSF_Appli que
+    ' ListAppli connaît ; Annexes (clés, photocopies, accès) et Maintenance (mise à jour de la base)
+    ' au plus proche.
+    Module_Annexe = Acces
+    Module_Bail = Bail
+    Module_Compta = DroitConstates
+    Module_Maintenance = MajBDD
+    Module_Resa = Reservation
+    Module_Restaurant = Self
+    Module_Retard = Retard
     ModuleAidePersonnalisee = Aide
     Montant = Aide
     Obligeo = 166
