@@ -97,12 +97,10 @@ Public Class ListOngletStart : Inherits ArrayList
 
             'Si le liste des applications est null donc en mode config : ajout de tous les onglets
             'Sinon ajout des onglets dont l'appli est activée
-            If VELRELIA.Global.Variables.ListAppli IsNot Nothing Then
-                If VELRELIA.Global.Variables.ListAppli(iAppli).IsActivate Then
+            If VELRELIA.Global.Variables.ListAppli Is Nothing OrElse VELRELIA.Global.Variables.ListAppli(iAppli).IsActivate Then
                     item.Code = iOnglet
                     item.Libelle = ressource.GetObject(iOnglet)
                     MyBase.Add(item)
-                End If
             End If
 
         Next
