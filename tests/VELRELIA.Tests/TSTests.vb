@@ -1,0 +1,101 @@
+Imports System.IO
+Imports Xunit
+Imports VELRELIA.Global
+
+' 072 TS, le programme principal : ses dialogues et sa fenêtre principale sur la base locale, comme
+' le démarrage les joint (la configuration, la connexion et l'utilisateur par ModulesTests.Demarrer).
+Public Class TSTests
+
+    ''' <summary>Un TS.CFG propre à ces tests, pointé sur la base locale, devenu la configuration en cours.</summary>
+    Private Shared Function ConfigTS() As String
+        ModulesTests.Demarrer()
+        Dim Dossier As String = Path.Combine(Path.GetTempPath(), "VELRELIATSTests")
+        Directory.CreateDirectory(Dossier)
+        Dim Fichier As String = Path.Combine(Dossier, "TS.CFG")
+        If File.Exists(Fichier) Then File.Delete(Fichier)
+        Dim Cfg As New VELRELIA.Config.XMLConfig(Fichier)
+        Cfg.SetValue("sCheminLocal", Dossier)
+        Cfg.SetValue("sIpServerBDD", "127.0.0.1")
+        Cfg.SetValue("sPortServerBDD", "5432")
+        Variables.ConfigTS = Cfg
+        Return Fichier
+    End Function
+
+    ' Premier lancement, sans TS.CFG : la fenêtre des options s'ouvre comme Demarrage l'ouvre (avant la
+    ' connexion, sans la liste des applications), écrit TS.CFG ; la personne change le dossier
+    ' d'export et valide : le fichier le garde, avec l'adresse de la base.
+    <Fact>
+    Public Sub OptionsEnregistrentTSCFG()
+        Dim Fichier As String = ConfigTS()
+        File.Delete(Fichier)
+        Variables.ConfigTS = New VELRELIA.Config.XMLConfig(Fichier)
+        Dim ListAppli = Variables.ListAppli
+        Variables.ListAppli = Nothing
+        Dim Messages As New List(Of String)
+        Dim f As New TS.frmOptions
+        Try
+            Using t As Timer = ModulesTests.FermerBoites(Messages)
+                f.InitTS = True
+                f.Show()
+                Application.DoEvents()
+                Assert.True(File.Exists(Fichier))
+                f.txtCheminExport.Text = "/tmp/VELRELIATSTests/Export"
+                f.cmdOk.PerformClick()
+                Application.DoEvents()
+            End Using
+            Dim Relu As New VELRELIA.Config.XMLConfig(Fichier)
+            Assert.Equal("/tmp/VELRELIATSTests/Export", CStr(Relu.Value("sCheminExport", "")))
+            Assert.Equal("127.0.0.1", CStr(Relu.Value("sIpServerBDD", "")))
+            Assert.True(f.IsDisposed OrElse Not f.Visible, String.Join(" | ", Messages))
+        Finally
+            Variables.ListAppli = ListAppli
+            f.Dispose()
+        End Try
+    End Sub
+
+    ' Le menu (InitMenu) suit les paramètres du site : les entrées de la cantine gérée ne se
+    ' montrent que si UseCantineGeree est vrai.
+    <Fact>
+    Public Sub MenuSuitLeParametreCantineGeree()
+        ConfigTS()
+        Dim f As New TS.frmMain
+        Try
+            ModulesTests.Executer("UPDATE ZZZ_Parametre SET Parametre_Valeur = 'False' WHERE Parametre_Nom = 'UseCantineGeree'")
+            Variables.ListParametre = New VELRELIA.DataClass.ZZZ_Parametre(Variables.BDD).GetAllParameters(Variables.BDD)
+            f.InitMenu()
+            Assert.False(f.MenuTS.Tools("mnuConfigCantineGeree").SharedProps.Visible)
+            Assert.False(f.MenuTS.Tools("mnuBtnCantineGeree").SharedProps.Visible)
+
+            ModulesTests.Executer("UPDATE ZZZ_Parametre SET Parametre_Valeur = 'True' WHERE Parametre_Nom = 'UseCantineGeree'")
+            Variables.ListParametre = New VELRELIA.DataClass.ZZZ_Parametre(Variables.BDD).GetAllParameters(Variables.BDD)
+            f.InitMenu()
+            Assert.True(f.MenuTS.Tools("mnuConfigCantineGeree").SharedProps.Visible)
+            Assert.True(f.MenuTS.Tools("mnuBtnCantineGeree").SharedProps.Visible)
+        Finally
+            ModulesTests.Executer("UPDATE ZZZ_Parametre SET Parametre_Valeur = 'False' WHERE Parametre_Nom = 'UseCantineGeree'")
+            Variables.ListParametre = New VELRELIA.DataClass.ZZZ_Parametre(Variables.BDD).GetAllParameters(Variables.BDD)
+            f.Dispose()
+        End Try
+    End Sub
+
+    ' Aide > Vérifier la configuration : chaque contrôle montre son voyant, et la fenêtre demande de
+    ' compléter la configuration quand les comptes manquent.
+    <Fact>
+    Public Sub VerifConfigMontreLesComptesManquants()
+        ConfigTS()
+        Dim sMessage As String = ""
+        Dim bComptesOk As Boolean = (VerifConfig.VerifCompte(sMessage) = VerifConfig.Result.OK)
+        Dim f As New TS.frmVerifConfig
+        Try
+            f.Show()
+            Application.DoEvents()
+            Assert.True(f.imgConnexionBddOK.Visible)
+            Assert.Equal(bComptesOk, f.imgConfigCompteOK.Visible)
+            Assert.Equal(Not bComptesOk, f.imgConfigCompteKO.Visible)
+            If Not bComptesOk Then Assert.False(f.ConfigOk)
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+End Class
