@@ -854,6 +854,7 @@ End Enum
 Public Enum Applications
     TS = Appli.TS
     TSmartTheque = 273
+    Gestion_Clefs = Appli.GestClef
 End Enum
 
 ''' <summary>
@@ -2200,6 +2201,8 @@ Public Enum TypeHote
     Jetable = 3
     ' Noms employés par les autres parties (autre version de l'énumération)
     Elecom2 = Stagiaire
+    HoteBoursier = Eleve
+    HotePayeur = Stagiaire
     Accompagnant = 4
     ACI = 5
     Adulte = 6
