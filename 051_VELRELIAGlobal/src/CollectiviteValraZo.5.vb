@@ -43,25 +43,6 @@ Partial Public Class CollectiviteValraZo
         Return GetConfigIdf("SubventionVar_Id")
     End Function
 
-    ''' <summary>
-    ''' Configuration par défaut du module de la Région (072, Configuration > Global) : les tables de
-    ''' référence (régimes, justificatifs, tranches), la source d'aide "C.R." et son compte, notée dans
-    ''' COL_IdfConfig. Le tarif Self et l'association des qualités restent à faire à la main.
-    ''' </summary>
-    Public Shared Sub AutoConfigurer()
-        AutoRemplirTable_RegimeEleve()
-        AutoRemplirTable_TypeJustQf()
-        AutoRemplirTable_TrancheTarif()
-        Dim iSourceId As Integer = AutoCreerSourceAide()
-        Dim ds As New DataSet
-        If Not BDD.ExecuteSelect("SELECT Source_Id FROM COL_IdfConfig", "IdfConfig", ds, False) Then Throw New Exception(BDD.ErrorMessage)
-        If ds.Tables("IdfConfig").Rows.Count = 0 Then
-            If Not BDD.ExecuteCommandParam("INSERT INTO COL_IdfConfig (Source_Id) VALUES (@p0)", iSourceId) Then Throw New Exception(BDD.ErrorMessage)
-        ElseIf Not BDD.ExecuteCommandParam("UPDATE COL_IdfConfig SET Source_Id = @p0", iSourceId) Then
-            Throw New Exception(BDD.ErrorMessage)
-        End If
-    End Sub
-
     Private Shared Function GetConfigIdf(ByVal sColonne As String) As Integer
         Dim ds As New DataSet
         If Not BDD.ExecuteSelect("SELECT " & sColonne & " FROM COL_IdfConfig", "IdfConfig", ds, False) Then Throw New Exception(BDD.ErrorMessage)
