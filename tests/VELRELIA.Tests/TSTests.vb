@@ -5,6 +5,14 @@ Imports VELRELIA.Global
 ' 072 TS, le programme principal : ses dialogues et sa fenêtre principale sur la base locale, comme
 ' le démarrage les joint (la configuration, la connexion et l'utilisateur par ModulesTests.Demarrer).
 Public Class TSTests
+    Implements IClassFixture(Of WinSockServiceFixture)
+
+    ''' <summary>Le service LorbeVo de ce PC, qui reçoit les messages de frmSendMessage.</summary>
+    Private ReadOnly Service As WinSockServiceFixture
+
+    Public Sub New(ByVal Service As WinSockServiceFixture)
+        Me.Service = Service
+    End Sub
 
     ''' <summary>Un TS.CFG propre à ces tests, pointé sur la base locale, devenu la configuration en cours.</summary>
     Private Shared Function ConfigTS() As String
@@ -93,6 +101,31 @@ Public Class TSTests
             Assert.Equal(bComptesOk, f.imgConfigCompteOK.Visible)
             Assert.Equal(Not bComptesOk, f.imgConfigCompteKO.Visible)
             If Not bComptesOk Then Assert.False(f.ConfigOk)
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    ' Outils > Envoyer un message : la personne donne l'adresse du PC et son message, OK ; le service
+    ' LorbeVo du PC l'affiche et la fenêtre dit que l'envoi a réussi.
+    <Fact>
+    Public Sub MessageEnvoyeAuPcParSonService()
+        ConfigTS()
+        Dim Texte As String = "Fermeture à 14h " & Guid.NewGuid().ToString("N")
+        Dim Messages As New List(Of String)
+        Dim f As New TS.frmSendMessage
+        Try
+            Using t As Timer = ModulesTests.FermerBoites(Messages)
+                f.Show()
+                Application.DoEvents()
+                f.chkIpAdresse.Checked = True
+                f.txtIpAdress.Text = "127.0.0.1"
+                f.txtMessage.Text = Texte
+                f.cmdOk.PerformClick()
+                Application.DoEvents()
+            End Using
+            Assert.True(f.lblRapport.ForeColor = Color.Green, f.lblRapport.Text & " " & String.Join(" | ", Messages))
+            Assert.Contains("Message affiché : " & Texte, File.ReadAllText(Path.Combine(Service.Repertoire, "LOG", "LogClientWinSock.txt")))
         Finally
             f.Dispose()
         End Try
