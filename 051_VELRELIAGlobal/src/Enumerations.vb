@@ -2294,7 +2294,8 @@ Public Enum TypeHote
     Toutes = 77
     TVAPaiement = 78
     TVARemboursement = 79
-    Vide = 80
+    ' Aucun type : 072 AfficherForm ne donne pas de type à la fenêtre quand il vaut -1
+    Vide = -1
     Administratif = 81
     Cafet = 82
     Heberge = 83
