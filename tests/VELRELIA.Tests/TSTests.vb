@@ -131,4 +131,25 @@ Public Class TSTests
         End Try
     End Sub
 
+    ' Configuration > Espace numérique : le menu ouvre la fenêtre dans la fenêtre principale
+    ' (AfficherForm), sur l'onglet de configuration de l'espace.
+    <Fact>
+    Public Sub EspaceNumSOuvreDuMenu()
+        ConfigTS()
+        Dim Messages As New List(Of String)
+        Dim f As New TS.frmMain
+        Try
+            Using t As Timer = ModulesTests.FermerBoites(Messages)
+                f.InitMenu()
+                f.MenuTS_ToolClick(f.MenuTS, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(f.MenuTS.Tools("mnuConfigEspaceNum"), Nothing))
+                Application.DoEvents()
+            End Using
+            Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+            Dim fEspaceNum As Form = Assert.Single(f.MdiChildren, Function(c) TypeOf c Is TS.frmEspaceNum)
+            Assert.True(CType(fEspaceNum.Controls.Find("tabEspaceNum", True)(0), Infragistics.Win.UltraWinTabControl.UltraTabControl).Tabs("config").Visible)
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
 End Class
