@@ -723,7 +723,7 @@ Public Enum Appli
     Poscaf = 184
     prestation = 185
     Pret = 186
-    PRO = 187
+    PRO = Cafeteria
     repas = 188
     Reserv = Reservation
     Reservation_Externe = 189
@@ -758,7 +758,7 @@ Public Enum Appli
     TousAppli = 214
     tousTS = 215
     TP = 216
-    TR = 217
+    TR = Self
     TransPIC = 218
     TransTicketSA = 219
     TS = 220
@@ -2411,7 +2411,7 @@ Public Enum Usage
     Nimporte = 69
     NoirEtBlancA3 = A3
     NoirEtBlancA4 = A4
-    None = 70
+    None = Tous
     NonSpecifie = 71
     NotDef = 72
     Pdej = Petit_Dejeuner
