@@ -152,4 +152,43 @@ Public Class TSTests
         End Try
     End Sub
 
+    ' Fichier > Verrouiller : l'écran de verrouillage refuse un mauvais mot de passe, puis rend la
+    ' main avec celui de l'utilisateur ; le programme continue.
+    <Fact>
+    Public Sub VerrouillageRefuseUnMauvaisMotDePasse()
+        ConfigTS()
+        Dim Essais As New List(Of String)
+        Dim Refus As String = ""
+        Dim f As New TS.frmMain
+        Try
+            Using t As Timer = ModulesTests.FermerBoites(Essais, Sub(Boite)
+                                                                    If Boite.Name <> "frmLogin" Then
+                                                                        Essais.Add(Boite.Name)
+                                                                        Boite.Close()
+                                                                        Return
+                                                                    End If
+                                                                    Dim Message As String = ModulesTests.Ctrl(Of Label)(Boite, "lblMessage").Text
+                                                                    If Essais.Count = 0 Then
+                                                                        Essais.Add("mauvais")
+                                                                        ModulesTests.Ctrl(Of TextBox)(Boite, "txtPwd").Text = "pas-le-bon"
+                                                                    ElseIf Essais.Count = 1 AndAlso Message <> "" Then
+                                                                        Refus = Message
+                                                                        Essais.Add("bon")
+                                                                        ModulesTests.Ctrl(Of TextBox)(Boite, "txtPwd").Text = "admin"
+                                                                    Else
+                                                                        Return
+                                                                    End If
+                                                                    ModulesTests.Ctrl(Of Button)(Boite, "cmdOk").PerformClick()
+                                                                End Sub)
+                f.InitMenu()
+                f.MenuTS_ToolClick(f.MenuTS, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(f.MenuTS.Tools("mnuFichierVerrouiller"), Nothing))
+            End Using
+            Assert.Equal({"mauvais", "bon"}, Essais.ToArray)
+            Assert.NotEqual("", Refus)
+            Assert.False(f.IsDisposed)
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
 End Class
