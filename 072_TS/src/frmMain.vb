@@ -83,6 +83,10 @@ Partial Public Class frmMain
       MessageBox.Show("Aucun PC n'est déclaré comme serveur LorbeVo alors que les modules utilisés en demandent un.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
     End If
 
+    'Taille des fenêtres filles : la zone MDI, une fois la fenêtre principale disposée
+    PerformLayout()
+    frmMain_Resize(Me, EventArgs.Empty)
+
     'Les fenêtres s'ouvrent une fois la fenêtre principale affichée
     LoadFormsDelegate = New MethodInvoker(AddressOf LoadForms)
     BeginInvoke(LoadFormsDelegate)
