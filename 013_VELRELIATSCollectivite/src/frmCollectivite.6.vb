@@ -404,14 +404,14 @@ Partial Public Class frmCollectivite
             ' Etab_Id always sorts first so rows group by establishment. The chosen direction
             ' (Ordre) applies only to the selected key, and the names that follow always sort
             ' ascending.
-            order = " ORDER BY TSF_Hote.Etab_Id, Division_Divcod " & If(objTriValraZoDossiersSaisis.Ordre = OrdreTri.DESC, "DESC", "ASC") & ", Hote_EleNom, Hote_ElePre "
+            order = " ORDER BY TSF_Hote.Etab_Id, Division_Divcod " & objTriValraZoDossiersSaisis.Ordre.ToString & ", Hote_EleNom, Hote_ElePre "
         ElseIf tri = VELRELIA.Global.Tri.QF Then
             ' TrancheTarif is the SELECT alias, which is Bareme_Lib for the current year and the
             ' inscription band for next year.
-            order = " ORDER BY TSF_Hote.Etab_Id, TrancheTarif " & If(objTriValraZoDossiersSaisis.Ordre = OrdreTri.DESC, "DESC", "ASC") & ", Hote_EleNom, Hote_ElePre "
+            order = " ORDER BY TSF_Hote.Etab_Id, TrancheTarif " & objTriValraZoDossiersSaisis.Ordre.ToString & ", Hote_EleNom, Hote_ElePre "
         Else
             ' Service, the blank entry and any other value all fall through to ordering by name.
-            order = " ORDER BY TSF_Hote.Etab_Id, Hote_EleNom " & If(objTriValraZoDossiersSaisis.Ordre = OrdreTri.DESC, "DESC", "ASC") & ", Hote_ElePre "
+            order = " ORDER BY TSF_Hote.Etab_Id, Hote_EleNom " & objTriValraZoDossiersSaisis.Ordre.ToString & ", Hote_ElePre "
         End If
 
         requete += order
@@ -466,9 +466,9 @@ Partial Public Class frmCollectivite
 
         ' Only Classe has its own order here. QF, Service and the blank entry all sort by name.
         If tri = VELRELIA.Global.Tri.Classe Then
-            order = " ORDER BY TSF_Hote.Etab_Id, Division_Divcod " & If(triValraZoElevesSansDossier.Ordre = OrdreTri.DESC, "DESC", "ASC") & ", Hote_EleNom, Hote_ElePre "
+            order = " ORDER BY TSF_Hote.Etab_Id, Division_Divcod " & triValraZoElevesSansDossier.Ordre.ToString & ", Hote_EleNom, Hote_ElePre "
         Else
-            order = " ORDER BY TSF_Hote.Etab_Id, Hote_EleNom " & If(triValraZoElevesSansDossier.Ordre = OrdreTri.DESC, "DESC", "ASC") & ", Hote_ElePre "
+            order = " ORDER BY TSF_Hote.Etab_Id, Hote_EleNom " & triValraZoElevesSansDossier.Ordre.ToString & ", Hote_ElePre "
         End If
 
         requete += order
