@@ -507,6 +507,7 @@ Public Enum Anomalie
     SoldeInsuffisant = Solde_insuffisant
     TarifNonDefini = Tarif_non_defini
     Modification = Debit_manuel
+    Passage_Refus_Horodatage = Debit_manuel
 End Enum
 
 Public Enum Appli
