@@ -224,7 +224,7 @@ Public Class InfoHote
 
         ' The balance is read before the entry is saved. The terminal stored is Borne as
         ' given, even when it is 0.
-        VELRELIA.Global.Resto.SavePassageSelf(Me.Hote_Id, VELRELIA.Global.Acte.Passage_RS_Self, Usage, Tarif_Montant, Date_Action, Me._Hote_Mode, Me._Regime_Id, Borne, Compte_Id, Compte7_Id, VELRELIA.Global.Journal.GetSoldeCompte(Compte_Id, Me._Hote_Id), Tarif_Numero.ToString, Tarif_Libelle, AnoTemp, "", False, VELRELIA.Global.Utils.GetNumSerie.ToString, True, Nothing)
+        VELRELIA.Global.Resto.SavePassageSelf(Me.Hote_Id, VELRELIA.Global.Acte.Passage_RS_Self, Usage, Tarif_Montant, Date_Action, Me._Hote_Mode, Me._Regime_Id, Borne, Compte_Id, Compte7_Id, VELRELIA.Global.Journal.GetSoldeCompte(Compte_Id, Me._Hote_Id), Tarif_Numero.ToString, Tarif_Libelle, AnoTemp, "", False, VELRELIA.Global.Utils.GetNumSerie.ToString, True, _Rapport:=Nothing)
 
         ' Logs the recovered entry on the diner's record, after the save.
         VELRELIA.Global.Evenement.SetEvenFiche(Me._Hote_Id, VELRELIA.Global.Acte.Passage_RS_Self, "Ajout d'un passage RecupV2 pour le " & Date_Action.ToShortDateString)

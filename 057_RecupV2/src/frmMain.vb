@@ -197,9 +197,10 @@ Public Class frmMain
             Return False
         End If
 
-        GlobalInit.InitGlobalData()
+        GlobalInit.InitGlobalData(Application.ProductName)
+        Dim sMessage As String = ""
 
-        If VELRELIA.Global.VerifConfig.VerifCompte = VELRELIA.Global.VerifConfig.Result.Erreur Then
+        If VELRELIA.Global.VerifConfig.VerifCompte(sMessage) = VELRELIA.Global.VerifConfig.Result.Erreur Then
             MessageBox.Show(rm.GetString("erreur_param1"), Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End If
@@ -211,7 +212,7 @@ Public Class frmMain
 
         Dim l As New ValueList
         l.ValueListItems.Add(Appli.Self, "Self")
-        If VELRELIA.Global.VerifConfig.VerifTarif(l) = VELRELIA.Global.VerifConfig.Result.Erreur Then
+        If VELRELIA.Global.VerifConfig.VerifTarif(l, sMessage) = VELRELIA.Global.VerifConfig.Result.Erreur Then
             MessageBox.Show(rm.GetString("erreur_param3"), Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End If
