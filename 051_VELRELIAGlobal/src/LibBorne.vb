@@ -20,6 +20,7 @@ Public Class LibBorne
         Canonical = 4
         NomBorne = LibSeul
         Famille = LibSeul
+        Tcl = 5
     End Enum
 
     ''' <summary>
