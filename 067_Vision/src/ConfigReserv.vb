@@ -24,12 +24,12 @@ Public Class ConfigReserv
             Exit Sub
         End If
     End Sub
-    Private Function FindNextRepas_OBSOLETE(ByRef repas As Usage) As DateTime
-        Dim dtTmp, dtReturn As DateTime
+    Private Function FindNextRepas_OBSOLETE(ByRef repas As Usage) As Date
+        Dim dtTmp, dtReturn As Date
         Dim aDataRow(), aDataRowTmp() As DataRow
-        Dim dtOldReturn As DateTime
+        Dim dtOldReturn As Date
 
-        dtTmp = DateTime.Now
+        dtTmp = Date.Now
 
         dtOldReturn = dtTmp
         dtReturn = Nothing
@@ -86,7 +86,7 @@ Public Class ConfigReserv
                             dtFinRepas = Resto.GetHeureFinRepas(repasIndex)
                             ' The meal's end time is placed on the candidate day, so it can be
                             ' compared with that day's time.
-                            dtFinRepas = New DateTime(dtTmp.Year, dtTmp.Month, dtTmp.Day, dtFinRepas.Hour, dtFinRepas.Minute, dtFinRepas.Second)
+                            dtFinRepas = New Date(dtTmp.Year, dtTmp.Month, dtTmp.Day, dtFinRepas.Hour, dtFinRepas.Minute, dtFinRepas.Second)
                             ' A row for today (Reserv_Pour 0) is skipped only on the current day,
                             ' and only once that meal has ended.
                             If iIndex = 0 AndAlso drReserv("Reserv_Pour") = 0 AndAlso dtTmp > dtFinRepas Then
@@ -96,7 +96,7 @@ Public Class ConfigReserv
                             ' On récupère cette ligne
                             repas = repasIndex
                             ' The candidate is the found day at the slot's reserv_debut time.
-                            dtOldReturn = New DateTime(dtTmp.Year, dtTmp.Month, dtTmp.Day, CDate(drReserv("reserv_debut")).Hour, CDate(drReserv("reserv_debut")).Minute, CDate(drReserv("reserv_debut")).Second)
+                            dtOldReturn = New Date(dtTmp.Year, dtTmp.Month, dtTmp.Day, CDate(drReserv("reserv_debut")).Hour, CDate(drReserv("reserv_debut")).Minute, CDate(drReserv("reserv_debut")).Second)
                             ' On récupère ce repas
                             Return GetNextRepas(dtOldReturn, Appli.Vision, repasIndex, True)
                         Next drReserv
@@ -114,8 +114,8 @@ Public Class ConfigReserv
         Dim dtOld As Date
         ' The current time is the reference for every test below. It is also the returned value
         ' when a meal is found today.
-        Dim dtNew As Date = DateTime.Now
-        Dim tmp As DateTime
+        Dim dtNew As Date = Date.Now
+        Dim tmp As Date
         Dim repasActif As Boolean
 
         _Repas = Nothing
@@ -224,7 +224,7 @@ Public Class ConfigReserv
         If _Repas = Nothing OrElse IsUsageActif(_Repas) = False Then
 
             ' Passage à la date demain
-            dtOld = New DateTime(DateTime.Today.Year, DateTime.Today.Month, DateTime.Today.Day, 0, 0, 1)
+            dtOld = New Date(Date.Today.Year, Date.Today.Month, Date.Today.Day, 0, 0, 1)
             ' dtOld is now 00:00:01 today, so every active meal starting after that qualifies, and
             ' breakfast wins if it is active. Only this branch moves the returned date to the next
             ' school day. complement keeps " (non commencé)" from the branch above.
@@ -306,10 +306,10 @@ Public Class ConfigReserv
         Dim sFiltreBase As String
         Dim sFiltre As String
         Dim aDataRow() As DataRow
-        Dim dtNewDate As DateTime
+        Dim dtNewDate As Date
         Dim etab As Integer
         Dim listEtab As Infragistics.Win.ValueList
-        Dim tmpDate As DateTime
+        Dim tmpDate As Date
         Dim tmpRepas As Usage
         Dim enumEtab As Infragistics.Win.ValueListItemEnumerator
         Dim item As Infragistics.Win.ValueListItem

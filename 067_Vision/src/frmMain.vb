@@ -9,6 +9,17 @@ Public Class frmMain
     AddHandler Me.Load, AddressOf frmMain_Load
   End Sub
 
+  ''' <summary>
+  '''  Chargement : Vision.CFG et connexion à la base, données globales, puis l'affichage
+  ''' </summary>
+  Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    If Not GlobalInit.InitGlobalConfigVision() OrElse Not GlobalInit.InitGlobalData(Application.ProductName) Then
+      Me.Close()
+      Return
+    End If
+    InitForm()
+  End Sub
+
   Private Sub frmMain_KeyUp(ByVal sender As Object, _
                             ByVal e As System.Windows.Forms.KeyEventArgs) _
                             Handles Me.KeyUp
