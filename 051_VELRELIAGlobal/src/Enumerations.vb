@@ -133,7 +133,7 @@ Public Enum Acte
     AcompReglement = 1356
     ACTE_MISEAJOUR = 1357
     Acte_Restauration_Ok = 1358
-    Acte_UnRepasEleve = 1359
+    Acte_UnRepasEleve = Self
     Action_Suppression = 1360
     ActPaiement = 1361
     aeOMTLvs = 1362
@@ -273,7 +273,7 @@ Public Enum Acte
     Parrainage = 1494
     Passage = Self
     Passage_Cafeteria = Cafeteria
-    Passage_RS_Self = 1497
+    Passage_RS_Self = Self
     Passage_Self = Self
     PassageAcces = Acces
     PassageBon = 1500
@@ -284,7 +284,7 @@ Public Enum Acte
     PC_Photocopie = 1505
     Personne_BasculerCatFiche = 1506
     PhotocopieAutomatique = 1507
-    PointageSelf = 1508
+    PointageSelf = Self
     PrelevementAutomatique = 1509
     PRELEVT = 1510
     PresenceRepas = 1511
