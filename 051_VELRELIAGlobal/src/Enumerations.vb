@@ -583,7 +583,7 @@ Public Enum Appli
     Appli_ELRETRA_ATI = 57
     APPLI_photocop = Photocopie
     APPLI_restaurant = Self
-    Appli_RestoBar = 58
+    Appli_RestoBar = Self
     APPLI_scolarite = 59
     Appli_Self_Accompagnement = 60
     AppliActivRepas = 61
