@@ -13,6 +13,8 @@ Public Class frmMain
   '''  Chargement : Vision.CFG et connexion à la base, données globales, puis l'affichage
   ''' </summary>
   Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    ' Affichage sans identification, comme Centrale : tous les établissements
+    Variables.User_Id = -99
     If Not GlobalInit.InitGlobalConfigVision() OrElse Not GlobalInit.InitGlobalData(Application.ProductName) Then
       Me.Close()
       Return
@@ -26,8 +28,9 @@ Public Class frmMain
     Select Case e.KeyCode
       Case Keys.F5
         ' KeyPreview is set on the form, so F5 reaches it even when a child control has focus.
-        Me.CompteurRepas.Refresh()
-        Me.CompteurReservation.Refresh()
+        ' Only the counters that InitForm started (the visible ones) have their data to reload.
+        If Me.CompteurRepas.Visible Then Me.CompteurRepas.Refresh()
+        If Me.CompteurReservation.Visible Then Me.CompteurReservation.Refresh()
     End Select
   End Sub
 
