@@ -50,6 +50,7 @@ Public Class CartePIC
         Inactif
         Actif
         HS
+        Active = Actif
     End Enum
 
     ''' <summary>
