@@ -163,6 +163,7 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Event AfterRowActivate As EventHandler
         Public Event BeforeRowActivate As RowEventHandler
         Public Event BeforeCellActivate As CancelableCellEventHandler
+        Public Event BeforeCellListDropDown As CancelableCellEventHandler
         Public Event AfterSelectChange As AfterSelectChangeEventHandler
         Public Event BeforeSelectChange As BeforeSelectChangeEventHandler
         Public Event CellChange As CellEventHandler
@@ -464,8 +465,15 @@ Namespace Infragistics.Win.UltraWinGrid
             MyBase.OnEditingControlShowing(e)
             Dim cb As ComboBox = TryCast(e.Control, ComboBox)
             If cb Is Nothing Then Return
+            RemoveHandler cb.DropDown, AddressOf ListeOuverte
+            AddHandler cb.DropDown, AddressOf ListeOuverte
             RemoveHandler cb.DropDownClosed, AddressOf ListeFermee
             AddHandler cb.DropDownClosed, AddressOf ListeFermee
+        End Sub
+
+        Private Sub ListeOuverte(ByVal sender As Object, ByVal e As EventArgs)
+            If CurrentCell Is Nothing Then Return
+            RaiseEvent BeforeCellListDropDown(Me, New CancelableCellEventArgs(Cellule(CurrentCell.RowIndex, CurrentCell.ColumnIndex)))
         End Sub
 
         Private Sub ListeFermee(ByVal sender As Object, ByVal e As EventArgs)
