@@ -28,7 +28,7 @@ Public Class CAD30
 
     Private Const LOG_TRANS As String = "C:\Velrelia\LogTransCB.txt"
 
-    Private dtTimeOut As DateTime                ' heure expiration time out
+    Private dtTimeOut As Date                ' heure expiration time out
     Private buff As Queue(Of Byte) = New Queue(Of Byte)
     Private etape As Integer = 0
     Private traitementData As Traitement
@@ -133,12 +133,12 @@ Public Class CAD30
             stopReadByte = True
             tmrAttenteOctet.Stop()
             tmrEtat.Stop()
-            Dim dtFin As DateTime = DateTime.Now.AddSeconds(20)
+            Dim dtFin As Date = Date.Now.AddSeconds(20)
             ' States above LF (11 to 23) mean an answer is being received. Close waits up to
             ' 20 s for it and for the buffer to drain before closing the port.
             While etape > LF OrElse buff.Count > 0
                 Thread.Sleep(5)
-                If DateTime.Now >= dtFin Then Exit While
+                If Date.Now >= dtFin Then Exit While
             End While
             buff.Clear()
             COM.Close()
@@ -192,7 +192,7 @@ Public Class CAD30
         env_startDemande(New DemandeCAD30(DemandeCAD30.NumDemande.Consultation))
     End Sub
 
-    Public Sub DemandeMiseAHeure(ByVal dt As DateTime)
+    Public Sub DemandeMiseAHeure(ByVal dt As Date)
         env_startDemande(New DemandeCAD30(DemandeCAD30.NumDemande.ChangementDateHeure, dt))
     End Sub
 
@@ -285,12 +285,12 @@ Public Class CAD30
             ' With the port closed the request is only logged, and no error event is raised.
             If Not COM.IsOpen Then LogTransCB("[env_startDemande] " & dme.Demande.ToString & " " & COM.PortName & " fermé") : Exit Sub
             COM.ReadTimeout = 1000
-            Dim dtFin As DateTime = DateTime.Now.AddSeconds(15)
+            Dim dtFin As Date = Date.Now.AddSeconds(15)
             ' A new request waits up to 15 s for an answer in progress (state above 10) to
             ' finish. After that it starts anyway.
             While etape <> 1 AndAlso etape > LF
                 Thread.Sleep(500)
-                If DateTime.Now >= dtFin Then Exit While
+                If Date.Now >= dtFin Then Exit While
             End While
             DemandeEnCours = dme
             stopReadByte = False

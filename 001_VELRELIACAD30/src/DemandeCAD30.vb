@@ -187,10 +187,10 @@ Public Class DemandeCAD30
 
             Case NumDemande.ChangementDateHeure
 
-                Dim DtHeure As DateTime
+                Dim DtHeure As Date
                 ' Null data means the current local time.
                 If data Is Nothing Then
-                    DtHeure = DateTime.Now
+                    DtHeure = Date.Now
                 Else
                     DtHeure = CDate(data)
                 End If

@@ -40,7 +40,7 @@ Public Class EtatCAD30EventArgs
             Case "j"c
                 ' Sub-function bytes are read through ListData.ToString. Sub-codes other than 2,
                 ' 3, 4, 5 and 10 leave Demande at -1.
-                Select Case Convert.ToInt(DataATraiter.CodeSousFonction.ToString)
+                Select Case VELRELIA.Conversion.Convert.ToInt(DataATraiter.CodeSousFonction.ToString)
                     Case 2
                         Me._EtatConsultation = New EMVConsultation(DataATraiter.Data.ToArray())
                         Me._DemandeCAD30 = DemandeCAD30.NumDemande.Consultation
