@@ -2461,6 +2461,7 @@ Public Enum Usage
     UsageEXTRA = 98
     Visible = 99
     Visiteur = 100
+    RACHAT_FORFAIT = 101
 End Enum
 
 ''' <summary>
