@@ -686,6 +686,10 @@ Public Class GlobalInit
         ListParametre = ZZZ_Parametre.GetAllParameters(BDD)
         InitProxy()
     End Function
+    'Forme appelée par les programmes de synchronisation (TSSynchro*), messages compris
+    Public Shared Function InitParametre(ByVal WithErrorMessage As Boolean) As Boolean
+        Return InitParametre()
+    End Function
 
     ''' <summary>
     ''' Initialisation des paramètres du proxy
