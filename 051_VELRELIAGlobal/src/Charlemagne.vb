@@ -544,6 +544,12 @@ Public Class Charlemagne
         Return sHostName = _ConfigCharlemagne_PC
     End Function
 
+    'Liaison par la base Pronote (et non par Charlemagne) : le fichier d'import configuré est "Pronote", que TSSynchroCharlemagne convertit
+    Public Shared Function IsClientUtilisantLiaisonBasePronoteEtNonPasLiaisonCharlemagne() As Boolean
+        Dim oConfig As New Charlemagne
+        Return oConfig.ChargerConfig() AndAlso System.IO.Path.GetFileNameWithoutExtension(oConfig.ConfigCharlemagne_ImportFichierXml) = "Pronote"
+    End Function
+
     ''' <summary>
     ''' The table keeps a single row: it is cleared and then re-inserted. If the insert fails, the
     ''' table is left empty and the next ChargerConfig loads defaults.
