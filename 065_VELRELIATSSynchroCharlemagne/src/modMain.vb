@@ -163,7 +163,7 @@ Module modMain
                 End Try
 
                 ' Vérification de la présence du fichier d'import
-                If Not File.Exists(configCharlemagne.ConfigCharlemagne_ImportFichierXml) Then
+                If Not System.IO.File.Exists(configCharlemagne.ConfigCharlemagne_ImportFichierXml) Then
                     ' With no file there is no log line, no sync event and no change to the note.
                     Exit Sub
                 End If
@@ -582,7 +582,7 @@ Module modMain
             ' anything is changed.
             Try
                 ' Sauvegarde de la base de données avant import des élèves
-                DataBase.SaveBDDDansTemp(Nothing)
+                [Global].DataBase.SaveBDDDansTemp(Nothing)
             Catch ex As Exception
                 Throw New Exception("Erreur lors de la sauvegarde avant import du fichier des élèves (" & ex.Message & ")")
             End Try
@@ -616,8 +616,8 @@ Module modMain
 
                     ' If no files were produced for a school, that school is skipped without
                     ' error.
-                    If File.Exists(sFichierElevesChar) AndAlso _
-                       File.Exists(sMappageElevesXML) Then
+                    If System.IO.File.Exists(sFichierElevesChar) AndAlso _
+                       System.IO.File.Exists(sMappageElevesXML) Then
 
                         Dim sNomChampIdentifiantEleve As String = "IDENTIFIANT"
 
@@ -767,7 +767,7 @@ Module modMain
             If sFichierSource.CompareTo(sRepArchives & "\" & sNomFichier) <> 0 Then
                 ' If a file of that name is already there, the move throws. The outer Catch
                 ' swallows it, and the purge below is skipped for that run.
-                File.Move(sFichierSource, sRepArchives & "\" & sNomFichier)
+                System.IO.File.Move(sFichierSource, sRepArchives & "\" & sNomFichier)
             End If
 
             ' Suppression des imports trop vieux
