@@ -2216,6 +2216,8 @@ Public Enum TypeHote
     Elecom2 = Stagiaire
     HoteBoursier = Eleve
     HotePayeur = Stagiaire
+    ' 064 : les stagiaires importés par Import.exe -h Stagiaire
+    Nom = Stagiaire
     Accompagnant = 4
     ACI = 5
     Adulte = 6
