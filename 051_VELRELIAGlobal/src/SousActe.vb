@@ -35,4 +35,5 @@ Public Enum SousActe
     RemonteePrevi = PronotePrevisionnel
     ReservTalsavo = TalsavoAdoriaReserv
     SansObjet = Aucun
+    [Nothing] = AUCUN
 End Enum
