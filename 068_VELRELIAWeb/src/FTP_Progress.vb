@@ -57,6 +57,9 @@ Public Class FTP_Progress
         KO = Erreur
         ERREUR_PARAMETRES = 5
         DeconnectionServeur = 6
+        ' Noms employés par 064 TSSynchroAutomatique
+        Echec_Cancel = Cancel
+        Echec_Autres = Erreur
     End Enum
 
     Private Enum SENS_ECHANGE
