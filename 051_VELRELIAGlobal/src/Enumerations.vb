@@ -830,6 +830,8 @@ Public Enum Appli
     ' Modules lus par 037 Cafet (précommandes, boîtier TeamBox) ; absents de TSF_Appli, ils sont inactifs
     Precommande = 277
     TeamBox = 278
+    ' Module "Carte région" (015 TSSynchroCarteRegion)
+    SynchroCarteRegion = CarteRegion
 End Enum
 
 ''' <summary>
