@@ -332,7 +332,7 @@ Class Import
     Private Sub DownloadFile(ByVal fileName As String, ByVal EtabId As Integer)
         Dim fileTemp As String = String.Format("{0}\{1}", _repDestination, fileName)
         ' The previous download is deleted first so a stale copy is not parsed.
-        If File.Exists(fileTemp) Then File.Delete(fileTemp)
+        If System.IO.File.Exists(fileTemp) Then System.IO.File.Delete(fileTemp)
         Dim sMsg As String
         Dim fileNameFtp As String = String.Format("{0}/{1}", _configCarteRegion.UrlFtp, fileName)
         OnProgress(New ProgressEventArgs(String.Format("Connexion au ftp et téléchargement du fichier {0}.", fileName)))
@@ -377,7 +377,7 @@ Class Import
         Dim dtTable As New DataTable
         Dim sMsg As String
 
-        If File.Exists(fileName) Then
+        If System.IO.File.Exists(fileName) Then
             Dim bLigneOk As Boolean
             Dim sLigneCursor As String()
             Dim sCellule As String
@@ -494,7 +494,7 @@ Class Import
         GetDateTag = Nothing
         fileName = String.Format("{0}\{1}.tag", _repDestination, fileName)
         Try
-            If File.Exists(fileName) Then
+            If System.IO.File.Exists(fileName) Then
                 Dim f As New FileRW(fileName)
                 Dim sDate As String = f.ReadText()
                 Dim dDate As Date = Nothing
@@ -536,7 +536,7 @@ Class Import
         'Utilisée en cas de fichier unique pour identifier la date du dernier fichier que l'on souhaite traiter
         fileName = String.Format("{0}\{1}.tag", _repDestination, fileName)
         Try
-            If File.Exists(fileName) Then File.Delete(fileName)
+            If System.IO.File.Exists(fileName) Then System.IO.File.Delete(fileName)
             Dim f As New FileRW(fileName)
             f.WriteText(dtDate)
         Catch e As Exception
