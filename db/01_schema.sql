@@ -1516,6 +1516,7 @@ CREATE TABLE tsf_eventsynchro (
   eventsynchro_date_heure timestamp NOT NULL,
   eventsynchro_ok boolean NOT NULL,
   eventsynchro_detail text,
+  eventsynchro_sousacte int2,
   CONSTRAINT pk_tsf_eventsynchro PRIMARY KEY (eventsynchro_id)
 );
 CREATE TABLE tsf_histobareme (
