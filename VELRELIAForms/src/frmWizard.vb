@@ -198,6 +198,16 @@ Public Class frmWizard
         End Set
     End Property
 
+    ''' <summary>Le bouton Précédent est actif.</summary>
+    Public Property EnabledPrecedent() As Boolean
+        Get
+            Return cmdPrecedent.Enabled
+        End Get
+        Set(ByVal value As Boolean)
+            cmdPrecedent.Enabled = value
+        End Set
+    End Property
+
     ''' <summary>Le texte de la barre d'état.</summary>
     Public Property StatusBarTexte() As String
         Get
