@@ -161,6 +161,7 @@ Namespace Infragistics.Win.UltraWinStatusBar
         End Sub
 
         Private Property Marges As Padding
+        Public Property ForceSerialization As Boolean
 
         Public Shared Widening Operator CType(ByVal m As UIElementMargins) As Padding
             Return m.Marges

@@ -8,6 +8,9 @@ Namespace Infragistics.Win.UltraWinTabControl
 
         Private _init As Boolean
 
+        ''' <summary>Marges des pages (style seul).</summary>
+        Public ReadOnly Property TabPageMargins As New Infragistics.Win.UltraWinStatusBar.UIElementMargins()
+
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
             _init = True
         End Sub
