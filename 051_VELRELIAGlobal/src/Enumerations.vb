@@ -827,6 +827,9 @@ Public Enum Appli
     ' Modules lus par 037 Cafet (précommandes, boîtier TeamBox) ; absents de TSF_Appli, ils sont inactifs
     Precommande = 277
     TeamBox = 278
+    ' Modules lus par 034 Import : Sanitaire, les types ELRETRA (bourses, aides, revenus) ; Commercial, le tarif cafétéria de l'hôte
+    Sanitaire = DroitConstates
+    Commercial = Cafeteria
 End Enum
 
 ''' <summary>
@@ -1737,6 +1740,11 @@ Public Enum Filtre
     Quota = 36
     StatBilan = Bilan
     StatVentilation = Ventilation
+End Enum
+
+' Classe de compte lue par 034 Import (GetDefaultCompte) : 4, le compte de tiers de l'hôte
+Public Enum TypeCompte
+    PERSONNEL = 4
 End Enum
 
 Public Enum Frequence
