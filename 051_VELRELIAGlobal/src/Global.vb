@@ -430,6 +430,8 @@ Public Class Variables
 	Public Shared Panier As Panier
 	Public Shared Trace As VELRELIA.IO.FileRW
 	Public Shared Memoire As VELRELIA.IO.FileRW
+	' L'application de l'onglet en cours (034 Import : la grille des tarifs du self)
+	Public Shared OngletCourant As Appli = Appli.Self
 #End Region
 
 #Region "LibBorne"
