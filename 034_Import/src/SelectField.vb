@@ -23,6 +23,8 @@ Public Enum ChampsDispo
     Hote_Photo
     HoteInfos_Mail1
     Groupe_Lib
+    HoteInfos_Medical
+    Hote_Proprietaire_Carte2
     ''' <summary>
     ''' Each group starts at a fixed value. Members after it take the next number: HoteInfos_Erenom
     ''' is 51 and Bourse_NbTaux is 253. Inserting a member in a group shifts every later value in

@@ -56,7 +56,7 @@ Partial Public Class frmMain
 
         Select Case oImport.TypeDonnees
 
-            Case Import.TypeDonnees.Fiche
+            Case Global.Import.TypeDonnees.Fiche
                 tmpMsg &= vbCrLf & " - les données des fiches " & tmpTypeDonnee
 
                 ' The update count is hidden when the option is insert-only, and the insert count
@@ -73,37 +73,37 @@ Partial Public Class frmMain
                 End If
 
 
-            Case Import.TypeDonnees.Bourse
+            Case Global.Import.TypeDonnees.Bourse
 
                 ' Outside the record import, only rows in the Reconnue state are counted. Selected
                 ' rows in the Nouvelle state do not appear in these totals.
                 tmpMsg &= vbCrLf & " - des bourses sur " & NbtmpMaj & " créances de la période '" & cboImportBoursePeriode.Texte & "'"
                 tmpMsg &= vbCrLf & " - " & tmpTypeDonnee
 
-            Case Import.TypeDonnees.Opposition
+            Case Global.Import.TypeDonnees.Opposition
 
                 tmpMsg &= vbCrLf & " - " & CStr(NbtmpMaj) & " oppositions"
                 tmpMsg &= vbCrLf & " - pour l'application '" & cboOppositionAppli.Text & "' et l'usage '" & cboOppositionUsage.Text & "'"
                 tmpMsg &= vbCrLf & " - " & tmpTypeDonnee
 
-            Case Import.TypeDonnees.Encaiss
+            Case Global.Import.TypeDonnees.Encaiss
 
                 tmpMsg &= vbCrLf & " - " & CStr(NbtmpMaj) & " encaissements"
                 tmpMsg &= vbCrLf & " - sur le compte de crédit '" & cboEncaissCompteCredit.Text & "'"
                 tmpMsg &= vbCrLf & " - avec le moyen de paiement '" & cboEncaissMoyPaiement.Text & "'"
                 tmpMsg &= vbCrLf & " - " & tmpTypeDonnee
 
-            Case Import.TypeDonnees.AideELRETRA
+            Case Global.Import.TypeDonnees.AideELRETRA
 
                 tmpMsg &= vbCrLf & " - des aides '" & cboImportAideELRETRA.Text & "' sur " & CStr(NbtmpMaj) & " créances de la période '" & cboImportAideELRETRAPeriode.Texte & "'"
                 tmpMsg &= vbCrLf & " - " & tmpTypeDonnee
 
-            Case Import.TypeDonnees.Revenu
+            Case Global.Import.TypeDonnees.Revenu
 
                 tmpMsg &= vbCrLf & " - des informations de foyer sur " & CStr(NbtmpMaj) & " fiches"
                 tmpMsg &= vbCrLf & " - " & tmpTypeDonnee
 
-            Case Import.TypeDonnees.RevenuELRETRA
+            Case Global.Import.TypeDonnees.RevenuELRETRA
 
                 tmpMsg &= vbCrLf & " - des informations de foyer sur " & NbtmpMaj & " créances de la période '" & cboImportRevenuELRETRAPeriode.Texte & "'"
                 tmpMsg &= vbCrLf & " - " & tmpTypeDonnee

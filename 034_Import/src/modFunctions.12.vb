@@ -254,49 +254,49 @@ Partial Module modFunctions
                     ' it.
                     If oImport._dtImportFinal.Columns.Contains("ForfaitModule_Dim") Then
                         If dr("ForfaitModule_Dim") = "O" Then
-                            forfait = Global.VELRELIA.Conversion.Convert.SetBit(forfait, 1)
+                            forfait = Global.VELRELIA.Conversion.Convert.SetBit(forfait, 1, False)
                         ElseIf dr("ForfaitModule_Dim") = "N" Then
                             forfait = Global.VELRELIA.Conversion.Convert.SetBit(forfait, 1, True)
                         End If
                     End If
                     If oImport._dtImportFinal.Columns.Contains("ForfaitModule_Lun") Then
                         If dr("ForfaitModule_Lun") = "O" Then
-                            forfait = Global.VELRELIA.Conversion.Convert.SetBit(forfait, 2)
+                            forfait = Global.VELRELIA.Conversion.Convert.SetBit(forfait, 2, False)
                         ElseIf dr("ForfaitModule_Lun") = "N" Then
                             forfait = Global.VELRELIA.Conversion.Convert.SetBit(forfait, 2, True)
                         End If
                     End If
                     If oImport._dtImportFinal.Columns.Contains("ForfaitModule_Mar") Then
                         If dr("ForfaitModule_Mar") = "O" Then
-                            forfait = Global.VELRELIA.Conversion.Convert.SetBit(forfait, 3)
+                            forfait = Global.VELRELIA.Conversion.Convert.SetBit(forfait, 3, False)
                         ElseIf dr("ForfaitModule_Mar") = "N" Then
                             forfait = Global.VELRELIA.Conversion.Convert.SetBit(forfait, 3, True)
                         End If
                     End If
                     If oImport._dtImportFinal.Columns.Contains("ForfaitModule_Mer") Then
                         If dr("ForfaitModule_Mer") = "O" Then
-                            forfait = Global.VELRELIA.Conversion.Convert.SetBit(forfait, 4)
+                            forfait = Global.VELRELIA.Conversion.Convert.SetBit(forfait, 4, False)
                         ElseIf dr("ForfaitModule_Mer") = "N" Then
                             forfait = Global.VELRELIA.Conversion.Convert.SetBit(forfait, 4, True)
                         End If
                     End If
                     If oImport._dtImportFinal.Columns.Contains("ForfaitModule_Jeu") Then
                         If dr("ForfaitModule_Jeu") = "O" Then
-                            forfait = Global.VELRELIA.Conversion.Convert.SetBit(forfait, 5)
+                            forfait = Global.VELRELIA.Conversion.Convert.SetBit(forfait, 5, False)
                         ElseIf dr("ForfaitModule_Jeu") = "N" Then
                             forfait = Global.VELRELIA.Conversion.Convert.SetBit(forfait, 5, True)
                         End If
                     End If
                     If oImport._dtImportFinal.Columns.Contains("ForfaitModule_Ven") Then
                         If dr("ForfaitModule_Ven") = "O" Then
-                            forfait = Global.VELRELIA.Conversion.Convert.SetBit(forfait, 6)
+                            forfait = Global.VELRELIA.Conversion.Convert.SetBit(forfait, 6, False)
                         ElseIf dr("ForfaitModule_Ven") = "N" Then
                             forfait = Global.VELRELIA.Conversion.Convert.SetBit(forfait, 6, True)
                         End If
                     End If
                     If oImport._dtImportFinal.Columns.Contains("ForfaitModule_Sam") Then
                         If dr("ForfaitModule_Sam") = "O" Then
-                            forfait = Global.VELRELIA.Conversion.Convert.SetBit(forfait, 7)
+                            forfait = Global.VELRELIA.Conversion.Convert.SetBit(forfait, 7, False)
                         ElseIf dr("ForfaitModule_Sam") = "N" Then
                             forfait = Global.VELRELIA.Conversion.Convert.SetBit(forfait, 7, True)
                         End If

@@ -12,7 +12,7 @@ Partial Module modFunctions
     ''' Builds one preview row from a source record and adds it to the preview table. Returns False
     ''' to reject the record, and then nothing is added to the preview.
     ''' </summary>
-    Private Function InsertRowPreview(ByVal row As DataRow, ByVal EtatFiche As StatusFiche, ByVal Hote_Id As Integer, ByVal Hote_Elecom As Integer, ByVal Regime_Id As Integer, ByVal Hote_Mode As Integer, ByVal Tarif_Id As Integer) As Boolean
+    Private Function InsertRowPreview(ByVal row As DataRow, ByVal EtatFiche As StatusFiche, Optional ByVal Hote_Id As Integer = -1, Optional ByVal Hote_Elecom As Integer = -1, Optional ByVal Regime_Id As Integer = -1, Optional ByVal Hote_Mode As Integer = -1, Optional ByVal Tarif_Id As Integer = -1) As Boolean
 
         Dim myRow As DataRow
         Dim tmpValue As String

@@ -47,7 +47,7 @@ Partial Module modFunctions
     ''' establishment or overall. Database pupils and selected file rows are merged for the check.
     ''' Returns False when the import must stop.
     ''' </summary>
-    Public Function IsChampUniqueAvantImport(ByVal sLibelleChamp As String, ByVal sNomChamp As String, ByVal sDefaultValue As String, ByVal bParEtab As Boolean) As Boolean
+    Public Function IsChampUniqueAvantImport(ByVal sLibelleChamp As String, ByVal sNomChamp As String, Optional ByVal sDefaultValue As String = "", Optional ByVal bParEtab As Boolean = False) As Boolean
         Dim bExists As Boolean
         Dim sRequest As String = ""
         Dim dsResult As DataSet = New DataSet

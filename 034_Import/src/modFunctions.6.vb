@@ -29,11 +29,11 @@ Partial Module modFunctions
         ' On recupere la periode sélectionnée par l'utilisateur
         PeriodeId = 0
         Select Case modMain.oImport.TypeDonnees
-            Case Import.TypeDonnees.AideELRETRA
+            Case Global.Import.TypeDonnees.AideELRETRA
                 PeriodeId = modMain.oImport.AideELRETRAPeriode
-            Case Import.TypeDonnees.Bourse
+            Case Global.Import.TypeDonnees.Bourse
                 PeriodeId = modMain.oImport.BoursePeriode
-            Case Import.TypeDonnees.RevenuELRETRA
+            Case Global.Import.TypeDonnees.RevenuELRETRA
                 PeriodeId = modMain.oImport.RevenuELRETRAPeriode
         End Select
         ' With no period chosen, or a data type not listed above, there is nothing to check and
@@ -83,13 +83,13 @@ Partial Module modFunctions
                 ' A row needs a receivable only if it carries a value for the chosen data type.
                 ' For grants, either Bourse_Taux or Bourse_Part is enough.
                 Select Case modMain.oImport.TypeDonnees
-                    Case Import.TypeDonnees.AideELRETRA
+                    Case Global.Import.TypeDonnees.AideELRETRA
                         If oImport._dtImportFinal.Columns.Contains("AideELRETRA_Montant") Then
                             If Not IsDBNull(ligne("AideELRETRA_Montant")) AndAlso ligne("AideELRETRA_Montant").ToString().Trim().Length > 0 Then
                                 bIsCreancesExistantes = True ' Il y a des informations à créer
                             End If
                         End If
-                    Case Import.TypeDonnees.Bourse
+                    Case Global.Import.TypeDonnees.Bourse
                         If oImport._dtImportFinal.Columns.Contains("Bourse_Taux") Then
                             If Not IsDBNull(ligne("Bourse_Taux")) AndAlso ligne("Bourse_Taux").ToString().Trim().Length > 0 Then
                                 bIsCreancesExistantes = True ' Il y a des informations à créer
@@ -100,7 +100,7 @@ Partial Module modFunctions
                                 bIsCreancesExistantes = True ' Il y a des informations à créer
                             End If
                         End If
-                    Case Import.TypeDonnees.RevenuELRETRA
+                    Case Global.Import.TypeDonnees.RevenuELRETRA
                         If oImport._dtImportFinal.Columns.Contains("Creance_Revenu_Fiscal") Then
                             If Not IsDBNull(ligne("Creance_Revenu_Fiscal")) AndAlso ligne("Creance_Revenu_Fiscal").ToString().Trim().Length > 0 Then
                                 bIsCreancesExistantes = True ' Il y a des informations à créer
@@ -114,10 +114,10 @@ Partial Module modFunctions
                     ' listed as missing.
                     Select Case ligne("EtatFiche")
 
-                        Case Import.StatusFiche.Nouvelle
+                        Case Global.Import.StatusFiche.Nouvelle
                             ' Nouvelle fiche, on discard ces elements pour l'instant
 
-                        Case Import.StatusFiche.Reconnue
+                        Case Global.Import.StatusFiche.Reconnue
                             bIsCreancesExistantes = False
                             ' This scans every existing receivable for each imported row, so the
                             ' cost grows with rows times receivables.
@@ -160,7 +160,7 @@ Partial Module modFunctions
         ' Si on a rencontré des fiches probleme, cad fiches dont le compte de cantine ne peut etre mis à jour car elles n'ont pas de creance associe
         If nbCreance > 0 Then
             fileName = "CreancesManquantesImport_" & oImport.EtabNom & ".txt"
-            period = Liste.ListePeriode().FindByDataValue(PeriodeId).DisplayText
+            period = VELRELIA.Global.Liste.ListePeriode().FindByDataValue(PeriodeId).DisplayText
             msg = "Pour les données à importer sur la période '" & period & "'," & vbCrLf
             msg &= "tous les élèves concernés doivent avoir une créance d'initialisée." & vbCrLf & vbCrLf
             msg &= "Or les élèves suivants n'ont pas de créance :" + liste & vbCrLf & vbCrLf

@@ -413,7 +413,7 @@ Friend Module modMain
                 End If
                 If Not Directory.Exists(oImport.FileName) Then
                     Return False
-                ElseIf Not File.Exists(oImport.FileName & "F_ELE.dbf") Then
+                ElseIf Not System.IO.File.Exists(oImport.FileName & "F_ELE.dbf") Then
                     Return False
                 Else
                     InitFileExtension(oImport.FileName & "F_ELE.dbf")
@@ -425,13 +425,13 @@ Friend Module modMain
                 End If
                 If Not Directory.Exists(oImport.FileName) Then
                     Return False
-                ElseIf Not File.Exists(oImport.FileName & "RESPONSABLES.txt") Then
+                ElseIf Not System.IO.File.Exists(oImport.FileName & "RESPONSABLES.txt") Then
                     Return False
                 Else
                     InitFileExtension(oImport.FileName & "RESPONSABLES.txt")
                 End If
             Else
-                If Not File.Exists(oImport.FileName) Then
+                If Not System.IO.File.Exists(oImport.FileName) Then
                     Return False
                 Else
                     InitFileExtension(oImport.FileName)
@@ -759,7 +759,7 @@ Friend Module modMain
         oImport.FichierChamps = "-1"
         If sValue <> "" Then
             oImport.FichierChamps = sValue
-            If Not File.Exists(oImport.FichierChamps) Then
+            If Not System.IO.File.Exists(oImport.FichierChamps) Then
                 Return False
             End If
         Else
@@ -836,7 +836,7 @@ Friend Module modMain
         Return idPeriode
     End Function
 
-    Private Sub InitFileExtension(ByVal FileName As String)
+    Friend Sub InitFileExtension(ByVal FileName As String)
         Dim sExt As String
 
         sExt = System.IO.Path.GetExtension(FileName).ToLower
