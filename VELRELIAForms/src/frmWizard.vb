@@ -45,6 +45,25 @@ Public Class NextEventArgs
 End Class
 
 ''' <summary>
+''' L'ErrorProvider des assistants. Sous Mono, placer l'icône d'une page d'onglet échoue (« Not a
+''' child control » : une TabControl ne prend que des pages) : l'alignement de l'icône d'une page
+''' est alors sans effet.
+''' </summary>
+Public Class ErrorProviderAssistant
+    Inherits ErrorProvider
+
+    Public Sub New(ByVal container As System.ComponentModel.IContainer)
+        MyBase.New(container)
+    End Sub
+
+    Public Shadows Sub SetIconAlignment(ByVal control As Control, ByVal value As ErrorIconAlignment)
+        If TypeOf control.Parent Is TabControl Then Exit Sub
+        MyBase.SetIconAlignment(control, value)
+    End Sub
+
+End Class
+
+''' <summary>
 ''' Base des assistants (imports) : une page par étape (tabPageControl0 à 12), chacune avec son
 ''' bandeau (PanelN : lblTitreN, lblDescriptionN, et ImageN), le logo à gauche, les boutons Aide,
 ''' Précédent, Suivant, Terminer et Annuler, et la barre d'état (StatusBarTexte, ProgressBar).
@@ -79,7 +98,7 @@ Public Class frmWizard
     Protected Friend WithEvents lblDescription0, lblDescription1, lblDescription2, lblDescription3, lblDescription4, lblDescription5, lblDescription6, _
         lblDescription7, lblDescription8, lblDescription9, lblDescription10, lblDescription11, lblDescription12 As Label
     Protected Friend WithEvents cmdAide, cmdPrecedent, cmdSuivant, cmdTermine, cmdAnnuler As Button
-    Protected Friend WithEvents ErrorProvider As ErrorProvider
+    Protected Friend WithEvents ErrorProvider As ErrorProviderAssistant
     Private pnlBoutons As Panel
     Private StatusBar As UltraStatusBar
 
@@ -90,7 +109,7 @@ Public Class frmWizard
         pnlBoutons = New Panel
         StatusBar = New UltraStatusBar
         PanelLogo = New Panel
-        ErrorProvider = New ErrorProvider(components)
+        ErrorProvider = New ErrorProviderAssistant(components)
         Me.SuspendLayout()
 
         ' Les pages des étapes, sans onglets visibles : on passe de l'une à l'autre par les boutons.
