@@ -243,7 +243,8 @@ Namespace Infragistics.Win
         Private ReadOnly _e As IEnumerator
 
         Public Sub New(ByVal items As ValueListItemsCollection)
-            _e = DirectCast(items, IEnumerable).GetEnumerator()
+            ' Sur une copie : les écrans retirent des éléments en les parcourant (034 Import, frmMain_Load).
+            _e = New List(Of ValueListItem)(items).GetEnumerator()
         End Sub
 
         Public ReadOnly Property Current As Object Implements IEnumerator.Current
