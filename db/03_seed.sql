@@ -79,6 +79,8 @@ INSERT INTO tsf_appli (appli_id, appli_lib) VALUES
   (26, 'Sauvegarde en ligne'), (27, 'ArticleAVendre'), (28, 'Sauvegarde bio'), (29, 'OMT LVS'),
   (30, 'Impression carte'), (31, 'Charlemagne'), (32, 'Carte région'), (33, 'Espace numérique'),
   (34, 'Spécif collectivités');
+-- Modules that 034 Import reads by their enum number (Accueil, diabetes record, PondusPlus, VIP): inactive, as no key unlocks them.
+INSERT INTO tsf_appli (appli_id, appli_lib) VALUES (40, 'Accueil'), (110, 'Diabète'), (183, 'PondusPlus'), (264, 'VIP');
 
 -- One establishment and its configurations (InitEtab reads them per Etab_Id).
 INSERT INTO tsf_etabinfos (etabinfos_id, etabinfos_ville, etabinfos_num_etab, etabinfos_zone, etabinfos_code_2p5)
