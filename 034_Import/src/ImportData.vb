@@ -681,13 +681,15 @@ Public Class ImportData
     End Function
 
     Public Sub ImportFile()
-        Dim Ole As New BddOleDb
+        ' Le pilote OLE DB n'est créé que pour un fichier dBase : sous Mono il n'existe pas.
+        Dim Ole As BddOleDb = Nothing
         Dim strQuery As String = String.Empty
         Dim ds As New DataSet
 
         Try
             Select Case _FileExt
                 Case TypeExt.DBF
+                    Ole = New BddOleDb
                     ' Param connexion Ole
                     If _TypeFile = TypeImport.GEP Then
                         'paramétrage de la connexion pour le format gep 
