@@ -473,6 +473,7 @@ CREATE TABLE tsf_hoteinfos (
   hoteinfos_prenom_utilisateur varchar(40),
   hoteinfos_statut varchar(10),
   bareme_id numeric,
+  hoteinfos_medical varchar,
   PRIMARY KEY (hoteinfos_id)
 );
 CREATE TABLE tsf_hote (
@@ -500,6 +501,7 @@ CREATE TABLE tsf_hote (
   hote_carte_expiration date,
   hote_pwd varchar(10),
   hote_carte3 varchar(20),
+  hote_proprietaire_carte2 varchar(50),
   PRIMARY KEY (hote_id)
 );
 CREATE TABLE tsf_hotememo (
