@@ -4,7 +4,18 @@ Namespace Infragistics.Win
 
     Public Class ValueListItem
         Public Property DataValue As Object
+        ''' <summary>Le texte montré ; sans texte, l'élément montre sa valeur (034 Import : les options
+        ''' dont le texte vient des ressources absentes).</summary>
         Public Property DisplayText As String
+            Get
+                If _displayText Is Nothing AndAlso DataValue IsNot Nothing Then Return DataValue.ToString
+                Return _displayText
+            End Get
+            Set(ByVal value As String)
+                _displayText = value
+            End Set
+        End Property
+        Private _displayText As String
         Public Property Tag As Object
         Public Property Appearance As New Appearance()
         Public Property CheckState As CheckState
