@@ -2226,14 +2226,14 @@ Public Enum TypeHote
     Client = 14
     CMU = 15
     Collation = 16
-    Collectif = 17
+    Collectif = Commensal
     COM = Commensal
     Commensaux = Commensal
     Commerc = 18
     Commercial = 19
     Commerçant = 20
     Commission = 21
-    Communaute = 22
+    Communaute = Stagiaire
     Commune = 23
     Convive = 24
     CorpsDiplomatique = 25
@@ -2259,11 +2259,12 @@ Public Enum TypeHote
     Hote_Eleve = Eleve
     Hote_Stagiaire = Stagiaire
     HotelLocal = 42
-    HoteTs = 43
+    ' 034 Import : l'hôte par défaut de l'assistant et ses trois types d'hôtes (options 0, 1, 2)
+    HoteTs = Eleve
     IdentifieNonRenseigne = 44
     Inactif = 45
     Inconnu = 46
-    Individuel = 47
+    Individuel = Eleve
     Interne = 48
     Invite = 49
     Invite_BD = 50
