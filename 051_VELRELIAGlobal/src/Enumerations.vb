@@ -830,6 +830,9 @@ Public Enum Appli
     ' Modules lus par 037 Cafet (précommandes, boîtier TeamBox) ; absents de TSF_Appli, ils sont inactifs
     Precommande = 277
     TeamBox = 278
+    ' Modules lus par 034 Import : Sanitaire, les types ELRETRA (bourses, aides, revenus) ; Commercial, le tarif cafétéria de l'hôte
+    Sanitaire = DroitConstates
+    Commercial = Cafeteria
     ' Module "Carte région" (015 TSSynchroCarteRegion)
     SynchroCarteRegion = CarteRegion
 End Enum
@@ -1744,6 +1747,11 @@ Public Enum Filtre
     StatVentilation = Ventilation
 End Enum
 
+' Classe de compte lue par 034 Import (GetDefaultCompte) : 4, le compte de tiers de l'hôte
+Public Enum TypeCompte
+    PERSONNEL = 4
+End Enum
+
 Public Enum Frequence
     ''' <summary>
     ''' Values 1 to 3 are parts of the day, 4 to 10 are weekdays starting on Monday, and 11 to
@@ -2238,14 +2246,14 @@ Public Enum TypeHote
     Client = 14
     CMU = 15
     Collation = 16
-    Collectif = 17
+    Collectif = Commensal
     COM = Commensal
     Commensaux = Commensal
     Commerc = 18
     Commercial = 19
     Commerçant = 20
     Commission = 21
-    Communaute = 22
+    Communaute = Stagiaire
     Commune = 23
     Convive = 24
     CorpsDiplomatique = 25
@@ -2271,11 +2279,12 @@ Public Enum TypeHote
     Hote_Eleve = Eleve
     Hote_Stagiaire = Stagiaire
     HotelLocal = 42
-    HoteTs = 43
+    ' 034 Import : l'hôte par défaut de l'assistant et ses trois types d'hôtes (options 0, 1, 2)
+    HoteTs = Eleve
     IdentifieNonRenseigne = 44
     Inactif = 45
     Inconnu = 46
-    Individuel = 47
+    Individuel = Eleve
     Interne = 48
     Invite = 49
     Invite_BD = 50
