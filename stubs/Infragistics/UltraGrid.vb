@@ -176,6 +176,7 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Event AfterEnterEditMode As EventHandler
         Public Event BeforeEnterEditMode As CancelEventHandler
         Public Event AfterRowInsert As RowEventHandler
+        Public Event BeforeCellListDropDown As CancelableCellEventHandler
 
         Public Sub New()
             AllowUserToAddRows = False
@@ -466,6 +467,14 @@ Namespace Infragistics.Win.UltraWinGrid
             If cb Is Nothing Then Return
             RemoveHandler cb.DropDownClosed, AddressOf ListeFermee
             AddHandler cb.DropDownClosed, AddressOf ListeFermee
+            RemoveHandler cb.DropDown, AddressOf ListeOuverte
+            AddHandler cb.DropDown, AddressOf ListeOuverte
+        End Sub
+
+        ''' <summary>The list of a cell opening (a list column being edited).</summary>
+        Private Sub ListeOuverte(ByVal sender As Object, ByVal e As EventArgs)
+            If CurrentCell Is Nothing Then Return
+            RaiseEvent BeforeCellListDropDown(Me, New CancelableCellEventArgs(Cellule(CurrentCell.RowIndex, CurrentCell.ColumnIndex)))
         End Sub
 
         Private Sub ListeFermee(ByVal sender As Object, ByVal e As EventArgs)
