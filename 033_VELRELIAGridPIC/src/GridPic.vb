@@ -640,7 +640,7 @@ Public Class GridPic
             End If
 
             ' Active stores 1 or 0, the two values GestionCouleur colours.
-            row.Cells(12).Value = IIf(PIC.Etat = DriverPIC.CartePIC.EtatPIC.Active, 1, 0)
+            row.Cells(12).Value = IIf(PIC.Etat = DriverPIC.CartePIC.EtatPIC.Actif, 1, 0)
 
             GestionCouleur(row.Cells.Item("Active"))
 
@@ -677,7 +677,7 @@ Public Class GridPic
             pic.Type = Type
             pic.Programme = Prog
             pic.Version = Version
-            pic.Etat = DriverPIC.CartePIC.EtatPIC.Active
+            pic.Etat = DriverPIC.CartePIC.EtatPIC.Actif
             ' garder la carte dans la collection
             _RowsDetect.Add(AdressePic, pic)
 
@@ -1290,8 +1290,8 @@ Public Class GridPic
     Private Function ListActive() As Infragistics.Win.ValueList
         Dim list As New Infragistics.Win.ValueList
 
-        list.ValueListItems.Add(CInt(ActiveGrid.Non), rmLibelle.GetObject("GridPIC.non"))
-        list.ValueListItems.Add(CInt(ActiveGrid.Oui), rmLibelle.GetObject("GridPIC.oui"))
+        list.ValueListItems.Add(CInt(DriverPIC.CartePIC.EtatPIC.Inactif), rmLibelle.GetObject("GridPIC.non"))
+        list.ValueListItems.Add(CInt(DriverPIC.CartePIC.EtatPIC.Actif), rmLibelle.GetObject("GridPIC.oui"))
 
         ' Only the text is shown, while the cell stores the number.
         list.DisplayStyle = ValueListDisplayStyle.DisplayText

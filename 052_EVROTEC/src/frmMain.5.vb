@@ -83,7 +83,7 @@ Partial Public Class frmMain
 		' result reports that choice.
 		ConfigEVROTEC.Value("bSelfSansLecteur") = chkSelf_SansLecteur.Checked
 
-		fTransPic = New DriverPIC.frmTransPIC(cboPortComDetect.Value)
+		fTransPic = New DriverPIC.frmTransPIC(CInt(cboPortComDetect.Value))
 		Dim CartePic As DriverPIC.CartePIC
 		Dim CartesPic As Hashtable
 		Dim TypePic As GridPIC.GridPic.TypePeriph
@@ -110,7 +110,7 @@ Partial Public Class frmMain
 			lblLastDetect.Text &= vbNewLine & "Essayez sur un autre port COM."
 			bErreur = True
 		Else
-			GridPic.CellBackColor(GridPic.ColKey.MODELE, Color.Coral)
+			GridPic.CellBackColor(GridPic.ColKey.Type, Color.Coral)
 			GridPic.ClearOnDetect()
 			lblLastDetect.Text = ""
 			For Each CartePic In CartesPic.Values
@@ -120,30 +120,30 @@ Partial Public Class frmMain
 				' that text.
 				If CartePic.Adresse = 79 Then
 					lblLastDetect.Text = "Une interface CIB a été détectée sur COM " & fTransPic.PortCom & " mais n'est pas en marche." & vbNewLine & "Veuillez l'allumer."
-					GridPic.CellBackColor(GridPic.ColKey.MODELE, Color.Yellow)
+					GridPic.CellBackColor(GridPic.ColKey.Type, Color.Yellow)
 					bErreur = True
 				ElseIf CartePic.Adresse >= 70 AndAlso CartePic.Adresse <= 77 Then
 					'Debranchage interface CIB, ce n'est pas grave
 				Else
 					Select Case CartePic.TypeLetter
 						Case "B"
-							TypePic = GridPic.TypePeriph.BIPER
+							TypePic = GridPic.TypePeriph.BLUETOOTH
 						Case "R"
-							TypePic = GridPic.TypePeriph.ECRAN
+							TypePic = GridPic.TypePeriph.CBRS232
 						Case "T"
-							TypePic = GridPic.TypePeriph.TELEOP
+							TypePic = GridPic.TypePeriph.CBTTL
 						Case "A"
-							TypePic = GridPic.TypePeriph.VALID
+							TypePic = GridPic.TypePeriph.CBAFF
 						Case "O"
-							TypePic = GridPic.TypePeriph.CAISSE
+							TypePic = GridPic.TypePeriph.CBTOT
 						Case "P"
-							TypePic = GridPic.TypePeriph.PAIEMENT
+							TypePic = GridPic.TypePeriph.CBDEPIL
 						' Any unrecognised type letter is shown as a display screen.
 						Case Else
-							TypePic = GridPic.TypePeriph.ECRAN
+							TypePic = GridPic.TypePeriph.CBRS232
 					End Select
 					GridPic.OnDetect(CartePic.Adresse, TypePic, CartePic.Programme, CartePic.Version)
-					GridPic.CellBackColor(CartePic.Adresse, GridPic.ColKey.MODELE, Color.GreenYellow)
+					GridPic.CellBackColor(CartePic.Adresse, GridPic.ColKey.Type, Color.GreenYellow)
 				End If
 			Next
 		End If

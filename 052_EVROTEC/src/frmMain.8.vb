@@ -205,7 +205,7 @@ Partial Public Class frmMain
             'Onglet PIC
             'Port Imprimante sur le Kiosk
             If Not chkSelf_SansLecteur.Checked AndAlso
-                impKSK_Model.ValueImprimante <> Biometrie.ENUM_BIO_MODEL.INCONNU AndAlso
+                impKSK_Model.ValueImprimante <> DriverPIC.TicketPrinter.Aucune AndAlso
                 cboPortComKiosk.Value = cboKSK_PortComImprimante.Value Then
                 tabEVROTEC.Tabs("Kiosk").Selected = True
                 tabKiosk.Tabs(0).Selected = True
@@ -221,7 +221,7 @@ Partial Public Class frmMain
 
             'Port Imprimante sur le SELF
             If Not chkSelf_SansLecteur.Checked AndAlso
-                impSelf_Model.ValueImprimante <> COM.ENUM_SERIAL_TYPE.INCONNU AndAlso
+                impSelf_Model.ValueImprimante <> DriverPIC.TicketPrinter.Aucune AndAlso
                 cboSelf_PortComImprimante.Value > 0 AndAlso
                 cboSelf_PortComImprimante.Value = cboPortComSelf.Value Then
                 tabEVROTEC.Tabs("Self").Selected = True

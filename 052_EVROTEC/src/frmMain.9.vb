@@ -35,13 +35,13 @@ Partial Public Class frmMain
                 ' addresses. A new device type therefore shows up in the list unless it is added
                 ' as a False case.
                 Select Case rGrille.Cells("Type").Value
-                    Case VELRELIA.GridPIC.GridPic.TypePeriph.Piece : blnSelect = False
-                    Case VELRELIA.GridPIC.GridPic.TypePeriph.Hygiaphone : blnSelect = True
-                    Case VELRELIA.GridPIC.GridPic.TypePeriph.LecteurCode : blnSelect = False
-                    Case VELRELIA.GridPIC.GridPic.TypePeriph.Afficheur : blnSelect = False
-                    Case VELRELIA.GridPIC.GridPic.TypePeriph.Timbre : blnSelect = False
-                    Case VELRELIA.GridPIC.GridPic.TypePeriph.ClavierBarette : blnSelect = False
-                    Case VELRELIA.GridPIC.GridPic.TypePeriph.CI_Biom : blnSelect = True
+                    Case VELRELIA.GridPIC.GridPic.TypePeriph.CBDEPIL : blnSelect = False
+                    Case VELRELIA.GridPIC.GridPic.TypePeriph.BLUETOOTH : blnSelect = True
+                    Case VELRELIA.GridPIC.GridPic.TypePeriph.CBRS232 : blnSelect = False
+                    Case VELRELIA.GridPIC.GridPic.TypePeriph.CBAFF : blnSelect = False
+                    Case VELRELIA.GridPIC.GridPic.TypePeriph.CBTOT : blnSelect = False
+                    Case VELRELIA.GridPIC.GridPic.TypePeriph.CBTTL : blnSelect = False
+                    Case VELRELIA.GridPIC.GridPic.TypePeriph.CBHYBRIDE : blnSelect = True
                     Case Else : blnSelect = True
                 End Select
                 If blnSelect Then
