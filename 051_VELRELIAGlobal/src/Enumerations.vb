@@ -1929,15 +1929,16 @@ Public Enum ModeCafet
     Extra = 1
     Mixte = 2
     Exclusif = 3
-    ' Noms employés par les autres parties (autre version de l'énumération)
-    Administration = 4
-    AUTO = 5
+    ' Noms employés par les autres parties (autre version de l'énumération), sur les valeurs que
+    ' l'EVROTEC (052) écrit dans iCFTModeFonctionnement
+    Administration = Repas
+    AUTO = Mixte
     BPA = 6
-    CAFET = 7
-    CafetSelfSelonCalendrier = 8
-    CafetSeul = 9
-    ModeRepas = 10
-    SelfSeul = 11
+    CAFET = Repas
+    CafetSelfSelonCalendrier = Mixte
+    CafetSeul = Repas
+    ModeRepas = Repas
+    SelfSeul = Exclusif
 End Enum
 
 ''' <summary>
