@@ -185,13 +185,15 @@ Namespace Infragistics.Win.UltraWinEditors
                     If Not _init Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
                     Return
                 End If
+                Dim etaitVide As Boolean = _vide
                 _vide = False
                 Dim d As Decimal = CDec(value)
                 If d < Minimum Then d = Minimum
                 If d > Maximum Then d = Maximum
                 If MyBase.Value = d Then
                     MyBase.Text = d.ToString()
-                    If Not _init Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
+                    ' the same value again changes nothing (a control that sets it back from its own event would loop)
+                    If Not _init AndAlso etaitVide Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
                 Else
                     MyBase.Value = d
                 End If
