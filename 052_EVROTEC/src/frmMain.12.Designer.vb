@@ -1677,48 +1677,12 @@ Partial Class frmMain
         Me.chkSelf_VerrouClavierDemarrage.AutoSize = True
         Me.chkSelf_CachePrenomCom.Text = "Cache Prenom Com"
         Me.chkSelf_CachePrenomCom.AutoSize = True
-        Me.GroupBox42.Text = "Group Box 42"
-        Me.GroupBox42.AutoSize = True
-        Me.GroupBox42.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
-        Me.GroupBox42.MinimumSize = New System.Drawing.Size(200, 40)
         Me.chkSelf_AfficheMotifOpp.Text = "Affiche Motif Opp"
         Me.chkSelf_AfficheMotifOpp.AutoSize = True
-        Me.chkSelf_TicketStg.Text = "Ticket Stg"
-        Me.chkSelf_TicketStg.AutoSize = True
-        Me.chkSelf_SoucheStg.Text = "Souche Stg"
-        Me.chkSelf_SoucheStg.AutoSize = True
-        Me.chkSelf_Login.Text = "Login"
-        Me.chkSelf_Login.AutoSize = True
         Me.chkRSV_PasReservSelf.Text = "Pas Reserv Self"
         Me.chkRSV_PasReservSelf.AutoSize = True
         Me.cmdSelfFileAttente_AutreRepas.Text = "File Attente Autre Repas"
         Me.cmdSelfInhibePlage_AutreRepas.Text = "Inhibe Plage Autre Repas"
-        Me.Label13.Text = "Label 13"
-        Me.Label13.AutoSize = True
-        Me.Label15.Text = "Label 15"
-        Me.Label15.AutoSize = True
-        Me.Label16.Text = "Label 16"
-        Me.Label16.AutoSize = True
-        Me.Label17.Text = "Label 17"
-        Me.Label17.AutoSize = True
-        Me.GroupBox33.Text = "Group Box 33"
-        Me.GroupBox33.AutoSize = True
-        Me.GroupBox33.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
-        Me.GroupBox33.MinimumSize = New System.Drawing.Size(200, 40)
-        Me.GroupBox31.Text = "Group Box 31"
-        Me.GroupBox31.AutoSize = True
-        Me.GroupBox31.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
-        Me.GroupBox31.MinimumSize = New System.Drawing.Size(200, 40)
-        Me.lblTitrePortServerBDD.Text = "Titre Port Server BDD"
-        Me.lblTitrePortServerBDD.AutoSize = True
-        Me.lblTitreIpServerBDD.Text = "Titre Ip Server BDD"
-        Me.lblTitreIpServerBDD.AutoSize = True
-        Me.Label18.Text = "Label 18"
-        Me.Label18.AutoSize = True
-        Me.Label21.Text = "Label 21"
-        Me.Label21.AutoSize = True
-        Me.Label25.Text = "Label 25"
-        Me.Label25.AutoSize = True
         Me.txtGen_CheminURL.Width = 160
         Me.txtGen_IpLocal.Width = 160
         Me.txtGen_PortLocal.Width = 160
@@ -1732,45 +1696,16 @@ Partial Class frmMain
         Me.optGen_CheminLocal.AutoSize = True
         Me.optGen_CheminReseau.Text = "La base de données se trouve sur un serveur"
         Me.optGen_CheminReseau.AutoSize = True
-        Me.UltraLabel21.Text = "Ultra Label 21"
-        Me.UltraLabel21.AutoSize = True
-        Me.UltraLabel29.Text = "Ultra Label 29"
-        Me.UltraLabel29.AutoSize = True
-        Me.cboSelf_DureeOuverture.Width = 160
         Me.cboACC_DureeOuverture.Width = 160
-        Me.numSelf_PortComAfficheur.Width = 160
-        Me.chkSelf_ActiverAfficheur.Text = "Activer Afficheur"
-        Me.chkSelf_ActiverAfficheur.AutoSize = True
-        Me.lblTitreSecoursCOM.Text = "Titre Secours COM"
-        Me.lblTitreSecoursCOM.AutoSize = True
-        Me.Label28.Text = "Label 28"
-        Me.Label28.AutoSize = True
-        Me.Label10.Text = "Label 10"
-        Me.Label10.AutoSize = True
         Me.chkPic_EteindrePic.Text = "Eteindre Pic"
         Me.chkPic_EteindrePic.AutoSize = True
         Me.numPic_FiltragePassage.Width = 160
-        Me.UltraLabel3.Text = "Ultra Label 3"
-        Me.UltraLabel3.AutoSize = True
         Me.lblLastDetect.Text = "Last Detect"
         Me.lblLastDetect.AutoSize = True
-        Me.Label92.Text = "Label 92"
-        Me.Label92.AutoSize = True
-        Me.cboSelf_BioSvgFrequence.Width = 160
         Me.txtSelf_BioSvgRepertoire.Width = 160
-        Me.Label91.Text = "Label 91"
-        Me.Label91.AutoSize = True
         Me.cmdSelf_Biometrie_Refresh.Text = "Biometrie Refresh"
-        Me.Label90.Text = "Label 90"
-        Me.Label90.AutoSize = True
-        Me.chkSelf_BioPropagerMains.Text = "Bio Propager Mains"
-        Me.chkSelf_BioPropagerMains.AutoSize = True
         Me.cboGenFormatCarte2.Width = 160
-        Me.UltraLabel50.Text = "Ultra Label 50"
-        Me.UltraLabel50.AutoSize = True
         Me.cboKSK_ReservTicket.Width = 160
-        Me.Label97.Text = "Label 97"
-        Me.Label97.AutoSize = True
         Me.pnlKSK_RS232.AutoSize = True
         Me.pnlKSK_RS232.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
         Me.pnlKSK_RS232.MinimumSize = New System.Drawing.Size(200, 40)
@@ -1779,8 +1714,6 @@ Partial Class frmMain
         Me.lblGen_InfoCodage.Text = "Info Codage"
         Me.lblGen_InfoCodage.AutoSize = True
         Me.txtKSK_HeureLimiteJPlus1.Width = 160
-        Me.Label98.Text = "Label 98"
-        Me.Label98.AutoSize = True
         Me.lblKSK_AplonWarningPasServeur.Text = "Aplon Warning Pas Serveur"
         Me.lblKSK_AplonWarningPasServeur.AutoSize = True
         Me.pnlKSK_AplonConfigServeur.AutoSize = True
@@ -1791,29 +1724,15 @@ Partial Class frmMain
         Me.chkKSK_RestrictInternet.Text = "Restrict Internet"
         Me.chkKSK_RestrictInternet.AutoSize = True
         Me.cboKSK_MonnayeurType.Width = 160
-        Me.UltraLabel51.Text = "Ultra Label 51"
-        Me.UltraLabel51.AutoSize = True
-        Me.Label99.Text = "Label 99"
-        Me.Label99.AutoSize = True
-        Me.lblKSK_AppliCompte.Text = "Appli Compte"
-        Me.lblKSK_AppliCompte.AutoSize = True
         Me.cmdKSK_AppliCompteRaffraichir.Text = "Appli Compte Raffraichir"
-        Me.chkSelf_NePasAfficherPhoto.Text = "Ne Pas Afficher Photo"
-        Me.chkSelf_NePasAfficherPhoto.AutoSize = True
         Me.chkCFT_NePasAfficherPhoto.Text = "Ne Pas Afficher Photo"
         Me.chkCFT_NePasAfficherPhoto.AutoSize = True
         Me.cboKSK_PortComCB.Width = 160
-        Me.UltraLabel53.Text = "Ultra Label 53"
-        Me.UltraLabel53.AutoSize = True
         Me.cboPortComDetect.Width = 160
         Me.cboCFT_PortComAfficheur.Width = 160
-        Me.lblKSK_infoCB.Text = "info CB"
-        Me.lblKSK_infoCB.AutoSize = True
         Me.chkKSK_CB.Text = "CB"
         Me.chkKSK_CB.AutoSize = True
         Me.cboKSK_MonnayeurFonctionnement.Width = 160
-        Me.UltraLabel12.Text = "Ultra Label 12"
-        Me.UltraLabel12.AutoSize = True
         Me.lblKSK_RSDepil.Text = "RSDepil"
         Me.lblKSK_RSDepil.AutoSize = True
         Me.cmdKSK_DetectRSDepil.Text = "Detect RSDepil"
@@ -1870,13 +1789,13 @@ Partial Class frmMain
         flwtabEVROTECGeneral.Controls.Add(Me.lblProg)
         flwtabEVROTECGeneral.Controls.Add(Me.cmdSaveExit)
         flwtabEVROTECGeneral.Controls.Add(Me.grpCheminLocal)
-        Dim flw_grpCheminLocal As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_grpCheminLocal As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.grpCheminLocal.Controls.Add(flw_grpCheminLocal)
         flw_grpCheminLocal.Controls.Add(Me.optGen_CheminLocalement)
         flw_grpCheminLocal.Controls.Add(Me.txtGen_IpLocal)
         flw_grpCheminLocal.Controls.Add(Me.txtGen_PortLocal)
         flwtabEVROTECGeneral.Controls.Add(Me.grpCheminReseau)
-        Dim flw_grpCheminReseau As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_grpCheminReseau As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.grpCheminReseau.Controls.Add(flw_grpCheminReseau)
         flw_grpCheminReseau.Controls.Add(Me.cmdTestConnexion)
         flw_grpCheminReseau.Controls.Add(Me.txtGen_CheminReseau)
@@ -1887,7 +1806,7 @@ Partial Class frmMain
         flwtabEVROTECGeneral.Controls.Add(Me.cmdSave)
         flwtabEVROTECGeneral.Controls.Add(Me.optGen_ModeSynchro)
         flwtabEVROTECGeneral.Controls.Add(Me.grpGen_Synchro)
-        Dim flw_grpGen_Synchro As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_grpGen_Synchro As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.grpGen_Synchro.Controls.Add(flw_grpGen_Synchro)
         flw_grpGen_Synchro.Controls.Add(Me.numGen_PeriodeRefresh)
         flw_grpGen_Synchro.Controls.Add(Me.txtGen_NotRefreshTo1)
@@ -1898,47 +1817,13 @@ Partial Class frmMain
         flwtabEVROTECGeneral.Controls.Add(Me.cmdSaveAs)
         flwtabEVROTECGeneral.Controls.Add(Me.cmdLoadConfigEVROTEC)
         flwtabEVROTECGeneral.Controls.Add(Me.txtGen_CheminUSB)
-        flwtabEVROTECGeneral.Controls.Add(Me.GroupBox42)
-        flwtabEVROTECGeneral.Controls.Add(Me.Label13)
-        flwtabEVROTECGeneral.Controls.Add(Me.Label15)
-        flwtabEVROTECGeneral.Controls.Add(Me.Label16)
-        flwtabEVROTECGeneral.Controls.Add(Me.Label17)
-        flwtabEVROTECGeneral.Controls.Add(Me.UltraTabControl1)
-        flwtabEVROTECGeneral.Controls.Add(Me.GroupBox33)
-        flwtabEVROTECGeneral.Controls.Add(Me.PictureBox1)
-        flwtabEVROTECGeneral.Controls.Add(Me.GroupBox31)
-        flwtabEVROTECGeneral.Controls.Add(Me.PictureBox10)
-        flwtabEVROTECGeneral.Controls.Add(Me.UltraPictureBox2)
-        flwtabEVROTECGeneral.Controls.Add(Me.lblTitrePortServerBDD)
-        flwtabEVROTECGeneral.Controls.Add(Me.lblTitreIpServerBDD)
-        flwtabEVROTECGeneral.Controls.Add(Me.Label18)
-        flwtabEVROTECGeneral.Controls.Add(Me.Label21)
-        flwtabEVROTECGeneral.Controls.Add(Me.Label25)
         flwtabEVROTECGeneral.Controls.Add(Me.txtGen_CheminURL)
         flwtabEVROTECGeneral.Controls.Add(Me.optGen_CheminUSB)
         flwtabEVROTECGeneral.Controls.Add(Me.optGen_CheminURL)
         flwtabEVROTECGeneral.Controls.Add(Me.optGen_CheminLocal)
         flwtabEVROTECGeneral.Controls.Add(Me.optGen_CheminReseau)
-        flwtabEVROTECGeneral.Controls.Add(Me.UltraLabel21)
-        flwtabEVROTECGeneral.Controls.Add(Me.UltraLabel29)
-        flwtabEVROTECGeneral.Controls.Add(Me.imgFeuVert)
-        flwtabEVROTECGeneral.Controls.Add(Me.PictureBox15)
-        flwtabEVROTECGeneral.Controls.Add(Me.lblTitreSecoursCOM)
-        flwtabEVROTECGeneral.Controls.Add(Me.Label28)
-        flwtabEVROTECGeneral.Controls.Add(Me.Label10)
-        flwtabEVROTECGeneral.Controls.Add(Me.UltraLabel3)
-        flwtabEVROTECGeneral.Controls.Add(Me.Label92)
-        flwtabEVROTECGeneral.Controls.Add(Me.Label91)
-        flwtabEVROTECGeneral.Controls.Add(Me.Label90)
         flwtabEVROTECGeneral.Controls.Add(Me.cboGenFormatCarte2)
-        flwtabEVROTECGeneral.Controls.Add(Me.UltraLabel50)
-        flwtabEVROTECGeneral.Controls.Add(Me.Label97)
         flwtabEVROTECGeneral.Controls.Add(Me.lblGen_InfoCodage)
-        flwtabEVROTECGeneral.Controls.Add(Me.Label98)
-        flwtabEVROTECGeneral.Controls.Add(Me.UltraLabel51)
-        flwtabEVROTECGeneral.Controls.Add(Me.Label99)
-        flwtabEVROTECGeneral.Controls.Add(Me.UltraLabel53)
-        flwtabEVROTECGeneral.Controls.Add(Me.UltraLabel12)
         Dim tabtabEVROTECPic As New Infragistics.Win.UltraWinTabControl.UltraTab("Pic", "PIC")
         tabtabEVROTECPic.TabPage = Me.UltraTabPageControl2
         Me.tabEVROTEC.Tabs.Add(tabtabEVROTECPic)
@@ -1947,7 +1832,7 @@ Partial Class frmMain
         Me.UltraTabPageControl2.Controls.Add(flwtabEVROTECPic)
         flwtabEVROTECPic.Controls.Add(Me.chkPic_TraceLectureCarte)
         flwtabEVROTECPic.Controls.Add(Me.pnlDetection)
-        Dim flw_pnlDetection As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_pnlDetection As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.pnlDetection.Controls.Add(flw_pnlDetection)
         flw_pnlDetection.Controls.Add(Me.cmdFermerMessage)
         flw_pnlDetection.Controls.Add(Me.lblLastDetect)
@@ -1957,20 +1842,20 @@ Partial Class frmMain
         flwtabEVROTECPic.Controls.Add(Me.cmdPic_RestaurConfig)
         flwtabEVROTECPic.Controls.Add(Me.GridPic)
         flwtabEVROTECPic.Controls.Add(Me.pnlCOMSelf)
-        Dim flw_pnlCOMSelf As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_pnlCOMSelf As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.pnlCOMSelf.Controls.Add(flw_pnlCOMSelf)
         flw_pnlCOMSelf.Controls.Add(Me.cboPortComSelf)
         flwtabEVROTECPic.Controls.Add(Me.lblPIC_Warning)
         flwtabEVROTECPic.Controls.Add(Me.pnlCOMCafet)
-        Dim flw_pnlCOMCafet As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_pnlCOMCafet As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.pnlCOMCafet.Controls.Add(flw_pnlCOMCafet)
         flw_pnlCOMCafet.Controls.Add(Me.cboPortComCafet)
         flwtabEVROTECPic.Controls.Add(Me.pnlCOMCentrale)
-        Dim flw_pnlCOMCentrale As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_pnlCOMCentrale As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.pnlCOMCentrale.Controls.Add(flw_pnlCOMCentrale)
         flw_pnlCOMCentrale.Controls.Add(Me.cboPortComCentrale)
         flwtabEVROTECPic.Controls.Add(Me.pnlCOMKiosk)
-        Dim flw_pnlCOMKiosk As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_pnlCOMKiosk As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.pnlCOMKiosk.Controls.Add(flw_pnlCOMKiosk)
         flw_pnlCOMKiosk.Controls.Add(Me.cboPortComKiosk)
         flwtabEVROTECPic.Controls.Add(Me.cboPortComCafetBis)
@@ -2005,19 +1890,12 @@ Partial Class frmMain
         flwtabEVROTECSelf.Controls.Add(Me.chkSelf_VerrouClavierDemarrage)
         flwtabEVROTECSelf.Controls.Add(Me.chkSelf_CachePrenomCom)
         flwtabEVROTECSelf.Controls.Add(Me.chkSelf_AfficheMotifOpp)
-        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_TicketStg)
-        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_SoucheStg)
-        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_Login)
-        flwtabEVROTECSelf.Controls.Add(Me.cboSelf_DureeOuverture)
-        flwtabEVROTECSelf.Controls.Add(Me.numSelf_PortComAfficheur)
-        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_ActiverAfficheur)
-        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_NePasAfficherPhoto)
         flwtabEVROTECSelf.Controls.Add(Me.grpSelf_ModePointage)
-        Dim flw_grpSelf_ModePointage As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_grpSelf_ModePointage As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.grpSelf_ModePointage.Controls.Add(flw_grpSelf_ModePointage)
         flw_grpSelf_ModePointage.Controls.Add(Me.chkSelf_ModePointage)
         flwtabEVROTECSelf.Controls.Add(Me.grpSelf_SuppPassage)
-        Dim flw_grpSelf_SuppPassage As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_grpSelf_SuppPassage As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.grpSelf_SuppPassage.Controls.Add(flw_grpSelf_SuppPassage)
         flw_grpSelf_SuppPassage.Controls.Add(Me.chkSelf_SuppPassageBorne)
         Dim tabtabEVROTECSelfAvance As New Infragistics.Win.UltraWinTabControl.UltraTab("SelfAvance", "Self avancé")
@@ -2057,7 +1935,7 @@ Partial Class frmMain
         flwtabEVROTECCafeteria.Controls.Add(Me.chkCFT_TicketInconnu)
         flwtabEVROTECCafeteria.Controls.Add(Me.chkCFT_PtStdSelf)
         flwtabEVROTECCafeteria.Controls.Add(Me.pnlCFT_PtStdSelf)
-        Dim flw_pnlCFT_PtStdSelf As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_pnlCFT_PtStdSelf As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.pnlCFT_PtStdSelf.Controls.Add(flw_pnlCFT_PtStdSelf)
         flw_pnlCFT_PtStdSelf.Controls.Add(Me.spnCFT_PtStdSelfBorne)
         flwtabEVROTECCafeteria.Controls.Add(Me.chkCFT_LecteurRS232)
@@ -2124,7 +2002,7 @@ Partial Class frmMain
         flwtabEVROTECPhotocopie.Controls.Add(Me.impCPY_Model)
         flwtabEVROTECPhotocopie.Controls.Add(Me.cboCPY_AfficheSolde)
         flwtabEVROTECPhotocopie.Controls.Add(Me.grpCPYConvertirImpulsionsEnA4)
-        Dim flw_grpCPYConvertirImpulsionsEnA4 As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_grpCPYConvertirImpulsionsEnA4 As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.grpCPYConvertirImpulsionsEnA4.Controls.Add(flw_grpCPYConvertirImpulsionsEnA4)
         flw_grpCPYConvertirImpulsionsEnA4.Controls.Add(Me.numCPYNbImpulsionsA4PourA3_Couleur)
         flw_grpCPYConvertirImpulsionsEnA4.Controls.Add(Me.numCPYNbImpulsionsA4PourA4_Couleur)
@@ -2198,13 +2076,11 @@ Partial Class frmMain
         flwtabSelfAvanceBiometrie.Controls.Add(Me.grpSelf_BioAdapterSeuil)
         flwtabSelfAvanceBiometrie.Controls.Add(Me.chkSelf_BioSvg)
         flwtabSelfAvanceBiometrie.Controls.Add(Me.grpSelf_BioSvg)
-        Dim flw_grpSelf_BioSvg As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_grpSelf_BioSvg As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.grpSelf_BioSvg.Controls.Add(flw_grpSelf_BioSvg)
-        flw_grpSelf_BioSvg.Controls.Add(Me.cboSelf_BioSvgFrequence)
         flw_grpSelf_BioSvg.Controls.Add(Me.txtSelf_BioSvgRepertoire)
         flwtabSelfAvanceBiometrie.Controls.Add(Me.cmdSelf_Biometrie_Refresh)
         flwtabSelfAvanceBiometrie.Controls.Add(Me.lstSelf_AdrBio)
-        flwtabSelfAvanceBiometrie.Controls.Add(Me.chkSelf_BioPropagerMains)
         Dim tabtabSelfAvanceFileAttente As New Infragistics.Win.UltraWinTabControl.UltraTab("FileAttente", "File d'attente")
         tabtabSelfAvanceFileAttente.TabPage = Me.UltraTabPageControl16
         Me.tabSelfAvance.Tabs.Add(tabtabSelfAvanceFileAttente)
@@ -2243,17 +2119,16 @@ Partial Class frmMain
         flwtabKioskGeneral.Controls.Add(Me.numKSK_CarteCaisse)
         flwtabKioskGeneral.Controls.Add(Me.chkKSK_ModeAPLON)
         flwtabKioskGeneral.Controls.Add(Me.pnlKSK_RS232)
-        Dim flw_pnlKSK_RS232 As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_pnlKSK_RS232 As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.pnlKSK_RS232.Controls.Add(flw_pnlKSK_RS232)
         flw_pnlKSK_RS232.Controls.Add(Me.txtKSK_Borne)
         flw_pnlKSK_RS232.Controls.Add(Me.cboPortComKioskBis)
         flw_pnlKSK_RS232.Controls.Add(Me.chkKSK_Rs232Hybride)
         flwtabKioskGeneral.Controls.Add(Me.lstKSK_AppliCompte)
-        flwtabKioskGeneral.Controls.Add(Me.lblKSK_AppliCompte)
         flwtabKioskGeneral.Controls.Add(Me.cmdKSK_AppliCompteRaffraichir)
         flwtabKioskGeneral.Controls.Add(Me.chkKSK_EtatTG2460)
         flwtabKioskGeneral.Controls.Add(Me.grpKSK_Reservation)
-        Dim flw_grpKSK_Reservation As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_grpKSK_Reservation As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.grpKSK_Reservation.Controls.Add(flw_grpKSK_Reservation)
         flw_grpKSK_Reservation.Controls.Add(Me.cboKSK_ReservStg)
         flw_grpKSK_Reservation.Controls.Add(Me.cboKSK_ReservCom)
@@ -2268,14 +2143,14 @@ Partial Class frmMain
         flw_grpKSK_Reservation.Controls.Add(Me.cboKSK_ReservTicket)
         flw_grpKSK_Reservation.Controls.Add(Me.txtKSK_HeureLimiteJPlus1)
         flwtabKioskGeneral.Controls.Add(Me.grpKSK_Presence)
-        Dim flw_grpKSK_Presence As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_grpKSK_Presence As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.grpKSK_Presence.Controls.Add(flw_grpKSK_Presence)
         flw_grpKSK_Presence.Controls.Add(Me.numKSK_PresenceSortie)
         flw_grpKSK_Presence.Controls.Add(Me.numKSK_PresenceEntree)
         flw_grpKSK_Presence.Controls.Add(Me.chkKSK_Presence)
         flw_grpKSK_Presence.Controls.Add(Me.chkKSK_PresenceAccesDirect)
         flwtabKioskGeneral.Controls.Add(Me.grpKSK_CartePerdue)
-        Dim flw_grpKSK_CartePerdue As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_grpKSK_CartePerdue As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.grpKSK_CartePerdue.Controls.Add(flw_grpKSK_CartePerdue)
         flw_grpKSK_CartePerdue.Controls.Add(Me.chkKSK_CartePerdue)
         flw_grpKSK_CartePerdue.Controls.Add(Me.txtKSK_SendMailTo)
@@ -2286,19 +2161,19 @@ Partial Class frmMain
         Dim flwtabKioskForcage As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoScroll = True, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown}
         Me.UltraTabPageControl18.Controls.Add(flwtabKioskForcage)
         flwtabKioskForcage.Controls.Add(Me.grpKSK_CarteOublieTemporaire)
-        Dim flw_grpKSK_CarteOublieTemporaire As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_grpKSK_CarteOublieTemporaire As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.grpKSK_CarteOublieTemporaire.Controls.Add(flw_grpKSK_CarteOublieTemporaire)
         flw_grpKSK_CarteOublieTemporaire.Controls.Add(Me.optKSK_CarteOublieTemporaire)
         flw_grpKSK_CarteOublieTemporaire.Controls.Add(Me.chkKSK_CarteOublieTemporaire)
         flw_grpKSK_CarteOublieTemporaire.Controls.Add(Me.chkKSK_CarteOublieTemporaireRAZ)
         flwtabKioskForcage.Controls.Add(Me.grpKSKRetard)
-        Dim flw_grpKSKRetard As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_grpKSKRetard As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.grpKSKRetard.Controls.Add(flw_grpKSKRetard)
         flw_grpKSKRetard.Controls.Add(Me.chkKSK_Retard)
         flw_grpKSKRetard.Controls.Add(Me.chkKSK_RetardMotif)
         flw_grpKSKRetard.Controls.Add(Me.chkKSK_RetardMotifObligatoire)
         flwtabKioskForcage.Controls.Add(Me.grpKSK_CJ)
-        Dim flw_grpKSK_CJ As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_grpKSK_CJ As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.grpKSK_CJ.Controls.Add(flw_grpKSK_CJ)
         flw_grpKSK_CJ.Controls.Add(Me.numKSK_TarifCJ)
         flw_grpKSK_CJ.Controls.Add(Me.chkKSK_CJ)
@@ -2308,7 +2183,7 @@ Partial Class frmMain
         flw_grpKSK_CJ.Controls.Add(Me.chkKSK_CJCB)
         flw_grpKSK_CJ.Controls.Add(Me.chkKSK_CJEspece)
         flwtabKioskForcage.Controls.Add(Me.grpKSK_CarteOublie)
-        Dim flw_grpKSK_CarteOublie As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_grpKSK_CarteOublie As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.grpKSK_CarteOublie.Controls.Add(flw_grpKSK_CarteOublie)
         flw_grpKSK_CarteOublie.Controls.Add(Me.chkKSK_CarteOublie)
         flw_grpKSK_CarteOublie.Controls.Add(Me.chkKSK_CarteOublieParrain)
@@ -2321,7 +2196,7 @@ Partial Class frmMain
         Dim flwtabKioskPaiement As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoScroll = True, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown}
         Me.UltraTabPageControl19.Controls.Add(flwtabKioskPaiement)
         flwtabKioskPaiement.Controls.Add(Me.grpDepotCheque)
-        Dim flw_grpDepotCheque As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_grpDepotCheque As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.grpDepotCheque.Controls.Add(flw_grpDepotCheque)
         flw_grpDepotCheque.Controls.Add(Me.chkKSK_DepotCheque)
         flw_grpDepotCheque.Controls.Add(Me.chkKSK_DepotChequeSaisieComplement)
@@ -2329,17 +2204,16 @@ Partial Class frmMain
         flw_grpDepotCheque.Controls.Add(Me.chkKSK_DepotChequePrint)
         flw_grpDepotCheque.Controls.Add(Me.chkKSK_NumChqObligatoire)
         flwtabKioskPaiement.Controls.Add(Me.grpKSK_CB)
-        Dim flw_grpKSK_CB As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_grpKSK_CB As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.grpKSK_CB.Controls.Add(flw_grpKSK_CB)
         flw_grpKSK_CB.Controls.Add(Me.cboKSK_ModelCB)
         flw_grpKSK_CB.Controls.Add(Me.chkKSK_GererErrI1)
         flw_grpKSK_CB.Controls.Add(Me.imgCB)
         flw_grpKSK_CB.Controls.Add(Me.cboKSK_PortComCB)
         flw_grpKSK_CB.Controls.Add(Me.imgKSK_infoCB)
-        flw_grpKSK_CB.Controls.Add(Me.lblKSK_infoCB)
         flw_grpKSK_CB.Controls.Add(Me.chkKSK_CB)
         flwtabKioskPaiement.Controls.Add(Me.grpKSK_MaxAutorise)
-        Dim flw_grpKSK_MaxAutorise As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_grpKSK_MaxAutorise As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.grpKSK_MaxAutorise.Controls.Add(flw_grpKSK_MaxAutorise)
         flw_grpKSK_MaxAutorise.Controls.Add(Me.numKSK_NbMiniRepas)
         flw_grpKSK_MaxAutorise.Controls.Add(Me.txtKSK_CBMaxMontant)
@@ -2352,14 +2226,14 @@ Partial Class frmMain
         flwtabKioskPaiement.Controls.Add(Me.lblKSK_RSDepil)
         flwtabKioskPaiement.Controls.Add(Me.cmdKSK_DetectRSDepil)
         flwtabKioskPaiement.Controls.Add(Me.grpKSK_Monnayeur)
-        Dim flw_grpKSK_Monnayeur As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_grpKSK_Monnayeur As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.grpKSK_Monnayeur.Controls.Add(flw_grpKSK_Monnayeur)
         flw_grpKSK_Monnayeur.Controls.Add(Me.chkKSK_Monnayeur)
         flw_grpKSK_Monnayeur.Controls.Add(Me.cboKSK_MonnayeurTypeEncaiss)
         flw_grpKSK_Monnayeur.Controls.Add(Me.cboKSK_MonnayeurType)
         flw_grpKSK_Monnayeur.Controls.Add(Me.cboKSK_MonnayeurFonctionnement)
         flw_grpKSK_Monnayeur.Controls.Add(Me.grpKSK_MonnayeurMinMax)
-        Dim flw_grpKSK_MonnayeurMinMax As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .Padding = New System.Windows.Forms.Padding(0, 14, 0, 0)}
+        Dim flw_grpKSK_MonnayeurMinMax As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.grpKSK_MonnayeurMinMax.Controls.Add(flw_grpKSK_MonnayeurMinMax)
         flw_grpKSK_MonnayeurMinMax.Controls.Add(Me.chkKSK_MonnayeurMinMaxAutorise)
         flw_grpKSK_MonnayeurMinMax.Controls.Add(Me.numKSK_MonnayeurNbMiniRepas)
