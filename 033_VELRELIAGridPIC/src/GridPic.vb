@@ -923,12 +923,12 @@ Public Class GridPic
         Dim iIndex As Integer = 0
         Dim iNumPic As Integer = 0
         For iIndex = 0 To Me.Rows.Count - 1
-            ' Rows without an address are skipped, but keys use the grid position. The stored
-            ' count matches the keys RestaureFromXml reads (0 to count-1) only when every
-            ' address-less row comes after the filled ones, as the trailing blank row does.
+            ' Rows without an address are skipped; the filled rows are numbered from 0, so the
+            ' stored count matches the keys RestaureFromXml and the driver read (0 to count-1)
+            ' wherever the blank row stands in the sorted grid.
             If Not IsDBNull(Me.Rows(iIndex).Cells.Item(ColKey.AdressePic.ToString).Value) Then
                 For Each Col In Me.DisplayLayout.Bands(0).Columns
-                    FileXml.SetValue("GridPic" & CStr(iIndex) & "_" & Col.Key, Me.Rows(iIndex).Cells.Item(Col.Key).Value, True, False)
+                    FileXml.SetValue("GridPic" & CStr(iNumPic) & "_" & Col.Key, Me.Rows(iIndex).Cells.Item(Col.Key).Value, True, False)
                 Next
                 iNumPic += 1
             End If
