@@ -9,9 +9,9 @@ Public Class EvrotecTests
 
     Private Const BF As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
 
-    ' Le dossier de configuration du PC (ConfigDir) : TS.CFG et un EVROTEC.CFG avec un lecteur PIC de
+    ' Le dossier de configuration du PC (ConfigDir) : TS.CFG et un fichier EVROTEC avec un lecteur PIC de
     ' la cafétéria (adresse 1, borne 1).
-    Private Shared Function Preparer(ByVal ParamArray AutresFichiers As String()) As String
+    Private Shared Function Preparer(ByVal Extension As String, ByVal ParamArray AutresFichiers As String()) As String
         Dim Dossier As String = Path.Combine(Path.GetTempPath(), "VELRELIAEvrotecTests")
         If Directory.Exists(Dossier) Then Directory.Delete(Dossier, True)
         Directory.CreateDirectory(Dossier)
@@ -20,7 +20,7 @@ Public Class EvrotecTests
         Ts.SetValue("sIpServerBDD", "127.0.0.1")
         Ts.SetValue("sPortServerBDD", "5432")
         For Each Nom As String In {"EVROTEC"}.Concat(AutresFichiers)
-            Dim Cfg As New VELRELIA.Config.XMLConfig(Path.Combine(Dossier, Nom & ".CFG"))
+            Dim Cfg As New VELRELIA.Config.XMLConfig(Path.Combine(Dossier, Nom & Extension))
             For Each kv As String() In {New String() {"sCheminLocal", Dossier}, New String() {"bCheminReseau", "False"},
                                         New String() {"iPortIpLocal", "5432"}, New String() {"iPortComCafet", "4"},
                                         New String() {"GridPic_NbCarte", "1"}, New String() {"GridPic0_AdressePic", "1"},
@@ -31,7 +31,6 @@ Public Class EvrotecTests
         Next
         Variables._ConfigDir = Dossier
         Assert.True(GlobalInit.InitGlobalConfigTS())
-        Assert.True(GlobalInit.InitGlobalConfigEVROTEC("EVROTEC"))
         Return Dossier
     End Function
 
@@ -49,7 +48,8 @@ Public Class EvrotecTests
     ' choisi (Self uniquement = le mode « self seul » de la caisse).
     <Fact>
     Public Sub EnregistreLesReglagesQueLaCaisseLit()
-        Dim Dossier As String = Preparer()
+        Dim Dossier As String = Preparer(".CFG")
+        Assert.True(GlobalInit.InitGlobalConfigEVROTEC("EVROTEC"))
         Dim Avant As Integer = NbCfgEnBase()
         Using f As New EVROTEC.frmMain()
             Ctl(f, "GridPic").CreateGridPic()
@@ -82,7 +82,8 @@ Public Class EvrotecTests
     ' serveur et leurs ports, et propose pour un ajout le premier numéro libre.
     <Fact>
     Public Sub ChoixListeLesFichiersEtProposeLeSuivant()
-        Preparer("EVROTEC1", "EVROTEC3")
+        ' La liste prend les EVROTEC*.cfg : sous Mono la casse de l'extension compte.
+        Preparer(".cfg", "EVROTEC1", "EVROTEC3")
         Using f As New EVROTEC.frmChoixEVROTEC(True, "EVROTEC")
             Appeler(f, "SelectListeFichiersEVROTEC")
             Dim dt As DataTable = CType(Ctl(f, "grdEVROTEC").DataSource, DataTable)
