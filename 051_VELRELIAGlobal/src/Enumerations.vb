@@ -830,6 +830,11 @@ Public Enum Appli
     ' Modules lus par 037 Cafet (précommandes, boîtier TeamBox) ; absents de TSF_Appli, ils sont inactifs
     Precommande = 277
     TeamBox = 278
+    ' Modules lus par 034 Import : Sanitaire, les types ELRETRA (bourses, aides, revenus) ; Commercial, le tarif cafétéria de l'hôte
+    Sanitaire = DroitConstates
+    Commercial = Cafeteria
+    ' Module "Carte région" (015 TSSynchroCarteRegion)
+    SynchroCarteRegion = CarteRegion
 End Enum
 
 ''' <summary>
@@ -1742,6 +1747,11 @@ Public Enum Filtre
     StatVentilation = Ventilation
 End Enum
 
+' Classe de compte lue par 034 Import (GetDefaultCompte) : 4, le compte de tiers de l'hôte
+Public Enum TypeCompte
+    PERSONNEL = 4
+End Enum
+
 Public Enum Frequence
     ''' <summary>
     ''' Values 1 to 3 are parts of the day, 4 to 10 are weekdays starting on Monday, and 11 to
@@ -2217,6 +2227,8 @@ Public Enum TypeHote
     Elecom2 = Stagiaire
     HoteBoursier = Eleve
     HotePayeur = Stagiaire
+    ' 064 : les stagiaires importés par Import.exe -h Stagiaire
+    Nom = Stagiaire
     Accompagnant = 4
     ACI = 5
     Adulte = 6
@@ -2235,14 +2247,14 @@ Public Enum TypeHote
     Client = 14
     CMU = 15
     Collation = 16
-    Collectif = 17
+    Collectif = Commensal
     COM = Commensal
     Commensaux = Commensal
     Commerc = 18
     Commercial = 19
     Commerçant = 20
     Commission = 21
-    Communaute = 22
+    Communaute = Stagiaire
     Commune = 23
     Convive = 24
     CorpsDiplomatique = 25
@@ -2268,11 +2280,12 @@ Public Enum TypeHote
     Hote_Eleve = Eleve
     Hote_Stagiaire = Stagiaire
     HotelLocal = 42
-    HoteTs = 43
+    ' 034 Import : l'hôte par défaut de l'assistant et ses trois types d'hôtes (options 0, 1, 2)
+    HoteTs = Eleve
     IdentifieNonRenseigne = 44
     Inactif = 45
     Inconnu = 46
-    Individuel = 47
+    Individuel = Eleve
     Interne = 48
     Invite = 49
     Invite_BD = 50
@@ -2462,6 +2475,7 @@ Public Enum Usage
     UsageEXTRA = 98
     Visible = 99
     Visiteur = 100
+    RACHAT_FORFAIT = 101
 End Enum
 
 ''' <summary>
