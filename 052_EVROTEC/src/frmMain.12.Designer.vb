@@ -1,7 +1,7 @@
 ' Lost designer code of frmMain (only its WithEvents fields were left): every control is created here,
 ' named as the code names it, and laid out plainly on the tab that its prefix names (Gen, Pic, Self,
 ' CFT, RSV, RTD, ACC, CPY, Consult, KSK, CPT), each check box that enables its group (ModeControl) in
-' a group box of its own with the controls it enables.
+' a group box of its own with the controls it enables. Fields that no code uses stay Nothing.
 Partial Class frmMain
     Inherits System.Windows.Forms.Form
     Friend WithEvents grpSelf_ModePointage As System.Windows.Forms.GroupBox
@@ -18,22 +18,6 @@ Partial Class frmMain
         Me.components = New System.ComponentModel.Container()
         Me.grpDepotCheque = New System.Windows.Forms.GroupBox()
         Me.grpDepotCheque.Name = "grpDepotCheque"
-        Me.GroupBox26 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox26.Name = "GroupBox26"
-        Me.GroupBox28 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox28.Name = "GroupBox28"
-        Me.GroupBox29 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox29.Name = "GroupBox29"
-        Me.Label48 = New System.Windows.Forms.Label()
-        Me.Label48.Name = "Label48"
-        Me.UltraLabel7 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel7.Name = "UltraLabel7"
-        Me.PictureBox16 = New System.Windows.Forms.PictureBox()
-        Me.PictureBox16.Name = "PictureBox16"
-        Me.Label54 = New System.Windows.Forms.Label()
-        Me.Label54.Name = "Label54"
-        Me.GroupBox30 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox30.Name = "GroupBox30"
         Me.cmdCPTTesterVeille = New Infragistics.Win.Misc.UltraButton()
         Me.cmdCPTTesterVeille.Name = "cmdCPTTesterVeille"
         Me.cmdCPTConfigurerVeille = New Infragistics.Win.Misc.UltraButton()
@@ -50,10 +34,6 @@ Partial Class frmMain
         Me.numKSK_TarifCJ.Name = "numKSK_TarifCJ"
         Me.chkSelf_SansLecteur = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkSelf_SansLecteur.Name = "chkSelf_SansLecteur"
-        Me.GroupBox32 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox32.Name = "GroupBox32"
-        Me.Label56 = New System.Windows.Forms.Label()
-        Me.Label56.Name = "Label56"
         Me.chkCFT_AfficherEnPoints = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkCFT_AfficherEnPoints.Name = "chkCFT_AfficherEnPoints"
         Me.cboPortComKiosk = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
@@ -66,52 +46,30 @@ Partial Class frmMain
         Me.cboPortComSelf.Name = "cboPortComSelf"
         Me.chkCFT_AutoStart = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkCFT_AutoStart.Name = "chkCFT_AutoStart"
-        Me.UltraLabel31 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel31.Name = "UltraLabel31"
         Me.cboKSK_ReservStg = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboKSK_ReservStg.Name = "cboKSK_ReservStg"
         Me.cboKSK_ReservCom = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboKSK_ReservCom.Name = "cboKSK_ReservCom"
-        Me.Label59 = New System.Windows.Forms.Label()
-        Me.Label59.Name = "Label59"
         Me.cboKSK_ReservElv = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboKSK_ReservElv.Name = "cboKSK_ReservElv"
-        Me.Label58 = New System.Windows.Forms.Label()
-        Me.Label58.Name = "Label58"
-        Me.Label57 = New System.Windows.Forms.Label()
-        Me.Label57.Name = "Label57"
         Me.chkKSK_CartePerdue = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkKSK_CartePerdue.Name = "chkKSK_CartePerdue"
-        Me.UltraLabel8 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel8.Name = "UltraLabel8"
         Me.txtKSK_SendMailTo = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
         Me.txtKSK_SendMailTo.Name = "txtKSK_SendMailTo"
         Me.tabKiosk = New Infragistics.Win.UltraWinTabControl.UltraTabControl()
         Me.tabKiosk.Name = "tabKiosk"
-        Me.UltraTabSharedControlsPage4 = New Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage()
-        Me.UltraTabSharedControlsPage4.Name = "UltraTabSharedControlsPage4"
         Me.UltraTabPageControl13 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
         Me.UltraTabPageControl13.Name = "UltraTabPageControl13"
         Me.UltraTabPageControl20 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
         Me.UltraTabPageControl20.Name = "UltraTabPageControl20"
-        Me.GroupBox34 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox34.Name = "GroupBox34"
         Me.UltraTabPageControl21 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
         Me.UltraTabPageControl21.Name = "UltraTabPageControl21"
-        Me.GroupBox4 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox4.Name = "GroupBox4"
         Me.chkSelf_VerifOpposition = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkSelf_VerifOpposition.Name = "chkSelf_VerifOpposition"
         Me.numSelf_BornePreControl = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.numSelf_BornePreControl.Name = "numSelf_BornePreControl"
-        Me.Label26 = New System.Windows.Forms.Label()
-        Me.Label26.Name = "Label26"
         Me.numSelf_BorneRemplacement = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.numSelf_BorneRemplacement.Name = "numSelf_BorneRemplacement"
-        Me.Label43 = New System.Windows.Forms.Label()
-        Me.Label43.Name = "Label43"
-        Me.Label53 = New System.Windows.Forms.Label()
-        Me.Label53.Name = "Label53"
         Me.chkSelf_SuppPassageBorne = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkSelf_SuppPassageBorne.Name = "chkSelf_SuppPassageBorne"
         Me.chkSelf_VerifSolde = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
@@ -124,16 +82,10 @@ Partial Class frmMain
         Me.numKSK_NbMiniRepas.Name = "numKSK_NbMiniRepas"
         Me.txtSelf_BorneForcage = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
         Me.txtSelf_BorneForcage.Name = "txtSelf_BorneForcage"
-        Me.UltraLabel9 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel9.Name = "UltraLabel9"
-        Me.UltraLabel11 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel11.Name = "UltraLabel11"
         Me.chkSelf_LecteurRS232 = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkSelf_LecteurRS232.Name = "chkSelf_LecteurRS232"
         Me.lstKSK_Etab = New System.Windows.Forms.CheckedListBox()
         Me.lstKSK_Etab.Name = "lstKSK_Etab"
-        Me.Label35 = New System.Windows.Forms.Label()
-        Me.Label35.Name = "Label35"
         Me.txtSelf_PwdClavier = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
         Me.txtSelf_PwdClavier.Name = "txtSelf_PwdClavier"
         Me.impSelf_Model = New VELRELIA.ControlsLook.TS_ImprimanteTicket()
@@ -229,10 +181,6 @@ Partial Class frmMain
         Me.ErrProvider = New System.Windows.Forms.ErrorProvider(Me.components)
         Me.UltraTabPageControl11 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
         Me.UltraTabPageControl11.Name = "UltraTabPageControl11"
-        Me.Label32 = New System.Windows.Forms.Label()
-        Me.Label32.Name = "Label32"
-        Me.Label34 = New System.Windows.Forms.Label()
-        Me.Label34.Name = "Label34"
         Me.numSelf_B1 = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.numSelf_B1.Name = "numSelf_B1"
         Me.numSelf_B2 = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
@@ -243,26 +191,10 @@ Partial Class frmMain
         Me.lblSelf_B2.Name = "lblSelf_B2"
         Me.lblSelf_B1 = New Infragistics.Win.Misc.UltraLabel()
         Me.lblSelf_B1.Name = "lblSelf_B1"
-        Me.UltraLabel25 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel25.Name = "UltraLabel25"
         Me.cboSelf_AfficheSolde = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboSelf_AfficheSolde.Name = "cboSelf_AfficheSolde"
-        Me.lblBorne = New System.Windows.Forms.Label()
-        Me.lblBorne.Name = "lblBorne"
         Me.cboCPY_AfficheSolde = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboCPY_AfficheSolde.Name = "cboCPY_AfficheSolde"
-        Me.UltraLabel26 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel26.Name = "UltraLabel26"
-        Me.Label24 = New System.Windows.Forms.Label()
-        Me.Label24.Name = "Label24"
-        Me.GroupBox36 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox36.Name = "GroupBox36"
-        Me.Label30 = New System.Windows.Forms.Label()
-        Me.Label30.Name = "Label30"
-        Me.Label31 = New System.Windows.Forms.Label()
-        Me.Label31.Name = "Label31"
-        Me.Label33 = New System.Windows.Forms.Label()
-        Me.Label33.Name = "Label33"
         Me.pnlDetection = New System.Windows.Forms.Panel()
         Me.pnlDetection.Name = "pnlDetection"
         Me.cmdPic_Detecter = New Infragistics.Win.Misc.UltraButton()
@@ -277,32 +209,18 @@ Partial Class frmMain
         Me.cboGen_Prog.Name = "cboGen_Prog"
         Me.lblProg = New Infragistics.Win.Misc.UltraLabel()
         Me.lblProg.Name = "lblProg"
-        Me.UltraLabel13 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel13.Name = "UltraLabel13"
         Me.cmdSaveExit = New Infragistics.Win.Misc.UltraButton()
         Me.cmdSaveExit.Name = "cmdSaveExit"
         Me.lblMessage = New System.Windows.Forms.Label()
         Me.lblMessage.Name = "lblMessage"
-        Me.Label27 = New System.Windows.Forms.Label()
-        Me.Label27.Name = "Label27"
-        Me.Label37 = New System.Windows.Forms.Label()
-        Me.Label37.Name = "Label37"
-        Me.Label38 = New System.Windows.Forms.Label()
-        Me.Label38.Name = "Label38"
         Me.GridPic = New VELRELIA.GridPIC.GridPic()
         Me.GridPic.Name = "GridPic"
-        Me.UltraGroupBox1 = New Infragistics.Win.Misc.UltraGroupBox()
-        Me.UltraGroupBox1.Name = "UltraGroupBox1"
         Me.grpCheminLocal = New Infragistics.Win.Misc.UltraGroupBox()
         Me.grpCheminLocal.Name = "grpCheminLocal"
         Me.grpCheminReseau = New Infragistics.Win.Misc.UltraGroupBox()
         Me.grpCheminReseau.Name = "grpCheminReseau"
-        Me.grpCodage = New Infragistics.Win.Misc.UltraGroupBox()
-        Me.grpCodage.Name = "grpCodage"
         Me.chkSelf_AutoArret = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkSelf_AutoArret.Name = "chkSelf_AutoArret"
-        Me.PictureBox11 = New System.Windows.Forms.PictureBox()
-        Me.PictureBox11.Name = "PictureBox11"
         Me.optGen_CheminLocalement = New System.Windows.Forms.RadioButton()
         Me.optGen_CheminLocalement.Name = "optGen_CheminLocalement"
         Me.numGen_PeriodeRefresh = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
@@ -312,8 +230,6 @@ Partial Class frmMain
         Me.chkSelf_AutoStart = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkSelf_AutoStart.Name = "chkSelf_AutoStart"
         Me.UltraToolTipManager = New Infragistics.Win.UltraWinToolTip.UltraToolTipManager(Me.components)
-        Me.UltraLabel23 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel23.Name = "UltraLabel23"
         Me.cmdFermer = New System.Windows.Forms.Button()
         Me.cmdFermer.Name = "cmdFermer"
         Me.cmdSave = New System.Windows.Forms.Button()
@@ -326,26 +242,12 @@ Partial Class frmMain
         Me.cmdTestConnexion.Name = "cmdTestConnexion"
         Me.chkSelf_ClavierVisuel = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkSelf_ClavierVisuel.Name = "chkSelf_ClavierVisuel"
-        Me.GroupBox11 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox11.Name = "GroupBox11"
-        Me.GroupBox1 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox1.Name = "GroupBox1"
-        Me.GroupBox3 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox3.Name = "GroupBox3"
         Me.txtGen_NotRefreshTo1 = New Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit()
         Me.txtGen_NotRefreshTo1.Name = "txtGen_NotRefreshTo1"
         Me.txtGen_NotRefreshFrom2 = New Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit()
         Me.txtGen_NotRefreshFrom2.Name = "txtGen_NotRefreshFrom2"
         Me.txtGen_NotRefreshFrom1 = New Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit()
         Me.txtGen_NotRefreshFrom1.Name = "txtGen_NotRefreshFrom1"
-        Me.Label45 = New System.Windows.Forms.Label()
-        Me.Label45.Name = "Label45"
-        Me.Label41 = New System.Windows.Forms.Label()
-        Me.Label41.Name = "Label41"
-        Me.Label46 = New System.Windows.Forms.Label()
-        Me.Label46.Name = "Label46"
-        Me.Label40 = New System.Windows.Forms.Label()
-        Me.Label40.Name = "Label40"
         Me.txtGen_NotRefreshTo2 = New Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit()
         Me.txtGen_NotRefreshTo2.Name = "txtGen_NotRefreshTo2"
         Me.chkSelf_SemiTempsReel = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
@@ -364,20 +266,8 @@ Partial Class frmMain
         Me.chkCFT_AfficheMotifOpp.Name = "chkCFT_AfficheMotifOpp"
         Me.UltraTabPageControl17 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
         Me.UltraTabPageControl17.Name = "UltraTabPageControl17"
-        Me.UltraLabel1 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel1.Name = "UltraLabel1"
-        Me.UltraLabel4 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel4.Name = "UltraLabel4"
-        Me.Label19 = New System.Windows.Forms.Label()
-        Me.Label19.Name = "Label19"
         Me.txtKSKCheminReseau = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
         Me.txtKSKCheminReseau.Name = "txtKSKCheminReseau"
-        Me.lblTitreCheminReseau = New System.Windows.Forms.Label()
-        Me.lblTitreCheminReseau.Name = "lblTitreCheminReseau"
-        Me.Label20 = New System.Windows.Forms.Label()
-        Me.Label20.Name = "Label20"
-        Me.GroupBox2 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox2.Name = "GroupBox2"
         Me.chkKSK_Retard = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkKSK_Retard.Name = "chkKSK_Retard"
         Me.chkKSK_Reservation = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
@@ -388,32 +278,10 @@ Partial Class frmMain
         Me.chkKSK_Menu.Name = "chkKSK_Menu"
         Me.chkKSK_Consultation = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkKSK_Consultation.Name = "chkKSK_Consultation"
-        Me.PictureBox14 = New System.Windows.Forms.PictureBox()
-        Me.PictureBox14.Name = "PictureBox14"
-        Me.UltraLabel39 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel39.Name = "UltraLabel39"
-        Me.UltraLabel30 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel30.Name = "UltraLabel30"
-        Me.UltraLabel34 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel34.Name = "UltraLabel34"
-        Me.UltraLabel32 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel32.Name = "UltraLabel32"
-        Me.UltraLabel38 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel38.Name = "UltraLabel38"
-        Me.UltraLabel37 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel37.Name = "UltraLabel37"
-        Me.UltraLabel36 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel36.Name = "UltraLabel36"
-        Me.UltraLabel33 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel33.Name = "UltraLabel33"
-        Me.UltraLabel35 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel35.Name = "UltraLabel35"
         Me.numKSK_BorneReserv = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.numKSK_BorneReserv.Name = "numKSK_BorneReserv"
         Me.chkCFT_Login = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkCFT_Login.Name = "chkCFT_Login"
-        Me.GroupBox5 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox5.Name = "GroupBox5"
         Me.optCFT_Mode = New Infragistics.Win.UltraWinEditors.UltraOptionSet()
         Me.optCFT_Mode.Name = "optCFT_Mode"
         Me.numKSK_PresenceSortie = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
@@ -422,66 +290,34 @@ Partial Class frmMain
         Me.numKSK_PresenceEntree.Name = "numKSK_PresenceEntree"
         Me.chkKSK_Presence = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkKSK_Presence.Name = "chkKSK_Presence"
-        Me.Label47 = New System.Windows.Forms.Label()
-        Me.Label47.Name = "Label47"
         Me.impKSK_Model = New VELRELIA.ControlsLook.TS_ImprimanteTicket()
         Me.impKSK_Model.Name = "impKSK_Model"
         Me.UltraTabPageControl18 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
         Me.UltraTabPageControl18.Name = "UltraTabPageControl18"
         Me.UltraTabPageControl19 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
         Me.UltraTabPageControl19.Name = "UltraTabPageControl19"
-        Me.GroupBox8 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox8.Name = "GroupBox8"
-        Me.GroupBox6 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox6.Name = "GroupBox6"
         Me.lblTitreSelf_Forcage = New System.Windows.Forms.Label()
         Me.lblTitreSelf_Forcage.Name = "lblTitreSelf_Forcage"
         Me.chkSelf_IgnoreAutreAnomalie = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkSelf_IgnoreAutreAnomalie.Name = "chkSelf_IgnoreAutreAnomalie"
         Me.optSelf_Forcage = New Infragistics.Win.UltraWinEditors.UltraOptionSet()
         Me.optSelf_Forcage.Name = "optSelf_Forcage"
-        Me.Label29 = New System.Windows.Forms.Label()
-        Me.Label29.Name = "Label29"
         Me.numSelf_BorneCarteOublie = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.numSelf_BorneCarteOublie.Name = "numSelf_BorneCarteOublie"
         Me.chkSelf_IgnoreAnomalieRemote = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkSelf_IgnoreAnomalieRemote.Name = "chkSelf_IgnoreAnomalieRemote"
-        Me.PictureBox18 = New System.Windows.Forms.PictureBox()
-        Me.PictureBox18.Name = "PictureBox18"
-        Me.PictureBox19 = New System.Windows.Forms.PictureBox()
-        Me.PictureBox19.Name = "PictureBox19"
-        Me.GroupBox10 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox10.Name = "GroupBox10"
         Me.txtSeuilPreControle = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.txtSeuilPreControle.Name = "txtSeuilPreControle"
-        Me.Label49 = New System.Windows.Forms.Label()
-        Me.Label49.Name = "Label49"
         Me.chkKSK_DepotChequeSaisieComplement = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkKSK_DepotChequeSaisieComplement.Name = "chkKSK_DepotChequeSaisieComplement"
-        Me.Label50 = New System.Windows.Forms.Label()
-        Me.Label50.Name = "Label50"
         Me.chkKSK_PresenceAccesDirect = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkKSK_PresenceAccesDirect.Name = "chkKSK_PresenceAccesDirect"
         Me.numSelf_VerrouClavierAuto = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.numSelf_VerrouClavierAuto.Name = "numSelf_VerrouClavierAuto"
-        Me.UltraLabel41 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel41.Name = "UltraLabel41"
-        Me.UltraLabel6 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel6.Name = "UltraLabel6"
-        Me.UltraLabel42 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel42.Name = "UltraLabel42"
-        Me.GroupBox12 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox12.Name = "GroupBox12"
         Me.chkKSK_OrdrePrelev = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkKSK_OrdrePrelev.Name = "chkKSK_OrdrePrelev"
         Me.cboCFT_PortComImprimante = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboCFT_PortComImprimante.Name = "cboCFT_PortComImprimante"
-        Me.Label51 = New System.Windows.Forms.Label()
-        Me.Label51.Name = "Label51"
-        Me.GroupBox14 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox14.Name = "GroupBox14"
-        Me.UltraLabel44 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel44.Name = "UltraLabel44"
         Me.chkCFT_ClavierVisuel = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkCFT_ClavierVisuel.Name = "chkCFT_ClavierVisuel"
         Me.txtCFT_PwdClavier = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
@@ -490,14 +326,8 @@ Partial Class frmMain
         Me.chkCFT_TicketInconnu.Name = "chkCFT_TicketInconnu"
         Me.numKSK_DelaiTimeOut = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.numKSK_DelaiTimeOut.Name = "numKSK_DelaiTimeOut"
-        Me.Label14 = New System.Windows.Forms.Label()
-        Me.Label14.Name = "Label14"
-        Me.GroupBox19 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox19.Name = "GroupBox19"
         Me.chkSelf_AutoriseSurEncaisEttenteELV = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkSelf_AutoriseSurEncaisEttenteELV.Name = "chkSelf_AutoriseSurEncaisEttenteELV"
-        Me.Label52 = New System.Windows.Forms.Label()
-        Me.Label52.Name = "Label52"
         Me.chkSelf_AutoriseSurEncaisEttenteCOM = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkSelf_AutoriseSurEncaisEttenteCOM.Name = "chkSelf_AutoriseSurEncaisEttenteCOM"
         Me.chkKSK_CJ = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
@@ -508,14 +338,10 @@ Partial Class frmMain
         Me.lblKSK_EtabIP.Name = "lblKSK_EtabIP"
         Me.chkKSK_IdentificationViaPwd = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkKSK_IdentificationViaPwd.Name = "chkKSK_IdentificationViaPwd"
-        Me.Label61 = New System.Windows.Forms.Label()
-        Me.Label61.Name = "Label61"
         Me.numKSK_SemainesReserv = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.numKSK_SemainesReserv.Name = "numKSK_SemainesReserv"
         Me.grpKSK_MaxAutorise = New System.Windows.Forms.GroupBox()
         Me.grpKSK_MaxAutorise.Name = "grpKSK_MaxAutorise"
-        Me.UltraTabPageControl22 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
-        Me.UltraTabPageControl22.Name = "UltraTabPageControl22"
         Me.txtKSK_CBMaxMontant = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.txtKSK_CBMaxMontant.Name = "txtKSK_CBMaxMontant"
         Me.numKSK_NbMaxRepas = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
@@ -532,12 +358,6 @@ Partial Class frmMain
         Me.lblA1.Name = "lblA1"
         Me.cboKSK_PortComImprimante = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboKSK_PortComImprimante.Name = "cboKSK_PortComImprimante"
-        Me.UltraLabel17 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel17.Name = "UltraLabel17"
-        Me.GroupBox22 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox22.Name = "GroupBox22"
-        Me.GroupBox35 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox35.Name = "GroupBox35"
         Me.chkKSK_MonnayeurMinMaxAutorise = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkKSK_MonnayeurMinMaxAutorise.Name = "chkKSK_MonnayeurMinMaxAutorise"
         Me.numKSK_MonnayeurNbMiniRepas = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
@@ -564,24 +384,16 @@ Partial Class frmMain
         Me.cboKSK_MonnayeurTypeEncaiss.Name = "cboKSK_MonnayeurTypeEncaiss"
         Me.numKSK_BloqueReserv = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.numKSK_BloqueReserv.Name = "numKSK_BloqueReserv"
-        Me.Label60 = New System.Windows.Forms.Label()
-        Me.Label60.Name = "Label60"
         Me.cboKSK_ModelKiosk = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboKSK_ModelKiosk.Name = "cboKSK_ModelKiosk"
-        Me.UltraLabel18 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel18.Name = "UltraLabel18"
         Me.chkCFT_PtStdSelf = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkCFT_PtStdSelf.Name = "chkCFT_PtStdSelf"
         Me.pnlCFT_PtStdSelf = New System.Windows.Forms.Panel()
         Me.pnlCFT_PtStdSelf.Name = "pnlCFT_PtStdSelf"
         Me.spnCFT_PtStdSelfBorne = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.spnCFT_PtStdSelfBorne.Name = "spnCFT_PtStdSelfBorne"
-        Me.Label62 = New System.Windows.Forms.Label()
-        Me.Label62.Name = "Label62"
         Me.txtKSKLogoPub = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
         Me.txtKSKLogoPub.Name = "txtKSKLogoPub"
-        Me.lblTitreLogoPub = New System.Windows.Forms.Label()
-        Me.lblTitreLogoPub.Name = "lblTitreLogoPub"
         Me.optGen_ModeSynchro = New Infragistics.Win.UltraWinEditors.UltraOptionSet()
         Me.optGen_ModeSynchro.Name = "optGen_ModeSynchro"
         Me.chkGen_NoSynchroRepas = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
@@ -602,66 +414,34 @@ Partial Class frmMain
         Me.chkCFT_LecteurRS232.Name = "chkCFT_LecteurRS232"
         Me.chkKSK_Photo = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkKSK_Photo.Name = "chkKSK_Photo"
-        Me.GroupBox38 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox38.Name = "GroupBox38"
         Me.chkSelf_ModePointageMultiPassage = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkSelf_ModePointageMultiPassage.Name = "chkSelf_ModePointageMultiPassage"
         Me.cboSelf_PortComImprimante = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboSelf_PortComImprimante.Name = "cboSelf_PortComImprimante"
-        Me.UltraLabel19 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel19.Name = "UltraLabel19"
-        Me.GroupBox40 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox40.Name = "GroupBox40"
         Me.chkKSK_CarteOublie = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkKSK_CarteOublie.Name = "chkKSK_CarteOublie"
         Me.optKSK_CarteOublieTemporaire = New Infragistics.Win.UltraWinEditors.UltraOptionSet()
         Me.optKSK_CarteOublieTemporaire.Name = "optKSK_CarteOublieTemporaire"
         Me.optKSK_CJ = New Infragistics.Win.UltraWinEditors.UltraOptionSet()
         Me.optKSK_CJ.Name = "optKSK_CJ"
-        Me.UltraLabel20 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel20.Name = "UltraLabel20"
-        Me.imgInfo = New Infragistics.Win.UltraWinEditors.UltraPictureBox()
-        Me.imgInfo.Name = "imgInfo"
-        Me.Label42 = New System.Windows.Forms.Label()
-        Me.Label42.Name = "Label42"
         Me.chkKSK_CarteOublieParrain = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkKSK_CarteOublieParrain.Name = "chkKSK_CarteOublieParrain"
         Me.grpKSK_CarteOublieTemporaire = New System.Windows.Forms.GroupBox()
         Me.grpKSK_CarteOublieTemporaire.Name = "grpKSK_CarteOublieTemporaire"
         Me.chkKSK_CarteOublieTemporaire = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkKSK_CarteOublieTemporaire.Name = "chkKSK_CarteOublieTemporaire"
-        Me.GroupBox41 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox41.Name = "GroupBox41"
         Me.chkKSK_ConsultationImprimer = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkKSK_ConsultationImprimer.Name = "chkKSK_ConsultationImprimer"
-        Me.UltraLabel22 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel22.Name = "UltraLabel22"
         Me.chkCFT_UseF3 = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkCFT_UseF3.Name = "chkCFT_UseF3"
-        Me.UltraTabPageControl23 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
-        Me.UltraTabPageControl23.Name = "UltraTabPageControl23"
-        Me.Label36 = New System.Windows.Forms.Label()
-        Me.Label36.Name = "Label36"
         Me.grdSelf_SimulationBorne = New Infragistics.Win.UltraWinGrid.UltraGrid()
         Me.grdSelf_SimulationBorne.Name = "grdSelf_SimulationBorne"
-        Me.Label44 = New System.Windows.Forms.Label()
-        Me.Label44.Name = "Label44"
         Me.cmdSelf_SimulationBorne_Refresh = New Infragistics.Win.Misc.UltraButton()
         Me.cmdSelf_SimulationBorne_Refresh.Name = "cmdSelf_SimulationBorne_Refresh"
         Me.lblSelf_SimulationBorneIP = New System.Windows.Forms.Label()
         Me.lblSelf_SimulationBorneIP.Name = "lblSelf_SimulationBorneIP"
-        Me.Label64 = New System.Windows.Forms.Label()
-        Me.Label64.Name = "Label64"
-        Me.Label63 = New System.Windows.Forms.Label()
-        Me.Label63.Name = "Label63"
         Me.numSelf_NbBornesSimulables = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.numSelf_NbBornesSimulables.Name = "numSelf_NbBornesSimulables"
-        Me.Label67 = New System.Windows.Forms.Label()
-        Me.Label67.Name = "Label67"
-        Me.Label66 = New System.Windows.Forms.Label()
-        Me.Label66.Name = "Label66"
-        Me.Label65 = New System.Windows.Forms.Label()
-        Me.Label65.Name = "Label65"
         Me.txtKSK_UrlSiteInternet2 = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
         Me.txtKSK_UrlSiteInternet2.Name = "txtKSK_UrlSiteInternet2"
         Me.txtKSK_UrlSiteInternet1 = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
@@ -678,8 +458,6 @@ Partial Class frmMain
         Me.chkKSK_LecteurRS232.Name = "chkKSK_LecteurRS232"
         Me.cboKSK_ModelCB = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboKSK_ModelCB.Name = "cboKSK_ModelCB"
-        Me.pctEditionAccolade = New System.Windows.Forms.PictureBox()
-        Me.pctEditionAccolade.Name = "pctEditionAccolade"
         Me.numKSK_LimiteCJ = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.numKSK_LimiteCJ.Name = "numKSK_LimiteCJ"
         Me.lblCJLimite = New Infragistics.Win.Misc.UltraLabel()
@@ -690,142 +468,60 @@ Partial Class frmMain
         Me.chkKSK_ModifPwd.Name = "chkKSK_ModifPwd"
         Me.grpCPYConvertirImpulsionsEnA4 = New System.Windows.Forms.GroupBox()
         Me.grpCPYConvertirImpulsionsEnA4.Name = "grpCPYConvertirImpulsionsEnA4"
-        Me.Label72 = New System.Windows.Forms.Label()
-        Me.Label72.Name = "Label72"
         Me.numCPYNbImpulsionsA4PourA3_Couleur = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.numCPYNbImpulsionsA4PourA3_Couleur.Name = "numCPYNbImpulsionsA4PourA3_Couleur"
-        Me.lblCPYNbImpulsionsA4PourA3_Couleur = New System.Windows.Forms.Label()
-        Me.lblCPYNbImpulsionsA4PourA3_Couleur.Name = "lblCPYNbImpulsionsA4PourA3_Couleur"
-        Me.Label70 = New System.Windows.Forms.Label()
-        Me.Label70.Name = "Label70"
         Me.numCPYNbImpulsionsA4PourA4_Couleur = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.numCPYNbImpulsionsA4PourA4_Couleur.Name = "numCPYNbImpulsionsA4PourA4_Couleur"
-        Me.lblCPYNbImpulsionsA4PourA4_Couleur = New System.Windows.Forms.Label()
-        Me.lblCPYNbImpulsionsA4PourA4_Couleur.Name = "lblCPYNbImpulsionsA4PourA4_Couleur"
-        Me.Label69 = New System.Windows.Forms.Label()
-        Me.Label69.Name = "Label69"
         Me.numCPYNbImpulsionsA4PourA3 = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.numCPYNbImpulsionsA4PourA3.Name = "numCPYNbImpulsionsA4PourA3"
         Me.chkCPYConvertirImpulsionsEnA4 = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkCPYConvertirImpulsionsEnA4.Name = "chkCPYConvertirImpulsionsEnA4"
-        Me.lblCPYNbImpulsionsA4PourA3 = New System.Windows.Forms.Label()
-        Me.lblCPYNbImpulsionsA4PourA3.Name = "lblCPYNbImpulsionsA4PourA3"
         Me.pnlEvrotecSimple = New System.Windows.Forms.Panel()
         Me.pnlEvrotecSimple.Name = "pnlEvrotecSimple"
-        Me.pnlIpServeur = New System.Windows.Forms.Panel()
-        Me.pnlIpServeur.Name = "pnlIpServeur"
         Me.cmdAvance = New System.Windows.Forms.Button()
         Me.cmdAvance.Name = "cmdAvance"
-        Me.grpSplMateriel = New System.Windows.Forms.GroupBox()
-        Me.grpSplMateriel.Name = "grpSplMateriel"
-        Me.GroupBox44 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox44.Name = "GroupBox44"
         Me.numSelf2_VerrouClavierAuto = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.numSelf2_VerrouClavierAuto.Name = "numSelf2_VerrouClavierAuto"
-        Me.UltraLabel28 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel28.Name = "UltraLabel28"
-        Me.UltraLabel40 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel40.Name = "UltraLabel40"
         Me.txtSelf2_PwdClavier = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
         Me.txtSelf2_PwdClavier.Name = "txtSelf2_PwdClavier"
         Me.chkSelf2_VerrouClavierDemarrage = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkSelf2_VerrouClavierDemarrage.Name = "chkSelf2_VerrouClavierDemarrage"
-        Me.UltraLabel43 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel43.Name = "UltraLabel43"
         Me.cmdTestConnexion2 = New Infragistics.Win.Misc.UltraButton()
         Me.cmdTestConnexion2.Name = "cmdTestConnexion2"
         Me.txtGen2_PortReseau = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.txtGen2_PortReseau.Name = "txtGen2_PortReseau"
-        Me.Label71 = New System.Windows.Forms.Label()
-        Me.Label71.Name = "Label71"
         Me.txtGen2_IpReseau = New Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit()
         Me.txtGen2_IpReseau.Name = "txtGen2_IpReseau"
-        Me.Label73 = New System.Windows.Forms.Label()
-        Me.Label73.Name = "Label73"
         Me.chkSelf2_AfficheMotifOpp = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkSelf2_AfficheMotifOpp.Name = "chkSelf2_AfficheMotifOpp"
         Me.chkSelf2_CachePrenomCom = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkSelf2_CachePrenomCom.Name = "chkSelf2_CachePrenomCom"
-        Me.UltraLabel27 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel27.Name = "UltraLabel27"
         Me.cboSelf2_AfficheSolde = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboSelf2_AfficheSolde.Name = "cboSelf2_AfficheSolde"
-        Me.grpSplSelf = New System.Windows.Forms.GroupBox()
-        Me.grpSplSelf.Name = "grpSplSelf"
-        Me.grpSplBDD = New System.Windows.Forms.GroupBox()
-        Me.grpSplBDD.Name = "grpSplBDD"
-        Me.chkSelf2_SansLecteur = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
-        Me.chkSelf2_SansLecteur.Name = "chkSelf2_SansLecteur"
-        Me.Label74 = New System.Windows.Forms.Label()
-        Me.Label74.Name = "Label74"
         Me.cboPortComSelf2 = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboPortComSelf2.Name = "cboPortComSelf2"
-        Me.PictureBox20 = New System.Windows.Forms.PictureBox()
-        Me.PictureBox20.Name = "PictureBox20"
         Me.numPic2_FiltragePassage = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.numPic2_FiltragePassage.Name = "numPic2_FiltragePassage"
-        Me.Label75 = New System.Windows.Forms.Label()
-        Me.Label75.Name = "Label75"
-        Me.UltraGroupBox2 = New Infragistics.Win.Misc.UltraGroupBox()
-        Me.UltraGroupBox2.Name = "UltraGroupBox2"
-        Me.UltraLabel24 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel24.Name = "UltraLabel24"
         Me.cboGen2_Prog = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboGen2_Prog.Name = "cboGen2_Prog"
-        Me.UltraLabel45 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel45.Name = "UltraLabel45"
-        Me.PictureBox17 = New System.Windows.Forms.PictureBox()
-        Me.PictureBox17.Name = "PictureBox17"
-        Me.UltraLabel46 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel46.Name = "UltraLabel46"
-        Me.Control1 = New System.Windows.Forms.Control()
-        Me.Control1.Name = "Control1"
-        Me.Control2 = New System.Windows.Forms.Control()
-        Me.Control2.Name = "Control2"
-        Me.Control3 = New System.Windows.Forms.Control()
-        Me.Control3.Name = "Control3"
-        Me.Control4 = New System.Windows.Forms.Control()
-        Me.Control4.Name = "Control4"
-        Me.Control5 = New System.Windows.Forms.Control()
-        Me.Control5.Name = "Control5"
-        Me.Control6 = New System.Windows.Forms.Control()
-        Me.Control6.Name = "Control6"
         Me.pnlCOMSelf = New System.Windows.Forms.Panel()
         Me.pnlCOMSelf.Name = "pnlCOMSelf"
-        Me.UltraTabPageControl24 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
-        Me.UltraTabPageControl24.Name = "UltraTabPageControl24"
         Me.chkKSK_GererErrI1 = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkKSK_GererErrI1.Name = "chkKSK_GererErrI1"
-        Me.lblKSK_ModelCB = New System.Windows.Forms.Label()
-        Me.lblKSK_ModelCB.Name = "lblKSK_ModelCB"
         Me.chkKSK_ReservFlash = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkKSK_ReservFlash.Name = "chkKSK_ReservFlash"
         Me.txtKSK_FlashFin = New Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit()
         Me.txtKSK_FlashFin.Name = "txtKSK_FlashFin"
         Me.txtKSK_FlashDebut = New Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit()
         Me.txtKSK_FlashDebut.Name = "txtKSK_FlashDebut"
-        Me.Label68 = New System.Windows.Forms.Label()
-        Me.Label68.Name = "Label68"
-        Me.Label76 = New System.Windows.Forms.Label()
-        Me.Label76.Name = "Label76"
         Me.txtKSK_Borne = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.txtKSK_Borne.Name = "txtKSK_Borne"
         Me.numACC_PassBack = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.numACC_PassBack.Name = "numACC_PassBack"
-        Me.UltraLabel47 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel47.Name = "UltraLabel47"
-        Me.Label77 = New System.Windows.Forms.Label()
-        Me.Label77.Name = "Label77"
         Me.imgKiosk = New System.Windows.Forms.PictureBox()
         Me.imgKiosk.Name = "imgKiosk"
         Me.imgCB = New System.Windows.Forms.PictureBox()
         Me.imgCB.Name = "imgCB"
-        Me.UltraTabPageControl25 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
-        Me.UltraTabPageControl25.Name = "UltraTabPageControl25"
-        Me.PictureBox21 = New System.Windows.Forms.PictureBox()
-        Me.PictureBox21.Name = "PictureBox21"
-        Me.UltraLabel48 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel48.Name = "UltraLabel48"
         Me.numKSK_LimiteOubli = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.numKSK_LimiteOubli.Name = "numKSK_LimiteOubli"
         Me.chkSelf_AfficheMessagePerso = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
@@ -844,16 +540,8 @@ Partial Class frmMain
         Me.chkKSK_NumChqObligatoire.Name = "chkKSK_NumChqObligatoire"
         Me.numKSK_CarteCaisse = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
         Me.numKSK_CarteCaisse.Name = "numKSK_CarteCaisse"
-        Me.UltraLabel49 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel49.Name = "UltraLabel49"
-        Me.GroupBox43 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox43.Name = "GroupBox43"
-        Me.Label55 = New System.Windows.Forms.Label()
-        Me.Label55.Name = "Label55"
         Me.txtSelf_BorneRS232 = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.txtSelf_BorneRS232.Name = "txtSelf_BorneRS232"
-        Me.Label78 = New System.Windows.Forms.Label()
-        Me.Label78.Name = "Label78"
         Me.txtCFT_BorneRS232 = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.txtCFT_BorneRS232.Name = "txtCFT_BorneRS232"
         Me.lblPIC_Warning = New System.Windows.Forms.Label()
@@ -870,52 +558,28 @@ Partial Class frmMain
         Me.tabPageKSK_Aplon.Name = "tabPageKSK_Aplon"
         Me.txtKSK_AplonCheminFichierEleves = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
         Me.txtKSK_AplonCheminFichierEleves.Name = "txtKSK_AplonCheminFichierEleves"
-        Me.Label79 = New System.Windows.Forms.Label()
-        Me.Label79.Name = "Label79"
         Me.txtKSK_AplonCheminFichierEchangeRetard = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
         Me.txtKSK_AplonCheminFichierEchangeRetard.Name = "txtKSK_AplonCheminFichierEchangeRetard"
-        Me.Label82 = New System.Windows.Forms.Label()
-        Me.Label82.Name = "Label82"
         Me.txtKSK_AplonCheminFichierMotifsRetard = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
         Me.txtKSK_AplonCheminFichierMotifsRetard.Name = "txtKSK_AplonCheminFichierMotifsRetard"
-        Me.Label80 = New System.Windows.Forms.Label()
-        Me.Label80.Name = "Label80"
-        Me.Label84 = New System.Windows.Forms.Label()
-        Me.Label84.Name = "Label84"
         Me.numKSK_AplonDelaiSynchro = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.numKSK_AplonDelaiSynchro.Name = "numKSK_AplonDelaiSynchro"
-        Me.GroupBox45 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox45.Name = "GroupBox45"
-        Me.Label83 = New System.Windows.Forms.Label()
-        Me.Label83.Name = "Label83"
         Me.cboKSK_AplonQuotaFrequence = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboKSK_AplonQuotaFrequence.Name = "cboKSK_AplonQuotaFrequence"
         Me.numKSK_AplonQuotaNombre = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.numKSK_AplonQuotaNombre.Name = "numKSK_AplonQuotaNombre"
-        Me.Label81 = New System.Windows.Forms.Label()
-        Me.Label81.Name = "Label81"
-        Me.Label85 = New System.Windows.Forms.Label()
-        Me.Label85.Name = "Label85"
         Me.grpKSKRetard = New System.Windows.Forms.GroupBox()
         Me.grpKSKRetard.Name = "grpKSKRetard"
         Me.chkKSK_RetardMotif = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkKSK_RetardMotif.Name = "chkKSK_RetardMotif"
         Me.chkKSK_RetardMotifObligatoire = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkKSK_RetardMotifObligatoire.Name = "chkKSK_RetardMotifObligatoire"
-        Me.Label86 = New System.Windows.Forms.Label()
-        Me.Label86.Name = "Label86"
         Me.txtKSK_AplonCheminFichierRetards = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
         Me.txtKSK_AplonCheminFichierRetards.Name = "txtKSK_AplonCheminFichierRetards"
         Me.cboPortComCafetBis = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboPortComCafetBis.Name = "cboPortComCafetBis"
-        Me.Label87 = New System.Windows.Forms.Label()
-        Me.Label87.Name = "Label87"
         Me.cboPortComSelfBis = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboPortComSelfBis.Name = "cboPortComSelfBis"
-        Me.Label88 = New System.Windows.Forms.Label()
-        Me.Label88.Name = "Label88"
-        Me.Label89 = New System.Windows.Forms.Label()
-        Me.Label89.Name = "Label89"
         Me.cboPortComKioskBis = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboPortComKioskBis.Name = "cboPortComKioskBis"
         Me.chkKSK_CarteOublieMajo = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
@@ -936,20 +600,10 @@ Partial Class frmMain
         Me.numSelf_BioAdapterSeuilNbJoursAvecSeuilModifie.Name = "numSelf_BioAdapterSeuilNbJoursAvecSeuilModifie"
         Me.numSelf_BioAdapterSeuilNbJoursSansPassage = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.numSelf_BioAdapterSeuilNbJoursSansPassage.Name = "numSelf_BioAdapterSeuilNbJoursSansPassage"
-        Me.Label96 = New System.Windows.Forms.Label()
-        Me.Label96.Name = "Label96"
-        Me.Label95 = New System.Windows.Forms.Label()
-        Me.Label95.Name = "Label95"
-        Me.Label93 = New System.Windows.Forms.Label()
-        Me.Label93.Name = "Label93"
-        Me.Label94 = New System.Windows.Forms.Label()
-        Me.Label94.Name = "Label94"
         Me.chkSelf_BioSvg = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkSelf_BioSvg.Name = "chkSelf_BioSvg"
         Me.grpSelf_BioSvg = New System.Windows.Forms.GroupBox()
         Me.grpSelf_BioSvg.Name = "grpSelf_BioSvg"
-        Me.UltraTabSharedControlsPage2 = New Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage()
-        Me.UltraTabSharedControlsPage2.Name = "UltraTabSharedControlsPage2"
         Me.UltraTabPageControl1 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
         Me.UltraTabPageControl1.Name = "UltraTabPageControl1"
         Me.UltraTabPageControl2 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
@@ -968,94 +622,6 @@ Partial Class frmMain
         Me.UltraTabPageControl8.Name = "UltraTabPageControl8"
         Me.UltraTabPageControl9 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
         Me.UltraTabPageControl9.Name = "UltraTabPageControl9"
-        Me.PicAfficheur1 = New VELRELIA.ControlsLook.TS_PICAfficheur()
-        Me.PicAfficheur1.Name = "PicAfficheur1"
-        Me.Label3 = New System.Windows.Forms.Label()
-        Me.Label3.Name = "Label3"
-        Me.GroupBox7 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox7.Name = "GroupBox7"
-        Me.Label4 = New System.Windows.Forms.Label()
-        Me.Label4.Name = "Label4"
-        Me.GroupBox9 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox9.Name = "GroupBox9"
-        Me.Label5 = New System.Windows.Forms.Label()
-        Me.Label5.Name = "Label5"
-        Me.GroupBox13 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox13.Name = "GroupBox13"
-        Me.UltraLabel10 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel10.Name = "UltraLabel10"
-        Me.Label6 = New System.Windows.Forms.Label()
-        Me.Label6.Name = "Label6"
-        Me.GroupBox18 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox18.Name = "GroupBox18"
-        Me.UltraLabel14 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel14.Name = "UltraLabel14"
-        Me.GroupBox20 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox20.Name = "GroupBox20"
-        Me.GroupBox21 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox21.Name = "GroupBox21"
-        Me.UltraLabel15 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel15.Name = "UltraLabel15"
-        Me.GroupBox23 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox23.Name = "GroupBox23"
-        Me.Label7 = New System.Windows.Forms.Label()
-        Me.Label7.Name = "Label7"
-        Me.Label8 = New System.Windows.Forms.Label()
-        Me.Label8.Name = "Label8"
-        Me.GroupBox25 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox25.Name = "GroupBox25"
-        Me.Label9 = New System.Windows.Forms.Label()
-        Me.Label9.Name = "Label9"
-        Me.GroupBox27 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox27.Name = "GroupBox27"
-        Me.UltraLabel16 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel16.Name = "UltraLabel16"
-        Me.Label12 = New System.Windows.Forms.Label()
-        Me.Label12.Name = "Label12"
-        Me.GroupBox15 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox15.Name = "GroupBox15"
-        Me.PictureBox2 = New System.Windows.Forms.PictureBox()
-        Me.PictureBox2.Name = "PictureBox2"
-        Me.PictureBox3 = New System.Windows.Forms.PictureBox()
-        Me.PictureBox3.Name = "PictureBox3"
-        Me.PictureBox4 = New System.Windows.Forms.PictureBox()
-        Me.PictureBox4.Name = "PictureBox4"
-        Me.PictureBox5 = New System.Windows.Forms.PictureBox()
-        Me.PictureBox5.Name = "PictureBox5"
-        Me.PictureBox6 = New System.Windows.Forms.PictureBox()
-        Me.PictureBox6.Name = "PictureBox6"
-        Me.PictureBox7 = New System.Windows.Forms.PictureBox()
-        Me.PictureBox7.Name = "PictureBox7"
-        Me.PictureBox8 = New System.Windows.Forms.PictureBox()
-        Me.PictureBox8.Name = "PictureBox8"
-        Me.PictureBox9 = New System.Windows.Forms.PictureBox()
-        Me.PictureBox9.Name = "PictureBox9"
-        Me.PictureBox12 = New System.Windows.Forms.PictureBox()
-        Me.PictureBox12.Name = "PictureBox12"
-        Me.Label22 = New System.Windows.Forms.Label()
-        Me.Label22.Name = "Label22"
-        Me.GroupBox37 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox37.Name = "GroupBox37"
-        Me.Label23 = New System.Windows.Forms.Label()
-        Me.Label23.Name = "Label23"
-        Me.GroupBox39 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox39.Name = "GroupBox39"
-        Me.GroupBox16 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox16.Name = "GroupBox16"
-        Me.Label11 = New System.Windows.Forms.Label()
-        Me.Label11.Name = "Label11"
-        Me.Label1 = New System.Windows.Forms.Label()
-        Me.Label1.Name = "Label1"
-        Me.UltraLabel2 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel2.Name = "UltraLabel2"
-        Me.Label2 = New System.Windows.Forms.Label()
-        Me.Label2.Name = "Label2"
-        Me.UltraLabel5 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel5.Name = "UltraLabel5"
-        Me.GroupBox17 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox17.Name = "GroupBox17"
-        Me.PictureBox13 = New System.Windows.Forms.PictureBox()
-        Me.PictureBox13.Name = "PictureBox13"
         Me.txtGen_CheminUSB = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
         Me.txtGen_CheminUSB.Name = "txtGen_CheminUSB"
         Me.txtGen_CheminReseau = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
@@ -1082,8 +648,6 @@ Partial Class frmMain
         Me.chkSelf_SoucheCom.Name = "chkSelf_SoucheCom"
         Me.chkSelf_SoucheElvFor = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkSelf_SoucheElvFor.Name = "chkSelf_SoucheElvFor"
-        Me.GroupBox42 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox42.Name = "GroupBox42"
         Me.chkSelf_AfficheMotifOpp = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkSelf_AfficheMotifOpp.Name = "chkSelf_AfficheMotifOpp"
         Me.chkSelf_TicketStg = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
@@ -1104,50 +668,16 @@ Partial Class frmMain
         Me.grdSelf_InhibePlage.Name = "grdSelf_InhibePlage"
         Me.tabSelfAvance = New Infragistics.Win.UltraWinTabControl.UltraTabControl()
         Me.tabSelfAvance.Name = "tabSelfAvance"
-        Me.UltraTabSharedControlsPage1 = New Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage()
-        Me.UltraTabSharedControlsPage1.Name = "UltraTabSharedControlsPage1"
         Me.UltraTabPageControl10 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
         Me.UltraTabPageControl10.Name = "UltraTabPageControl10"
         Me.UltraTabPageControl12 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
         Me.UltraTabPageControl12.Name = "UltraTabPageControl12"
         Me.UltraTabPageControl14 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
         Me.UltraTabPageControl14.Name = "UltraTabPageControl14"
-        Me.Label13 = New System.Windows.Forms.Label()
-        Me.Label13.Name = "Label13"
-        Me.Label15 = New System.Windows.Forms.Label()
-        Me.Label15.Name = "Label15"
-        Me.Label16 = New System.Windows.Forms.Label()
-        Me.Label16.Name = "Label16"
-        Me.Label17 = New System.Windows.Forms.Label()
-        Me.Label17.Name = "Label17"
-        Me.UltraTabControl1 = New Infragistics.Win.UltraWinTabControl.UltraTabControl()
-        Me.UltraTabControl1.Name = "UltraTabControl1"
-        Me.UltraTabSharedControlsPage3 = New Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage()
-        Me.UltraTabSharedControlsPage3.Name = "UltraTabSharedControlsPage3"
         Me.UltraTabPageControl15 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
         Me.UltraTabPageControl15.Name = "UltraTabPageControl15"
         Me.UltraTabPageControl16 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
         Me.UltraTabPageControl16.Name = "UltraTabPageControl16"
-        Me.GroupBox33 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox33.Name = "GroupBox33"
-        Me.PictureBox1 = New System.Windows.Forms.PictureBox()
-        Me.PictureBox1.Name = "PictureBox1"
-        Me.GroupBox31 = New System.Windows.Forms.GroupBox()
-        Me.GroupBox31.Name = "GroupBox31"
-        Me.PictureBox10 = New System.Windows.Forms.PictureBox()
-        Me.PictureBox10.Name = "PictureBox10"
-        Me.UltraPictureBox2 = New Infragistics.Win.UltraWinEditors.UltraPictureBox()
-        Me.UltraPictureBox2.Name = "UltraPictureBox2"
-        Me.lblTitrePortServerBDD = New System.Windows.Forms.Label()
-        Me.lblTitrePortServerBDD.Name = "lblTitrePortServerBDD"
-        Me.lblTitreIpServerBDD = New System.Windows.Forms.Label()
-        Me.lblTitreIpServerBDD.Name = "lblTitreIpServerBDD"
-        Me.Label18 = New System.Windows.Forms.Label()
-        Me.Label18.Name = "Label18"
-        Me.Label21 = New System.Windows.Forms.Label()
-        Me.Label21.Name = "Label21"
-        Me.Label25 = New System.Windows.Forms.Label()
-        Me.Label25.Name = "Label25"
         Me.txtGen_CheminURL = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
         Me.txtGen_CheminURL.Name = "txtGen_CheminURL"
         Me.txtGen_IpLocal = New Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit()
@@ -1166,14 +696,6 @@ Partial Class frmMain
         Me.optGen_CheminLocal.Name = "optGen_CheminLocal"
         Me.optGen_CheminReseau = New System.Windows.Forms.RadioButton()
         Me.optGen_CheminReseau.Name = "optGen_CheminReseau"
-        Me.UltraLabel21 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel21.Name = "UltraLabel21"
-        Me.UltraLabel29 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel29.Name = "UltraLabel29"
-        Me.imgFeuVert = New System.Windows.Forms.PictureBox()
-        Me.imgFeuVert.Name = "imgFeuVert"
-        Me.PictureBox15 = New System.Windows.Forms.PictureBox()
-        Me.PictureBox15.Name = "PictureBox15"
         Me.cboSelf_DureeOuverture = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboSelf_DureeOuverture.Name = "cboSelf_DureeOuverture"
         Me.cboACC_DureeOuverture = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
@@ -1182,46 +704,28 @@ Partial Class frmMain
         Me.numSelf_PortComAfficheur.Name = "numSelf_PortComAfficheur"
         Me.chkSelf_ActiverAfficheur = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkSelf_ActiverAfficheur.Name = "chkSelf_ActiverAfficheur"
-        Me.lblTitreSecoursCOM = New System.Windows.Forms.Label()
-        Me.lblTitreSecoursCOM.Name = "lblTitreSecoursCOM"
-        Me.Label28 = New System.Windows.Forms.Label()
-        Me.Label28.Name = "Label28"
-        Me.Label10 = New System.Windows.Forms.Label()
-        Me.Label10.Name = "Label10"
         Me.chkPic_EteindrePic = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkPic_EteindrePic.Name = "chkPic_EteindrePic"
         Me.numPic_FiltragePassage = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
         Me.numPic_FiltragePassage.Name = "numPic_FiltragePassage"
-        Me.UltraLabel3 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel3.Name = "UltraLabel3"
         Me.imgPIC = New System.Windows.Forms.PictureBox()
         Me.imgPIC.Name = "imgPIC"
         Me.lblLastDetect = New System.Windows.Forms.Label()
         Me.lblLastDetect.Name = "lblLastDetect"
-        Me.Label92 = New System.Windows.Forms.Label()
-        Me.Label92.Name = "Label92"
         Me.cboSelf_BioSvgFrequence = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboSelf_BioSvgFrequence.Name = "cboSelf_BioSvgFrequence"
         Me.txtSelf_BioSvgRepertoire = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
         Me.txtSelf_BioSvgRepertoire.Name = "txtSelf_BioSvgRepertoire"
-        Me.Label91 = New System.Windows.Forms.Label()
-        Me.Label91.Name = "Label91"
         Me.cmdSelf_Biometrie_Refresh = New Infragistics.Win.Misc.UltraButton()
         Me.cmdSelf_Biometrie_Refresh.Name = "cmdSelf_Biometrie_Refresh"
         Me.lstSelf_AdrBio = New System.Windows.Forms.CheckedListBox()
         Me.lstSelf_AdrBio.Name = "lstSelf_AdrBio"
-        Me.Label90 = New System.Windows.Forms.Label()
-        Me.Label90.Name = "Label90"
         Me.chkSelf_BioPropagerMains = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkSelf_BioPropagerMains.Name = "chkSelf_BioPropagerMains"
         Me.cboGenFormatCarte2 = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboGenFormatCarte2.Name = "cboGenFormatCarte2"
-        Me.UltraLabel50 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel50.Name = "UltraLabel50"
         Me.cboKSK_ReservTicket = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboKSK_ReservTicket.Name = "cboKSK_ReservTicket"
-        Me.Label97 = New System.Windows.Forms.Label()
-        Me.Label97.Name = "Label97"
         Me.pnlKSK_RS232 = New System.Windows.Forms.Panel()
         Me.pnlKSK_RS232.Name = "pnlKSK_RS232"
         Me.chkKSK_Rs232Hybride = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
@@ -1230,8 +734,6 @@ Partial Class frmMain
         Me.lblGen_InfoCodage.Name = "lblGen_InfoCodage"
         Me.txtKSK_HeureLimiteJPlus1 = New Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit()
         Me.txtKSK_HeureLimiteJPlus1.Name = "txtKSK_HeureLimiteJPlus1"
-        Me.Label98 = New System.Windows.Forms.Label()
-        Me.Label98.Name = "Label98"
         Me.lblKSK_AplonWarningPasServeur = New System.Windows.Forms.Label()
         Me.lblKSK_AplonWarningPasServeur.Name = "lblKSK_AplonWarningPasServeur"
         Me.pnlKSK_AplonConfigServeur = New System.Windows.Forms.Panel()
@@ -1242,14 +744,8 @@ Partial Class frmMain
         Me.chkKSK_RestrictInternet.Name = "chkKSK_RestrictInternet"
         Me.cboKSK_MonnayeurType = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboKSK_MonnayeurType.Name = "cboKSK_MonnayeurType"
-        Me.UltraLabel51 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel51.Name = "UltraLabel51"
-        Me.Label99 = New System.Windows.Forms.Label()
-        Me.Label99.Name = "Label99"
         Me.lstKSK_AppliCompte = New System.Windows.Forms.CheckedListBox()
         Me.lstKSK_AppliCompte.Name = "lstKSK_AppliCompte"
-        Me.lblKSK_AppliCompte = New System.Windows.Forms.Label()
-        Me.lblKSK_AppliCompte.Name = "lblKSK_AppliCompte"
         Me.cmdKSK_AppliCompteRaffraichir = New Infragistics.Win.Misc.UltraButton()
         Me.cmdKSK_AppliCompteRaffraichir.Name = "cmdKSK_AppliCompteRaffraichir"
         Me.chkSelf_NePasAfficherPhoto = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
@@ -1258,22 +754,16 @@ Partial Class frmMain
         Me.chkCFT_NePasAfficherPhoto.Name = "chkCFT_NePasAfficherPhoto"
         Me.cboKSK_PortComCB = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboKSK_PortComCB.Name = "cboKSK_PortComCB"
-        Me.UltraLabel53 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel53.Name = "UltraLabel53"
         Me.cboPortComDetect = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboPortComDetect.Name = "cboPortComDetect"
         Me.cboCFT_PortComAfficheur = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboCFT_PortComAfficheur.Name = "cboCFT_PortComAfficheur"
         Me.imgKSK_infoCB = New Infragistics.Win.UltraWinEditors.UltraPictureBox()
         Me.imgKSK_infoCB.Name = "imgKSK_infoCB"
-        Me.lblKSK_infoCB = New System.Windows.Forms.Label()
-        Me.lblKSK_infoCB.Name = "lblKSK_infoCB"
         Me.chkKSK_CB = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.chkKSK_CB.Name = "chkKSK_CB"
         Me.cboKSK_MonnayeurFonctionnement = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
         Me.cboKSK_MonnayeurFonctionnement.Name = "cboKSK_MonnayeurFonctionnement"
-        Me.UltraLabel12 = New Infragistics.Win.Misc.UltraLabel()
-        Me.UltraLabel12.Name = "UltraLabel12"
         Me.lblKSK_RSDepil = New System.Windows.Forms.Label()
         Me.lblKSK_RSDepil.Name = "lblKSK_RSDepil"
         Me.cmdKSK_DetectRSDepil = New Infragistics.Win.Misc.UltraButton()
@@ -1335,8 +825,16 @@ Partial Class frmMain
         Me.chkKSK_CartePerdue.Text = "Carte Perdue"
         Me.chkKSK_CartePerdue.AutoSize = True
         Me.txtKSK_SendMailTo.Width = 160
+        Me.chkSelf_VerifOpposition.Text = "Verif Opposition"
+        Me.chkSelf_VerifOpposition.AutoSize = True
+        Me.numSelf_BornePreControl.Width = 160
+        Me.numSelf_BorneRemplacement.Width = 160
         Me.chkSelf_SuppPassageBorne.Text = "Supp Passage Borne"
         Me.chkSelf_SuppPassageBorne.AutoSize = True
+        Me.chkSelf_VerifSolde.Text = "Verif Solde"
+        Me.chkSelf_VerifSolde.AutoSize = True
+        Me.chkSelf_VerifQuota.Text = "Verif Quota"
+        Me.chkSelf_VerifQuota.AutoSize = True
         Me.chkPic_TraceLectureCarte.Text = "Trace Lecture Carte"
         Me.chkPic_TraceLectureCarte.AutoSize = True
         Me.numKSK_NbMiniRepas.Width = 160
@@ -1418,6 +916,8 @@ Partial Class frmMain
         Me.grpCheminReseau.AutoSize = True
         Me.grpCheminReseau.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
         Me.grpCheminReseau.MinimumSize = New System.Drawing.Size(200, 40)
+        Me.chkSelf_AutoArret.Text = "Auto Arret"
+        Me.chkSelf_AutoArret.AutoSize = True
         Me.optGen_CheminLocalement.Text = "Base locale"
         Me.optGen_CheminLocalement.AutoSize = True
         Me.numGen_PeriodeRefresh.Width = 160
@@ -1427,18 +927,26 @@ Partial Class frmMain
         Me.chkSelf_AutoStart.AutoSize = True
         Me.cmdFermer.Text = "Fermer"
         Me.cmdSave.Text = "Enregistrer"
+        Me.chkSelf_TicketInconnu.Text = "Ticket Inconnu"
+        Me.chkSelf_TicketInconnu.AutoSize = True
         Me.chkSelf_ModePointage.Text = "Mode Pointage"
         Me.chkSelf_ModePointage.AutoSize = True
         Me.cmdTestConnexion.Text = "Tester la connexion"
+        Me.chkSelf_ClavierVisuel.Text = "Clavier Visuel"
+        Me.chkSelf_ClavierVisuel.AutoSize = True
         Me.txtGen_NotRefreshTo1.Width = 160
         Me.txtGen_NotRefreshFrom2.Width = 160
         Me.txtGen_NotRefreshFrom1.Width = 160
         Me.txtGen_NotRefreshTo2.Width = 160
         Me.chkSelf_SemiTempsReel.Text = "Semi Temps Reel"
         Me.chkSelf_SemiTempsReel.AutoSize = True
+        Me.chkSelf_NoSoldeAfficheur.Text = "No Solde Afficheur"
+        Me.chkSelf_NoSoldeAfficheur.AutoSize = True
         Me.cmdFermerMessage.Text = "Fermer"
         Me.chkRTD_TicketCommensaux.Text = "Ticket Commensaux"
         Me.chkRTD_TicketCommensaux.AutoSize = True
+        Me.chkSelf_AvantPlan.Text = "Avant Plan"
+        Me.chkSelf_AvantPlan.AutoSize = True
         Me.chkACC_UseRelaisRC3.Text = "Use Relais RC3"
         Me.chkACC_UseRelaisRC3.AutoSize = True
         Me.chkCFT_AfficheMotifOpp.Text = "Affiche Motif Opp"
@@ -1463,7 +971,12 @@ Partial Class frmMain
         Me.chkKSK_Presence.AutoSize = True
         Me.lblTitreSelf_Forcage.Text = "Titre Self Forcage"
         Me.lblTitreSelf_Forcage.AutoSize = True
+        Me.chkSelf_IgnoreAutreAnomalie.Text = "Ignore Autre Anomalie"
+        Me.chkSelf_IgnoreAutreAnomalie.AutoSize = True
         Me.numSelf_BorneCarteOublie.Width = 160
+        Me.chkSelf_IgnoreAnomalieRemote.Text = "Ignore Anomalie Remote"
+        Me.chkSelf_IgnoreAnomalieRemote.AutoSize = True
+        Me.txtSeuilPreControle.Width = 160
         Me.chkKSK_DepotChequeSaisieComplement.Text = "Depot Cheque Saisie Complement"
         Me.chkKSK_DepotChequeSaisieComplement.AutoSize = True
         Me.chkKSK_PresenceAccesDirect.Text = "Presence Acces Direct"
@@ -1478,6 +991,10 @@ Partial Class frmMain
         Me.chkCFT_TicketInconnu.Text = "Ticket Inconnu"
         Me.chkCFT_TicketInconnu.AutoSize = True
         Me.numKSK_DelaiTimeOut.Width = 160
+        Me.chkSelf_AutoriseSurEncaisEttenteELV.Text = "Autorise Sur Encais Ettente ELV"
+        Me.chkSelf_AutoriseSurEncaisEttenteELV.AutoSize = True
+        Me.chkSelf_AutoriseSurEncaisEttenteCOM.Text = "Autorise Sur Encais Ettente COM"
+        Me.chkSelf_AutoriseSurEncaisEttenteCOM.AutoSize = True
         Me.chkKSK_CJ.Text = "CJ"
         Me.chkKSK_CJ.AutoSize = True
         Me.cmdKSK_Raffraichir.Text = "Raffraichir"
@@ -1513,6 +1030,8 @@ Partial Class frmMain
         Me.chkKSK_Monnayeur.Text = "Monnayeur"
         Me.chkKSK_Monnayeur.AutoSize = True
         Me.numKSK_CarteMaintenance.Width = 160
+        Me.chkSelf_TraceTempsTraitement.Text = "Trace Temps Traitement"
+        Me.chkSelf_TraceTempsTraitement.AutoSize = True
         Me.cboKSK_MonnayeurTypeEncaiss.Width = 160
         Me.numKSK_BloqueReserv.Width = 160
         Me.cboKSK_ModelKiosk.Width = 160
@@ -1537,6 +1056,8 @@ Partial Class frmMain
         Me.chkCFT_LecteurRS232.AutoSize = True
         Me.chkKSK_Photo.Text = "Photo"
         Me.chkKSK_Photo.AutoSize = True
+        Me.chkSelf_ModePointageMultiPassage.Text = "Mode Pointage Multi Passage"
+        Me.chkSelf_ModePointageMultiPassage.AutoSize = True
         Me.cboSelf_PortComImprimante.Width = 160
         Me.chkKSK_CarteOublie.Text = "Carte Oublie"
         Me.chkKSK_CarteOublie.AutoSize = True
@@ -1609,6 +1130,8 @@ Partial Class frmMain
         Me.txtKSK_Borne.Width = 160
         Me.numACC_PassBack.Width = 160
         Me.numKSK_LimiteOubli.Width = 160
+        Me.chkSelf_AfficheMessagePerso.Text = "Affiche Message Perso"
+        Me.chkSelf_AfficheMessagePerso.AutoSize = True
         Me.chkACC_AfficheMessagePerso.Text = "Affiche Message Perso"
         Me.chkACC_AfficheMessagePerso.AutoSize = True
         Me.chkCFT_AfficheMessagePerso.Text = "Affiche Message Perso"
@@ -1665,6 +1188,10 @@ Partial Class frmMain
         Me.grpSelf_BioAdapterSeuil.AutoSize = True
         Me.grpSelf_BioAdapterSeuil.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
         Me.grpSelf_BioAdapterSeuil.MinimumSize = New System.Drawing.Size(200, 40)
+        Me.numSelf_BioAdapterSeuilSeuilClassique.Width = 160
+        Me.numSelf_BioAdapterSeuilSeuilModifie.Width = 160
+        Me.numSelf_BioAdapterSeuilNbJoursAvecSeuilModifie.Width = 160
+        Me.numSelf_BioAdapterSeuilNbJoursSansPassage.Width = 160
         Me.chkSelf_BioSvg.Text = "Bio Svg"
         Me.chkSelf_BioSvg.AutoSize = True
         Me.grpSelf_BioSvg.Text = "Bio Svg"
@@ -1673,12 +1200,36 @@ Partial Class frmMain
         Me.grpSelf_BioSvg.MinimumSize = New System.Drawing.Size(200, 40)
         Me.txtGen_CheminUSB.Width = 160
         Me.txtGen_CheminReseau.Width = 160
+        Me.chkSelf_TicketElvArg.Text = "Ticket Elv Arg"
+        Me.chkSelf_TicketElvArg.AutoSize = True
+        Me.chkSelf_TicketCJ.Text = "Ticket CJ"
+        Me.chkSelf_TicketCJ.AutoSize = True
+        Me.chkSelf_TicketCom.Text = "Ticket Com"
+        Me.chkSelf_TicketCom.AutoSize = True
+        Me.chkSelf_TicketElvFor.Text = "Ticket Elv For"
+        Me.chkSelf_TicketElvFor.AutoSize = True
         Me.chkSelf_VerrouClavierDemarrage.Text = "Verrou Clavier Demarrage"
         Me.chkSelf_VerrouClavierDemarrage.AutoSize = True
+        Me.chkSelf_AnnivElv.Text = "Anniv Elv"
+        Me.chkSelf_AnnivElv.AutoSize = True
         Me.chkSelf_CachePrenomCom.Text = "Cache Prenom Com"
         Me.chkSelf_CachePrenomCom.AutoSize = True
+        Me.chkSelf_SoucheElvArg.Text = "Souche Elv Arg"
+        Me.chkSelf_SoucheElvArg.AutoSize = True
+        Me.chkSelf_SoucheCJ.Text = "Souche CJ"
+        Me.chkSelf_SoucheCJ.AutoSize = True
+        Me.chkSelf_SoucheCom.Text = "Souche Com"
+        Me.chkSelf_SoucheCom.AutoSize = True
+        Me.chkSelf_SoucheElvFor.Text = "Souche Elv For"
+        Me.chkSelf_SoucheElvFor.AutoSize = True
         Me.chkSelf_AfficheMotifOpp.Text = "Affiche Motif Opp"
         Me.chkSelf_AfficheMotifOpp.AutoSize = True
+        Me.chkSelf_TicketStg.Text = "Ticket Stg"
+        Me.chkSelf_TicketStg.AutoSize = True
+        Me.chkSelf_SoucheStg.Text = "Souche Stg"
+        Me.chkSelf_SoucheStg.AutoSize = True
+        Me.chkSelf_Login.Text = "Login"
+        Me.chkSelf_Login.AutoSize = True
         Me.chkRSV_PasReservSelf.Text = "Pas Reserv Self"
         Me.chkRSV_PasReservSelf.AutoSize = True
         Me.cmdSelfFileAttente_AutreRepas.Text = "File Attente Autre Repas"
@@ -1696,14 +1247,21 @@ Partial Class frmMain
         Me.optGen_CheminLocal.AutoSize = True
         Me.optGen_CheminReseau.Text = "La base de données se trouve sur un serveur"
         Me.optGen_CheminReseau.AutoSize = True
+        Me.cboSelf_DureeOuverture.Width = 160
         Me.cboACC_DureeOuverture.Width = 160
+        Me.numSelf_PortComAfficheur.Width = 160
+        Me.chkSelf_ActiverAfficheur.Text = "Activer Afficheur"
+        Me.chkSelf_ActiverAfficheur.AutoSize = True
         Me.chkPic_EteindrePic.Text = "Eteindre Pic"
         Me.chkPic_EteindrePic.AutoSize = True
         Me.numPic_FiltragePassage.Width = 160
         Me.lblLastDetect.Text = "Last Detect"
         Me.lblLastDetect.AutoSize = True
+        Me.cboSelf_BioSvgFrequence.Width = 160
         Me.txtSelf_BioSvgRepertoire.Width = 160
         Me.cmdSelf_Biometrie_Refresh.Text = "Biometrie Refresh"
+        Me.chkSelf_BioPropagerMains.Text = "Bio Propager Mains"
+        Me.chkSelf_BioPropagerMains.AutoSize = True
         Me.cboGenFormatCarte2.Width = 160
         Me.cboKSK_ReservTicket.Width = 160
         Me.pnlKSK_RS232.AutoSize = True
@@ -1725,6 +1283,8 @@ Partial Class frmMain
         Me.chkKSK_RestrictInternet.AutoSize = True
         Me.cboKSK_MonnayeurType.Width = 160
         Me.cmdKSK_AppliCompteRaffraichir.Text = "Appli Compte Raffraichir"
+        Me.chkSelf_NePasAfficherPhoto.Text = "Ne Pas Afficher Photo"
+        Me.chkSelf_NePasAfficherPhoto.AutoSize = True
         Me.chkCFT_NePasAfficherPhoto.Text = "Ne Pas Afficher Photo"
         Me.chkCFT_NePasAfficherPhoto.AutoSize = True
         Me.cboKSK_PortComCB.Width = 160
@@ -1872,9 +1432,14 @@ Partial Class frmMain
         Me.UltraTabPageControl3.Controls.Add(flwtabEVROTECSelf)
         flwtabEVROTECSelf.Controls.Add(Me.chkSelf_SysTray)
         flwtabEVROTECSelf.Controls.Add(Me.chkSelf_SansLecteur)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_VerifOpposition)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_VerifSolde)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_VerifQuota)
         flwtabEVROTECSelf.Controls.Add(Me.chkSelf_LecteurRS232)
         flwtabEVROTECSelf.Controls.Add(Me.txtSelf_PwdClavier)
         flwtabEVROTECSelf.Controls.Add(Me.impSelf_Model)
+        flwtabEVROTECSelf.Controls.Add(Me.buzSelf_Duree)
+        flwtabEVROTECSelf.Controls.Add(Me.affSelf_Config)
         flwtabEVROTECSelf.Controls.Add(Me.numSelf_VeillePC)
         flwtabEVROTECSelf.Controls.Add(Me.numSelf_B1)
         flwtabEVROTECSelf.Controls.Add(Me.numSelf_B2)
@@ -1882,18 +1447,44 @@ Partial Class frmMain
         flwtabEVROTECSelf.Controls.Add(Me.lblSelf_B2)
         flwtabEVROTECSelf.Controls.Add(Me.lblSelf_B1)
         flwtabEVROTECSelf.Controls.Add(Me.cboSelf_AfficheSolde)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_AutoArret)
         flwtabEVROTECSelf.Controls.Add(Me.chkSelf_AutoStart)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_TicketInconnu)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_ClavierVisuel)
         flwtabEVROTECSelf.Controls.Add(Me.chkSelf_SemiTempsReel)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_NoSoldeAfficheur)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_AvantPlan)
         flwtabEVROTECSelf.Controls.Add(Me.numSelf_VerrouClavierAuto)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_AutoriseSurEncaisEttenteELV)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_AutoriseSurEncaisEttenteCOM)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_TraceTempsTraitement)
         flwtabEVROTECSelf.Controls.Add(Me.cboSelf_PortComImprimante)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_AfficheMessagePerso)
         flwtabEVROTECSelf.Controls.Add(Me.txtSelf_BorneRS232)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_TicketElvArg)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_TicketCJ)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_TicketCom)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_TicketElvFor)
         flwtabEVROTECSelf.Controls.Add(Me.chkSelf_VerrouClavierDemarrage)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_AnnivElv)
         flwtabEVROTECSelf.Controls.Add(Me.chkSelf_CachePrenomCom)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_SoucheElvArg)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_SoucheCJ)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_SoucheCom)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_SoucheElvFor)
         flwtabEVROTECSelf.Controls.Add(Me.chkSelf_AfficheMotifOpp)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_TicketStg)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_SoucheStg)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_Login)
+        flwtabEVROTECSelf.Controls.Add(Me.cboSelf_DureeOuverture)
+        flwtabEVROTECSelf.Controls.Add(Me.numSelf_PortComAfficheur)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_ActiverAfficheur)
+        flwtabEVROTECSelf.Controls.Add(Me.chkSelf_NePasAfficherPhoto)
         flwtabEVROTECSelf.Controls.Add(Me.grpSelf_ModePointage)
         Dim flw_grpSelf_ModePointage As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.grpSelf_ModePointage.Controls.Add(flw_grpSelf_ModePointage)
         flw_grpSelf_ModePointage.Controls.Add(Me.chkSelf_ModePointage)
+        flw_grpSelf_ModePointage.Controls.Add(Me.chkSelf_ModePointageMultiPassage)
         flwtabEVROTECSelf.Controls.Add(Me.grpSelf_SuppPassage)
         Dim flw_grpSelf_SuppPassage As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.grpSelf_SuppPassage.Controls.Add(flw_grpSelf_SuppPassage)
@@ -2052,10 +1643,15 @@ Partial Class frmMain
         Me.tabSelfAvance.Controls.Add(Me.UltraTabPageControl14)
         Dim flwtabSelfAvanceForcage As New System.Windows.Forms.FlowLayoutPanel With {.Dock = System.Windows.Forms.DockStyle.Fill, .AutoScroll = True, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown}
         Me.UltraTabPageControl14.Controls.Add(flwtabSelfAvanceForcage)
+        flwtabSelfAvanceForcage.Controls.Add(Me.numSelf_BornePreControl)
+        flwtabSelfAvanceForcage.Controls.Add(Me.numSelf_BorneRemplacement)
         flwtabSelfAvanceForcage.Controls.Add(Me.txtSelf_BorneForcage)
         flwtabSelfAvanceForcage.Controls.Add(Me.lblTitreSelf_Forcage)
+        flwtabSelfAvanceForcage.Controls.Add(Me.chkSelf_IgnoreAutreAnomalie)
         flwtabSelfAvanceForcage.Controls.Add(Me.optSelf_Forcage)
         flwtabSelfAvanceForcage.Controls.Add(Me.numSelf_BorneCarteOublie)
+        flwtabSelfAvanceForcage.Controls.Add(Me.chkSelf_IgnoreAnomalieRemote)
+        flwtabSelfAvanceForcage.Controls.Add(Me.txtSeuilPreControle)
         Dim tabtabSelfAvanceSimulationBorne As New Infragistics.Win.UltraWinTabControl.UltraTab("SimulationBorne", "Simulation de bornes")
         tabtabSelfAvanceSimulationBorne.TabPage = Me.UltraTabPageControl15
         Me.tabSelfAvance.Tabs.Add(tabtabSelfAvanceSimulationBorne)
@@ -2074,13 +1670,21 @@ Partial Class frmMain
         Me.tabPageSelfBiometrie.Controls.Add(flwtabSelfAvanceBiometrie)
         flwtabSelfAvanceBiometrie.Controls.Add(Me.chkSelf_BioAdapterSeuil)
         flwtabSelfAvanceBiometrie.Controls.Add(Me.grpSelf_BioAdapterSeuil)
+        Dim flw_grpSelf_BioAdapterSeuil As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
+        Me.grpSelf_BioAdapterSeuil.Controls.Add(flw_grpSelf_BioAdapterSeuil)
+        flw_grpSelf_BioAdapterSeuil.Controls.Add(Me.numSelf_BioAdapterSeuilSeuilClassique)
+        flw_grpSelf_BioAdapterSeuil.Controls.Add(Me.numSelf_BioAdapterSeuilSeuilModifie)
+        flw_grpSelf_BioAdapterSeuil.Controls.Add(Me.numSelf_BioAdapterSeuilNbJoursAvecSeuilModifie)
+        flw_grpSelf_BioAdapterSeuil.Controls.Add(Me.numSelf_BioAdapterSeuilNbJoursSansPassage)
         flwtabSelfAvanceBiometrie.Controls.Add(Me.chkSelf_BioSvg)
         flwtabSelfAvanceBiometrie.Controls.Add(Me.grpSelf_BioSvg)
         Dim flw_grpSelf_BioSvg As New System.Windows.Forms.FlowLayoutPanel With {.Location = New System.Drawing.Point(3, 16), .AutoSize = True, .AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
         Me.grpSelf_BioSvg.Controls.Add(flw_grpSelf_BioSvg)
+        flw_grpSelf_BioSvg.Controls.Add(Me.cboSelf_BioSvgFrequence)
         flw_grpSelf_BioSvg.Controls.Add(Me.txtSelf_BioSvgRepertoire)
         flwtabSelfAvanceBiometrie.Controls.Add(Me.cmdSelf_Biometrie_Refresh)
         flwtabSelfAvanceBiometrie.Controls.Add(Me.lstSelf_AdrBio)
+        flwtabSelfAvanceBiometrie.Controls.Add(Me.chkSelf_BioPropagerMains)
         Dim tabtabSelfAvanceFileAttente As New Infragistics.Win.UltraWinTabControl.UltraTab("FileAttente", "File d'attente")
         tabtabSelfAvanceFileAttente.TabPage = Me.UltraTabPageControl16
         Me.tabSelfAvance.Tabs.Add(tabtabSelfAvanceFileAttente)
