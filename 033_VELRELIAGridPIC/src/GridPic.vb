@@ -640,7 +640,7 @@ Public Class GridPic
             End If
 
             ' Active stores 1 or 0, the two values GestionCouleur colours.
-            row.Cells(12).Value = IIf(PIC.Etat = DriverPIC.CartePIC.EtatPIC.Active, 1, 0)
+            row.Cells(12).Value = IIf(PIC.Etat = DriverPIC.CartePIC.EtatPIC.Actif, 1, 0)
 
             GestionCouleur(row.Cells.Item("Active"))
 
@@ -677,7 +677,7 @@ Public Class GridPic
             pic.Type = Type
             pic.Programme = Prog
             pic.Version = Version
-            pic.Etat = DriverPIC.CartePIC.EtatPIC.Active
+            pic.Etat = DriverPIC.CartePIC.EtatPIC.Actif
             ' garder la carte dans la collection
             _RowsDetect.Add(AdressePic, pic)
 
@@ -923,12 +923,12 @@ Public Class GridPic
         Dim iIndex As Integer = 0
         Dim iNumPic As Integer = 0
         For iIndex = 0 To Me.Rows.Count - 1
-            ' Rows without an address are skipped, but keys use the grid position. The stored
-            ' count matches the keys RestaureFromXml reads (0 to count-1) only when every
-            ' address-less row comes after the filled ones, as the trailing blank row does.
+            ' Rows without an address are skipped; the filled rows are numbered from 0, so the
+            ' stored count matches the keys RestaureFromXml and the driver read (0 to count-1)
+            ' wherever the blank row stands in the sorted grid.
             If Not IsDBNull(Me.Rows(iIndex).Cells.Item(ColKey.AdressePic.ToString).Value) Then
                 For Each Col In Me.DisplayLayout.Bands(0).Columns
-                    FileXml.SetValue("GridPic" & CStr(iIndex) & "_" & Col.Key, Me.Rows(iIndex).Cells.Item(Col.Key).Value, True, False)
+                    FileXml.SetValue("GridPic" & CStr(iNumPic) & "_" & Col.Key, Me.Rows(iIndex).Cells.Item(Col.Key).Value, True, False)
                 Next
                 iNumPic += 1
             End If
@@ -1290,8 +1290,8 @@ Public Class GridPic
     Private Function ListActive() As Infragistics.Win.ValueList
         Dim list As New Infragistics.Win.ValueList
 
-        list.ValueListItems.Add(CInt(ActiveGrid.Non), rmLibelle.GetObject("GridPIC.non"))
-        list.ValueListItems.Add(CInt(ActiveGrid.Oui), rmLibelle.GetObject("GridPIC.oui"))
+        list.ValueListItems.Add(CInt(DriverPIC.CartePIC.EtatPIC.Inactif), rmLibelle.GetObject("GridPIC.non"))
+        list.ValueListItems.Add(CInt(DriverPIC.CartePIC.EtatPIC.Actif), rmLibelle.GetObject("GridPIC.oui"))
 
         ' Only the text is shown, while the cell stores the number.
         list.DisplayStyle = ValueListDisplayStyle.DisplayText
