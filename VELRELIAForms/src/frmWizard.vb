@@ -45,6 +45,20 @@ Public Class NextEventArgs
 End Class
 
 ''' <summary>
+''' Une étape de l'assistant : le titre, la description et l'image de son bandeau (appliqués par
+''' frmWizard.ListEtapes), et ATraiter, que l'assistant dérivé lève quand l'étape doit refaire son
+''' travail (une donnée dont elle dépend a changé) et baisse une fois ce travail fait.
+''' </summary>
+Public Class ConfigEtape
+    Public TitreTexte As String = ""
+    Public DescriptionTexte As String = ""
+    Public TitreVisible As Boolean = True
+    Public DescriptionVisible As Boolean = True
+    Public ImageVisible As Boolean = True
+    Public ATraiter As Boolean = True
+End Class
+
+''' <summary>
 ''' Base des assistants (imports) : une page par étape (tabPageControl0 à 12), chacune avec son
 ''' bandeau (PanelN : lblTitreN, lblDescriptionN, et ImageN), le logo à gauche, les boutons Aide,
 ''' Précédent, Suivant, Terminer et Annuler, et la barre d'état (StatusBarTexte, ProgressBar).
@@ -64,6 +78,9 @@ Public Class frmWizard
     Private _EtapeEnCours As Integer = 0
     Private _Historique As New Stack(Of Integer)
     Private _ProgressBar As VELRELIA.ControlsLook.TS_StatusProgressBar
+    Private _Titres(), _Descriptions() As Label
+    Private _Images() As Infragistics.Win.UltraWinEditors.UltraPictureBox
+    Private _Etapes As New ArrayList
 
     Protected components As System.ComponentModel.IContainer
     Protected Friend WithEvents tabControl As UltraTabControl
@@ -124,6 +141,7 @@ Public Class frmWizard
         tabPageControl4 = Pages(4) : tabPageControl5 = Pages(5) : tabPageControl6 = Pages(6) : tabPageControl7 = Pages(7)
         tabPageControl8 = Pages(8) : tabPageControl9 = Pages(9) : tabPageControl10 = Pages(10) : tabPageControl11 = Pages(11)
         tabPageControl12 = Pages(12)
+        _Titres = Titres : _Descriptions = Descriptions : _Images = Images
         Panel0 = Bandeaux(0) : Panel1 = Bandeaux(1) : Panel2 = Bandeaux(2) : Panel3 = Bandeaux(3) : Panel4 = Bandeaux(4)
         Panel5 = Bandeaux(5) : Panel6 = Bandeaux(6) : Panel7 = Bandeaux(7) : Panel8 = Bandeaux(8) : Panel9 = Bandeaux(9)
         Panel10 = Bandeaux(10) : Panel11 = Bandeaux(11) : Panel12 = Bandeaux(12)
@@ -214,6 +232,31 @@ Public Class frmWizard
             Return _ProgressBar
         End Get
     End Property
+
+    ''' <summary>Les étapes (ConfigEtape, dans l'ordre) : chacune donne son bandeau à sa page.</summary>
+    Public Property ListEtapes() As ArrayList
+        Get
+            Return _Etapes
+        End Get
+        Set(ByVal value As ArrayList)
+            _Etapes = value
+            For i As Integer = 0 To Math.Min(value.Count, NB_ETAPES) - 1
+                Dim Etape As ConfigEtape = value(i)
+                _Titres(i).Text = Etape.TitreTexte
+                _Titres(i).Visible = Etape.TitreVisible
+                _Descriptions(i).Text = Etape.DescriptionTexte
+                _Descriptions(i).Visible = Etape.DescriptionVisible
+                _Images(i).Visible = Etape.ImageVisible
+            Next
+        End Set
+    End Property
+
+    ''' <summary>Toutes les étapes sont à refaire (la source des données a changé).</summary>
+    Public Sub ClearATraiter()
+        For Each Etape As ConfigEtape In _Etapes
+            Etape.ATraiter = True
+        Next
+    End Sub
 
 #End Region
 
