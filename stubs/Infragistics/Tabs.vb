@@ -77,6 +77,7 @@ Namespace Infragistics.Win.UltraWinTabControl
         Public Property ScrollButtons As UltraWinTabs.TabScrollButtons
         Public Property TabsPerRow As Integer
         Public Property MinTabWidth As Integer
+        Public ReadOnly Property TabPageMargins As New TabMargins()
         Public Property ShowTabListButton As DefaultableBoolean
         Public Property InterTabSpacing As DefaultableInteger
         Public Property ImageList As ImageList
@@ -458,4 +459,9 @@ Namespace Infragistics.Win.UltraWinTabControl
     Public Delegate Sub SelectedTabChangedEventHandler(ByVal sender As Object, ByVal e As SelectedTabChangedEventArgs)
     Public Delegate Sub ActiveTabChangedEventHandler(ByVal sender As Object, ByVal e As ActiveTabChangedEventArgs)
     Public Delegate Sub PerformingActionEventHandler(ByVal sender As Object, ByVal e As PerformingActionEventArgs)
+
+    ''' <summary>Les marges des pages d'un UltraTabControl : un réglage de style, sans effet ici.</summary>
+    Public Class TabMargins
+        Public Property ForceSerialization As Boolean
+    End Class
 End Namespace
