@@ -2381,6 +2381,8 @@ Public Enum Usage
     Credit = 44
     Cuisine = 45
     Dej = Dejeuner
+    DejDiner = Diner
+    DejLunch = Dejeuner
     DejEtNonSco = 46
     DejeunerDiner = 47
     DejeunerSeulement = 48
