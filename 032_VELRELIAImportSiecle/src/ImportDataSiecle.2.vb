@@ -256,7 +256,7 @@ Partial Public Class ImportDataSiecle
 #End Region
 
             'Décompression des fichiers et ajout du chemin du fichier XLS
-            If File.Exists(_FichierEleves_Source) Then
+            If System.IO.File.Exists(_FichierEleves_Source) Then
 
                 With New VELRELIA.IO.ZIP
 
@@ -279,7 +279,7 @@ Partial Public Class ImportDataSiecle
                         ' "0012345?".
                         If FichierIBAN IsNot Nothing Then
                             _FichierIBAN_Source = FichierIBAN.FullName
-                            If File.Exists(_FichierIBAN_Source) Then
+                            If System.IO.File.Exists(_FichierIBAN_Source) Then
                                 .Unzip(_FichierIBAN_Source, sTempFolder)
                                 ' Taking element 0 throws if the unzipped archive holds no
                                 ' matching file. The outer Catch then clears every field and
@@ -300,7 +300,7 @@ Partial Public Class ImportDataSiecle
 
                             If FichierIBAN IsNot Nothing Then
                                 _FichierIBAN_Source = FichierIBAN.FullName
-                                If File.Exists(_FichierIBAN_Source) Then
+                                If System.IO.File.Exists(_FichierIBAN_Source) Then
                                     .Unzip(_FichierIBAN_Source, sTempFolder)
                                     _FichierIBAN_XML = Directory.GetFiles(sTempFolder, Constantes.FICHIER_IBAN.Replace("[RNE]", sRNEMod & "?"))(0)
                                 Else
@@ -316,7 +316,7 @@ Partial Public Class ImportDataSiecle
                             ' "9912345".
                             If FichierIBAN IsNot Nothing Then
                                 _FichierIBAN_Source = FichierIBAN.FullName
-                                If File.Exists(_FichierIBAN_Source) Then
+                                If System.IO.File.Exists(_FichierIBAN_Source) Then
                                     .Unzip(_FichierIBAN_Source, sTempFolder)
                                     _FichierIBAN_XML = Directory.GetFiles(sTempFolder, Constantes.FICHIER_IBAN.Replace("[RNE]", _RNESansLettre.PadLeft(7, "9"c) & "?"))(0)
                                 Else
@@ -333,7 +333,7 @@ Partial Public Class ImportDataSiecle
                         Dim FichierJours As FileInfo = GetFichierLePlusRecentDansRepertoire(sChemin, Constantes.FICHIER_JOURS_PASSAGE_ZIP)
                         If FichierJours IsNot Nothing Then
                             _FichierJours_Source = FichierJours.FullName
-                            If File.Exists(_FichierJours_Source) Then
+                            If System.IO.File.Exists(_FichierJours_Source) Then
                                 .Unzip(_FichierJours_Source, sTempFolder)
                                 _FichierJours_XLS = Path.Combine(sTempFolder, Constantes.FICHIER_JOURS_PASSAGE)
                                 ' The attendance-day file is kept only when IsFichierJourRattache

@@ -195,7 +195,7 @@ Partial Public Class ImportDataSiecle
         End If
 
         ' Vérification si le besoin d'avoir des fichiers générés depuis n'excède pas les 3 jours
-        Dim dateCreation As DateTime = File.GetLastWriteTime(_FichierJours_XLS)
+        Dim dateCreation As Date = File.GetLastWriteTime(_FichierJours_XLS)
         ' Days counts whole days only. A file 3 days 23 hours old gives 3 and passes; warning
         ' starts at 4 full days.
         If (Now - dateCreation).Days >= 4 Then
@@ -250,7 +250,7 @@ Partial Public Class ImportDataSiecle
 
         ' Vérification si le besoin d'avoir des fichiers générés depuis n'excède pas les 3 jours
 
-        Dim dateCreation As DateTime = File.GetLastWriteTime(_FichierIBAN_XML)
+        Dim dateCreation As Date = File.GetLastWriteTime(_FichierIBAN_XML)
         If (Now - dateCreation).Days >= 4 Then
             If MessageBox.Show("Le fichier Siècle des informations bancaires a été généré il y a déjà " & (Now - dateCreation).Days & " jours." & vbNewLine & vbNewLine & _
                                "Etes-vous sûr de vouloir continuer cet import avec ce fichier ?", Application.ProductName, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Warning) <> Windows.Forms.DialogResult.Yes Then
@@ -336,7 +336,7 @@ Partial Public Class ImportDataSiecle
         End If
 
         ' Vérification si le besoin d'avoir des fichiers générés depuis n'excède pas les 3 jours
-        Dim dateCreation As DateTime = File.GetLastWriteTime(_FichierEleves_XLS)
+        Dim dateCreation As Date = File.GetLastWriteTime(_FichierEleves_XLS)
         If (Now - dateCreation).Days >= 4 Then
             If MessageBox.Show("Le fichier Siècle des fiches élèves a été généré il y a déjà " & (Now - dateCreation).Days & " jours." & vbNewLine & vbNewLine & _
                                "Etes-vous sûr de vouloir continuer cet import avec ce fichier ?", Application.ProductName, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Warning) <> Windows.Forms.DialogResult.Yes Then

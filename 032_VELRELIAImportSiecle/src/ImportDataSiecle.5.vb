@@ -314,7 +314,7 @@ Partial Public Class ImportDataSiecle
                     drImport = modMain.oImport.Donnees.Tables("Eleves").Rows(dr("LigneSiecle"))
                     drImport("Hote_Id") = Constantes.FICHE_DOUBLON
                     drImport("HoteInfos_Id") = Constantes.FICHE_DOUBLON
-                    Me.AjouterHoteNonTraite(drImport, Nothing, "Cet hôte a le même " & sLibelleChamp & " (" & strCourant & ") que " & strLstDoublonCourant & ".")
+                    Me.AjouterHoteNonTraite(drImport, CType(Nothing, DataRow), "Cet hôte a le même " & sLibelleChamp & " (" & strCourant & ") que " & strLstDoublonCourant & ".")
 
                 Else
                     dtDoublonEleve.Rows.Add(New String() {dr("Nom"), strLstDoublonCourant, strCourant})

@@ -10,14 +10,6 @@ Imports System.Windows.Forms
 Partial Public Class ImportDataSiecle
     Private _FichierRapport As String = ""
 
-    Private _bLundiOuvre As Boolean = False
-    Private _bMardiOuvre As Boolean = False
-    Private _bMercrediOuvre As Boolean = False
-    Private _bJeudiOuvre As Boolean = False
-    Private _bVendrediOuvre As Boolean = False
-    Private _bSamediOuvre As Boolean = False
-    Private _bDimancheOuvre As Boolean = False
-
     Private _dsEleves As DataSet = Nothing
     Private _dsJours As DataSet = Nothing
 
@@ -27,11 +19,8 @@ Partial Public Class ImportDataSiecle
     Private _Etab_Id As Integer = -1
     Private _EtabNom As String = ""
     Private _FichierEleves_Source As String = ""
-    Private _FichierEleves_XLS As String = ""
     Private _FichierIBAN_Source As String = ""
-    Private _FichierIBAN_XML As String = ""
     Private _FichierJours_Source As String = ""
-    Private _FichierJours_XLS As String = ""
     Private _RNESansLettre As String
     Private _RowHoteDoublon As DataRow = Nothing
     Private _RowHoteNouveau As DataRow = Nothing
@@ -485,7 +474,7 @@ Partial Public Class ImportDataSiecle
                 ' DoEvents lets the Escape key register. Cancelling throws, so the Catch block
                 ' rolls back the transaction.
                 Application.DoEvents()
-                If EscapeDown() = True Then
+                If EscapeDown = True Then
                     Throw New Exception("Commande annulée par l'utilisateur.")
                 End If
 
@@ -497,7 +486,7 @@ Partial Public Class ImportDataSiecle
             fMain.MasquerProgressBar()
 
             Application.DoEvents()
-            If EscapeDown() = True Then
+            If EscapeDown = True Then
                 Throw New Exception("Commande annulée par l'utilisateur.")
             End If
 

@@ -305,7 +305,7 @@ Partial Public Class frmMain
 
     Private Sub RechercherFichiersPotentiels()
         Dim sNomUtilisateur As String = My.User.Name
-        Dim fiPlusRecent As IO.FileInfo
+        Dim fiPlusRecent As System.IO.FileInfo
 
         ' If My.User.Name is empty, the Windows user name is used instead.
         If sNomUtilisateur.Length = 0 Then
@@ -334,8 +334,8 @@ Partial Public Class frmMain
 
     Private Sub MettreAJourFichierLePlusRecent(ByVal sRepertoire As String, _
                                                ByVal sPattern As String, _
-                                               ByRef fichierPlusRecent As IO.FileInfo)
-        Dim fichierTeste As IO.FileInfo
+                                               ByRef fichierPlusRecent As System.IO.FileInfo)
+        Dim fichierTeste As System.IO.FileInfo
 
         fichierTeste = oImport.GetFichierLePlusRecentDansRepertoire(sRepertoire, sPattern)
 

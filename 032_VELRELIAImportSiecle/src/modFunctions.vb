@@ -28,15 +28,15 @@ Module modFunctions
 #Region "Fonctions diverses"
 
 
-    Public Function FormaterChampDate(ByVal sDateOri As String) As DateTime
-        Dim dtRetour As New DateTime
+    Public Function FormaterChampDate(ByVal sDateOri As String) As Date
+        Dim dtRetour As New Date
 
         'on considere que l'on recoit une date de la forme JJ/MM/AAAA (ex: 01/07/2006)
         If sDateOri.Length = "00/00/0000".Length Then
-            Dim dt As New DateTime(CInt(sDateOri.Substring(6, 4)), CInt(sDateOri.Substring(3, 2)), CInt(sDateOri.Substring(0, 2)))
+            Dim dt As New Date(CInt(sDateOri.Substring(6, 4)), CInt(sDateOri.Substring(3, 2)), CInt(sDateOri.Substring(0, 2)))
             Return dt
         Else
-            Return DateTime.MinValue
+            Return Date.MinValue
         End If
 
     End Function
