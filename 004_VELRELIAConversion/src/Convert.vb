@@ -984,6 +984,8 @@ Public Class Convert
         Dim sheet As String
 
         Try
+            ' Mono n'a pas OleDb : une connexion à demi construite arrêterait le programme en étant finalisée.
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then Throw New PlatformNotSupportedException("OleDb")
             ' Récupération du nom de la première feuille
             SqlAdp = New System.Data.OleDb.OleDbDataAdapter()
             SqlCnt = New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sFichierXLS & ";Extended Properties=Excel 8.0;")
