@@ -70,7 +70,7 @@ Public Class Convert
         ZeroLength = [Empty]
         ZeroLengthString = [Empty]
         Chaine = [Empty]
-        ChainePourLeBas = [Empty]
+        ChainePourLeBas = Zero
         [String] = [Empty]
         RetourString = [Empty]
         Retour_String = [Empty]
