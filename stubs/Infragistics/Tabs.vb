@@ -118,6 +118,12 @@ Namespace Infragistics.Win.UltraWinTabControl
                 End If
                 If TypeOf value Is TabPage Then MyBase.Add(value)
             End Sub
+
+            ' Only pages enter the control: the icon an ErrorProvider puts beside a page
+            ' (SetIconAlignment on it) is left out, and so is its place.
+            Public Overrides Sub SetChildIndex(ByVal child As Control, ByVal newIndex As Integer)
+                If Contains(child) Then MyBase.SetChildIndex(child, newIndex)
+            End Sub
         End Class
 
         ''' <summary>The tab pages in the order of the tabs, hidden tabs left out.</summary>
