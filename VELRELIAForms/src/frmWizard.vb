@@ -159,22 +159,24 @@ Public Class frmWizard
         lblDescription9 = Descriptions(9) : lblDescription10 = Descriptions(10) : lblDescription11 = Descriptions(11)
         lblDescription12 = Descriptions(12)
 
-        ' Les boutons de l'assistant.
+        ' Les boutons de l'assistant, sur la fenêtre même (les assistants dérivés les ordonnent
+        ' parmi ses contrôles), devant la bande pnlBoutons au-dessus de la barre d'état.
         pnlBoutons.Dock = DockStyle.Bottom
         pnlBoutons.Height = 40
-        cmdAide = New Button With {.Text = "&Aide", .Location = New Point(8, 7), .Size = New Size(84, 26)}
-        cmdPrecedent = New Button With {.Text = "< &Précédent", .Size = New Size(92, 26), .Anchor = AnchorStyles.Top Or AnchorStyles.Right}
-        cmdSuivant = New Button With {.Text = "&Suivant >", .Size = New Size(92, 26), .Anchor = AnchorStyles.Top Or AnchorStyles.Right}
-        cmdTermine = New Button With {.Text = "&Terminer", .Size = New Size(92, 26), .Anchor = AnchorStyles.Top Or AnchorStyles.Right}
-        cmdAnnuler = New Button With {.Text = "A&nnuler", .Size = New Size(92, 26), .Anchor = AnchorStyles.Top Or AnchorStyles.Right}
+        Dim y As Integer = 500 - StatusBar.Height - pnlBoutons.Height + 7
+        cmdAide = New Button With {.Text = "&Aide", .Location = New Point(8, y), .Size = New Size(84, 26), .Anchor = AnchorStyles.Bottom Or AnchorStyles.Left}
+        cmdPrecedent = New Button With {.Text = "< &Précédent", .Size = New Size(92, 26), .Anchor = AnchorStyles.Bottom Or AnchorStyles.Right}
+        cmdSuivant = New Button With {.Text = "&Suivant >", .Size = New Size(92, 26), .Anchor = AnchorStyles.Bottom Or AnchorStyles.Right}
+        cmdTermine = New Button With {.Text = "&Terminer", .Size = New Size(92, 26), .Anchor = AnchorStyles.Bottom Or AnchorStyles.Right}
+        cmdAnnuler = New Button With {.Text = "A&nnuler", .Size = New Size(92, 26), .Anchor = AnchorStyles.Bottom Or AnchorStyles.Right}
         pnlBoutons.Width = 720
         Dim x As Integer = pnlBoutons.Width - 8
         For Each b As Button In New Button() {cmdAnnuler, cmdTermine, cmdSuivant, cmdPrecedent}
             x -= b.Width
-            b.Location = New Point(x, 7)
+            b.Location = New Point(x, y)
             x -= 6
         Next
-        pnlBoutons.Controls.AddRange(New Control() {cmdAide, cmdPrecedent, cmdSuivant, cmdTermine, cmdAnnuler})
+        Me.Controls.AddRange(New Control() {cmdAide, cmdPrecedent, cmdSuivant, cmdTermine, cmdAnnuler})
 
         ' La barre d'état : un texte et la progression des traitements.
         Dim PanelTexte As New UltraStatusPanel With {.Key = "Texte", .SizingMode = PanelSizingMode.Spring, .Style = PanelStyle.Text}
