@@ -235,7 +235,7 @@ Public Class frmWizard
         End Get
     End Property
 
-    ''' <summary>Les étapes (ConfigEtape, dans l'ordre) : chacune donne son bandeau à sa page.</summary>
+    ''' <summary>Les étapes (ConfigEtape, dans l'ordre) : chacune donne son bandeau à sa page ; l'assistant repart de la première.</summary>
     Public Property ListEtapes() As ArrayList
         Get
             Return _Etapes
@@ -250,6 +250,8 @@ Public Class frmWizard
                 _Descriptions(i).Visible = Etape.DescriptionVisible
                 _Images(i).Visible = Etape.ImageVisible
             Next
+            ' Les étapes posées, l'assistant part de la première (EtapeN règle ses boutons).
+            InitStep()
         End Set
     End Property
 
