@@ -4,14 +4,14 @@ Imports Xunit
 Imports VELRELIA.Global
 Imports VELRELIA.ImportSiecle
 
-' 032 ImportSiecle : l'assistant mené comme une personne le ferait, sur la base locale et
-' l'établissement 1 (numéro 0000000A) : le dossier des exports Siècle (élèves, jours de
+' 032 ImportSiecle : l'assistant mené comme une personne le ferait, sur la base locale et un
+' établissement de l'essai (numéro 0320320Z) : le dossier des exports Siècle (élèves, jours de
 ' demi-pension, coordonnées bancaires, chacun dans son zip), Suivant jusqu'à l'étape 2, puis
 ' l'import des élèves et son rapport, que « Imports précédents » relit.
 Public Class ImportSiecleTests
 
     ' Les colonnes de l'export des élèves que l'import lit ; le numéro d'élève porte, après ses
-    ' 5 premiers caractères, le RNE sans lettre (ici 000000, l'établissement 1).
+    ' 5 premiers caractères, le RNE sans lettre (ici 320320, l'établissement de l'essai).
     Private Shared ReadOnly Colonnes As String() = {"Num. Elève Etab", "Type Structure", "Code Structure", "Nom", "Prénom", "Date Naissance", "Sexe", _
         "Date Sortie", "Id National", "Elève No Etab", "Doublement", "Email", "Tél. Portable", "Lib. Régime"}
     Private Shared ReadOnly ColonnesResp As String() = {"Nom Resp. Lég.", "Prénom Resp. Lég.", "Ligne Adresse 1 Resp. Lég.", "Ligne Adresse 2 Resp. Lég.", _
@@ -58,7 +58,7 @@ Public Class ImportSiecleTests
         Dim Xml As String = "<?xml version=""1.0"" encoding=""UTF-8""?><BEE_GFC>"
         For i As Integer = 0 To Eleves.Length - 1
             Dim e As String() = Eleves(i)
-            Dim Num As String = (i + 1).ToString("00000") & "000000"
+            Dim Num As String = (i + 1).ToString("00000") & "320320"
             Lignes.Add(New String() {Num, "D", e(3), e(0), e(1), "01/02/2013", "F", "", e(2), CStr(901 + i), "N", "", "0601020304", e(4)} _
                        .Concat({e(0), "Paul", "1 rue Haute", "", "75001", "PARIS", "0102030405", "", "", ""}) _
                        .Concat({"", "", "", "", "", "", "", "", "", ""}).ToArray)
@@ -70,8 +70,8 @@ Public Class ImportSiecleTests
         Zipper(Dossier, "ExportExcel_ElevesComplete_Essai.zip", Path.Combine(Dossier, "ElevesComplete.xls"))
         EcrireXls(Path.Combine(Dossier, "JoursDemiPension.xls"), Jours)
         Zipper(Dossier, "ExportExcel_JoursDemiPension_Essai.zip", Path.Combine(Dossier, "JoursDemiPension.xls"))
-        File.WriteAllText(Path.Combine(Dossier, "0000000A.xml"), Xml & "</BEE_GFC>")
-        Zipper(Dossier, "ExportXML_Gfc_0000000A.zip", Path.Combine(Dossier, "0000000A.xml"))
+        File.WriteAllText(Path.Combine(Dossier, "0320320Z.xml"), Xml & "</BEE_GFC>")
+        Zipper(Dossier, "ExportXML_Gfc_0320320Z.zip", Path.Combine(Dossier, "0320320Z.xml"))
         Return Dossier
     End Function
 
@@ -135,10 +135,13 @@ Public Class ImportSiecleTests
                               "DELETE FROM TSF_HoteProfil WHERE Hote_Id IN (SELECT Hote_Id FROM TSF_Hote WHERE Hote_Elenom LIKE 'ZZSIECLE%')", _
                               "DELETE FROM TSF_HoteInfos WHERE HoteInfos_Id IN (SELECT HoteInfos_Id FROM TSF_Hote WHERE Hote_Elenom LIKE 'ZZSIECLE%')", _
                               "DELETE FROM TSF_Hote WHERE Hote_Elenom LIKE 'ZZSIECLE%'", _
-                              "DELETE FROM TSF_Division WHERE Division_Divcod LIKE '6ZZ%'", _
+                              "DELETE FROM TSF_Division WHERE Etab_Id = 990320", _
                               "DELETE FROM TSF_RegimeDroitResto WHERE Regime_Id IN (SELECT Regime_Id FROM TSF_Regime WHERE Regime_Lib = 'ZZDP032')", _
                               "DELETE FROM TSF_Regime WHERE Regime_Lib = 'ZZDP032'", _
-                              "DELETE FROM TSC_Tarif WHERE Tarif_Id = 990323")
+                              "DELETE FROM TSC_Tarif WHERE Tarif_Id = 990323", _
+                              "DELETE FROM TSF_EtabConfig WHERE Etab_Id = 990320", _
+                              "DELETE FROM TSF_Etab WHERE Etab_Id = 990320", _
+                              "DELETE FROM TSF_EtabInfos WHERE EtabInfos_Id = 990320")
     End Sub
 
     ' Un élève nouveau est créé dans sa division (créée elle aussi), avec son responsable et son
@@ -148,11 +151,16 @@ Public Class ImportSiecleTests
     Public Sub ImportCreeEtMetAJourLesEleves()
         ModulesTests.Demarrer()
         Nettoyer()
+        ' L'établissement de l'essai, dans la configuration que le programme charge à son départ.
+        ModulesTests.Executer("INSERT INTO TSF_EtabInfos (EtabInfos_Id, EtabInfos_Num_Etab) VALUES (990320, '0320320Z')", _
+                              "INSERT INTO TSF_Etab (Etab_Id, EtabInfos_Id, Etab_Nom) VALUES (990320, 990320, 'ZZ Collège Siècle')", _
+                              "INSERT INTO TSF_EtabConfig (EtabConfig_Id, Etab_Id, EtabConfig_J_Ouvres) VALUES (990320, 990320, 62)")
+        ModulesTests.Demarrer()
         For Each r As String In Directory.GetFiles(Variables.AppDir, VELRELIA.ImportSiecle.Constantes.FICHIER_RAPPORT_FORMAT) : File.Delete(r) : Next
         ModulesTests.Executer("INSERT INTO TSC_Tarif (Tarif_Id, Appli_Id, Tarif_Lib) VALUES (990323, 1, 'ZZTARIF032')", _
                               "INSERT INTO TSF_Regime (Regime_Id, Regime_Lib, Regime_Defaut_Mode, Regime_Defaut_Tarif_Self) VALUES (990322, 'ZZDP032', 0, 990323)", _
                               "INSERT INTO TSF_HoteInfos (HoteInfos_Id, HoteInfos_Elenoet) VALUES (990321, '902')", _
-                              "INSERT INTO TSF_Hote (Hote_Id, Etab_Id, HoteInfos_Id, Regime_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre, Hote_Naissance) VALUES (990321, 1, 990321, 990322, 0, 0, 'ZZSIECLEB', 'Hugues', '2013-02-01')", _
+                              "INSERT INTO TSF_Hote (Hote_Id, Etab_Id, HoteInfos_Id, Regime_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre, Hote_Naissance) VALUES (990321, 990320, 990321, 990322, 0, 0, 'ZZSIECLEB', 'Hugues', '2013-02-01')", _
                               "INSERT INTO TSF_HoteProfil (HoteProfil_Id, Hote_Id) VALUES (990321, 990321)", _
                               "INSERT INTO TSC_HoteSepa (HoteSepa_Id, Hote_Id) VALUES (990321, 990321)")
         Dim Dossier As String = Exports(New String() {"ZZSIECLEA", "Léa", "ZZ032000001", "6ZZA", "ZZDP032"}, _
@@ -163,7 +171,7 @@ Public Class ImportSiecleTests
         Try
             f = Assistant(Dossier, Messages)
             Dim oImport As ImportDataSiecle = Import()
-            Assert.Equal(1, oImport.Etab_Id)
+            Assert.Equal(990320, oImport.Etab_Id)
             Assert.Equal(2, oImport.Donnees.Tables("Eleves").Rows.Count)
             Assert.True(CBool(Membre(f, "cmdImporter").Enabled), String.Join(" | ", Messages))
 
