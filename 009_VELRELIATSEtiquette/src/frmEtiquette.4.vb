@@ -219,7 +219,7 @@ Partial Public Class frmEtiquette
         sSql &= " AND TSF_Hote.Etab_Id IN (" & [Global].Autorisation.GetListEtab() & ") "
         ' The series, range and single-person filters built above begin with AND, so they append
         ' directly after the WHERE conditions.
-        sSql &= sFiltreCarte
+        sSql &= sFiltreCarte & " "
 
         If bUsage Then
             ' The usage join gives one row per time slot, so rows are folded back to one per

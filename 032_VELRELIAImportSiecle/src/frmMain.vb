@@ -269,6 +269,13 @@ Partial Public Class frmMain
         bFichiersInitiauxPresentsEtMoinsDe4Jours = (iNbValides = 3)
     End Sub
 
+    ' Un nouveau dossier : toutes les étapes se préparent à nouveau.
+    Private Sub ClearATraiter()
+        For Each s As ConfigEtape In New ConfigEtape() {Step0, Step1, Step2}
+            s.ATraiter = True
+        Next
+    End Sub
+
     Private Sub InitialiserCochesTransferer()
         chkTransfererSoldes.Checked = True
         chkTransfererNumerosCartes.Checked = True

@@ -556,8 +556,8 @@ Public Enum Appli
     AAV = ArticleAVendre
     Clef = GestClef
     Kiosque = Kiosk
-    AccesEtab = 37
-    ACCESS_PEAGE = 38
+    AccesEtab = Acces
+    ACCESS_PEAGE = Acces
     AccesSite = 39
     Accueil = 40
     Accès = Acces
@@ -688,13 +688,16 @@ Public Enum Appli
     Light = 156
     LorbeVo = Self
     meteo = 157
-    Module_Annexe = 158
-    Module_Bail = 159
-    Module_Compta = 160
-    Module_Maintenance = 161
-    Module_Resa = 162
-    Module_Restaurant = 163
-    Module_Retard = 164
+    ' Modules des onglets de démarrage de 072 (OngletStart) : les applications de TSF_Appli que
+    ' ListAppli connaît ; Annexes (clés, photocopies, accès) et Maintenance (mise à jour de la base)
+    ' au plus proche.
+    Module_Annexe = Acces
+    Module_Bail = Bail
+    Module_Compta = DroitConstates
+    Module_Maintenance = MajBDD
+    Module_Resa = Reservation
+    Module_Restaurant = Self
+    Module_Retard = Retard
     ModuleAidePersonnalisee = Aide
     Montant = Aide
     Obligeo = 166
@@ -719,7 +722,7 @@ Public Enum Appli
     PondusPlus = 183
     Poscaf = 184
     prestation = 185
-    Pret = 186
+    Pret = GestClef
     PRO = Cafeteria
     repas = 188
     Reserv = Reservation
@@ -827,6 +830,11 @@ Public Enum Appli
     ' Modules lus par 037 Cafet (précommandes, boîtier TeamBox) ; absents de TSF_Appli, ils sont inactifs
     Precommande = 277
     TeamBox = 278
+    ' Modules lus par 034 Import : Sanitaire, les types ELRETRA (bourses, aides, revenus) ; Commercial, le tarif cafétéria de l'hôte
+    Sanitaire = DroitConstates
+    Commercial = Cafeteria
+    ' Module "Carte région" (015 TSSynchroCarteRegion)
+    SynchroCarteRegion = CarteRegion
 End Enum
 
 ''' <summary>
@@ -1257,7 +1265,7 @@ Public Enum Droit
     CarteRemplace = Gestion_CarteRemplace
     CarteSpeciale = 215
     Categorie = 216
-    ChangementEtab = 217
+    ChangementEtab = Importation_Donnees
     CJ_Bruler = 218
     CJ_Consommer = 219
     CJ_Gestion_Activite_Recette = Carte_Jetable_Encaissement
@@ -1739,6 +1747,11 @@ Public Enum Filtre
     StatVentilation = Ventilation
 End Enum
 
+' Classe de compte lue par 034 Import (GetDefaultCompte) : 4, le compte de tiers de l'hôte
+Public Enum TypeCompte
+    PERSONNEL = 4
+End Enum
+
 Public Enum Frequence
     ''' <summary>
     ''' Values 1 to 3 are parts of the day, 4 to 10 are weekdays starting on Monday, and 11 to
@@ -1960,19 +1973,32 @@ Public Enum OppositionGenererPar
     Panier = 4
 End Enum
 
-Public Enum OrdreTri
-    ASC = 0
-    DESC = 1
-    ' Noms employés par les autres parties (autre version de l'énumération)
-    Alphabetique = 2
-    Ascendant = ASC
-    Aucun = 3
-    Croissant = ASC
-    Decroissant = DESC
-    Descendant = DESC
-    Décroissant = DESC
-    None = 4
-End Enum
+' Sens de tri : son texte (ToString) est le mot SQL du sens (ASC, DESC), quel que soit le nom
+' employé par les autres parties (autre version de l'énumération).
+Public Structure OrdreTri
+    Private ReadOnly Valeur As Integer
+    Private Shared ReadOnly Noms() As String = {"ASC", "DESC", "Alphabetique", "Aucun", "None"}
+    Public Shared ReadOnly ASC As New OrdreTri(0), DESC As New OrdreTri(1), Alphabetique As New OrdreTri(2), Aucun As New OrdreTri(3), None As New OrdreTri(4)
+    Public Shared ReadOnly Ascendant As OrdreTri = ASC, Croissant As OrdreTri = ASC, Decroissant As OrdreTri = DESC, Descendant As OrdreTri = DESC, Décroissant As OrdreTri = DESC
+    Private Sub New(ByVal v As Integer)
+        Valeur = v
+    End Sub
+    Public Overrides Function ToString() As String
+        Return Noms(Valeur)
+    End Function
+    Public Shared Operator =(ByVal a As OrdreTri, ByVal b As OrdreTri) As Boolean
+        Return a.Valeur = b.Valeur
+    End Operator
+    Public Shared Operator <>(ByVal a As OrdreTri, ByVal b As OrdreTri) As Boolean
+        Return a.Valeur <> b.Valeur
+    End Operator
+    Public Shared Widening Operator CType(ByVal o As OrdreTri) As Integer
+        Return o.Valeur
+    End Operator
+    Public Shared Narrowing Operator CType(ByVal v As Integer) As OrdreTri
+        Return New OrdreTri(v)
+    End Operator
+End Structure
 
 Public Enum RappelFamille
     RemiseOrdre = 1
@@ -2200,6 +2226,8 @@ Public Enum TypeHote
     Elecom2 = Stagiaire
     HoteBoursier = Eleve
     HotePayeur = Stagiaire
+    ' 064 : les stagiaires importés par Import.exe -h Stagiaire
+    Nom = Stagiaire
     Accompagnant = 4
     ACI = 5
     Adulte = 6
@@ -2218,14 +2246,14 @@ Public Enum TypeHote
     Client = 14
     CMU = 15
     Collation = 16
-    Collectif = 17
+    Collectif = Commensal
     COM = Commensal
     Commensaux = Commensal
     Commerc = 18
     Commercial = 19
     Commerçant = 20
     Commission = 21
-    Communaute = 22
+    Communaute = Stagiaire
     Commune = 23
     Convive = 24
     CorpsDiplomatique = 25
@@ -2251,11 +2279,12 @@ Public Enum TypeHote
     Hote_Eleve = Eleve
     Hote_Stagiaire = Stagiaire
     HotelLocal = 42
-    HoteTs = 43
+    ' 034 Import : l'hôte par défaut de l'assistant et ses trois types d'hôtes (options 0, 1, 2)
+    HoteTs = Eleve
     IdentifieNonRenseigne = 44
     Inactif = 45
     Inconnu = 46
-    Individuel = 47
+    Individuel = Eleve
     Interne = 48
     Invite = 49
     Invite_BD = 50
@@ -2291,7 +2320,8 @@ Public Enum TypeHote
     Toutes = 77
     TVAPaiement = 78
     TVARemboursement = 79
-    Vide = 80
+    ' Aucun type : 072 AfficherForm ne donne pas de type à la fenêtre quand il vaut -1
+    Vide = -1
     Administratif = 81
     Cafet = 82
     Heberge = 83
@@ -2309,6 +2339,8 @@ Public Enum TypeHote
     NonPrecis = NonDefini
     Regime = 94
     Groupe = 95
+    Service = 96
+    Receptionnaire = 97
 End Enum
 
 ''' <summary>
@@ -2444,6 +2476,7 @@ Public Enum Usage
     UsageEXTRA = 98
     Visible = 99
     Visiteur = 100
+    RACHAT_FORFAIT = 101
 End Enum
 
 ''' <summary>
@@ -2544,4 +2577,12 @@ End Enum
 ''' </summary>
 Public Enum Acteur
     AutoLavage = 0
+End Enum
+
+''' <summary>
+''' Bits of TSF_ExploitSelf.ExploitSelf_Autorisations that the host record (074) reads by name. The self's
+''' configuration (078 frmSelf) sets bits 1 to 34 and none of these: they stay off.
+''' </summary>
+Public Enum ExploitSelfAutorisations
+    ReservNonModif = 35
 End Enum

@@ -52,8 +52,14 @@ Public Class FTP_Progress
         ANNULE = Cancel
         FichierInexistent = fichier_inconnu
         ERREUR_EXTENSION = 4
+        ' Noms employés par 072 TS (frmOptions, test FTP)
+        [STOP] = Cancel
+        KO = Erreur
         ERREUR_PARAMETRES = 5
         DeconnectionServeur = 6
+        ' Noms employés par 064 TSSynchroAutomatique
+        Echec_Cancel = Cancel
+        Echec_Autres = Erreur
     End Enum
 
     Private Enum SENS_ECHANGE

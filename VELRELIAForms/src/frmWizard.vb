@@ -45,17 +45,22 @@ Public Class NextEventArgs
 End Class
 
 ''' <summary>
-''' Une étape de l'assistant : le titre, la description et l'image de son bandeau (appliqués par
-''' frmWizard.ListEtapes), et ATraiter, que l'assistant dérivé lève quand l'étape doit refaire son
-''' travail (une donnée dont elle dépend a changé) et baisse une fois ce travail fait.
+''' L'ErrorProvider des assistants. Sous Mono, placer l'icône d'une page d'onglet échoue (« Not a
+''' child control » : une TabControl ne prend que des pages) : l'alignement de l'icône d'une page
+''' est alors sans effet.
 ''' </summary>
-Public Class ConfigEtape
-    Public TitreTexte As String = ""
-    Public DescriptionTexte As String = ""
-    Public TitreVisible As Boolean = True
-    Public DescriptionVisible As Boolean = True
-    Public ImageVisible As Boolean = True
-    Public ATraiter As Boolean = True
+Public Class ErrorProviderAssistant
+    Inherits ErrorProvider
+
+    Public Sub New(ByVal container As System.ComponentModel.IContainer)
+        MyBase.New(container)
+    End Sub
+
+    Public Shadows Sub SetIconAlignment(ByVal control As Control, ByVal value As ErrorIconAlignment)
+        If TypeOf control.Parent Is TabControl Then Exit Sub
+        MyBase.SetIconAlignment(control, value)
+    End Sub
+
 End Class
 
 ''' <summary>
@@ -80,7 +85,6 @@ Public Class frmWizard
     Private _ProgressBar As VELRELIA.ControlsLook.TS_StatusProgressBar
     Private _Titres(), _Descriptions() As Label
     Private _Images() As Infragistics.Win.UltraWinEditors.UltraPictureBox
-    Private _Etapes As New ArrayList
 
     Protected components As System.ComponentModel.IContainer
     Protected Friend WithEvents tabControl As UltraTabControl
@@ -96,7 +100,7 @@ Public Class frmWizard
     Protected Friend WithEvents lblDescription0, lblDescription1, lblDescription2, lblDescription3, lblDescription4, lblDescription5, lblDescription6, _
         lblDescription7, lblDescription8, lblDescription9, lblDescription10, lblDescription11, lblDescription12 As Label
     Protected Friend WithEvents cmdAide, cmdPrecedent, cmdSuivant, cmdTermine, cmdAnnuler As Button
-    Protected Friend WithEvents ErrorProvider As ErrorProvider
+    Protected Friend WithEvents ErrorProvider As ErrorProviderAssistant
     Private pnlBoutons As Panel
     Private StatusBar As UltraStatusBar
 
@@ -107,7 +111,7 @@ Public Class frmWizard
         pnlBoutons = New Panel
         StatusBar = New UltraStatusBar
         PanelLogo = New Panel
-        ErrorProvider = New ErrorProvider(components)
+        ErrorProvider = New ErrorProviderAssistant(components)
         Me.SuspendLayout()
 
         ' Les pages des étapes, sans onglets visibles : on passe de l'une à l'autre par les boutons.
@@ -218,6 +222,16 @@ Public Class frmWizard
         End Set
     End Property
 
+    ''' <summary>Le bouton Précédent est actif.</summary>
+    Public Property EnabledPrecedent() As Boolean
+        Get
+            Return cmdPrecedent.Enabled
+        End Get
+        Set(ByVal value As Boolean)
+            cmdPrecedent.Enabled = value
+        End Set
+    End Property
+
     ''' <summary>Le texte de la barre d'état.</summary>
     Public Property StatusBarTexte() As String
         Get
@@ -236,12 +250,8 @@ Public Class frmWizard
     End Property
 
     ''' <summary>Les étapes (ConfigEtape, dans l'ordre) : chacune donne son bandeau à sa page ; l'assistant repart de la première.</summary>
-    Public Property ListEtapes() As ArrayList
-        Get
-            Return _Etapes
-        End Get
+    Public WriteOnly Property ListEtapes() As ArrayList
         Set(ByVal value As ArrayList)
-            _Etapes = value
             For i As Integer = 0 To Math.Min(value.Count, NB_ETAPES) - 1
                 Dim Etape As ConfigEtape = value(i)
                 _Titres(i).Text = Etape.TitreTexte
@@ -254,13 +264,6 @@ Public Class frmWizard
             InitStep()
         End Set
     End Property
-
-    ''' <summary>Toutes les étapes sont à refaire (la source des données a changé).</summary>
-    Public Sub ClearATraiter()
-        For Each Etape As ConfigEtape In _Etapes
-            Etape.ATraiter = True
-        Next
-    End Sub
 
 #End Region
 

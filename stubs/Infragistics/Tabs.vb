@@ -8,6 +8,9 @@ Namespace Infragistics.Win.UltraWinTabControl
 
         Private _init As Boolean
 
+        ''' <summary>Marges des pages (style seul).</summary>
+        Public ReadOnly Property TabPageMargins As New Infragistics.Win.UltraWinStatusBar.UIElementMargins()
+
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
             _init = True
         End Sub
@@ -15,6 +18,7 @@ Namespace Infragistics.Win.UltraWinTabControl
         Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
             _init = False
             _precedent = SelectedTab
+            PoserControlesPartages()
         End Sub
 
         Public Property UseHotTracking As DefaultableBoolean
@@ -77,7 +81,6 @@ Namespace Infragistics.Win.UltraWinTabControl
         Public Property ScrollButtons As UltraWinTabs.TabScrollButtons
         Public Property TabsPerRow As Integer
         Public Property MinTabWidth As Integer
-        Public ReadOnly Property TabPageMargins As New TabMargins()
         Public Property ShowTabListButton As DefaultableBoolean
         Public Property InterTabSpacing As DefaultableInteger
         Public Property ImageList As ImageList
@@ -117,12 +120,6 @@ Namespace Infragistics.Win.UltraWinTabControl
                     If p.Tab Is Nothing OrElse Not _tc.Tabs.Contains(p.Tab) Then Return
                 End If
                 If TypeOf value Is TabPage Then MyBase.Add(value)
-            End Sub
-
-            ' Only pages enter the control: the icon an ErrorProvider puts beside a page
-            ' (SetIconAlignment on it) is left out, and so is its place.
-            Public Overrides Sub SetChildIndex(ByVal child As Control, ByVal newIndex As Integer)
-                If Contains(child) Then MyBase.SetChildIndex(child, newIndex)
             End Sub
         End Class
 
@@ -189,7 +186,17 @@ Namespace Infragistics.Win.UltraWinTabControl
             If Not _enConstruction Then SignalerChangement()
         End Sub
 
+        ''' <summary>The shared controls stand on the selected page, as they do on every page.</summary>
+        Private Sub PoserControlesPartages()
+            Dim t As UltraTab = SelectedTab
+            If t Is Nothing OrElse t.TabPage Is Nothing Then Return
+            For Each c As Control In SharedControls
+                If c.Parent IsNot t.TabPage Then t.TabPage.Controls.Add(c)
+            Next
+        End Sub
+
         Private Sub SignalerChangement()
+            PoserControlesPartages()
             Dim t As UltraTab = SelectedTab
             If t Is _precedent Then Return
             Dim p As UltraTab = _precedent
@@ -465,9 +472,4 @@ Namespace Infragistics.Win.UltraWinTabControl
     Public Delegate Sub SelectedTabChangedEventHandler(ByVal sender As Object, ByVal e As SelectedTabChangedEventArgs)
     Public Delegate Sub ActiveTabChangedEventHandler(ByVal sender As Object, ByVal e As ActiveTabChangedEventArgs)
     Public Delegate Sub PerformingActionEventHandler(ByVal sender As Object, ByVal e As PerformingActionEventArgs)
-
-    ''' <summary>Les marges des pages d'un UltraTabControl : un réglage de style, sans effet ici.</summary>
-    Public Class TabMargins
-        Public Property ForceSerialization As Boolean
-    End Class
 End Namespace

@@ -46,6 +46,13 @@ Namespace Infragistics.Win.UltraWinGrid
             Invalidate()
         End Sub
 
+        ' Between BeginUpdate and EndUpdate the grid is not painted (a treatment's thread may be
+        ' binding it meanwhile).
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            If _miseAJour > 0 Then Exit Sub
+            MyBase.OnPaint(e)
+        End Sub
+
         Public Function GetRow(ByVal child As ChildRow) As UltraGridRow
             Dim r As RowsCollection = Rows
             If r.Count = 0 Then Return Nothing
@@ -212,6 +219,11 @@ Namespace Infragistics.Win.UltraWinGrid
         End Sub
 
         Private Sub Lier()
+            ' A treatment's thread (StartTraitement) binds the grid on the window's thread.
+            If IsHandleCreated AndAlso InvokeRequired Then
+                Invoke(New MethodInvoker(AddressOf Lier))
+                Exit Sub
+            End If
             _liaisonFaite = False
             _filtrees.Clear()
             Dim src As Object = _dataSource
@@ -605,6 +617,9 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public ReadOnly Property DataChanged As Boolean
             Get
+                ' a row of a child band: its row of the child table was changed
+                Dim dr As DataRow = TryCast(_listObject, DataRow)
+                If _ligne Is Nothing AndAlso dr IsNot Nothing Then Return dr.RowState = DataRowState.Modified OrElse dr.RowState = DataRowState.Added
                 If _ligne Is Nothing Then Return False
                 Dim drv As DataRowView = TryCast(_ligne.DataBoundItem, DataRowView)
                 If drv IsNot Nothing AndAlso (drv.IsEdit OrElse drv.IsNew OrElse drv.Row.RowState = DataRowState.Modified OrElse drv.Row.RowState = DataRowState.Added) Then Return True
@@ -961,7 +976,9 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public Function Delete(ByVal displayPrompt As Boolean) As Boolean
             If _ligne Is Nothing OrElse _ligne.Index < 0 OrElse _ligne.IsNewRow Then Return False
-            _grid.Rows.Lignes.Remove(_ligne)
+            ' a bound row leaves its list, and the grid follows (Mono's grid would only drop its own row)
+            Dim drv As DataRowView = TryCast(_ligne.DataBoundItem, DataRowView)
+            If drv IsNot Nothing Then drv.Delete() Else _grid.Rows.Lignes.Remove(_ligne)
             Return True
         End Function
 
