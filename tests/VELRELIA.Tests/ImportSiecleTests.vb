@@ -144,14 +144,13 @@ Public Class ImportSiecleTests
                               "DELETE FROM TSF_EtabInfos WHERE EtabInfos_Id = 990320")
     End Sub
 
-    ' Un élève nouveau est créé dans sa division (créée elle aussi), avec son responsable et son
-    ' régime ; l'élève déjà connu (même numéro Siècle, même date de naissance) est mis à jour ; le
-    ' rapport de l'import est enregistré et « Imports précédents » le montre.
-    <Fact>
-    Public Sub ImportCreeEtMetAJourLesEleves()
+    ''' <summary>
+    ''' L'établissement de l'essai (dans la configuration que le programme charge à son départ), sa
+    ''' qualité ZZDP032 avec son tarif, et un élève déjà connu : ZZSIECLEB Hugues, numéro Siècle 902.
+    ''' </summary>
+    Private Shared Sub Preparer()
         ModulesTests.Demarrer()
         Nettoyer()
-        ' L'établissement de l'essai, dans la configuration que le programme charge à son départ.
         ModulesTests.Executer("INSERT INTO TSF_EtabInfos (EtabInfos_Id, EtabInfos_Num_Etab) VALUES (990320, '0320320Z')", _
                               "INSERT INTO TSF_Etab (Etab_Id, EtabInfos_Id, Etab_Nom) VALUES (990320, 990320, 'ZZ Collège Siècle')", _
                               "INSERT INTO TSF_EtabConfig (EtabConfig_Id, Etab_Id, EtabConfig_J_Ouvres) VALUES (990320, 990320, 62)")
@@ -163,6 +162,14 @@ Public Class ImportSiecleTests
                               "INSERT INTO TSF_Hote (Hote_Id, Etab_Id, HoteInfos_Id, Regime_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre, Hote_Naissance) VALUES (990321, 990320, 990321, 990322, 0, 0, 'ZZSIECLEB', 'Hugues', '2013-02-01')", _
                               "INSERT INTO TSF_HoteProfil (HoteProfil_Id, Hote_Id) VALUES (990321, 990321)", _
                               "INSERT INTO TSC_HoteSepa (HoteSepa_Id, Hote_Id) VALUES (990321, 990321)")
+    End Sub
+
+    ' Un élève nouveau est créé dans sa division (créée elle aussi), avec son responsable et son
+    ' régime ; l'élève déjà connu (même numéro Siècle, même date de naissance) est mis à jour ; le
+    ' rapport de l'import est enregistré et « Imports précédents » le montre.
+    <Fact>
+    Public Sub ImportCreeEtMetAJourLesEleves()
+        Preparer()
         Dim Dossier As String = Exports(New String() {"ZZSIECLEA", "Léa", "ZZ032000001", "6ZZA", "ZZDP032"}, _
                                         New String() {"ZZSIECLEB", "Hugo", "ZZ032000002", "6ZZA", "ZZDP032"})
         Dim Messages As New List(Of String)
@@ -195,6 +202,40 @@ Public Class ImportSiecleTests
             Assert.Contains("Fichier des élèves : " & Dossier, Texte)
             Assert.Contains("Fiches ajoutées : 1", Texte)
             fp.Close()
+        Finally
+            t.Stop()
+            If f IsNot Nothing Then f.Dispose()
+            Nettoyer()
+            Directory.Delete(Dossier, True)
+        End Try
+    End Sub
+
+    ' Deux fiches LorbeVo pour un élève de Siècle (même numéro, même date de naissance) : l'anomalie
+    ' est listée (la liste s'ouvre à l'étape 2) et l'import laisse l'élève et les deux fiches.
+    <Fact>
+    Public Sub AnomalieLaisseLEleveHorsDeLImport()
+        Preparer()
+        ModulesTests.Executer("INSERT INTO TSF_HoteInfos (HoteInfos_Id, HoteInfos_Elenoet) VALUES (990324, '902')", _
+                              "INSERT INTO TSF_Hote (Hote_Id, Etab_Id, HoteInfos_Id, Regime_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre, Hote_Naissance) VALUES (990324, 990320, 990324, 990322, 0, 0, 'ZZSIECLEB', 'Hubert', '2013-02-01')", _
+                              "INSERT INTO TSF_HoteProfil (HoteProfil_Id, Hote_Id) VALUES (990324, 990324)")
+        Dim Dossier As String = Exports(New String() {"ZZSIECLEA", "Léa", "ZZ032000001", "6ZZA", "ZZDP032"}, _
+                                        New String() {"ZZSIECLEB", "Hugo", "ZZ032000002", "6ZZA", "ZZDP032"})
+        Dim Messages As New List(Of String)
+        Dim t As Timer = Repondre(Messages)
+        Dim f As frmMain = Nothing
+        Try
+            f = Assistant(Dossier, Messages)
+            Dim oImport As ImportDataSiecle = Import()
+            Assert.Contains("frmAfficherAnomalies", Messages)
+            Assert.Equal(1, oImport.DataSetHotesNonTraites.Tables("HotesNonTraites").Rows.Count)
+            Assert.Equal(2, oImport.DataSetHotesNonTraites.Tables("Doublon").Rows.Count)
+            Assert.True(CBool(Membre(f, "cmdHotesNonTraites").Visible))
+
+            Assert.True(oImport.ImporterEleves(), String.Join(" | ", Messages))
+            Assert.Equal("Hugues", ModulesTests.Valeur("SELECT Hote_Elepre FROM TSF_Hote WHERE Hote_Id = 990321"))
+            Assert.Equal("Hubert", ModulesTests.Valeur("SELECT Hote_Elepre FROM TSF_Hote WHERE Hote_Id = 990324"))
+            Assert.Equal(2L, ModulesTests.Valeur("SELECT COUNT(*) FROM TSF_Hote WHERE Hote_Elenom = 'ZZSIECLEB'"))
+            Assert.Equal(1L, ModulesTests.Valeur("SELECT COUNT(*) FROM TSF_Hote WHERE Hote_Elenom = 'ZZSIECLEA'"))
         Finally
             t.Stop()
             If f IsNot Nothing Then f.Dispose()
