@@ -182,10 +182,15 @@ Public Class ImportSiecleTests
             Assert.Equal(2, oImport.Donnees.Tables("Eleves").Rows.Count)
             Assert.True(CBool(Membre(f, "cmdImporter").Enabled), String.Join(" | ", Messages))
 
-            ' cmdImporter : l'import (après la sauvegarde de la base, laissée ici), puis son rapport.
+            ' cmdImporter : l'import (après la sauvegarde de la base, laissée ici), puis son rapport
+            ' (frmRapport, l'événement, le rapport enregistré), comme AfficherRapportImport le fait.
             Variables.Rapport.Clear()
             Assert.True(oImport.ImporterEleves(), String.Join(" | ", Messages))
-            oImport.EnregistrerRapportImport()
+            GetType(frmMain).Assembly.GetType("VELRELIA.ImportSiecle.modFunctions").GetMethod("AfficherRapportImport").Invoke(Nothing, New Object() {True})
+            Application.DoEvents()
+            Dim Rapport As Form = Application.OpenForms.Cast(Of Form).First(Function(fr) fr.GetType.Name = "frmRapport")
+            Assert.Contains("Fiches ajoutées : 1", CType(Membre(Rapport, "rtbRapport"), RichTextBox).Text)
+            Rapport.Close()
 
             Assert.Equal("ZZSIECLEA", ModulesTests.Valeur("SELECT Hote_Elenom FROM TSF_Hote H JOIN TSF_HoteInfos I ON I.HoteInfos_Id = H.HoteInfos_Id WHERE HoteInfos_Ine = 'ZZ032000001'"))
             Assert.Equal("6ZZA", ModulesTests.Valeur("SELECT Division_Divcod FROM TSF_Hote H JOIN TSF_Division D ON D.Division_Id = H.Division_Id WHERE Hote_Elenom = 'ZZSIECLEA'"))
