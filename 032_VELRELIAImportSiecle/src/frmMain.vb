@@ -269,6 +269,13 @@ Partial Public Class frmMain
         bFichiersInitiauxPresentsEtMoinsDe4Jours = (iNbValides = 3)
     End Sub
 
+    ' Un nouveau dossier : toutes les étapes se préparent à nouveau.
+    Private Sub ClearATraiter()
+        For Each s As ConfigEtape In New ConfigEtape() {Step0, Step1, Step2}
+            s.ATraiter = True
+        Next
+    End Sub
+
     Private Sub InitialiserCochesTransferer()
         chkTransfererSoldes.Checked = True
         chkTransfererNumerosCartes.Checked = True
@@ -305,7 +312,7 @@ Partial Public Class frmMain
 
     Private Sub RechercherFichiersPotentiels()
         Dim sNomUtilisateur As String = My.User.Name
-        Dim fiPlusRecent As IO.FileInfo
+        Dim fiPlusRecent As System.IO.FileInfo
 
         ' If My.User.Name is empty, the Windows user name is used instead.
         If sNomUtilisateur.Length = 0 Then
@@ -334,8 +341,8 @@ Partial Public Class frmMain
 
     Private Sub MettreAJourFichierLePlusRecent(ByVal sRepertoire As String, _
                                                ByVal sPattern As String, _
-                                               ByRef fichierPlusRecent As IO.FileInfo)
-        Dim fichierTeste As IO.FileInfo
+                                               ByRef fichierPlusRecent As System.IO.FileInfo)
+        Dim fichierTeste As System.IO.FileInfo
 
         fichierTeste = oImport.GetFichierLePlusRecentDansRepertoire(sRepertoire, sPattern)
 

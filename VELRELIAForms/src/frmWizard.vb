@@ -83,6 +83,8 @@ Public Class frmWizard
     Private _EtapeEnCours As Integer = 0
     Private _Historique As New Stack(Of Integer)
     Private _ProgressBar As VELRELIA.ControlsLook.TS_StatusProgressBar
+    Private _Titres(), _Descriptions() As Label
+    Private _Images() As Infragistics.Win.UltraWinEditors.UltraPictureBox
 
     Protected components As System.ComponentModel.IContainer
     Protected Friend WithEvents tabControl As UltraTabControl
@@ -143,6 +145,7 @@ Public Class frmWizard
         tabPageControl4 = Pages(4) : tabPageControl5 = Pages(5) : tabPageControl6 = Pages(6) : tabPageControl7 = Pages(7)
         tabPageControl8 = Pages(8) : tabPageControl9 = Pages(9) : tabPageControl10 = Pages(10) : tabPageControl11 = Pages(11)
         tabPageControl12 = Pages(12)
+        _Titres = Titres : _Descriptions = Descriptions : _Images = Images
         Panel0 = Bandeaux(0) : Panel1 = Bandeaux(1) : Panel2 = Bandeaux(2) : Panel3 = Bandeaux(3) : Panel4 = Bandeaux(4)
         Panel5 = Bandeaux(5) : Panel6 = Bandeaux(6) : Panel7 = Bandeaux(7) : Panel8 = Bandeaux(8) : Panel9 = Bandeaux(9)
         Panel10 = Bandeaux(10) : Panel11 = Bandeaux(11) : Panel12 = Bandeaux(12)
@@ -160,22 +163,24 @@ Public Class frmWizard
         lblDescription9 = Descriptions(9) : lblDescription10 = Descriptions(10) : lblDescription11 = Descriptions(11)
         lblDescription12 = Descriptions(12)
 
-        ' Les boutons de l'assistant.
+        ' Les boutons de l'assistant, sur la fenêtre même (les assistants dérivés les ordonnent
+        ' parmi ses contrôles), devant la bande pnlBoutons au-dessus de la barre d'état.
         pnlBoutons.Dock = DockStyle.Bottom
         pnlBoutons.Height = 40
-        cmdAide = New Button With {.Text = "&Aide", .Location = New Point(8, 7), .Size = New Size(84, 26)}
-        cmdPrecedent = New Button With {.Text = "< &Précédent", .Size = New Size(92, 26), .Anchor = AnchorStyles.Top Or AnchorStyles.Right}
-        cmdSuivant = New Button With {.Text = "&Suivant >", .Size = New Size(92, 26), .Anchor = AnchorStyles.Top Or AnchorStyles.Right}
-        cmdTermine = New Button With {.Text = "&Terminer", .Size = New Size(92, 26), .Anchor = AnchorStyles.Top Or AnchorStyles.Right}
-        cmdAnnuler = New Button With {.Text = "A&nnuler", .Size = New Size(92, 26), .Anchor = AnchorStyles.Top Or AnchorStyles.Right}
+        Dim y As Integer = 500 - StatusBar.Height - pnlBoutons.Height + 7
+        cmdAide = New Button With {.Text = "&Aide", .Location = New Point(8, y), .Size = New Size(84, 26), .Anchor = AnchorStyles.Bottom Or AnchorStyles.Left}
+        cmdPrecedent = New Button With {.Text = "< &Précédent", .Size = New Size(92, 26), .Anchor = AnchorStyles.Bottom Or AnchorStyles.Right}
+        cmdSuivant = New Button With {.Text = "&Suivant >", .Size = New Size(92, 26), .Anchor = AnchorStyles.Bottom Or AnchorStyles.Right}
+        cmdTermine = New Button With {.Text = "&Terminer", .Size = New Size(92, 26), .Anchor = AnchorStyles.Bottom Or AnchorStyles.Right}
+        cmdAnnuler = New Button With {.Text = "A&nnuler", .Size = New Size(92, 26), .Anchor = AnchorStyles.Bottom Or AnchorStyles.Right}
         pnlBoutons.Width = 720
         Dim x As Integer = pnlBoutons.Width - 8
         For Each b As Button In New Button() {cmdAnnuler, cmdTermine, cmdSuivant, cmdPrecedent}
             x -= b.Width
-            b.Location = New Point(x, 7)
+            b.Location = New Point(x, y)
             x -= 6
         Next
-        pnlBoutons.Controls.AddRange(New Control() {cmdAide, cmdPrecedent, cmdSuivant, cmdTermine, cmdAnnuler})
+        Me.Controls.AddRange(New Control() {cmdAide, cmdPrecedent, cmdSuivant, cmdTermine, cmdAnnuler})
 
         ' La barre d'état : un texte et la progression des traitements.
         Dim PanelTexte As New UltraStatusPanel With {.Key = "Texte", .SizingMode = PanelSizingMode.Spring, .Style = PanelStyle.Text}
@@ -242,6 +247,22 @@ Public Class frmWizard
         Get
             Return _ProgressBar
         End Get
+    End Property
+
+    ''' <summary>Les étapes (ConfigEtape, dans l'ordre) : chacune donne son bandeau à sa page ; l'assistant repart de la première.</summary>
+    Public WriteOnly Property ListEtapes() As ArrayList
+        Set(ByVal value As ArrayList)
+            For i As Integer = 0 To Math.Min(value.Count, NB_ETAPES) - 1
+                Dim Etape As ConfigEtape = value(i)
+                _Titres(i).Text = Etape.TitreTexte
+                _Titres(i).Visible = Etape.TitreVisible
+                _Descriptions(i).Text = Etape.DescriptionTexte
+                _Descriptions(i).Visible = Etape.DescriptionVisible
+                _Images(i).Visible = Etape.ImageVisible
+            Next
+            ' Les étapes posées, l'assistant part de la première (EtapeN règle ses boutons).
+            InitStep()
+        End Set
     End Property
 
 #End Region
