@@ -177,7 +177,6 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Event AfterEnterEditMode As EventHandler
         Public Event BeforeEnterEditMode As CancelEventHandler
         Public Event AfterRowInsert As RowEventHandler
-        Public Event BeforeCellListDropDown As CancelableCellEventHandler
 
         Public Sub New()
             AllowUserToAddRows = False
@@ -470,16 +469,9 @@ Namespace Infragistics.Win.UltraWinGrid
             AddHandler cb.DropDown, AddressOf ListeOuverte
             RemoveHandler cb.DropDownClosed, AddressOf ListeFermee
             AddHandler cb.DropDownClosed, AddressOf ListeFermee
-            RemoveHandler cb.DropDown, AddressOf ListeOuverte
-            AddHandler cb.DropDown, AddressOf ListeOuverte
         End Sub
 
         ''' <summary>The list of a cell opening (a list column being edited).</summary>
-        Private Sub ListeOuverte(ByVal sender As Object, ByVal e As EventArgs)
-            If CurrentCell Is Nothing Then Return
-            RaiseEvent BeforeCellListDropDown(Me, New CancelableCellEventArgs(Cellule(CurrentCell.RowIndex, CurrentCell.ColumnIndex)))
-        End Sub
-
         Private Sub ListeOuverte(ByVal sender As Object, ByVal e As EventArgs)
             If CurrentCell Is Nothing Then Return
             RaiseEvent BeforeCellListDropDown(Me, New CancelableCellEventArgs(Cellule(CurrentCell.RowIndex, CurrentCell.ColumnIndex)))
