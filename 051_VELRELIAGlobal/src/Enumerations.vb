@@ -2270,7 +2270,7 @@ Public Enum TypeHote
     HoteTs = 43
     IdentifieNonRenseigne = 44
     Inactif = 45
-    Inconnu = 46
+    Inconnu = Vide
     Individuel = 47
     Interne = 48
     Invite = 49
