@@ -79,6 +79,10 @@ INSERT INTO tsf_appli (appli_id, appli_lib) VALUES
   (26, 'Sauvegarde en ligne'), (27, 'ArticleAVendre'), (28, 'Sauvegarde bio'), (29, 'OMT LVS'),
   (30, 'Impression carte'), (31, 'Charlemagne'), (32, 'Carte région'), (33, 'Espace numérique'),
   (34, 'Spécif collectivités');
+-- Applications read through ListAppli by the module windows (Appli.Audoir, fEnfant,
+-- KIOSK_PRESTATIONSPONCTUELLE, SP, TSHotel), not installed.
+INSERT INTO tsf_appli (appli_id, appli_lib) VALUES
+  (70, 'Audoir'), (123, 'Enfant'), (145, 'Prestations ponct.'), (203, 'SP'), (238, 'Hôtel');
 
 -- One establishment and its configurations (InitEtab reads them per Etab_Id).
 INSERT INTO tsf_etabinfos (etabinfos_id, etabinfos_ville, etabinfos_num_etab, etabinfos_zone, etabinfos_code_2p5)
