@@ -19,6 +19,7 @@ Public Class TS_SelectGrid
         MoyPaiement = ModePaiement
         ModePaiementEncaissement = ModePaiement
         grpCompteEncaissPaiement = ModePaiement
+        TypeSelect = ModePaiement
         Compte_Debit = Compte
         CompteCredit = Compte
         COMPTEETAB = Compte
@@ -29,8 +30,7 @@ Public Class TS_SelectGrid
         EditionSource = Source
         AideSource = SourceAide
         ' Listes dont aucun appelant ne dit la table
-        TypeSelect = 100
-        Liste_Prelev
+        Liste_Prelev = 101
         gridEditionContentieuxPeriode
         EditionSubventionCaisse
         EditionFondDotation_BoursePart
