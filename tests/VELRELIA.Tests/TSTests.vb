@@ -191,4 +191,31 @@ Public Class TSTests
         End Try
     End Sub
 
+    ' Les menus ouvrent les fenêtres des modules (AfficherForm) sans erreur : une fenêtre par groupe
+    ' où une entrée échouait (074 les messages, 062 le bulletin et la fiche de quittance, 078 le
+    ' transfert de repas en boîte modale).
+    <Fact>
+    Public Sub MenusOuvrentLesFenetresDesModules()
+        ConfigTS()
+        Dim Messages As New List(Of String)
+        Dim Erreurs As New List(Of String)
+        Dim h As Threading.ThreadExceptionEventHandler = Sub(s, ev) Erreurs.Add(ev.Exception.Message)
+        Dim f As New TS.frmMain
+        AddHandler Application.ThreadException, h
+        Try
+            Using t As Timer = ModulesTests.FermerBoites(Messages)
+                f.InitMenu()
+                For Each Cle As String In {"mnuFichierMessage", "mnuEditBE", "mnuEditFQE", "mnuSpecialTransfertRepas"}
+                    f.MenuTS_ToolClick(f.MenuTS, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(f.MenuTS.Tools(Cle), Nothing))
+                    Application.DoEvents()
+                Next
+            End Using
+            Assert.Equal({"frmTransfertRepas"}, Messages.Concat(Erreurs).ToArray)
+            Assert.Equal({"frmBE", "frmFQE", "frmMessage"}, f.MdiChildren.Select(Function(c) c.GetType.Name).OrderBy(Function(n) n).ToArray)
+        Finally
+            RemoveHandler Application.ThreadException, h
+            f.Dispose()
+        End Try
+    End Sub
+
 End Class
