@@ -19,7 +19,8 @@ Namespace Infragistics.Win
 
         Public Sub New(ByVal dataValue As Object, ByVal displayText As String)
             Me.DataValue = dataValue
-            Me.DisplayText = displayText
+            ' With no text given, the item shows its value, as the original does.
+            Me.DisplayText = If(displayText, dataValue?.ToString())
         End Sub
 
         Public ReadOnly Property Index As Integer
