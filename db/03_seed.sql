@@ -93,7 +93,8 @@ INSERT INTO tsf_etabconfig (etabconfig_id, etab_id, etabconfig_look_vacances, et
   etabconfig_carte2_use, etabconfig_j_ouvres, etabconfig_save_anomalie)
 VALUES (1, 1, false, 'Z', false, 365, false, false, 31, false);
 -- Its accounting numbers and signatures (BE, FQE, invoices, BFM), read by the TSCompta editions.
-INSERT INTO tsc_etabcompta (etabcompta_id, etab_id) VALUES (1, 1);
+INSERT INTO tsc_etabcompta (etabcompta_id, etab_id, etabcompta_num_be, etabcompta_num_fqe, etabcompta_num_fact, etabcompta_num_bfm)
+VALUES (1, 1, 0, 0, 0, 0);
 INSERT INTO zzz_codagecarte (codagecarte_id, codagecarte_codage, codagecarte_debut, codagecarte_fin, etab_id)
 VALUES (1, 'Z', '00000001', '99999999', 1);
 INSERT INTO tsf_exploitself (exploitself_id, etab_id, exploitself_autorisations, exploitself_nbmulti_elv_arg,
