@@ -192,7 +192,7 @@ Public Class TSTests
     End Sub
 
     ' Les menus ouvrent les fenêtres des modules (AfficherForm) sans erreur : une fenêtre par groupe
-    ' où une entrée échouait (074 les messages, 062 le bulletin et la fiche de quittance, 078 le
+    ' où une entrée échouait (074 les messages, 062 le BE et la FQE, 078 le
     ' transfert de repas en boîte modale).
     <Fact>
     Public Sub MenusOuvrentLesFenetresDesModules()
