@@ -81,6 +81,10 @@ INSERT INTO tsf_appli (appli_id, appli_lib) VALUES
   (34, 'Spécif collectivités');
 -- Modules that 034 Import reads by their enum number (Accueil, diabetes record, PondusPlus, VIP): inactive, as no key unlocks them.
 INSERT INTO tsf_appli (appli_id, appli_lib) VALUES (40, 'Accueil'), (110, 'Diabète'), (183, 'PondusPlus'), (264, 'VIP');
+-- Applications read through ListAppli by the module windows (Appli.Audoir, fEnfant,
+-- KIOSK_PRESTATIONSPONCTUELLE, SP, TSHotel), not installed.
+INSERT INTO tsf_appli (appli_id, appli_lib) VALUES
+  (70, 'Audoir'), (123, 'Enfant'), (145, 'Prestations ponct.'), (203, 'SP'), (238, 'Hôtel');
 
 -- One establishment and its configurations (InitEtab reads them per Etab_Id).
 INSERT INTO tsf_etabinfos (etabinfos_id, etabinfos_ville, etabinfos_num_etab, etabinfos_zone, etabinfos_code_2p5)
@@ -90,6 +94,9 @@ INSERT INTO tsf_etabconfig (etabconfig_id, etab_id, etabconfig_look_vacances, et
   etabconfig_save_tentative, etabconfig_nb_jours_archive, etabconfig_codage_multi,
   etabconfig_carte2_use, etabconfig_j_ouvres, etabconfig_save_anomalie)
 VALUES (1, 1, false, 'Z', false, 365, false, false, 31, false);
+-- Its accounting numbers and signatures (BE, FQE, invoices, BFM), read by the TSCompta editions.
+INSERT INTO tsc_etabcompta (etabcompta_id, etab_id, etabcompta_num_be, etabcompta_num_fqe, etabcompta_num_fact, etabcompta_num_bfm)
+VALUES (1, 1, 0, 0, 0, 0);
 INSERT INTO zzz_codagecarte (codagecarte_id, codagecarte_codage, codagecarte_debut, codagecarte_fin, etab_id)
 VALUES (1, 'Z', '00000001', '99999999', 1);
 INSERT INTO tsf_exploitself (exploitself_id, etab_id, exploitself_autorisations, exploitself_nbmulti_elv_arg,

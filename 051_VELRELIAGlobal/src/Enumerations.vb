@@ -2285,7 +2285,7 @@ Public Enum TypeHote
     HoteTs = Eleve
     IdentifieNonRenseigne = 44
     Inactif = 45
-    Inconnu = 46
+    Inconnu = Vide
     Individuel = Eleve
     Interne = 48
     Invite = 49
