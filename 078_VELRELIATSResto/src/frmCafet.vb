@@ -34,6 +34,13 @@ Partial Public Class frmCafet
 
 #Region " Code généré par le Concepteur Windows Form "
 
+    Public Sub New()
+        MyBase.New()
+
+        'Cet appel est requis par le Concepteur Windows Form.
+        InitializeComponent()
+    End Sub
+
     'REMARQUE : la procédure suivante est requise par le Concepteur Windows Form.
     'Elle peut être modifiée à l'aide du Concepteur Windows Form.  
     'Ne la modifiez pas à l'aide de l'éditeur de code.

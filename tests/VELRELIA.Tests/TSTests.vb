@@ -193,7 +193,7 @@ Public Class TSTests
 
     ' Les menus ouvrent les fenêtres des modules (AfficherForm) sans erreur : une fenêtre par groupe
     ' où une entrée échouait (074 les messages, 062 le BE et la FQE, 078 le
-    ' transfert de repas en boîte modale).
+    ' transfert de repas en boîte modale et la cafétéria, module acquis).
     <Fact>
     Public Sub MenusOuvrentLesFenetresDesModules()
         ConfigTS()
@@ -201,19 +201,23 @@ Public Class TSTests
         Dim Erreurs As New List(Of String)
         Dim h As Threading.ThreadExceptionEventHandler = Sub(s, ev) Erreurs.Add(ev.Exception.Message)
         Dim f As New TS.frmMain
+        Dim Cafet = Variables.ListAppli(TypeAppli.Cafeteria)
+        Dim Azip As String = Cafet.Appli_Azip
+        Cafet.Appli_Azip = "CAFET"
         AddHandler Application.ThreadException, h
         Try
             Using t As Timer = ModulesTests.FermerBoites(Messages)
                 f.InitMenu()
-                For Each Cle As String In {"mnuFichierMessage", "mnuEditBE", "mnuEditFQE", "mnuSpecialTransfertRepas"}
+                For Each Cle As String In {"mnuFichierMessage", "mnuEditBE", "mnuEditFQE", "mnuSpecialTransfertRepas", "mnuModuleCafet"}
                     f.MenuTS_ToolClick(f.MenuTS, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(f.MenuTS.Tools(Cle), Nothing))
                     Application.DoEvents()
                 Next
             End Using
             Assert.Equal({"frmTransfertRepas"}, Messages.Concat(Erreurs).ToArray)
-            Assert.Equal({"frmBE", "frmFQE", "frmMessage"}, f.MdiChildren.Select(Function(c) c.GetType.Name).OrderBy(Function(n) n).ToArray)
+            Assert.Equal({"frmBE", "frmCafet", "frmFQE", "frmMessage"}, f.MdiChildren.Select(Function(c) c.GetType.Name).OrderBy(Function(n) n).ToArray)
         Finally
             RemoveHandler Application.ThreadException, h
+            Cafet.Appli_Azip = Azip
             f.Dispose()
         End Try
     End Sub
