@@ -8,7 +8,7 @@ Imports VELRELIA.Edition
 Partial Public Class frmCafet
     Inherits VELRELIA.Forms.FormTS
 #Region "Declaration"
-    Private rmMessage As System.Resources.ResourceManager
+    Private rmMessage As New System.Resources.ResourceManager("VELRELIA.Ressources.Message_TSResto", GetType(VELRELIA.Ressources.Ressources).Assembly)
     Private rmErreur As System.Resources.ResourceManager
     Private rmUsage As System.Resources.ResourceManager
 

@@ -19,7 +19,8 @@ Partial Public Class frmCafet
 	Inherits FormTS
 
 #Region " Variables "
-	Private rmLibelle, rmTypeHote As ResourceManager
+	Private rmLibelle As New ResourceManager("VELRELIA.Ressources.Libelle_TSResto", GetType(VELRELIA.Ressources.Ressources).Assembly)
+	Private rmTypeHote As New ResourceManager("VELRELIA.Ressources.TypeHote", GetType(VELRELIA.Ressources.Ressources).Assembly)
 #End Region
 
 #Region " Evènements "

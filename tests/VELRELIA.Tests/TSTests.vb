@@ -208,7 +208,7 @@ Public Class TSTests
         Try
             Using t As Timer = ModulesTests.FermerBoites(Messages)
                 f.InitMenu()
-                For Each Cle As String In {"mnuFichierMessage", "mnuEditBE", "mnuEditFQE", "mnuSpecialTransfertRepas", "mnuModuleCafet"}
+                For Each Cle As String In {"mnuFichierMessage", "mnuEditBE", "mnuEditFQE", "mnuSpecialTransfertRepas", "mnuModuleCafet", "mnuConfigCafet"}
                     f.MenuTS_ToolClick(f.MenuTS, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(f.MenuTS.Tools(Cle), Nothing))
                     Application.DoEvents()
                 Next
