@@ -10,6 +10,14 @@ Partial Public Class frmLecteurPortable
         Dim vlLecteur As New Infragistics.Win.ValueList
         Dim vlAppli As New Infragistics.Win.ValueList
 
+        ' La grille des bornes : une ligne vide et une colonne "BornesN" par borne du self, que
+        ' AfficheBornes et GetBornes lisent.
+        grdBornes.DataSource = New DataTable
+        For i As Integer = 1 To VELRELIA.Global.Variables.ListAppli(VELRELIA.Global.Appli.Self).Appli_Nb_Bornes_Used
+            grdBornes.Bands(0).Columns.Add("Bornes" & i, "B" & i)
+        Next
+        grdBornes.Bands(0).AddNew()
+
         vlLecteur.ValueListItems.Add(CInt(LecteurPortable.ePortable.tpsZebex), "Zebex")
         If VELRELIA.Global.Variables.ListAppli(VELRELIA.Global.Appli.PDA).IsActivate Then vlLecteur.ValueListItems.Add(CInt(LecteurPortable.ePortable.tpsPDA), "PDA")
         RempliCombo(vlLecteur, cboLecteur)
