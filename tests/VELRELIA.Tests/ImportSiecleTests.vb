@@ -188,7 +188,7 @@ Public Class ImportSiecleTests
             Assert.True(oImport.ImporterEleves(), String.Join(" | ", Messages))
             GetType(frmMain).Assembly.GetType("VELRELIA.ImportSiecle.modFunctions").GetMethod("AfficherRapportImport").Invoke(Nothing, New Object() {True})
             Application.DoEvents()
-            Dim Rapport As Form = Application.OpenForms.Cast(Of Form).First(Function(fr) fr.GetType.Name = "frmRapport")
+            Dim Rapport As Form = Application.OpenForms.Cast(Of Form).Last(Function(fr) fr.GetType.Name = "frmRapport")
             Assert.Contains("Fiches ajoutées : 1", CType(Membre(Rapport, "rtbRapport"), RichTextBox).Text)
             Rapport.Close()
 
