@@ -785,7 +785,7 @@ Public Enum Appli
     TSF = 235
     TSGlobal = 236
     TSHote = 237
-    TSHotel = 238
+    TSHotel = CodeBarre
     TSHotelier = 239
     TSImpress = 240
     TSJ = 241
@@ -2048,7 +2048,7 @@ Public Enum Tri
     ByDivRest = 20
     ByName = 21
     ByNumDv = 22
-    Carte = 23
+    Carte = NumCarte
     Chambre = 24
     ChronoNom = 25
     Classe = 26
