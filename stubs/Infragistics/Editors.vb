@@ -1021,6 +1021,12 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
         Private Sub Refus(ByVal sender As Object, ByVal e As MaskInputRejectedEventArgs) Handles Me.MaskInputRejected
             RaiseEvent MaskValidationError(Me, New MaskValidationErrorEventArgs())
         End Sub
+
+        ' The editor's button, as on UltraTextEditor: a double click presses the first right button.
+        Protected Overrides Sub OnDoubleClick(ByVal e As EventArgs)
+            MyBase.OnDoubleClick(e)
+            If ButtonsRight.Count > 0 Then RaiseEvent EditorButtonClick(Me, New UltraWinEditors.EditorButtonEventArgs(ButtonsRight(0), Me))
+        End Sub
     End Class
 
     Public Class MaskValidationErrorEventArgs
