@@ -218,8 +218,13 @@ Partial Public Class TS_Grid
 
 		' The select column is matched without case. Any change in it refreshes that row's
 		' selection appearance.
-		If e.Cell.Column.Key.ToUpper = ShowSelectColonne.ToUpper Then
+		If e.Cell.Column.Key.ToUpper = UCase(ShowSelectColonne) Then
 			ChangeSelectApparence(e.Cell.Row)
+		End If
+		' A row checked by a click in the select column is counted and reported, as the space bar does.
+		If e.Cell.Column.Key.ToUpper = UCase(SelectColonne) Then
+			_NbSelect = grd.Rows.Cast(Of UltraGridRow).Count(Function(r) Equals(r.Cells(SelectColonne).Value, True))
+			RaiseEvent SelectChange()
 		End If
 
 		RaiseEvent CellChange(sender, e)
