@@ -433,8 +433,8 @@ Partial Public Class frmEtab
     Dim dtsEtabTeneurCompte As New System.Data.DataSet
     Dim sReq As String
 
-    ' With no bank selected, both read-only fields are emptied.
-    If IsDBNull(cboEtabTeneurCompte.Value) OrElse cboEtabTeneurCompte.Value Is Nothing Then
+    ' With no bank selected (or the zero that a record without bank loads), both read-only fields are emptied.
+    If IsDBNull(cboEtabTeneurCompte.Value) OrElse cboEtabTeneurCompte.Value Is Nothing OrElse CStr(cboEtabTeneurCompte.Value) = "0" Then
       txtEtabTeneurCompteIban.Text = ""
       txtEtabTeneurCompteCodique.Text = ""
     Else
