@@ -522,6 +522,11 @@ Namespace Infragistics.Win.UltraWinGrid
             If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 AndAlso TypeOf Columns(e.ColumnIndex) Is DataGridViewButtonColumn Then
                 RaiseEvent ClickCellButton(Me, New CellEventArgs(Cellule(e.RowIndex, e.ColumnIndex)))
             End If
+            ' Mono marks no dirty state when a check box is clicked: the click commits the box and reports it.
+            If e.RowIndex >= 0 AndAlso TypeOf CurrentCell Is DataGridViewCheckBoxCell AndAlso CurrentCell.ColumnIndex = e.ColumnIndex AndAlso Not IsCurrentCellDirty Then
+                CommitEdit(DataGridViewDataErrorContexts.Commit)
+                RaiseEvent CellChange(Me, New CellEventArgs(Cellule(e.RowIndex, e.ColumnIndex)))
+            End If
         End Sub
 
         Protected Overrides Sub OnCellDoubleClick(ByVal e As DataGridViewCellEventArgs)
