@@ -86,7 +86,8 @@ Public Class TS_SelectGrid
         For Each row As DataRow In ds.Tables(0).Rows
             row(COLONNE_SELECT) = False
         Next
-        RempliGrid(ds, False)
+        ' The ids keep their type, so that Valeur gives a number as a number (the callers CLng its parts).
+        RempliGrid(ds, False, False, True)
         SetSelectColonne(COLONNE_SELECT)
         Dim Bande As Infragistics.Win.UltraWinGrid.UltraGridBand = Me.Bands(0)
         Bande.Columns(1).Hidden = True
