@@ -439,4 +439,118 @@ Public Class TSGlobalTests
         End Try
     End Sub
 
+    ' Édition > Hôtes : la liste simple, Imprimer ; l'aperçu (frmCrystal) s'ouvre sur EditionDir\5001.xml,
+    ' qui tient l'élève. L'option liste à codes-barres suit l'application Code barre (TSF_Appli 21).
+    <Fact>
+    Public Sub EditionSimpleDesHotes()
+        Fixtures()
+        ModulesTests.Executer(Hote(990518, "ZZGLOBEDIT"), "DELETE FROM TSF_HoteInfos WHERE HoteInfos_Id = 990518", _
+                              "INSERT INTO TSF_HoteInfos (HoteInfos_Id) VALUES (990518)", "UPDATE TSF_Hote SET HoteInfos_Id = 990518 WHERE Hote_Id = 990518")
+        Dim Messages As New List(Of String)
+        Dim fMain As New FenetreTS
+        Variables.fMain = fMain
+        Dim f As New frmHoteEdit
+        Dim Apercu As String = ""
+        Try
+            Using t As Timer = ModulesTests.FermerBoites(Messages, Sub(dlg)
+                                                                      If TypeOf dlg Is VELRELIA.Crystal.frmCrystal Then Apercu = System.IO.File.ReadAllText(Variables.EditionDir & "\5001.xml")
+                                                                      Messages.Add(dlg.GetType.Name)
+                                                                      dlg.Close()
+                                                                  End Sub)
+                ModulesTests.Ouvrir(fMain, f)
+                Assert.Equal(Variables.ListAppli(21).IsActivate(), Champ(Of Panel)(f, "pnlSimpleCodeBarre").Visible)
+                Champ(Of UltraOptionSet)(f, "optEdition").Value = "Simple"
+                Application.DoEvents()
+                Clic(f, "cmdImprimer")
+                Dim Fin As Date = Now.AddSeconds(10)
+                While Not Messages.Contains("frmCrystal") AndAlso Now < Fin
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(50)
+                End While
+            End Using
+            Assert.True(Messages.Where(Function(m) m <> "frmStopTraitement").SequenceEqual({"frmCrystal"}), String.Join(" | ", Messages))
+            Assert.Contains("ZZGLOBEDIT", Apercu)
+        Finally
+            f.Dispose()
+            fMain.Dispose()
+            Nettoyer()
+            ModulesTests.Executer("DELETE FROM TSF_HoteInfos WHERE HoteInfos_Id = 990518")
+        End Try
+    End Sub
+
+    ' Fichier > Établissements, onglet RIB d'un établissement sans teneur de compte : la fiche se
+    ' charge (champs du teneur vides) ; Modifier, RIB saisi, bouton du RIB : l'IBAN est calculé ;
+    ' Valider : le RIB et l'IBAN sont écrits.
+    <Fact>
+    Public Sub EtablissementIbanDepuisLeRib()
+        Fixtures()
+        ModulesTests.Executer("DELETE FROM TSC_EtabRib WHERE EtabRib_Id = 990601", "DELETE FROM TSC_EtabCompta WHERE EtabCompta_Id = 990601", _
+                              "INSERT INTO TSC_EtabRib (EtabRib_Id, Etab_Id) SELECT 990601, 1 WHERE NOT EXISTS (SELECT 1 FROM TSC_EtabRib WHERE Etab_Id = 1)", _
+                              "INSERT INTO TSC_EtabCompta (EtabCompta_Id, Etab_Id) SELECT 990601, 1 WHERE NOT EXISTS (SELECT 1 FROM TSC_EtabCompta WHERE Etab_Id = 1)", _
+                              "UPDATE TSC_EtabRib SET EtabTeneurCompte_Id = NULL WHERE Etab_Id = 1")
+        Dim Messages As New List(Of String)
+        Dim fMain As New FenetreTS
+        Variables.fMain = fMain
+        Dim f As New frmEtab
+        Try
+            Using t As Timer = ModulesTests.FermerBoites(Messages)
+                ModulesTests.Ouvrir(fMain, f)
+                Champ(Of TS_ComboEtab)(f, "cboEtab").Value = 1
+                Application.DoEvents()
+                Champ(Of UltraTabControl)(f, "tabEtab").Tabs(2).Selected = True
+                Application.DoEvents()
+                Assert.Equal("", Champ(Of Control)(f, "txtEtabTeneurCompteIban").Text.Trim)
+                Dim Boutons As TS_BoutonsEditDetail = Champ(Of TS_BoutonsEditDetail)(f, "BoutonsEtab")
+                Boutons.PerformModifierClick()
+                Dim Rib As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit = Champ(Of Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit)(f, "txtNumTresor")
+                Rib.Text = "30002 00550 0000157845Z 02"
+                GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Rib, {EventArgs.Empty})
+                Application.DoEvents()
+                Assert.Equal("FR7030002005500000157845Z02", Champ(Of Control)(f, "txtIban").Text.Replace(" ", ""))
+                Boutons.PerformValiderClick()
+                Application.DoEvents()
+                Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+            End Using
+            Assert.Equal("FR7030002005500000157845Z02", CStr(ModulesTests.Valeur("SELECT EtabRib_Iban FROM TSC_EtabRib WHERE Etab_Id = 1")))
+        Finally
+            f.Dispose()
+            fMain.Dispose()
+            ModulesTests.Executer("DELETE FROM TSC_EtabRib WHERE EtabRib_Id = 990601", "DELETE FROM TSC_EtabCompta WHERE EtabCompta_Id = 990601")
+            Nettoyer()
+        End Try
+    End Sub
+
+    ' Listes > Fiches cachées : la personne coche la fiche (clic dans la case), Restaurer (Oui) :
+    ' la fiche n'est plus cachée.
+    <Fact>
+    Public Sub FicheCacheeRestauree()
+        Fixtures()
+        ModulesTests.Executer(Hote(990519, "ZZGLOBRESTAURE"), "UPDATE TSF_Hote SET Hote_Cache = true WHERE Hote_Id = 990519")
+        Dim Messages As New List(Of String)
+        Dim fMain As New FenetreTS
+        Variables.fMain = fMain
+        Dim l As New frmHoteListeCache
+        Try
+            Using t As Timer = RepondreOui(Messages)
+                ModulesTests.Ouvrir(fMain, l)
+                Dim grd As DataGridView = Champ(Of DataGridView)(Champ(Of TS_SelectGrid)(l, "grdHote"), "grd")
+                Dim Ligne As DataGridViewRow = grd.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("Hote_Id").Value) = 990519)
+                ' Le clic dans la case à cocher de la ligne.
+                Dim Case_ As Rectangle = grd.GetCellDisplayRectangle(Ligne.Cells("B_SELECT").ColumnIndex, Ligne.Index, False)
+                Dim Souris As New MouseEventArgs(MouseButtons.Left, 1, Case_.X + Case_.Width \ 2, Case_.Y + Case_.Height \ 2, 0)
+                For Each Evenement As String In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
+                    GetType(DataGridView).GetMethod(Evenement, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(grd, {Souris})
+                Next
+                Application.DoEvents()
+                Assert.True(Champ(Of TS_Bouton)(l, "cmdRestaurer").Enabled)
+                Clic(l, "cmdRestaurer")
+            End Using
+            Assert.False(CBool(ModulesTests.Valeur("SELECT Hote_Cache FROM TSF_Hote WHERE Hote_Id = 990519")), String.Join(" | ", Messages))
+        Finally
+            l.Dispose()
+            fMain.Dispose()
+            Nettoyer()
+        End Try
+    End Sub
+
 End Class
