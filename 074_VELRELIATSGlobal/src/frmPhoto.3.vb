@@ -500,7 +500,7 @@ Partial Public Class frmPhoto
                         tsphotohote.Hote_Id = row("Hote_Id")
                         tsphotohote.EleNom = row("Hote_EleNom")
                         tsphotohote.ElePre = row("Hote_ElePre")
-                        tsphotohote.Carte = row("Hote_Carte")
+                        tsphotohote.Carte = Convert.SiDbNull(row("Hote_Carte"), Convert.RetourDbNull.RetourneVide)
 
                         ' A NULL or empty path leaves the tile's photo at its default.
                         If Not IsDBNull(row("Hote_Photo")) Then
