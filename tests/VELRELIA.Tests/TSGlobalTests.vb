@@ -553,4 +553,61 @@ Public Class TSGlobalTests
         End Try
     End Sub
 
+    ' Configuration > Raisons d'opposition : Ajouter une ligne (libellé), Valider : la raison est écrite.
+    <Fact>
+    Public Sub RaisonDOppositionAjoutee()
+        Fixtures()
+        ModulesTests.Executer("DELETE FROM TSF_OppositionRaison WHERE OppositionRaison_Libelle = 'ZZGLOB raison'")
+        Dim Messages As New List(Of String)
+        Dim fMain As New FenetreTS
+        Variables.fMain = fMain
+        Dim f As New frmOppositionRaison
+        Try
+            Using t As Timer = ModulesTests.FermerBoites(Messages)
+                ModulesTests.Ouvrir(fMain, f)
+                Dim Boutons As TS_BoutonsEditDetail = Champ(Of TS_BoutonsEditDetail)(f, "BoutonsOppositionRaison")
+                Boutons.PerformAjouterClick()
+                Application.DoEvents()
+                Dim grd As TS_Grid = Champ(Of TS_Grid)(f, "grdOppositionRaison")
+                QuitterCellule(grd)
+                grd.Rows(grd.Rows.Count - 1).Cells("OppositionRaison_Libelle").Value = "ZZGLOB raison"
+                grd.UpdateData()
+                Boutons.PerformValiderClick()
+                Application.DoEvents()
+                Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+            End Using
+            Assert.Equal(1L, CLng(ModulesTests.Valeur("SELECT COUNT(*) FROM TSF_OppositionRaison WHERE OppositionRaison_Libelle = 'ZZGLOB raison'")))
+        Finally
+            f.Dispose()
+            fMain.Dispose()
+            ModulesTests.Executer("DELETE FROM TSF_OppositionRaison WHERE OppositionRaison_Libelle = 'ZZGLOB raison'")
+            Nettoyer()
+        End Try
+    End Sub
+
+    ' Listes > Doublons : deux fiches du même nom et prénom sont listées ensemble.
+    <Fact>
+    Public Sub DoublonsListes()
+        Fixtures()
+        ModulesTests.Executer(Hote(990520, "ZZGLOBDOUBLE"), Hote(990521, "ZZGLOBDOUBLE"), "DELETE FROM TSF_HoteInfos WHERE HoteInfos_Id IN (990520, 990521)", _
+                              "INSERT INTO TSF_HoteInfos (HoteInfos_Id) VALUES (990520), (990521)", "UPDATE TSF_Hote SET HoteInfos_Id = Hote_Id WHERE Hote_Id IN (990520, 990521)")
+        Dim Messages As New List(Of String)
+        Dim fMain As New FenetreTS
+        Variables.fMain = fMain
+        Dim f As New frmListeDoublon
+        Try
+            Using t As Timer = ModulesTests.FermerBoites(Messages)
+                ModulesTests.Ouvrir(fMain, f)
+                Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+            End Using
+            Dim grd As TS_Grid = Champ(Of TS_Grid)(f, "grdHote")
+            Assert.Equal(2, grd.Rows.Cast(Of UltraGridRow).Count(Function(r) CStr(r.Cells("Hote_EleNom").Value) = "ZZGLOBDOUBLE"))
+        Finally
+            f.Dispose()
+            fMain.Dispose()
+            Nettoyer()
+            ModulesTests.Executer("DELETE FROM TSF_HoteInfos WHERE HoteInfos_Id IN (990520, 990521)")
+        End Try
+    End Sub
+
 End Class
