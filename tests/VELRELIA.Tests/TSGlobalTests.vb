@@ -610,4 +610,45 @@ Public Class TSGlobalTests
         End Try
     End Sub
 
+    ' Spécial > Suppression des hôtes : l'établissement, Appliquer : les hôtes sans mouvement sont
+    ' listés ; l'hôte coché, Supprimer (Oui) : il est effacé, les autres restent.
+    <Fact>
+    Public Sub SuppressionDesHotesSansMouvement()
+        Fixtures()
+        ModulesTests.Executer(Hote(990522, "ZZGLOBSANSSOLDE"), Hote(990523, "ZZGLOBGARDE"), "DELETE FROM TSF_HoteInfos WHERE HoteInfos_Id IN (990522, 990523)", _
+                              "INSERT INTO TSF_HoteInfos (HoteInfos_Id) VALUES (990522), (990523)", "UPDATE TSF_Hote SET HoteInfos_Id = Hote_Id WHERE Hote_Id IN (990522, 990523)")
+        Dim Messages As New List(Of String)
+        Dim fMain As New FenetreTS
+        Variables.fMain = fMain
+        Dim f As New frmHoteSuppression
+        Try
+            Using t As Timer = RepondreOui(Messages)
+                ModulesTests.Ouvrir(fMain, f)
+                Champ(Of TS_ComboEtab)(f, "cboEtab").Value = 1
+                Application.DoEvents()
+                Clic(f, "cmdAppliquer")
+                Dim grd As TS_Grid = Champ(Of TS_Grid)(f, "grdHote")
+                Dim Ligne As UltraGridRow = Nothing
+                Dim Fin As Date = Now.AddSeconds(30)
+                While Ligne Is Nothing AndAlso Now < Fin
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(50)
+                    If grd.Bands.Count > 0 AndAlso grd.Bands(0).Columns.Exists("Select") Then Ligne = grd.Rows.Cast(Of UltraGridRow).FirstOrDefault(Function(r) CStr(r.Cells("Hote_Id").Value) = "990522")
+                End While
+                Assert.True(Ligne IsNot Nothing, String.Join(" | ", Messages))
+                Ligne.Cells("Select").Value = True
+                grd.UpdateData()
+                Champ(Of TS_BoutonsEditDetail)(f, "BoutonsSuppression").PerformSupprimerClick()
+                Application.DoEvents()
+            End Using
+            Assert.True(0L = CLng(ModulesTests.Valeur("SELECT COUNT(*) FROM TSF_Hote WHERE Hote_Id = 990522 AND NOT Hote_Supprime")), String.Join(" | ", Messages))
+            Assert.Equal(1L, CLng(ModulesTests.Valeur("SELECT COUNT(*) FROM TSF_Hote WHERE Hote_Id = 990523 AND NOT Hote_Supprime")))
+        Finally
+            f.Dispose()
+            fMain.Dispose()
+            Nettoyer()
+            ModulesTests.Executer("DELETE FROM TSF_HoteInfos WHERE HoteInfos_Id IN (990522, 990523)")
+        End Try
+    End Sub
+
 End Class
