@@ -651,4 +651,30 @@ Public Class TSGlobalTests
         End Try
     End Sub
 
+    ' Listes > Modifications des fiches : Appliquer : l'événement du jour d'une fiche (cachée) est listé.
+    <Fact>
+    Public Sub ModificationsDesFichesListees()
+        Fixtures()
+        ModulesTests.Executer(Hote(990524, "ZZGLOBMODIF"), "DELETE FROM TSF_EventFiche WHERE Hote_Id = 990524")
+        Assert.True(Evenement.SetEvenFiche(990524, Acte.Cache_Fiche, "ZZGLOB changement"))
+        Dim Messages As New List(Of String)
+        Dim fMain As New FenetreTS
+        Variables.fMain = fMain
+        Dim f As New frmListeModif
+        Try
+            Using t As Timer = ModulesTests.FermerBoites(Messages)
+                ModulesTests.Ouvrir(fMain, f)
+                Clic(f, "cmdAppliquer")
+                Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+            End Using
+            Dim grd As TS_Grid = Champ(Of TS_Grid)(f, "grdModifFiche")
+            Assert.Contains(grd.Rows.Cast(Of UltraGridRow), Function(r) CStr(r.Cells("EventFiche_Detail").Value) = "ZZGLOB changement")
+        Finally
+            f.Dispose()
+            fMain.Dispose()
+            ModulesTests.Executer("DELETE FROM TSF_EventFiche WHERE Hote_Id = 990524")
+            Nettoyer()
+        End Try
+    End Sub
+
 End Class
