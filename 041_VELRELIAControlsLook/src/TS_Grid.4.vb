@@ -221,13 +221,13 @@ Partial Public Class TS_Grid
 		If e.Cell.Column.Key.ToUpper = UCase(ShowSelectColonne) Then
 			ChangeSelectApparence(e.Cell.Row)
 		End If
-		' A row checked by a click in the select column is counted and reported, as the space bar does.
+
+		RaiseEvent CellChange(sender, e)
+		' A row checked by a click in the select column is counted and reported, as the space bar does (after the form's own handler, whose count it sets right).
 		If e.Cell.Column.Key.ToUpper = UCase(SelectColonne) Then
 			_NbSelect = grd.Rows.Cast(Of UltraGridRow).Count(Function(r) Equals(r.Cells(SelectColonne).Value, True))
 			RaiseEvent SelectChange()
 		End If
-
-		RaiseEvent CellChange(sender, e)
 
 	End Sub
 
