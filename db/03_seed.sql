@@ -82,9 +82,9 @@ INSERT INTO tsf_appli (appli_id, appli_lib) VALUES
 -- Modules that 034 Import reads by their enum number (Accueil, diabetes record, PondusPlus, VIP): inactive, as no key unlocks them.
 INSERT INTO tsf_appli (appli_id, appli_lib) VALUES (40, 'Accueil'), (110, 'Diabète'), (183, 'PondusPlus'), (264, 'VIP');
 -- Applications read through ListAppli by the module windows (Appli.Audoir, fEnfant,
--- KIOSK_PRESTATIONSPONCTUELLE, SP, TSHotel), not installed.
+-- KIOSK_PRESTATIONSPONCTUELLE, SP), not installed.
 INSERT INTO tsf_appli (appli_id, appli_lib) VALUES
-  (70, 'Audoir'), (123, 'Enfant'), (145, 'Prestations ponct.'), (203, 'SP'), (238, 'Hôtel');
+  (70, 'Audoir'), (123, 'Enfant'), (145, 'Prestations ponct.'), (203, 'SP');
 
 -- One establishment and its configurations (InitEtab reads them per Etab_Id).
 INSERT INTO tsf_etabinfos (etabinfos_id, etabinfos_ville, etabinfos_num_etab, etabinfos_zone, etabinfos_code_2p5)
