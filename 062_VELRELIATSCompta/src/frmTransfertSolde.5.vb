@@ -403,7 +403,7 @@ FinTransfert:
             End If
         End If
 
-        If cboCompte.Value Is Nothing Then cboCompte.Rows(0).Selected = True
+        If cboCompte.Value Is Nothing AndAlso cboCompte.Rows.Count > 0 Then cboCompte.Rows(0).Selected = True
         Cursor.Current = Affichage.Curseur(Affichage.Curseurs.Normal)
     End Sub
 
