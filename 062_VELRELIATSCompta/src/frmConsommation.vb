@@ -426,7 +426,7 @@ Public Class frmConsommation
         If lstItemAppli.FindByDataValue(Appli.TSSelf) IsNot Nothing Then _
             lstItemAppli.ValueListItems.Remove(lstItemAppli.FindByDataValue(Appli.TSSelf))
         VELRELIA.Global.Controls.RempliCombo(lstItemAppli.Clone, cboAppli)
-        cboAppli.SelectedIndex = 0
+        If cboAppli.Items.Count > 0 Then cboAppli.SelectedIndex = 0
     End Sub
 
     Public Sub SelectListeCompte()
