@@ -155,6 +155,7 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Private _dataSource As Object
         Private _liaisonFaite As Boolean
+        Private _tableSuivie As DataTable
         Private _enInitialisation As Boolean
         Private _derniereLigne As DataGridViewRow
 
@@ -232,6 +233,9 @@ Namespace Infragistics.Win.UltraWinGrid
                 Dim ds As DataSet = CType(src, DataSet)
                 If ds.Tables.Count > 0 Then src = ds.Tables(0) Else src = Nothing
             End If
+            If _tableSuivie IsNot Nothing Then RemoveHandler _tableSuivie.Columns.CollectionChanged, AddressOf ColonneAjoutee
+            _tableSuivie = TryCast(src, DataTable)
+            If _tableSuivie IsNot Nothing Then AddHandler _tableSuivie.Columns.CollectionChanged, AddressOf ColonneAjoutee
             AutoGenerateColumns = True
             ' the columns of the former source go; the layout's columns are put again on the new ones
             MyBase.DataSource = Nothing
@@ -241,6 +245,17 @@ Namespace Infragistics.Win.UltraWinGrid
                 Columns.Clear()
                 FinirLiaison()
             End If
+        End Sub
+
+        ''' <summary>A column added to the bound table shows in the grid and its band (Mono's grid does not add it).</summary>
+        Private Sub ColonneAjoutee(ByVal sender As Object, ByVal e As CollectionChangeEventArgs)
+            Dim dc As DataColumn = TryCast(e.Element, DataColumn)
+            If e.Action <> CollectionChangeAction.Add OrElse dc Is Nothing OrElse Columns.Contains(dc.ColumnName) Then Exit Sub
+            Dim col As DataGridViewColumn = If(dc.DataType Is GetType(Byte()), CType(New DataGridViewImageColumn, DataGridViewColumn), New DataGridViewTextBoxColumn)
+            col.Name = dc.ColumnName
+            col.DataPropertyName = dc.ColumnName
+            Columns.Add(col)
+            DisplayLayout.Synchroniser(TableLiee())
         End Sub
 
         ''' <summary>Table shown by the grid, for the bands and their columns.</summary>
@@ -274,7 +289,8 @@ Namespace Infragistics.Win.UltraWinGrid
             _enInitialisation = True
             Try
                 DisplayLayout.Synchroniser(TableLiee())
-                RaiseEvent InitializeLayout(Me, New InitializeLayoutEventArgs(DisplayLayout))
+                ' no source, no layout to set up
+                If _dataSource IsNot Nothing Then RaiseEvent InitializeLayout(Me, New InitializeLayoutEventArgs(DisplayLayout))
                 DisplayLayout.Appliquer()
             Finally
                 _enInitialisation = False
