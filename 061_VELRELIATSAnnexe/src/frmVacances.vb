@@ -299,7 +299,7 @@ Public Class frmVacances
         SelectListeAnneeSco()
         ' Rows are ordered by label, so row 0 is the current year; selecting it fires RowSelected,
         ' which loads that year's days.
-        Me.cboAnneeSco.Rows(0).Selected = True
+        If Me.cboAnneeSco.Rows.Count > 0 Then Me.cboAnneeSco.Rows(0).Selected = True
         BoutonsVacances.AccesBoutons(CType(10, Droit))
 
         If Affiche Then
