@@ -218,4 +218,40 @@ Public Class TSTests
         End Try
     End Sub
 
+    ' Les menus de la compta, des annexes et des collectivités ouvrent leur fenêtre sur la base
+    ' livrée, où les listes sont vides (ni compte 4, ni année scolaire, Self seule tarifée), avec
+    ' tous les modules et les deux spécificités de collectivité en service.
+    <Fact>
+    Public Sub MenusOuvrentLesFenetresSurListesVides()
+        ConfigTS()
+        For Each a In Variables.ListAppli.Values
+            a.Appli_Azip = "ESSAI"
+        Next
+        Variables.ListParametre("Collectivite") = New VELRELIA.DataClass.ZZZ_Parametre("Collectivite", "3")
+        Dim Messages As New List(Of String)
+        Dim Erreurs As New List(Of String)
+        Dim h As Threading.ThreadExceptionEventHandler = Sub(s, ev) Erreurs.Add(ev.Exception.Message)
+        Dim f As New TS.frmMain
+        AddHandler Application.ThreadException, h
+        Try
+            Using t As Timer = ModulesTests.FermerBoites(Messages)
+                f.InitMenu()
+                For Each Cle As String In {"mnuComptaTransfert", "mnuEditConsommation", "mnuConfigBanque", "mnuConfigVacances", "mnuHelpEvenementSynchro",
+                                           "mnuEditCollectiviteValraZo", "mnuConfigCollectiviteValraZo", "mnuConfigCollectiviteAlsace"}
+                    Try
+                        f.MenuTS_ToolClick(f.MenuTS, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(f.MenuTS.Tools(Cle), Nothing))
+                    Catch ex As Exception
+                        Erreurs.Add(Cle & " : " & ex.Message)
+                    End Try
+                    Application.DoEvents()
+                Next
+            End Using
+            Assert.Equal(New String() {}, Messages.Concat(Erreurs).ToArray)
+            Assert.Equal({"frmBanque", "frmCollectivite", "frmConsommation", "frmEventSynchro", "frmTransfertSolde", "frmVacances"}, f.MdiChildren.Select(Function(c) c.GetType.Name).OrderBy(Function(n) n).ToArray)
+        Finally
+            RemoveHandler Application.ThreadException, h
+            f.Dispose()
+        End Try
+    End Sub
+
 End Class
