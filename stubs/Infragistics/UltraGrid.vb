@@ -156,6 +156,7 @@ Namespace Infragistics.Win.UltraWinGrid
         Private _dataSource As Object
         Private _liaisonFaite As Boolean
         Private _enInitialisation As Boolean
+        Private _enLiaison As Boolean
         Private _derniereLigne As DataGridViewRow
 
         Public Event InitializeLayout As InitializeLayoutEventHandler
@@ -234,13 +235,25 @@ Namespace Infragistics.Win.UltraWinGrid
             End If
             AutoGenerateColumns = True
             ' the columns of the former source go; the layout's columns are put again on the new ones
-            MyBase.DataSource = Nothing
+            SansActivation(Sub() CType(Me, DataGridView).DataSource = Nothing)
             Columns.Clear()
-            MyBase.DataSource = src
+            SansActivation(Sub() CType(Me, DataGridView).DataSource = src)
             If src Is Nothing Then
                 Columns.Clear()
                 FinirLiaison()
             End If
+        End Sub
+
+        ''' <summary>Moves the current cell through the binding (a new source, a new row): the grid
+        ''' activates no cell and selects no row there, so BeforeCellActivate and AfterSelectChange are not raised.</summary>
+        Friend Sub SansActivation(ByVal a As Action)
+            Dim avant As Boolean = _enLiaison
+            _enLiaison = True
+            Try
+                a()
+            Finally
+                _enLiaison = avant
+            End Try
         End Sub
 
         ''' <summary>Table shown by the grid, for the bands and their columns.</summary>
@@ -397,7 +410,7 @@ Namespace Infragistics.Win.UltraWinGrid
                 If cm Is Nothing Then Return
                 cm.EndCurrentEdit()
                 ' the grid shows again the rows of its list when a committed new row left it one row too many
-                If MyBase.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow) <> cm.Count Then cm.Refresh()
+                If MyBase.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow) <> cm.Count Then SansActivation(AddressOf cm.Refresh)
             End If
         End Sub
 
@@ -485,14 +498,14 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Protected Overrides Sub OnCellEnter(ByVal e As DataGridViewCellEventArgs)
             MyBase.OnCellEnter(e)
-            If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Return
+            If e.RowIndex < 0 OrElse e.ColumnIndex < 0 OrElse _enLiaison Then Return
             Dim a As New CancelableCellEventArgs(Cellule(e.RowIndex, e.ColumnIndex))
             RaiseEvent BeforeCellActivate(Me, a)
         End Sub
 
         Protected Overrides Sub OnSelectionChanged(ByVal e As EventArgs)
             MyBase.OnSelectionChanged(e)
-            If Not _enInitialisation Then RaiseEvent AfterSelectChange(Me, New AfterSelectChangeEventArgs(GetType(UltraGridRow)))
+            If Not _enInitialisation AndAlso Not _enLiaison Then RaiseEvent AfterSelectChange(Me, New AfterSelectChangeEventArgs(GetType(UltraGridRow)))
         End Sub
 
         Protected Overrides Sub OnCurrentCellDirtyStateChanged(ByVal e As EventArgs)

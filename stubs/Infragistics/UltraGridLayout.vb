@@ -452,10 +452,10 @@ Namespace Infragistics.Win.UltraWinGrid
             End If
             Dim cm As CurrencyManager = TryCast(g.BindingContext(CType(g, DataGridView).DataSource, CType(g, DataGridView).DataMember), CurrencyManager)
             If cm Is Nothing Then Return Nothing
-            cm.AddNew()
+            g.SansActivation(AddressOf cm.AddNew)
             Dim r As UltraGridRow = g.Ligne(g.Rows.Lignes(cm.Position))
             If r IsNot Nothing Then
-                r.Activate()
+                g.SansActivation(Sub() r.Activate())
                 g.SignalerInsertion(r)
             End If
             Return r

@@ -205,13 +205,13 @@ Public Class TSTests
         Try
             Using t As Timer = ModulesTests.FermerBoites(Messages)
                 f.InitMenu()
-                For Each Cle As String In {"mnuFichierMessage", "mnuEditBE", "mnuEditFQE", "mnuSpecialTransfertRepas"}
+                For Each Cle As String In {"mnuFichierMessage", "mnuEditBE", "mnuEditFQE", "mnuEditRepas", "mnuSpecialTransfertRepas"}
                     f.MenuTS_ToolClick(f.MenuTS, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(f.MenuTS.Tools(Cle), Nothing))
                     Application.DoEvents()
                 Next
             End Using
             Assert.Equal({"frmTransfertRepas"}, Messages.Concat(Erreurs).ToArray)
-            Assert.Equal({"frmBE", "frmFQE", "frmMessage"}, f.MdiChildren.Select(Function(c) c.GetType.Name).OrderBy(Function(n) n).ToArray)
+            Assert.Equal({"frmBE", "frmFQE", "frmMessage", "frmSelf"}, f.MdiChildren.Select(Function(c) c.GetType.Name).OrderBy(Function(n) n).ToArray)
         Finally
             RemoveHandler Application.ThreadException, h
             f.Dispose()
