@@ -420,7 +420,7 @@ Public Class frmConsommation
 
         ' Affectation des sources aux combos
         VELRELIA.Global.Controls.RempliCombo(lstItemAppli.Clone, cboAppliConso)
-        cboAppliConso.SelectedIndex = 0
+        If cboAppliConso.Items.Count > 0 Then cboAppliConso.SelectedIndex = 0
 
         ' Affectation des sources aux combos pour la grille
         If lstItemAppli.FindByDataValue(Appli.TSSelf) IsNot Nothing Then _

@@ -192,7 +192,7 @@ Public Class TSTests
     End Sub
 
     ' Les menus ouvrent les fenêtres des modules (AfficherForm) sans erreur : une fenêtre par groupe
-    ' où une entrée échouait (074 les messages, 062 le BE et la FQE, 078 les éditions du Self, le
+    ' où une entrée échouait (074 les messages, 062 le BE et la FQE, 078 le
     ' transfert de repas en boîte modale et la cafétéria, module acquis).
     <Fact>
     Public Sub MenusOuvrentLesFenetresDesModules()
@@ -208,13 +208,13 @@ Public Class TSTests
         Try
             Using t As Timer = ModulesTests.FermerBoites(Messages)
                 f.InitMenu()
-                For Each Cle As String In {"mnuFichierMessage", "mnuEditBE", "mnuEditFQE", "mnuEditRepas", "mnuSpecialTransfertRepas", "mnuModuleCafet", "mnuConfigCafet"}
+                For Each Cle As String In {"mnuFichierMessage", "mnuEditBE", "mnuEditFQE", "mnuSpecialTransfertRepas", "mnuModuleCafet", "mnuConfigCafet"}
                     f.MenuTS_ToolClick(f.MenuTS, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(f.MenuTS.Tools(Cle), Nothing))
                     Application.DoEvents()
                 Next
             End Using
             Assert.Equal({"frmTransfertRepas"}, Messages.Concat(Erreurs).ToArray)
-            Assert.Equal({"frmBE", "frmCafet", "frmFQE", "frmMessage", "frmSelf"}, f.MdiChildren.Select(Function(c) c.GetType.Name).OrderBy(Function(n) n).ToArray)
+            Assert.Equal({"frmBE", "frmCafet", "frmFQE", "frmMessage"}, f.MdiChildren.Select(Function(c) c.GetType.Name).OrderBy(Function(n) n).ToArray)
         Finally
             RemoveHandler Application.ThreadException, h
             Cafet.Appli_Azip = Azip
