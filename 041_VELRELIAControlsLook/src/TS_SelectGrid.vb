@@ -86,7 +86,17 @@ Public Class TS_SelectGrid
         For Each row As DataRow In ds.Tables(0).Rows
             row(COLONNE_SELECT) = False
         Next
-        ' The ids keep their type, so that Valeur gives a number as a number (the callers CLng its parts).
+        ' The ids keep their type, so that Valeur gives a number as a number (the callers CLng its parts);
+        ' the other columns are text, as RempliGrid gives them (screens write formatted amounts in them).
+        Dim t As DataTable = ds.Tables(0).Clone()
+        For i As Integer = 2 To t.Columns.Count - 1
+            If t.Columns(i).DataType IsNot GetType(Boolean) Then t.Columns(i).DataType = GetType(String)
+        Next
+        For Each row As DataRow In ds.Tables(0).Rows
+            t.ImportRow(row)
+        Next
+        ds = New DataSet
+        ds.Tables.Add(t)
         RempliGrid(ds, False, False, True)
         SetSelectColonne(COLONNE_SELECT)
         Dim Bande As Infragistics.Win.UltraWinGrid.UltraGridBand = Me.Bands(0)

@@ -684,7 +684,7 @@ Public Enum Appli
     KSK = 151
     KtkReveil = 152
     L_Alsace = 153
-    Lecteur = 154
+    Lecteur = Acces
     Libre_Service = 155
     Light = 156
     LorbeVo = Self

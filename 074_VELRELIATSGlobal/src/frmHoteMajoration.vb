@@ -164,7 +164,7 @@ Public Class frmHoteMajoration
                 Global.VELRELIA.Global.Data.GetTarif(CInt(sHote), eAppli, eUsage, 1, iTarif)
                 Global.VELRELIA.Global.Data.GetDefaultCompte(CInt(row("Etab_Id")), Global.VELRELIA.Global.Data.GetCompteAffect(eAppli, CInt(row("Hote_EleCom"))), iCompte4, iCompte7)
                 If Not Global.VELRELIA.Global.Resto.SaveMajoration(CInt(sHote), iTarif, eUsage, _Date_Action, iCompte4, iCompte7, _
-                        Global.VELRELIA.Conversion.Convert.EncodeToBit(CInt(ligne.Cells("Majoration_Objet").Value)), "Majoration manuelle", False, _
+                        Global.VELRELIA.Conversion.Convert.EncodeToBit(Global.VELRELIA.Global.Data.GetAnomalie(CInt(ligne.Cells("Majoration_Objet").Value))), "Majoration manuelle", False, _
                         Global.VELRELIA.Global.Utils.GetNumSerie.ToString) Then
                     bOk = False
                     Exit For

@@ -61,7 +61,7 @@ Public Class TSGlobalTests
     End Sub
 
     ''' <summary>Le contrôle que la fenêtre déclare sous ce nom (ses champs WithEvents).</summary>
-    Private Shared Function Champ(Of T)(ByVal f As Object, ByVal Nom As String) As T
+    Friend Shared Function Champ(Of T)(ByVal f As Object, ByVal Nom As String) As T
         Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic
         Dim Type As Type = f.GetType
         Do
@@ -74,7 +74,7 @@ Public Class TSGlobalTests
     End Function
 
     ''' <summary>Répond Oui aux questions (boîtes de message) et relève les autres boîtes, fermées.</summary>
-    Private Shared Function RepondreOui(ByVal Messages As List(Of String)) As Timer
+    Friend Shared Function RepondreOui(ByVal Messages As List(Of String)) As Timer
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                For Each b As Form In Application.OpenForms.Cast(Of Form).ToList()
@@ -102,17 +102,17 @@ Public Class TSGlobalTests
     End Function
 
     ''' <summary>La cellule en saisie de la grille est quittée, comme par un clic ailleurs.</summary>
-    Private Shared Sub QuitterCellule(ByVal grd As TS_Grid)
+    Friend Shared Sub QuitterCellule(ByVal grd As TS_Grid)
         Champ(Of DataGridView)(grd, "grd").EndEdit()
     End Sub
 
     ''' <summary>La personne coche la ligne de l'hôte dans une grille de sélection.</summary>
-    Private Shared Sub Cocher(ByVal grd As TS_SelectGrid, ByVal Hote_Id As Integer)
+    Friend Shared Sub Cocher(ByVal grd As TS_SelectGrid, ByVal Hote_Id As Integer)
         QuitterCellule(grd)
         grd.Rows.Cast(Of UltraGridRow).First(Function(r) CInt(r.Cells("Hote_Id").Value) = Hote_Id).Cells("B_SELECT").Value = True
     End Sub
 
-    Private Shared Sub Clic(ByVal f As Object, ByVal Nom As String)
+    Friend Shared Sub Clic(ByVal f As Object, ByVal Nom As String)
         CallByName(Champ(Of Object)(f, Nom), "PerformClick", CallType.Method)
         Application.DoEvents()
     End Sub
