@@ -29,9 +29,8 @@ Public Class TSGlobalMessageTests
     End Sub
 
     ''' <summary>Le clic de la personne dans la case à cocher d'une ligne de la grille.</summary>
-    Private Shared Sub CliquerCase(ByVal grd As TS_Grid, ByVal Ligne As UltraGridRow, ByVal Colonne As String)
-        Dim g As DataGridView = TSGlobalTests.Champ(Of DataGridView)(grd, "grd")
-        Dim Case_ As Rectangle = g.GetCellDisplayRectangle(g.Columns(Colonne).Index, Ligne.Index, False)
+    Private Shared Sub CliquerCase(ByVal g As DataGridView, ByVal Ligne As Integer, ByVal Colonne As String)
+        Dim Case_ As Rectangle = g.GetCellDisplayRectangle(g.Columns(Colonne).Index, Ligne, False)
         Dim Souris As New MouseEventArgs(MouseButtons.Left, 1, Case_.X + Case_.Width \ 2, Case_.Y + Case_.Height \ 2, 0)
         For Each Evenement As String In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
             GetType(DataGridView).GetMethod(Evenement, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(g, {Souris})
@@ -76,7 +75,7 @@ Public Class TSGlobalMessageTests
                 Dim Liste As TS_Grid = TSGlobalTests.Champ(Of TS_Grid)(l, "grdHote")
                 Dim Ligne As UltraGridRow = Liste.Rows.Cast(Of UltraGridRow).First(Function(r) CInt(r.Cells("Hote_Id").Value) = 990701)
                 Assert.Equal("ZZMSG rendez-vous", CStr(Ligne.Cells("Message_Lib").Value))
-                CliquerCase(Liste, Ligne, "select")
+                CliquerCase(TSGlobalTests.Champ(Of DataGridView)(Liste, "grd"), Ligne.Index, "select")
                 TSGlobalTests.Champ(Of TS_BoutonsEditDetail)(l, "BoutonsMessage").PerformSupprimerClick()
                 Application.DoEvents()
             End Using
@@ -151,10 +150,8 @@ Public Class TSGlobalMessageTests
                                                                      Dim grd As DataGridView = If(TypeOf Boite Is VELRELIA.Forms.frmHoteSelect, TSGlobalTests.Champ(Of DataGridView)(Boite, "grdHote"), Nothing)
                                                                      If Choisi OrElse grd Is Nothing OrElse grd.DataSource Is Nothing Then Exit Sub
                                                                      Choisi = True
-                                                                     ' La personne coche l'hôte et fait OK.
-                                                                     For Each r As DataRowView In CType(grd.DataSource, DataView)
-                                                                         If CInt(r("Hote_Id")) = 990703 Then r("Selection") = True : r.EndEdit()
-                                                                     Next
+                                                                     ' La personne coche l'hôte (clic dans sa case) et fait OK.
+                                                                     CliquerCase(grd, grd.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("Hote_Id").Value) = 990703).Index, "Selection")
                                                                      TSGlobalTests.Clic(Boite, "cmdOk")
                                                                  End Sub)
         Try
