@@ -125,9 +125,9 @@ Public Class frmMajorationGestion
         strSql &= "	Journal_Usage, Hote_Elecom, "
         ' A Hote_Mode outside these three modes gives a NULL label.
         strSql &= " CASE TSF_Hote.Hote_Mode "
-        strSql &= "	WHEN " & Mode.Hebergement & " THEN '" & rmMode.GetString(CStr(Mode.Hebergement)) & "' "
-        strSql &= "	WHEN " & Mode.Demi_Pension & " THEN '" & rmMode.GetString(CStr(Mode.Demi_Pension)) & "' "
-        strSql &= "	WHEN " & Mode.Pension & " THEN '" & rmMode.GetString(CStr(Mode.Pension)) & "' "
+        strSql &= "	WHEN " & Mode.Argent & " THEN '" & rmMode.GetString(CStr(Mode.Argent)) & "' "
+        strSql &= "	WHEN " & Mode.Forfait & " THEN '" & rmMode.GetString(CStr(Mode.Forfait)) & "' "
+        strSql &= "	WHEN " & Mode.ForfaitModule & " THEN '" & rmMode.GetString(CStr(Mode.ForfaitModule)) & "' "
         strSql &= " END AS Hote_Mode,"
         strSql &= " CASE TSC_Journal.Journal_Usage"
         ' One WHEN per Usage member, labelled from the Usage resources. A stored value with no

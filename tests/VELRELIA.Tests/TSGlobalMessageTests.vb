@@ -132,7 +132,7 @@ Public Class TSGlobalMessageTests
     End Sub
 
     ' Fichier > Majoration, Ajouter : la majoration (carte oubliée, 0,50, liée à l'hôte) cochée,
-    ' l'hôte choisi (frmHoteSelect), OK : l'hôte est débité au journal et la liste le montre.
+    ' l'hôte choisi (frmHoteSelect), OK : l'hôte est débité au journal et la liste le montre, avec son mode.
     <Fact>
     Public Sub MajorationManuelleDebiteeALHote()
         Fixtures(990703)
@@ -173,7 +173,7 @@ Public Class TSGlobalMessageTests
                 Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
             End Using
             Assert.Equal(1L, CLng(ModulesTests.Valeur("SELECT COUNT(*) FROM TSC_Journal WHERE Hote_Id = 990703 AND Journal_Acte = " & CInt(Acte.Majoration) & " AND Journal_Mnt_Debit = 50 AND Journal_Majoration = " & CInt(Majoration.Carte_oubliee))))
-            Assert.Contains(TSGlobalTests.Champ(Of TS_Grid)(f, "grdMajoration").Rows.Cast(Of UltraGridRow), Function(r) CInt(r.Cells("Hote_Id").Value) = 990703)
+            Assert.Contains(TSGlobalTests.Champ(Of TS_Grid)(f, "grdMajoration").Rows.Cast(Of UltraGridRow), Function(r) CInt(r.Cells("Hote_Id").Value) = 990703 AndAlso CStr(r.Cells("Hote_Mode").Value) = "Argent")
         Finally
             tHotes.Dispose()
             f.Dispose()
