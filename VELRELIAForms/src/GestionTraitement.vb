@@ -21,12 +21,17 @@ Friend Class GestionTraitement
         End Get
     End Property
 
-    Public Sub Lancer(ByVal th As Thread, ByVal Parametre As Object, ByVal AvecParametre As Boolean, ByVal ProgressBar As Object)
+    Public Sub Lancer(ByVal Traitement As [Delegate], ByVal Parametre As Object, ByVal AvecParametre As Boolean, ByVal ProgressBar As Object)
+        Dim th As Thread
+        If AvecParametre Then th = New Thread(DirectCast(Traitement, ParameterizedThreadStart)) Else th = New Thread(DirectCast(Traitement, ThreadStart))
         Annule = False
         _ProgressBar = ProgressBar
         th.IsBackground = True
         fStopTraitement = New frmStopTraitement
         fStopTraitement.ThreadAppele = th
+        ' Windows Forms de Mono n'est pas sûr entre threads (le traitement remplit les contrôles de
+        ' l'appelant) : le traitement y tourne sur le thread de l'interface, la fenêtre ouverte.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then fStopTraitement.TraitementDirect = Traitement
         Dernier = fStopTraitement
         If AvecParametre Then fStopTraitement.ParametreThread = Parametre
         Try

@@ -89,12 +89,12 @@ Public Class PopupTS
 
     ''' <summary>Lance Traitement sur un thread et attend sa fin (voir FormTS.StartTraitement).</summary>
     Public Sub StartTraitement(ByVal Traitement As ThreadStart, ByVal ProgressBar As Object)
-        _Traitement.Lancer(New Thread(Traitement), Nothing, False, ProgressBar)
+        _Traitement.Lancer(Traitement, Nothing, False, ProgressBar)
     End Sub
 
     ''' <summary>Lance Traitement sur un thread avec son paramètre (voir FormTS.StartTraitement).</summary>
     Public Sub StartTraitement(ByVal Traitement As ParameterizedThreadStart, ByVal Parametre As Object, ByVal ProgressBar As Object)
-        _Traitement.Lancer(New Thread(Traitement), Parametre, True, ProgressBar)
+        _Traitement.Lancer(Traitement, Parametre, True, ProgressBar)
     End Sub
 
     ''' <summary>Termine le traitement en cours.</summary>

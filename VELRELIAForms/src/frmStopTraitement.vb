@@ -12,6 +12,7 @@ Public Class frmStopTraitement
     Public Event AnnuleThread()
 
     Private _ThreadAppele As Thread
+    Private _TraitementDirect As [Delegate]
     Private _ParametreThread As Object
     Private _AvecParametre As Boolean = False
     Private _Annulation As Boolean = True
@@ -61,6 +62,16 @@ Public Class frmStopTraitement
         End Get
         Set(ByVal value As Thread)
             _ThreadAppele = value
+        End Set
+    End Property
+
+    ''' <summary>Le traitement à lancer sur le thread de la fenêtre, à la place de ThreadAppele.</summary>
+    Friend Property TraitementDirect() As [Delegate]
+        Get
+            Return _TraitementDirect
+        End Get
+        Set(ByVal value As [Delegate])
+            _TraitementDirect = value
         End Set
     End Property
 
@@ -116,6 +127,10 @@ Public Class frmStopTraitement
     Private Sub frmStopTraitement_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
         MajBouton()
         If _Fermer Then
+            Me.Close()
+        ElseIf Not _TraitementDirect Is Nothing Then
+            Me.Refresh()
+            If _AvecParametre Then DirectCast(_TraitementDirect, ParameterizedThreadStart).Invoke(_ParametreThread) Else DirectCast(_TraitementDirect, ThreadStart).Invoke()
             Me.Close()
         ElseIf Not _ThreadAppele Is Nothing Then
             If (_ThreadAppele.ThreadState And System.Threading.ThreadState.Unstarted) <> 0 Then

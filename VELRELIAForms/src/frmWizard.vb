@@ -338,7 +338,7 @@ Public Class frmWizard
 
     ''' <summary>Lance Traitement sur un thread et attend sa fin (voir FormTS.StartTraitement).</summary>
     Public Sub StartTraitement(ByVal Traitement As ThreadStart, ByVal ProgressBar As Object)
-        _Traitement.Lancer(New Thread(Traitement), Nothing, False, ProgressBar)
+        _Traitement.Lancer(Traitement, Nothing, False, ProgressBar)
     End Sub
 
     Public Sub StopTraitement()

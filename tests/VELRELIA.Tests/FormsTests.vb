@@ -40,12 +40,14 @@ Public Class FormsTests
             MyBase.ChargeFeuille()
         End Sub
 
-        ' Traitement long : s'arrête à l'annulation, sinon va au bout et appelle StopTraitement.
+        ' Traitement long : s'arrête à l'annulation, sinon va au bout et appelle StopTraitement. Sous
+        ' Mono il tourne sur le thread de l'interface : il laisse passer le clic d'annulation.
         Public Sub TraitementLong()
             For i As Integer = 1 To 200
                 If TraitementAnnule Then Exit Sub
                 Etapes = i
                 Thread.Sleep(20)
+                Application.DoEvents()
             Next
             StopTraitement()
         End Sub

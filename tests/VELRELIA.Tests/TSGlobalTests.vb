@@ -612,7 +612,7 @@ Public Class TSGlobalTests
 
     ' Spécial > Suppression des hôtes : l'établissement, Appliquer : les hôtes sans mouvement sont
     ' listés ; l'hôte coché, Supprimer (Oui) : il est effacé, les autres restent.
-    <Fact(Skip:="Mono: the list is filled from a background thread and the run sometimes ends in a native crash (malloc heap corruption)")>
+    <Fact>
     Public Sub SuppressionDesHotesSansMouvement()
         Fixtures()
         ModulesTests.Executer(Hote(990522, "ZZGLOBSANSSOLDE"), Hote(990523, "ZZGLOBGARDE"), "DELETE FROM TSF_HoteInfos WHERE HoteInfos_Id IN (990522, 990523)", _
