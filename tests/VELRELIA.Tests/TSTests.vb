@@ -240,7 +240,7 @@ Public Class TSTests
         Try
             Using t As Timer = ModulesTests.FermerBoites(Messages)
                 f.InitMenu()
-                For Each Cle As String In {"mnuComptaTransfert", "mnuEditConsommation", "mnuConfigBanque", "mnuConfigVacances", "mnuHelpEvenementSynchro",
+                For Each Cle As String In {"mnuComptaTransfert", "mnuEditConsommation", "mnuEditRepas", "mnuConfigBanque", "mnuConfigVacances", "mnuHelpEvenementSynchro",
                                            "mnuEditCollectiviteValraZo", "mnuConfigCollectiviteValraZo", "mnuConfigCollectiviteAlsace"}
                     Try
                         f.MenuTS_ToolClick(f.MenuTS, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(f.MenuTS.Tools(Cle), Nothing))
@@ -251,7 +251,7 @@ Public Class TSTests
                 Next
             End Using
             Assert.Equal(New String() {}, Messages.Concat(Erreurs).ToArray)
-            Assert.Equal({"frmBanque", "frmCollectivite", "frmConsommation", "frmEventSynchro", "frmTransfertSolde", "frmVacances"}, f.MdiChildren.Select(Function(c) c.GetType.Name).OrderBy(Function(n) n).ToArray)
+            Assert.Equal({"frmBanque", "frmCollectivite", "frmConsommation", "frmEventSynchro", "frmSelf", "frmTransfertSolde", "frmVacances"}, f.MdiChildren.Select(Function(c) c.GetType.Name).OrderBy(Function(n) n).ToArray)
         Finally
             RemoveHandler Application.ThreadException, h
             f.Dispose()
