@@ -258,4 +258,24 @@ Public Class TSTests
         End Try
     End Sub
 
+    ' Configuration > Global : la fenêtre des licences et de la configuration s'ouvre en boîte modale,
+    ' dit que le code de l'espace client ne se calcule pas (la matrice de 069 n'est pas livrée) et se
+    ' ferme.
+    <Fact>
+    Public Sub ConfigurationGlobaleSOuvreDuMenu()
+        ConfigTS()
+        Dim Messages As New List(Of String)
+        Dim f As New TS.frmMain
+        Try
+            Using t As Timer = ModulesTests.FermerBoites(Messages)
+                f.InitMenu()
+                f.MenuTS_ToolClick(f.MenuTS, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(f.MenuTS.Tools("mnuConfigGlobal"), Nothing))
+            End Using
+            Assert.Contains(Messages, Function(m) m.Contains("Code de Rattachement à l'Espace Client (CREC)"))
+            Assert.Equal("frmConfigGlobal", Messages.Last)
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
 End Class
