@@ -43,10 +43,13 @@ Public Class frmCarte
         cmdValider.Text = IIf(_RazCarte, "Remettre à zéro la sélection", "Enregistrer les cartes")
     End Sub
 
-    ''' <summary>Hôtes non supprimés ; en RAZ, seulement ceux qui ont une carte.</summary>
+    ''' <summary>
+    ''' Hôtes non supprimés ; en RAZ, seulement ceux qui ont une carte. Les noms de colonnes sont entre
+    ''' guillemets : PostgreSQL les rendrait en minuscules, et la grille les cherche à la casse près sous Mono.
+    ''' </summary>
     Public Shared Function GetListeCarte(ByVal bAvecCarteSeulement As Boolean) As DataTable
         Dim ds As New DataSet
-        Dim sql As String = "SELECT TSF_Hote.Hote_Id, TSF_Hote.Etab_Id, Hote_EleNom AS Nom, Hote_ElePre AS Prénom, Division_DivCod AS Division, Hote_Carte AS Carte " & _
+        Dim sql As String = "SELECT TSF_Hote.Hote_Id AS ""Hote_Id"", TSF_Hote.Etab_Id AS ""Etab_Id"", Hote_EleNom AS ""Nom"", Hote_ElePre AS ""Prénom"", Division_DivCod AS ""Division"", Hote_Carte AS ""Carte"" " & _
                             " FROM TSF_Hote LEFT JOIN TSF_Division ON TSF_Hote.Division_Id = TSF_Division.Division_Id " & _
                             " WHERE NOT TSF_Hote.Hote_Supprime"
         If bAvecCarteSeulement Then sql &= " AND COALESCE(Hote_Carte, 0) <> 0"

@@ -108,7 +108,7 @@ Partial Public Class frmPhoto
         If frm.ShowDialog() = DialogResult.OK Then
             ' Ajout de l'image dans la liste
             Dim img As Image = Image.FromFile(frm.Fichier)
-            imgListPhoto.Images.Add(frm.Fichier, img)
+            imgListPhoto.Images.Add(frm.Fichier, New Bitmap(img))
             ' The new image is the last one in the list. With 5 images, its index is 4.
             lstPhoto.Items.Add(Path.GetFileName(frm.Fichier), imgListPhoto.Images.Count - 1)
             img.Dispose()

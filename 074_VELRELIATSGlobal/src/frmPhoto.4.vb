@@ -233,7 +233,7 @@ Partial Public Class frmPhoto
             Dim target As AddImageDelegate = New AddImageDelegate(AddressOf AddImage)
             Invoke(target, New Object() {key, img})
         Else
-            imgListHote.Images.Add(key, img)
+            imgListHote.Images.Add(key, New Bitmap(img))
         End If
     End Sub
 #End Region
@@ -358,8 +358,9 @@ Partial Public Class frmPhoto
             Me.Invoke(target, New Object() {key, image})
         Else
             ' Images and list items are added in step, so an item's index is also its image index.
-            ' AffectPhoto relies on this through imageIndex.
-            imgListPhoto.Images.Add(key, image)
+            ' AffectPhoto relies on this through imageIndex. The list gets a copy: under Mono it
+            ' reads the image only when it first draws, after the Dispose below.
+            imgListPhoto.Images.Add(key, New Bitmap(image))
             lstPhoto.Items.Add(Path.GetFileName(key), imgListPhoto.Images.Count - 1)
             prgBarrePhoto.Value = imgListPhoto.Images.Count
             ' Disposing releases the file lock taken by Image.FromFile.
@@ -453,7 +454,7 @@ Partial Public Class frmPhoto
         End If
 
 
-        strSQL &= "ORDER BY Division_Divcod, Hote_Elenom, Hote_Elepre "
+        strSQL &= " ORDER BY Division_Divcod, Hote_Elenom, Hote_Elepre "
 
         If Not Variables.BDD.ExecuteSelect(strSQL, "ListeHote", ds) Then Exit Sub
 
