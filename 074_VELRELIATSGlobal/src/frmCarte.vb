@@ -20,8 +20,8 @@ Public Class frmCarte
         MyBase.New()
         Me.Name = "frmCarte"
         pnlBas.Controls.Add(cmdValider)
-        Me.Controls.Add(grdCarte)
-        Me.Controls.Add(pnlBas)
+        pnlForm.Controls.Add(grdCarte)
+        pnlForm.Controls.Add(pnlBas)
         AfficheMode()
     End Sub
 

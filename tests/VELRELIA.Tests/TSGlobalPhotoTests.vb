@@ -195,6 +195,13 @@ Public Class TSGlobalPhotoTests
             Using t As Timer = Boites(Messages)
                 Dim f As frmCarte = Ouvrir(Of frmCarte)(fMain)
                 Dim grd As DataGridView = Champ(Of DataGridView)(f, "grdCarte")
+                ' La grille est ce que la personne voit au milieu de la fenêtre.
+                Dim Vu As Control = f
+                Dim Centre As Point = grd.PointToScreen(New Point(grd.Width \ 2, grd.Height \ 2))
+                While Vu.GetChildAtPoint(Vu.PointToClient(Centre)) IsNot Nothing
+                    Vu = Vu.GetChildAtPoint(Vu.PointToClient(Centre))
+                End While
+                Assert.Same(grd, Vu)
                 Dim Ligne As DataGridViewRow = grd.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("Hote_Id").Value) = 990911)
                 grd.CurrentCell = Ligne.Cells("Carte")
                 grd.BeginEdit(True)
