@@ -13,7 +13,7 @@ Public Class frmCarte
 
     Friend grdCarte As New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False, .AllowUserToDeleteRows = False, _
                                               .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .Name = "grdCarte"}
-    Friend WithEvents cmdValider As New Button With {.Dock = DockStyle.Right, .Width = 160, .Name = "cmdValider"}
+    Friend WithEvents cmdValider As New Button With {.Dock = DockStyle.Right, .Width = 220, .Name = "cmdValider"}
     Private pnlBas As New Panel With {.Dock = DockStyle.Bottom, .Height = 30}
 
     Public Sub New()
@@ -28,8 +28,10 @@ Public Class frmCarte
     Public Overrides Sub ChargeFeuille()
         _RazCarte = False
         AfficheMode()
-        Actualiser()
+        ' Montrée d'abord : sous Mono, la grille refait ses colonnes en se créant, et Actualiser
+        ' cache ensuite celles des identifiants.
         MyBase.ChargeFeuille()
+        Actualiser()
     End Sub
 
     Public Sub AfficheRazCarte()

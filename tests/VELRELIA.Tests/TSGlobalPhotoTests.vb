@@ -65,21 +65,25 @@ Public Class TSGlobalPhotoTests
     End Sub
 
     ''' <summary>
-    ''' Conduit les boîtes : dans le choix d'un dossier (FolderBrowserDialog), la personne descend
-    ''' l'arbre jusqu'à Dossier, OK ; une question reçoit Oui ; les autres boîtes sont relevées, fermées.
+    ''' Conduit les boîtes : dans chaque choix d'un dossier (FolderBrowserDialog), la personne descend
+    ''' l'arbre jusqu'au dossier suivant de Dossiers (ou Dossier), OK ; une question reçoit Oui ; la
+    ''' fenêtre d'un traitement en cours reste ; les autres boîtes sont relevées et fermées.
     ''' </summary>
-    Private Shared Function Boites(ByVal Messages As List(Of String)) As Timer
+    Private Shared Function Boites(ByVal Messages As List(Of String), ByVal ParamArray Dossiers() As String) As Timer
+        Dim Suivant As Integer = 0
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                For Each dlg As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                   If Not dlg.Visible OrElse Not dlg.Modal Then Continue For
+                                   If Not dlg.Visible OrElse Not dlg.Modal OrElse TypeOf dlg Is VELRELIA.Forms.frmStopTraitement Then Continue For
                                    Dim Arbre As TreeView = dlg.Controls.OfType(Of TreeView).FirstOrDefault
                                    If Arbre IsNot Nothing Then
+                                       Dim Cible As String = If(Suivant < Dossiers.Length, Dossiers(Suivant), Dossier)
+                                       Suivant += 1
                                        Dim Noeud As TreeNode = Arbre.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "My Computer")
                                        Do
                                            Noeud.Expand()
-                                           Noeud = Noeud.Nodes.Cast(Of TreeNode).First(Function(n) (Dossier & "/").StartsWith(CStr(CallByName(n, "RealPath", CallType.Get)).TrimEnd("/"c) & "/"))
-                                       Loop Until CStr(CallByName(Noeud, "RealPath", CallType.Get)) = Dossier
+                                           Noeud = Noeud.Nodes.Cast(Of TreeNode).First(Function(n) (Cible & "/").StartsWith(CStr(CallByName(n, "RealPath", CallType.Get)).TrimEnd("/"c) & "/"))
+                                       Loop Until CStr(CallByName(Noeud, "RealPath", CallType.Get)) = Cible
                                        Arbre.SelectedNode = Noeud
                                        CType(dlg.AcceptButton, Button).PerformClick()
                                        Continue For
@@ -179,6 +183,40 @@ Public Class TSGlobalPhotoTests
         Finally
             fMain.Dispose()
             File.Delete(Filtre)
+            Nettoyer()
+        End Try
+    End Sub
+
+    ' Photos, onglet Configuration, Optimisation : le dossier des photos originales, celui des
+    ' photos optimisées, Lancer : chaque photo y est écrite sous son nom, réduite à 100 x 118 au plus.
+    <Fact>
+    Public Sub PhotosOptimisees()
+        Fixtures()
+        Dim Optimisees As String = Path.Combine(Dossier, "Optimisees")
+        Directory.CreateDirectory(Optimisees)
+        Using img As New Bitmap(300, 300)
+            img.Save(Path.Combine(Dossier, "Grande.jpg"), Imaging.ImageFormat.Jpeg)
+        End Using
+        Dim Messages As New List(Of String)
+        Dim fMain As New TSGlobalTests.FenetreTS
+        Variables.fMain = fMain
+        Try
+            Using t As Timer = Boites(Messages, Dossier, Optimisees)
+                Dim f As frmPhoto = Ouvrir(Of frmPhoto)(fMain)
+                Champ(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(f, "tabPhoto").Tabs("Config").Selected = True
+                Application.DoEvents()
+                TSGlobalTests.Clic(f, "cmdDossierSource")
+                TSGlobalTests.Clic(f, "cmdDossierDestination")
+                TSGlobalTests.Clic(f, "cmdTraitement")
+                Attendre(Function() Directory.GetFiles(Optimisees).Length = 3)
+            End Using
+            Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+            Using img As Image = Image.FromFile(Path.Combine(Optimisees, "Grande.jpg"))
+                Assert.Equal(New Size(100, 100), img.Size)
+            End Using
+            Assert.True(File.Exists(Path.Combine(Optimisees, "Autre.jpg")))
+        Finally
+            fMain.Dispose()
             Nettoyer()
         End Try
     End Sub
