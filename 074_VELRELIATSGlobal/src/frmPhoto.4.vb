@@ -393,14 +393,15 @@ Partial Public Class frmPhoto
 
             If Not IsDBNull(rowHote.Item("Hote_Photo")) AndAlso File.Exists(CType(rowHote.Item("Hote_Photo"), String)) Then
                 Try
-                    img = Image.FromFile(CType(rowHote.Item("Hote_Photo"), String))
+                    ' Read through File, as TS_PhotoHote does: under Mono, Image.FromFile does not
+                    ' take the Windows paths (backslashes) that the manual attribution writes.
+                    img = Image.FromStream(New MemoryStream(File.ReadAllBytes(CType(rowHote.Item("Hote_Photo"), String))))
                     Dim fileName As String = Path.GetFileName(CType(rowHote.Item("Hote_Photo"), String))
                     AddImage(fileName, img)
                     ' People are added under the last root node, which is the division node
                     ' created for them.
                     nodePrevious = AddNodes(rowHote.Item("Hote_Id").ToString, Text, fileName, treeView.Nodes.Item(treeView.Nodes.Count - 1).Nodes)
                     SelectedImageKey((imgListHote.Images.Count - 1).ToString, nodePrevious)
-                    ' Disposing releases the file lock taken by Image.FromFile.
                     img.Dispose()
                 Catch ex As Exception
                     ' A photo that cannot be read shows the "empty" placeholder.

@@ -98,7 +98,8 @@ Public Class TSGlobalPhotoTests
     End Function
 
     ' Spécial > Attribution des photos, à la main : le dossier des photos choisi (bouton du chemin),
-    ' la personne prend une photo de la liste et un élève de l'arbre, Appliquer : la photo est à lui.
+    ' la personne prend une photo de la liste et un élève de l'arbre, Appliquer : la photo est à lui,
+    ' et l'arbre la montre quand la fenêtre est rouverte.
     <Fact>
     Public Sub PhotoAttribueeALaMain()
         Fixtures()
@@ -118,6 +119,13 @@ Public Class TSGlobalPhotoTests
                 Arbre.SelectedNode = Arbre.Nodes.Find("990911", True)(0)
                 TSGlobalTests.Clic(f, "cmdAttribuer")
                 Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+                ' Rouverte, la fenêtre montre la photo de l'élève dans l'arbre.
+                f.Close()
+                f = Ouvrir(Of frmPhoto)(fMain)
+                f.AfficheAttribution()
+                Arbre = Champ(Of TreeView)(f, "treeView")
+                Attendre(Function() Arbre.Nodes.Find("990911", True).Length > 0)
+                Assert.NotEqual("empty", Arbre.Nodes.Find("990911", True)(0).ImageKey)
             End Using
             Assert.Equal(Dossier & "\Autre.jpg", CStr(ModulesTests.Valeur("SELECT Hote_Photo FROM TSF_Hote WHERE Hote_Id = 990911")))
         Finally
