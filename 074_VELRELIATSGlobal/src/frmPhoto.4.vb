@@ -287,7 +287,8 @@ Partial Public Class frmPhoto
 
         For Each item As String In extensions
             ' This requires txtCheminPhoto.Text to name an existing folder, or GetFiles throws.
-            FileName = Directory.GetFiles(txtCheminPhoto.Text, item)
+            ' The extension is compared in lower case: a pattern is case-sensitive under Mono.
+            FileName = Directory.GetFiles(txtCheminPhoto.Text).Where(Function(f) f.ToLower Like item).ToArray
             ' The array grows by the number of files just found, and the new names are copied at
             ' its end. Example: with 3 names held and 2 .gif files found, the size becomes 5 and
             ' the copy starts at index 3. When nothing is found, the size stays the same. From an

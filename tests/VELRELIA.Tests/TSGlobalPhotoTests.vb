@@ -20,7 +20,7 @@ Public Class TSGlobalPhotoTests
                                   h(0) & ", 1, 990901, " & h(0) & ", 0, " & CInt(Mode.Argent) & ", '" & h(1) & "', 'Bob', " & h(2) & ", false, false, false)")
         Next
         Directory.CreateDirectory(Dossier)
-        For Each Nom As String In {"ZZPHOUN_BOB.jpg", "Autre.jpg"}
+        For Each Nom As String In {"ZZPHOUN_BOB.jpg", "Autre.JPG"}
             Using img As New Bitmap(20, 24)
                 img.Save(Path.Combine(Dossier, Nom), Imaging.ImageFormat.Jpeg)
             End Using
@@ -115,7 +115,7 @@ Public Class TSGlobalPhotoTests
                 BoutonDuChamp(Champ(Of Control)(f, "txtCheminPhoto"))
                 Dim Liste As ListView = Champ(Of ListView)(f, "lstPhoto")
                 Attendre(Function() Liste.Items.Count = 2)
-                Liste.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Autre.jpg").Selected = True
+                Liste.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Autre.JPG").Selected = True
                 Arbre.SelectedNode = Arbre.Nodes.Find("990911", True)(0)
                 TSGlobalTests.Clic(f, "cmdAttribuer")
                 Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
@@ -127,7 +127,7 @@ Public Class TSGlobalPhotoTests
                 Attendre(Function() Arbre.Nodes.Find("990911", True).Length > 0)
                 Assert.NotEqual("empty", Arbre.Nodes.Find("990911", True)(0).ImageKey)
             End Using
-            Assert.Equal(Dossier & "\Autre.jpg", CStr(ModulesTests.Valeur("SELECT Hote_Photo FROM TSF_Hote WHERE Hote_Id = 990911")))
+            Assert.Equal(Dossier & "\Autre.JPG", CStr(ModulesTests.Valeur("SELECT Hote_Photo FROM TSF_Hote WHERE Hote_Id = 990911")))
         Finally
             fMain.Dispose()
             Nettoyer()
@@ -222,7 +222,7 @@ Public Class TSGlobalPhotoTests
             Using img As Image = Image.FromFile(Path.Combine(Optimisees, "Grande.jpg"))
                 Assert.Equal(New Size(100, 100), img.Size)
             End Using
-            Assert.True(File.Exists(Path.Combine(Optimisees, "Autre.jpg")))
+            Assert.True(File.Exists(Path.Combine(Optimisees, "Autre.JPG")))
         Finally
             fMain.Dispose()
             Nettoyer()
