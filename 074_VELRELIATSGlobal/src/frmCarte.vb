@@ -13,23 +13,25 @@ Public Class frmCarte
 
     Friend grdCarte As New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False, .AllowUserToDeleteRows = False, _
                                               .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .Name = "grdCarte"}
-    Friend WithEvents cmdValider As New Button With {.Dock = DockStyle.Right, .Width = 160, .Name = "cmdValider"}
+    Friend WithEvents cmdValider As New Button With {.Dock = DockStyle.Right, .Width = 220, .Name = "cmdValider"}
     Private pnlBas As New Panel With {.Dock = DockStyle.Bottom, .Height = 30}
 
     Public Sub New()
         MyBase.New()
         Me.Name = "frmCarte"
         pnlBas.Controls.Add(cmdValider)
-        Me.Controls.Add(grdCarte)
-        Me.Controls.Add(pnlBas)
+        pnlForm.Controls.Add(grdCarte)
+        pnlForm.Controls.Add(pnlBas)
         AfficheMode()
     End Sub
 
     Public Overrides Sub ChargeFeuille()
         _RazCarte = False
         AfficheMode()
-        Actualiser()
+        ' Montrée d'abord : sous Mono, la grille refait ses colonnes en se créant, et Actualiser
+        ' cache ensuite celles des identifiants.
         MyBase.ChargeFeuille()
+        Actualiser()
     End Sub
 
     Public Sub AfficheRazCarte()
@@ -43,10 +45,13 @@ Public Class frmCarte
         cmdValider.Text = IIf(_RazCarte, "Remettre à zéro la sélection", "Enregistrer les cartes")
     End Sub
 
-    ''' <summary>Hôtes non supprimés ; en RAZ, seulement ceux qui ont une carte.</summary>
+    ''' <summary>
+    ''' Hôtes non supprimés ; en RAZ, seulement ceux qui ont une carte. Les noms de colonnes sont entre
+    ''' guillemets : PostgreSQL les rendrait en minuscules, et la grille les cherche à la casse près sous Mono.
+    ''' </summary>
     Public Shared Function GetListeCarte(ByVal bAvecCarteSeulement As Boolean) As DataTable
         Dim ds As New DataSet
-        Dim sql As String = "SELECT TSF_Hote.Hote_Id, TSF_Hote.Etab_Id, Hote_EleNom AS Nom, Hote_ElePre AS Prénom, Division_DivCod AS Division, Hote_Carte AS Carte " & _
+        Dim sql As String = "SELECT TSF_Hote.Hote_Id AS ""Hote_Id"", TSF_Hote.Etab_Id AS ""Etab_Id"", Hote_EleNom AS ""Nom"", Hote_ElePre AS ""Prénom"", Division_DivCod AS ""Division"", Hote_Carte AS ""Carte"" " & _
                             " FROM TSF_Hote LEFT JOIN TSF_Division ON TSF_Hote.Division_Id = TSF_Division.Division_Id " & _
                             " WHERE NOT TSF_Hote.Hote_Supprime"
         If bAvecCarteSeulement Then sql &= " AND COALESCE(Hote_Carte, 0) <> 0"

@@ -233,7 +233,7 @@ Partial Public Class frmPhoto
             Dim target As AddImageDelegate = New AddImageDelegate(AddressOf AddImage)
             Invoke(target, New Object() {key, img})
         Else
-            imgListHote.Images.Add(key, img)
+            imgListHote.Images.Add(key, New Bitmap(img))
         End If
     End Sub
 #End Region
@@ -287,7 +287,8 @@ Partial Public Class frmPhoto
 
         For Each item As String In extensions
             ' This requires txtCheminPhoto.Text to name an existing folder, or GetFiles throws.
-            FileName = Directory.GetFiles(txtCheminPhoto.Text, item)
+            ' The extension is compared in lower case: a pattern is case-sensitive under Mono.
+            FileName = Directory.GetFiles(txtCheminPhoto.Text).Where(Function(f) f.ToLower Like item).ToArray
             ' The array grows by the number of files just found, and the new names are copied at
             ' its end. Example: with 3 names held and 2 .gif files found, the size becomes 5 and
             ' the copy starts at index 3. When nothing is found, the size stays the same. From an
@@ -358,8 +359,9 @@ Partial Public Class frmPhoto
             Me.Invoke(target, New Object() {key, image})
         Else
             ' Images and list items are added in step, so an item's index is also its image index.
-            ' AffectPhoto relies on this through imageIndex.
-            imgListPhoto.Images.Add(key, image)
+            ' AffectPhoto relies on this through imageIndex. The list gets a copy: under Mono it
+            ' reads the image only when it first draws, after the Dispose below.
+            imgListPhoto.Images.Add(key, New Bitmap(image))
             lstPhoto.Items.Add(Path.GetFileName(key), imgListPhoto.Images.Count - 1)
             prgBarrePhoto.Value = imgListPhoto.Images.Count
             ' Disposing releases the file lock taken by Image.FromFile.
@@ -392,14 +394,15 @@ Partial Public Class frmPhoto
 
             If Not IsDBNull(rowHote.Item("Hote_Photo")) AndAlso File.Exists(CType(rowHote.Item("Hote_Photo"), String)) Then
                 Try
-                    img = Image.FromFile(CType(rowHote.Item("Hote_Photo"), String))
+                    ' Read through File, as TS_PhotoHote does: under Mono, Image.FromFile does not
+                    ' take the Windows paths (backslashes) that the manual attribution writes.
+                    img = Image.FromStream(New MemoryStream(File.ReadAllBytes(CType(rowHote.Item("Hote_Photo"), String))))
                     Dim fileName As String = Path.GetFileName(CType(rowHote.Item("Hote_Photo"), String))
                     AddImage(fileName, img)
                     ' People are added under the last root node, which is the division node
                     ' created for them.
                     nodePrevious = AddNodes(rowHote.Item("Hote_Id").ToString, Text, fileName, treeView.Nodes.Item(treeView.Nodes.Count - 1).Nodes)
                     SelectedImageKey((imgListHote.Images.Count - 1).ToString, nodePrevious)
-                    ' Disposing releases the file lock taken by Image.FromFile.
                     img.Dispose()
                 Catch ex As Exception
                     ' A photo that cannot be read shows the "empty" placeholder.
@@ -453,7 +456,7 @@ Partial Public Class frmPhoto
         End If
 
 
-        strSQL &= "ORDER BY Division_Divcod, Hote_Elenom, Hote_Elepre "
+        strSQL &= " ORDER BY Division_Divcod, Hote_Elenom, Hote_Elepre "
 
         If Not Variables.BDD.ExecuteSelect(strSQL, "ListeHote", ds) Then Exit Sub
 
