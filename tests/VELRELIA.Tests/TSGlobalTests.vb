@@ -88,11 +88,11 @@ Public Class TSGlobalTests
         Return t
     End Function
 
-    Private Shared Function Textes(ByVal c As Control) As IEnumerable(Of String)
+    Friend Shared Function Textes(ByVal c As Control) As IEnumerable(Of String)
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x.Text}.Concat(Textes(x)))
     End Function
 
-    Private Shared Function AllButtons(ByVal c As Control) As IEnumerable(Of Button)
+    Friend Shared Function AllButtons(ByVal c As Control) As IEnumerable(Of Button)
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) If(TypeOf x Is Button, {CType(x, Button)}.Concat(AllButtons(x)), AllButtons(x)))
     End Function
 
@@ -612,7 +612,7 @@ Public Class TSGlobalTests
 
     ' Spécial > Suppression des hôtes : l'établissement, Appliquer : les hôtes sans mouvement sont
     ' listés ; l'hôte coché, Supprimer (Oui) : il est effacé, les autres restent.
-    <Fact(Skip:="Mono: the list is filled from a background thread and the run sometimes ends in a native crash (malloc heap corruption)")>
+    <Fact>
     Public Sub SuppressionDesHotesSansMouvement()
         Fixtures()
         ModulesTests.Executer(Hote(990522, "ZZGLOBSANSSOLDE"), Hote(990523, "ZZGLOBGARDE"), "DELETE FROM TSF_HoteInfos WHERE HoteInfos_Id IN (990522, 990523)", _
