@@ -223,9 +223,10 @@ Partial Public Class TS_Grid
 		End If
 
 		RaiseEvent CellChange(sender, e)
-		' A row checked by a click in the select column is counted and reported, as the space bar does (after the form's own handler, whose count it sets right).
-		If e.Cell.Column.Key.ToUpper = UCase(SelectColonne) Then
-			_NbSelect = grd.Rows.Cast(Of UltraGridRow).Count(Function(r) Equals(r.Cells(SelectColonne).Value, True))
+		' A row checked by a click in the select column (SelectColonne, or B_SELECT as AjoutPanier
+		' reads it) is counted and reported, as the space bar does (after the form's own handler, whose count it sets right).
+		If e.Cell.Column.Key.ToUpper = UCase(SelectColonne) OrElse e.Cell.Column.Key.ToUpper = "B_SELECT" Then
+			_NbSelect = grd.Rows.Cast(Of UltraGridRow).Count(Function(r) Equals(r.Cells(e.Cell.Column.Key).Value, True))
 			RaiseEvent SelectChange()
 		End If
 

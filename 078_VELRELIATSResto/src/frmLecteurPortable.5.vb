@@ -10,13 +10,16 @@ Partial Public Class frmLecteurPortable
         Dim vlLecteur As New Infragistics.Win.ValueList
         Dim vlAppli As New Infragistics.Win.ValueList
 
-        ' La grille des bornes : une ligne vide et une colonne "BornesN" par borne du self, que
-        ' AfficheBornes et GetBornes lisent.
-        grdBornes.DataSource = New DataTable
+        ' La grille des bornes : une ligne, celle du self (sa colonne liée, cachée), puis une colonne
+        ' "BornesN" par borne du self, que AfficheBornes et GetBornes lisent après les colonnes liées.
+        Dim dtBornes As New DataTable
+        dtBornes.Columns.Add("Appli_Id", GetType(Integer))
+        dtBornes.Rows.Add(CInt(VELRELIA.Global.Appli.Self))
+        grdBornes.DataSource = dtBornes
+        grdBornes.Bands(0).Columns("Appli_Id").Hidden = True
         For i As Integer = 1 To VELRELIA.Global.Variables.ListAppli(VELRELIA.Global.Appli.Self).Appli_Nb_Bornes_Used
             grdBornes.Bands(0).Columns.Add("Bornes" & i, "B" & i)
         Next
-        grdBornes.Bands(0).AddNew()
 
         vlLecteur.ValueListItems.Add(CInt(LecteurPortable.ePortable.tpsZebex), "Zebex")
         If VELRELIA.Global.Variables.ListAppli(VELRELIA.Global.Appli.PDA).IsActivate Then vlLecteur.ValueListItems.Add(CInt(LecteurPortable.ePortable.tpsPDA), "PDA")

@@ -61,7 +61,7 @@ Public Class TSGlobalTests
     End Sub
 
     ''' <summary>Le contrôle que la fenêtre déclare sous ce nom (ses champs WithEvents).</summary>
-    Private Shared Function Champ(Of T)(ByVal f As Object, ByVal Nom As String) As T
+    Friend Shared Function Champ(Of T)(ByVal f As Object, ByVal Nom As String) As T
         Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic
         Dim Type As Type = f.GetType
         Do
@@ -88,11 +88,11 @@ Public Class TSGlobalTests
         Return t
     End Function
 
-    Private Shared Function Textes(ByVal c As Control) As IEnumerable(Of String)
+    Friend Shared Function Textes(ByVal c As Control) As IEnumerable(Of String)
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x.Text}.Concat(Textes(x)))
     End Function
 
-    Private Shared Function AllButtons(ByVal c As Control) As IEnumerable(Of Button)
+    Friend Shared Function AllButtons(ByVal c As Control) As IEnumerable(Of Button)
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) If(TypeOf x Is Button, {CType(x, Button)}.Concat(AllButtons(x)), AllButtons(x)))
     End Function
 
@@ -107,12 +107,12 @@ Public Class TSGlobalTests
     End Sub
 
     ''' <summary>La personne coche la ligne de l'hôte dans une grille de sélection.</summary>
-    Private Shared Sub Cocher(ByVal grd As TS_SelectGrid, ByVal Hote_Id As Integer)
+    Friend Shared Sub Cocher(ByVal grd As TS_SelectGrid, ByVal Hote_Id As Integer)
         QuitterCellule(grd)
         grd.Rows.Cast(Of UltraGridRow).First(Function(r) CInt(r.Cells("Hote_Id").Value) = Hote_Id).Cells("B_SELECT").Value = True
     End Sub
 
-    Private Shared Sub Clic(ByVal f As Object, ByVal Nom As String)
+    Friend Shared Sub Clic(ByVal f As Object, ByVal Nom As String)
         CallByName(Champ(Of Object)(f, Nom), "PerformClick", CallType.Method)
         Application.DoEvents()
     End Sub
