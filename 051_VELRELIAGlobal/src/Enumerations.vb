@@ -568,7 +568,7 @@ Public Enum Appli
     Afficheur = 45
     Aides = Aide
     Aido = 46
-    All = 47
+    All = Toutes
     ALSH = 48
     ann020 = 49
     ann038 = 50
@@ -657,8 +657,8 @@ Public Enum Appli
     fMain = 124
     FRAIS = 125
     Front = 126
-    fTous = 127
-    fTS = 128
+    fTous = Toutes
+    fTS = Self
     gApplication = 129
     GC = 130
     gcoMode_ETABLISSEMENT = 131
@@ -669,7 +669,7 @@ Public Enum Appli
     HoteForfait = 136
     Hotelière = 137
     HOTELLERIE = 138
-    HoteQuota = 139
+    HoteQuota = Acces
     Idf = 140
     IKSK = 141
     interme = 142
@@ -710,7 +710,7 @@ Public Enum Appli
     OP_RESA = 172
     OP_RTD = 173
     OP_SELFCARE = 174
-    Opposition = 175
+    Opposition = Self
     Paie = 176
     Parking = 177
     ParticipationCompteCourant = 178
@@ -1876,8 +1876,8 @@ Public Enum Mode
     Groupe = 31
     Hebergement = 32
     HOM = 33
-    HoteTSA = 34
-    HoteTSF = 35
+    HoteTSA = ForfaitModule
+    HoteTSF = Argent
     identifiant_seulement = 36
     Individu = 37
     Inoperant = 38

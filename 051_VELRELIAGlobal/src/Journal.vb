@@ -1966,12 +1966,16 @@ ErrClose:
     ''' Période [début, fin[ du quota qui contient _Jour, selon sa fréquence. Retourne False quand
     ''' le quota n'est pas actif ce jour-là : hors de Quota_Debut..Quota_Fin (bornes incluses, Null
     ''' pour sans limite), autre jour de la semaine pour une fréquence Lundi..Dimanche, fréquence
-    ''' inconnue ou vide.
+    ''' inconnue. Sans fréquence, le quota court sur ses dates (quota continu de frmHoteQuota).
     ''' </summary>
     Public Shared Function GetPeriodeQuota(ByVal _Jour As Date, ByVal _Quota_Frequence As Object, ByVal _Quota_Debut As Object, ByVal _Quota_Fin As Object, ByRef _DebutPeriode As Date, ByRef _FinPeriode As Date) As Boolean
-        If IsDBNull(_Quota_Frequence) OrElse _Quota_Frequence Is Nothing Then Return False
         If Not IsDBNull(_Quota_Debut) AndAlso _Quota_Debut IsNot Nothing AndAlso _Jour.Date < CDate(_Quota_Debut).Date Then Return False
         If Not IsDBNull(_Quota_Fin) AndAlso _Quota_Fin IsNot Nothing AndAlso _Jour.Date > CDate(_Quota_Fin).Date Then Return False
+        If IsDBNull(_Quota_Frequence) OrElse _Quota_Frequence Is Nothing Then
+            If IsDBNull(_Quota_Debut) OrElse _Quota_Debut Is Nothing OrElse IsDBNull(_Quota_Fin) OrElse _Quota_Fin Is Nothing Then Return False
+            _DebutPeriode = CDate(_Quota_Debut).Date : _FinPeriode = CDate(_Quota_Fin).Date.AddDays(1)
+            Return True
+        End If
 
         Dim Jour As Date = _Jour.Date
         Select Case CType(CInt(_Quota_Frequence), Frequence)

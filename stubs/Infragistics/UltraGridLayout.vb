@@ -452,6 +452,8 @@ Namespace Infragistics.Win.UltraWinGrid
             End If
             Dim cm As CurrencyManager = TryCast(g.BindingContext(CType(g, DataGridView).DataSource, CType(g, DataGridView).DataMember), CurrencyManager)
             If cm Is Nothing Then Return Nothing
+            ' a source without columns holds rows all the same: a hidden column gives the grid its rows
+            If CType(g, DataGridView).ColumnCount = 0 Then CType(g, DataGridView).Columns.Add(New DataGridViewTextBoxColumn With {.Visible = False})
             g.SansActivation(AddressOf cm.AddNew)
             Dim r As UltraGridRow = g.Ligne(g.Rows.Lignes(cm.Position))
             If r IsNot Nothing Then

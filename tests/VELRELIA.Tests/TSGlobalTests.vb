@@ -37,7 +37,7 @@ Public Class TSGlobalTests
 
     Private Shared Azip As Object
 
-    Private Shared Sub Fixtures()
+    Friend Shared Sub Fixtures()
         ModulesTests.Demarrer()
         ' Le self est une application installée : la fiche ouvre son onglet après l'ajout d'un hôte.
         Azip = ModulesTests.Valeur("SELECT Appli_Azip FROM TSF_Appli WHERE Appli_Id = 1")
@@ -52,7 +52,7 @@ Public Class TSGlobalTests
                               "INSERT INTO TSF_Regime (Regime_Id, Regime_Lib) VALUES (990501, 'ZZDemi-pensionnaire')")
     End Sub
 
-    Private Shared Sub Nettoyer()
+    Friend Shared Sub Nettoyer()
         If IsDBNull(Azip) OrElse CStr(Azip).Trim = "" Then ModulesTests.Executer("UPDATE TSF_Appli SET Appli_Azip = NULL WHERE Appli_Id = 1")
         ModulesTests.Executer("DELETE FROM TSF_HoteProfil WHERE Hote_Id IN (SELECT Hote_Id FROM TSF_Hote WHERE Hote_EleNom LIKE 'ZZGLOB%')", _
                               "DELETE FROM TSF_Hote WHERE Hote_EleNom LIKE 'ZZGLOB%'", _
@@ -61,7 +61,7 @@ Public Class TSGlobalTests
     End Sub
 
     ''' <summary>Le contrôle que la fenêtre déclare sous ce nom (ses champs WithEvents).</summary>
-    Private Shared Function Champ(Of T)(ByVal f As Object, ByVal Nom As String) As T
+    Friend Shared Function Champ(Of T)(ByVal f As Object, ByVal Nom As String) As T
         Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic
         Dim Type As Type = f.GetType
         Do
@@ -92,11 +92,11 @@ Public Class TSGlobalTests
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x.Text}.Concat(Textes(x)))
     End Function
 
-    Private Shared Function AllButtons(ByVal c As Control) As IEnumerable(Of Button)
+    Friend Shared Function AllButtons(ByVal c As Control) As IEnumerable(Of Button)
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) If(TypeOf x Is Button, {CType(x, Button)}.Concat(AllButtons(x)), AllButtons(x)))
     End Function
 
-    Private Shared Function Hote(ByVal Id As Integer, ByVal Nom As String) As String
+    Friend Shared Function Hote(ByVal Id As Integer, ByVal Nom As String) As String
         Return "INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Division_Id, Regime_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre, Hote_Carte, Hote_Supprime, Hote_Cache, Hote_Fiche_Bloque) VALUES (" & Id & ", 1, 990501, 990501, 0, " & CInt(Mode.Argent) & ", '" & Nom & "', 'Bob', " & Id & ", false, false, false); " & _
                "INSERT INTO TSF_HoteProfil (HoteProfil_Id, Hote_Id) VALUES (" & Id & ", " & Id & ")"
     End Function
@@ -112,7 +112,7 @@ Public Class TSGlobalTests
         grd.Rows.Cast(Of UltraGridRow).First(Function(r) CInt(r.Cells("Hote_Id").Value) = Hote_Id).Cells("B_SELECT").Value = True
     End Sub
 
-    Private Shared Sub Clic(ByVal f As Object, ByVal Nom As String)
+    Friend Shared Sub Clic(ByVal f As Object, ByVal Nom As String)
         CallByName(Champ(Of Object)(f, Nom), "PerformClick", CallType.Method)
         Application.DoEvents()
     End Sub
