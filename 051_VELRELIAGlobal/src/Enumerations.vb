@@ -2477,7 +2477,7 @@ Public Enum Usage
     Usage_Pedagogique = 97
     UsageEXTRA = 98
     Visible = 99
-    Visiteur = 100
+    Visiteur = Dejeuner
     RACHAT_FORFAIT = 101
 End Enum
 

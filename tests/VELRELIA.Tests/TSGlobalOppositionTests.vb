@@ -64,7 +64,7 @@ Public Class TSGlobalOppositionTests
     End Function
 
     ' Fichier > Opposition, Ajouter : l'application et l'usage proposés, une raison de la liste, la
-    ' date de début, l'hôte choisi, OK : l'opposition est écrite et listée ; la ligne choisie,
+    ' date de début, sans date de fin, l'hôte choisi, OK : l'opposition est écrite et listée ; la ligne choisie,
     ' Supprimer (Oui) : l'opposition est levée.
     <Fact>
     Public Sub OppositionMiseListeeEtLevee()
@@ -79,6 +79,7 @@ Public Class TSGlobalOppositionTests
             Using t As Timer = Mener(Messages, GetType(frmHoteOpposition), Sub(b)
                                                                                TSGlobalTests.Champ(Of UltraCombo)(b, "cboRaison").Value = 990601D
                                                                                TSGlobalTests.Champ(Of UltraDateTimeEditor)(b, "dtDateDebut").Value = Today
+                                                                               TSGlobalTests.Champ(Of UltraDateTimeEditor)(b, "dtDateFin").Value = Nothing
                                                                                TSGlobalTests.Clic(b, "cmdSelectHote")
                                                                                TSGlobalTests.Clic(b, "cmdOk")
                                                                            End Sub, 990601)
