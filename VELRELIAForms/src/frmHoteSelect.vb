@@ -17,6 +17,7 @@ Public Class frmHoteSelect
     Private _FiltreFicheCache As Boolean = False
     Private _FiltreFicheSupprime As Boolean = False
     Private dtHote As DataTable
+    Private bValidation As Boolean
 
     Friend WithEvents cboEtab As ComboBox
     Friend WithEvents selTypeHote As TS_SelectChkOpt
@@ -270,8 +271,11 @@ Public Class frmHoteSelect
     End Sub
 
     Private Sub grdHote_CellValueChanged(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles grdHote.CellValueChanged
-        If dtHote Is Nothing Then Exit Sub
+        ' La validation de la saisie redonne la valeur à la case (sous Mono) : une seule fois.
+        If dtHote Is Nothing OrElse bValidation Then Exit Sub
+        bValidation = True
         ValiderSaisie()
+        bValidation = False
         AfficherNbSelect()
     End Sub
 
