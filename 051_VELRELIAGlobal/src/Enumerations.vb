@@ -668,7 +668,7 @@ Public Enum Appli
     Hote = 135
     HoteForfait = 136
     Hotelière = 137
-    HOTELLERIE = 138
+    HOTELLERIE = Self
     HoteQuota = Acces
     Idf = 140
     IKSK = 141
@@ -684,7 +684,7 @@ Public Enum Appli
     KSK = 151
     KtkReveil = 152
     L_Alsace = 153
-    Lecteur = 154
+    Lecteur = Acces
     Libre_Service = 155
     Light = 156
     LorbeVo = Self
