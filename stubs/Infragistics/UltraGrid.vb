@@ -1094,10 +1094,20 @@ Namespace Infragistics.Win.UltraWinGrid
                 If drv.Row.Table.Columns.Contains(key) Then Return drv(key)
                 Return Nothing
             End If
-            If TypeOf o Is DataRow Then Return CType(o, DataRow)(key)
+            If TypeOf o Is DataRow Then
+                If CType(o, DataRow).Table.Columns.Contains(key) Then Return CType(o, DataRow)(key)
+                Dim v As Object = Nothing
+                Return If(Libres(CType(o, DataRow)).TryGetValue(key, v), v, Nothing)
+            End If
             Dim p As PropertyDescriptor = TypeDescriptor.GetProperties(o).Find(key, True)
             If p Is Nothing Then Return Nothing
             Return p.GetValue(o)
+        End Function
+
+        ' the cells of unbound columns of a child row (a row of a relation's table), kept with the row
+        Private Shared ReadOnly _libres As New System.Runtime.CompilerServices.ConditionalWeakTable(Of DataRow, Dictionary(Of String, Object))
+        Private Shared Function Libres(ByVal dr As DataRow) As Dictionary(Of String, Object)
+            Return _libres.GetValue(dr, Function(k) New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase))
         End Function
 
         Private Shared Sub EcrireObjet(ByVal o As Object, ByVal key As String, ByVal value As Object)
@@ -1107,7 +1117,7 @@ Namespace Infragistics.Win.UltraWinGrid
                 Return
             End If
             If TypeOf o Is DataRow Then
-                CType(o, DataRow)(key) = If(value, DBNull.Value)
+                If CType(o, DataRow).Table.Columns.Contains(key) Then CType(o, DataRow)(key) = If(value, DBNull.Value) Else Libres(CType(o, DataRow))(key) = value
                 Return
             End If
             Dim p As PropertyDescriptor = TypeDescriptor.GetProperties(o).Find(key, True)

@@ -123,7 +123,12 @@ Namespace Infragistics.Win.UltraWinGrid
                     For Each rel As DataRelation In tables(k).ChildRelations
                         If Bands.Count <= i Then Bands.Add(New UltraGridBand(rel.RelationName, 0))
                         For Each dcol As DataColumn In rel.ChildTable.Columns
-                            If Not Bands(i).Columns.Exists(dcol.ColumnName) Then Bands(i).Columns.Add(dcol.ColumnName).DataType = dcol.DataType
+                            If Not Bands(i).Columns.Exists(dcol.ColumnName) Then
+                                ' a column of the child table: bound (ClearUnbound keeps it)
+                                Dim c As UltraGridColumn = Bands(i).Columns.Add(dcol.ColumnName)
+                                c.DataType = dcol.DataType
+                                c.DeLaSource = True
+                            End If
                         Next
                         tables.Add(rel.ChildTable)
                         i += 1

@@ -12,7 +12,7 @@ Public Class TSGlobalOppositionTests
     Private Shared Sub Effacer()
         ModulesTests.Executer("DELETE FROM TSF_Opposition WHERE Hote_Id BETWEEN 990600 AND 990699", "DELETE FROM TSF_Quota WHERE Hote_Id BETWEEN 990600 AND 990699", _
                               "DELETE FROM TSF_HoteProfil WHERE Hote_Id BETWEEN 990600 AND 990699", "DELETE FROM TSF_Hote WHERE Hote_Id BETWEEN 990600 AND 990699", _
-                              "DELETE FROM TSF_OppositionRaison WHERE OppositionRaison_Id BETWEEN 990600 AND 990699")
+                              "DELETE FROM TSF_OppositionRaison WHERE OppositionRaison_Libelle LIKE 'ZZOPP%'")
     End Sub
 
     Private Shared Sub Fermer(ByVal ParamArray Fenetres() As Form)
@@ -101,6 +101,40 @@ Public Class TSGlobalOppositionTests
             End Using
             Assert.Equal(0L, CLng(ModulesTests.Valeur("SELECT COUNT(*) FROM TSF_Opposition WHERE Hote_Id = 990601")))
             Assert.Null(Ligne(TSGlobalTests.Champ(Of TS_Grid)(f, "grdOpposition"), 990601))
+        Finally
+            Fermer(f, fMain)
+        End Try
+    End Sub
+
+    ' Fiche de l'hôte, bouton Opposition : l'onglet Configuration > Opposition et une ligne ajoutée
+    ' (l'application proposée, tous usages, début ce jour), une raison nouvelle, Valider (Oui pour
+    ' garder la raison) : l'opposition et la raison sont écrites.
+    <Fact>
+    Public Sub OppositionPoseeDepuisLaFiche()
+        TSGlobalTests.Fixtures()
+        Effacer()
+        ModulesTests.Executer(TSGlobalTests.Hote(990603, "ZZOPPFICHE"))
+        Dim Messages As New List(Of String)
+        Dim fMain As New TSGlobalTests.FenetreTS
+        Variables.fMain = fMain
+        Dim f As New frmHote
+        Try
+            Using t As Timer = Mener(Messages, GetType(frmHoteOpposition), Nothing, 990603)
+                f.Hote_EleCom = TypeHote.Eleve
+                ModulesTests.Ouvrir(fMain, f)
+                f.ChargeHote(1, 990603)
+                Application.DoEvents()
+                TSGlobalTests.Champ(Of Button)(f, "cmdOpposition").PerformClick()
+                Dim grd As TS_Grid = TSGlobalTests.Champ(Of TS_Grid)(f, "grdOpposition")
+                grd.Rows(grd.Rows.Count - 1).ChildBands(0).Rows(0).Cells("Opposition_Raison").Value = "ZZOPP fiche"
+                grd.UpdateData()
+                TSGlobalTests.Champ(Of TS_BoutonsEditDetail)(f, "BoutonsOpposition").PerformValiderClick()
+                Application.DoEvents()
+                ' La raison nouvelle est ajoutée à la liste des raisons (Oui).
+                Assert.True(Messages.Count = 1 AndAlso Messages(0).Contains("Insert opposition raison"), String.Join(" | ", Messages))
+            End Using
+            Assert.Equal(1L, CLng(ModulesTests.Valeur("SELECT COUNT(*) FROM TSF_Opposition WHERE Hote_Id = 990603 AND Appli_Id = 1 AND Opposition_Usage = 0 AND Opposition_Raison = 'ZZOPP fiche' AND Opposition_Debut = CURRENT_DATE")))
+            Assert.Equal(1L, CLng(ModulesTests.Valeur("SELECT COUNT(*) FROM TSF_OppositionRaison WHERE OppositionRaison_Libelle = 'ZZOPP fiche'")))
         Finally
             Fermer(f, fMain)
         End Try
