@@ -271,7 +271,7 @@ Public Class frmHoteSelect
     End Sub
 
     Private Sub grdHote_CellValueChanged(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles grdHote.CellValueChanged
-        ' La validation de la saisie redonne la valeur à la case (sous Mono) : une seule fois.
+        ' Mono's EndEdit sets the clicked box's value again: the change that it raises is not validated again.
         If dtHote Is Nothing OrElse bValidation Then Exit Sub
         bValidation = True
         ValiderSaisie()

@@ -74,7 +74,7 @@ Public Class TSGlobalTests
     End Function
 
     ''' <summary>Répond Oui aux questions (boîtes de message) et relève les autres boîtes, fermées.</summary>
-    Private Shared Function RepondreOui(ByVal Messages As List(Of String)) As Timer
+    Friend Shared Function RepondreOui(ByVal Messages As List(Of String)) As Timer
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                For Each b As Form In Application.OpenForms.Cast(Of Form).ToList()
@@ -88,7 +88,7 @@ Public Class TSGlobalTests
         Return t
     End Function
 
-    Private Shared Function Textes(ByVal c As Control) As IEnumerable(Of String)
+    Friend Shared Function Textes(ByVal c As Control) As IEnumerable(Of String)
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x.Text}.Concat(Textes(x)))
     End Function
 
@@ -102,12 +102,12 @@ Public Class TSGlobalTests
     End Function
 
     ''' <summary>La cellule en saisie de la grille est quittée, comme par un clic ailleurs.</summary>
-    Private Shared Sub QuitterCellule(ByVal grd As TS_Grid)
+    Friend Shared Sub QuitterCellule(ByVal grd As TS_Grid)
         Champ(Of DataGridView)(grd, "grd").EndEdit()
     End Sub
 
     ''' <summary>La personne coche la ligne de l'hôte dans une grille de sélection.</summary>
-    Private Shared Sub Cocher(ByVal grd As TS_SelectGrid, ByVal Hote_Id As Integer)
+    Friend Shared Sub Cocher(ByVal grd As TS_SelectGrid, ByVal Hote_Id As Integer)
         QuitterCellule(grd)
         grd.Rows.Cast(Of UltraGridRow).First(Function(r) CInt(r.Cells("Hote_Id").Value) = Hote_Id).Cells("B_SELECT").Value = True
     End Sub
@@ -612,7 +612,7 @@ Public Class TSGlobalTests
 
     ' Spécial > Suppression des hôtes : l'établissement, Appliquer : les hôtes sans mouvement sont
     ' listés ; l'hôte coché, Supprimer (Oui) : il est effacé, les autres restent.
-    <Fact(Skip:="Mono: the list is filled from a background thread and the run sometimes ends in a native crash (malloc heap corruption)")>
+    <Fact>
     Public Sub SuppressionDesHotesSansMouvement()
         Fixtures()
         ModulesTests.Executer(Hote(990522, "ZZGLOBSANSSOLDE"), Hote(990523, "ZZGLOBGARDE"), "DELETE FROM TSF_HoteInfos WHERE HoteInfos_Id IN (990522, 990523)", _

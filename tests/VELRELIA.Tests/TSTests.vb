@@ -240,7 +240,7 @@ Public Class TSTests
         Try
             Using t As Timer = ModulesTests.FermerBoites(Messages)
                 f.InitMenu()
-                For Each Cle As String In {"mnuComptaTransfert", "mnuEditConsommation", "mnuConfigBanque", "mnuConfigVacances", "mnuHelpEvenementSynchro",
+                For Each Cle As String In {"mnuComptaTransfert", "mnuEditConsommation", "mnuEditRepas", "mnuConfigBanque", "mnuConfigVacances", "mnuHelpEvenementSynchro",
                                            "mnuEditCollectiviteValraZo", "mnuConfigCollectiviteValraZo", "mnuConfigCollectiviteAlsace"}
                     Try
                         f.MenuTS_ToolClick(f.MenuTS, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(f.MenuTS.Tools(Cle), Nothing))
@@ -251,9 +251,29 @@ Public Class TSTests
                 Next
             End Using
             Assert.Equal(New String() {}, Messages.Concat(Erreurs).ToArray)
-            Assert.Equal({"frmBanque", "frmCollectivite", "frmConsommation", "frmEventSynchro", "frmTransfertSolde", "frmVacances"}, f.MdiChildren.Select(Function(c) c.GetType.Name).OrderBy(Function(n) n).ToArray)
+            Assert.Equal({"frmBanque", "frmCollectivite", "frmConsommation", "frmEventSynchro", "frmSelf", "frmTransfertSolde", "frmVacances"}, f.MdiChildren.Select(Function(c) c.GetType.Name).OrderBy(Function(n) n).ToArray)
         Finally
             RemoveHandler Application.ThreadException, h
+            f.Dispose()
+        End Try
+    End Sub
+
+    ' Configuration > Global : la fenêtre des licences et de la configuration s'ouvre en boîte modale,
+    ' dit que le code de l'espace client ne se calcule pas (la matrice de 069 n'est pas livrée) et se
+    ' ferme.
+    <Fact>
+    Public Sub ConfigurationGlobaleSOuvreDuMenu()
+        ConfigTS()
+        Dim Messages As New List(Of String)
+        Dim f As New TS.frmMain
+        Try
+            Using t As Timer = ModulesTests.FermerBoites(Messages)
+                f.InitMenu()
+                f.MenuTS_ToolClick(f.MenuTS, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(f.MenuTS.Tools("mnuConfigGlobal"), Nothing))
+            End Using
+            Assert.Contains(Messages, Function(m) m.Contains("Code de Rattachement à l'Espace Client (CREC)"))
+            Assert.Equal("frmConfigGlobal", Messages.Last)
+        Finally
             f.Dispose()
         End Try
     End Sub
