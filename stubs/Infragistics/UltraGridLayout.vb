@@ -123,7 +123,12 @@ Namespace Infragistics.Win.UltraWinGrid
                     For Each rel As DataRelation In tables(k).ChildRelations
                         If Bands.Count <= i Then Bands.Add(New UltraGridBand(rel.RelationName, 0))
                         For Each dcol As DataColumn In rel.ChildTable.Columns
-                            If Not Bands(i).Columns.Exists(dcol.ColumnName) Then Bands(i).Columns.Add(dcol.ColumnName).DataType = dcol.DataType
+                            If Not Bands(i).Columns.Exists(dcol.ColumnName) Then
+                                ' a column of the child table: bound (ClearUnbound keeps it)
+                                Dim c As UltraGridColumn = Bands(i).Columns.Add(dcol.ColumnName)
+                                c.DataType = dcol.DataType
+                                c.DeLaSource = True
+                            End If
                         Next
                         tables.Add(rel.ChildTable)
                         i += 1
@@ -452,6 +457,8 @@ Namespace Infragistics.Win.UltraWinGrid
             End If
             Dim cm As CurrencyManager = TryCast(g.BindingContext(CType(g, DataGridView).DataSource, CType(g, DataGridView).DataMember), CurrencyManager)
             If cm Is Nothing Then Return Nothing
+            ' a source without columns holds rows all the same: a hidden column gives the grid its rows
+            If CType(g, DataGridView).ColumnCount = 0 Then CType(g, DataGridView).Columns.Add(New DataGridViewTextBoxColumn With {.Visible = False})
             g.SansActivation(AddressOf cm.AddNew)
             Dim r As UltraGridRow = g.Ligne(g.Rows.Lignes(cm.Position))
             If r IsNot Nothing Then

@@ -37,7 +37,7 @@ Public Class TSGlobalTests
 
     Private Shared Azip As Object
 
-    Private Shared Sub Fixtures()
+    Friend Shared Sub Fixtures()
         ModulesTests.Demarrer()
         ' Le self est une application installée : la fiche ouvre son onglet après l'ajout d'un hôte.
         Azip = ModulesTests.Valeur("SELECT Appli_Azip FROM TSF_Appli WHERE Appli_Id = 1")
@@ -52,7 +52,7 @@ Public Class TSGlobalTests
                               "INSERT INTO TSF_Regime (Regime_Id, Regime_Lib) VALUES (990501, 'ZZDemi-pensionnaire')")
     End Sub
 
-    Private Shared Sub Nettoyer()
+    Friend Shared Sub Nettoyer()
         If IsDBNull(Azip) OrElse CStr(Azip).Trim = "" Then ModulesTests.Executer("UPDATE TSF_Appli SET Appli_Azip = NULL WHERE Appli_Id = 1")
         ModulesTests.Executer("DELETE FROM TSF_HoteProfil WHERE Hote_Id IN (SELECT Hote_Id FROM TSF_Hote WHERE Hote_EleNom LIKE 'ZZGLOB%')", _
                               "DELETE FROM TSF_Hote WHERE Hote_EleNom LIKE 'ZZGLOB%'", _
@@ -96,7 +96,7 @@ Public Class TSGlobalTests
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) If(TypeOf x Is Button, {CType(x, Button)}.Concat(AllButtons(x)), AllButtons(x)))
     End Function
 
-    Private Shared Function Hote(ByVal Id As Integer, ByVal Nom As String) As String
+    Friend Shared Function Hote(ByVal Id As Integer, ByVal Nom As String) As String
         Return "INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Division_Id, Regime_Id, Hote_EleCom, Hote_Mode, Hote_EleNom, Hote_ElePre, Hote_Carte, Hote_Supprime, Hote_Cache, Hote_Fiche_Bloque) VALUES (" & Id & ", 1, 990501, 990501, 0, " & CInt(Mode.Argent) & ", '" & Nom & "', 'Bob', " & Id & ", false, false, false); " & _
                "INSERT INTO TSF_HoteProfil (HoteProfil_Id, Hote_Id) VALUES (" & Id & ", " & Id & ")"
     End Function
