@@ -86,6 +86,8 @@ Public Class frmCarte
         grdCarte.EndEdit()
         Dim dt As DataTable = CType(grdCarte.DataSource, DataTable)
         If dt Is Nothing Then Exit Sub
+        ' La ligne en cours d'édition (la dernière saisie) est validée dans sa table.
+        BindingContext(dt).EndCurrentEdit()
         Dim nb As Integer = 0
         If _RazCarte Then
             If grdCarte.SelectedRows.Count = 0 OrElse MessageBox.Show("Remettre à zéro la carte de " & grdCarte.SelectedRows.Count & " hôte(s) ?", _
