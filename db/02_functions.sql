@@ -267,6 +267,14 @@ CREATE OR REPLACE FUNCTION dernierefiche(int4, int4)
  END;$BODY$
    LANGUAGE 'plpgsql' VOLATILE;
 
+-- nbhote : les fiches de ce nom (type d'hôte, établissement) que la fiche de l'hôte compte
+-- (074 frmHote.SelectNbHote) ; les divisions sortantes comptent si le dernier argument est vrai.
+CREATE OR REPLACE FUNCTION nbhote(varchar, int4, int4, bool) RETURNS int4 AS $$
+  SELECT COUNT(*)::int4 FROM TSF_Hote LEFT JOIN TSF_Division ON TSF_Hote.Division_Id = TSF_Division.Division_Id
+  WHERE TSF_Hote.Hote_EleNom = $1 AND TSF_Hote.Hote_EleCom = $2 AND TSF_Hote.Etab_Id = $3 AND TSF_Hote.Hote_Supprime = False
+    AND ($4 OR TSF_Division.Division_Sortante = False OR TSF_Hote.Division_Id IS Null);
+$$ LANGUAGE sql STABLE;
+
 -- maj_solde (V50)
 CREATE OR REPLACE FUNCTION maj_solde()
   RETURNS trigger AS
