@@ -70,7 +70,7 @@ Partial Public Class frmHote
             End If
 
 		    'Rechargement de la fiche
-            SelectListeHote(_Hote_Id, False)
+            SelectListeHote(_Hote_Id, True)
         End If
 
         Cursor.Current = CType(Curseur(Curseurs.Defaut), Cursor)

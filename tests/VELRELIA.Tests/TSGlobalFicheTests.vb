@@ -52,13 +52,13 @@ Public Class TSGlobalFicheTests
                 Application.DoEvents()
                 Assert.Equal(991001, f.Hote_Id)
                 Dim chk As CheckBox = TSGlobalTests.Champ(Of CheckBox)(f, "chkFicheBloque")
-                Assert.True(chk.Enabled AndAlso Not chk.Checked, "Enabled=" & chk.Enabled & " Checked=" & chk.Checked)
+                Assert.True(chk.Enabled AndAlso Not chk.Checked)
                 chk.Checked = True
                 Application.DoEvents()
-                Assert.True(Messages.Count = 0, "Boîtes : " & String.Join(" | ", Messages))
-                Assert.True(CBool(ModulesTests.Valeur("SELECT Hote_Fiche_Bloque FROM TSF_Hote WHERE Hote_Id = 991001")), "base")
+                Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+                Assert.True(CBool(ModulesTests.Valeur("SELECT Hote_Fiche_Bloque FROM TSF_Hote WHERE Hote_Id = 991001")))
                 Assert.Equal(1L, CLng(ModulesTests.Valeur("SELECT COUNT(*) FROM TSF_EventFiche WHERE Hote_Id = 991001 AND EventFiche_Acte = " & CInt(Acte.Verrou))))
-                Assert.True(TSGlobalTests.Champ(Of Control)(f, "lblAlertBloque").Visible, "alerte")
+                Assert.True(TSGlobalTests.Champ(Of Control)(f, "lblAlertBloque").Visible)
                 Assert.False(TSGlobalTests.Champ(Of Control)(f, "cmdModifierHote").Enabled)
 
                 ModulesTests.Ouvrir(fMain, l)
@@ -84,8 +84,9 @@ Public Class TSGlobalFicheTests
         End Try
     End Sub
 
-    ' Fiche de l'hôte ouverte par 072 : un bouton de raccourci de la fiche pris sur Éditions > Fiche
-    ' individuelle, cliqué : 072 imprime la fiche active, l'aperçu (frmCrystal) montre l'hôte.
+    ' Fiche de l'hôte ouverte par 072, son bouton de raccourci Modif. Tarif pris sur Éditions > Fiche
+    ' individuelle (le choix gardé, que la fiche rejoue à l'ouverture), cliqué : 072 imprime la fiche
+    ' active, l'aperçu (frmCrystal) montre l'hôte.
     <Fact>
     Public Sub FicheImprimeeParSonRaccourci()
         TSGlobalTests.Fixtures()
@@ -96,6 +97,7 @@ Public Class TSGlobalFicheTests
         Variables.fMain = fMain
         Dim Apercu As String = ""
         Try
+            Variables.ConfigTS.SetValue("cmdImprimerHote", "mnuEditIndividuel")
             Using t As Timer = ModulesTests.FermerBoites(Messages, Sub(dlg)
                                                                       If TypeOf dlg Is VELRELIA.Crystal.frmCrystal Then Apercu = System.IO.File.ReadAllText(Variables.EditionDir & "\5000.xml")
                                                                       Messages.Add(dlg.GetType.Name)
@@ -105,22 +107,17 @@ Public Class TSGlobalFicheTests
                 fMain.Show()
                 fMain.ChargeHote(TypeHote.Eleve, 1, 991002)
                 Application.DoEvents()
-                Console.WriteLine("enfants " & fMain.MdiChildren.Length)
                 Dim f As frmHote = fMain.MdiChildren.OfType(Of frmHote).Single()
-                Console.WriteLine("f " & f.Visible & " " & f.IsHandleCreated & " " & String.Join(" | ", Messages))
-                Console.WriteLine("popup " & (TSGlobalTests.Champ(Of Infragistics.Win.Misc.UltraDropDownButton)(f, "cmdImprimerHote").PopupItem Is Nothing))
                 Assert.Equal(991002, f.Hote_Id)
-                ' Le raccourci est pris dans son menu (toolBar_ToolClick), puis cliqué.
-                Dim Bouton As Infragistics.Win.Misc.UltraDropDownButton = TSGlobalTests.Champ(Of Infragistics.Win.Misc.UltraDropDownButton)(f, "cmdImprimerHote")
-                Dim Menu As Infragistics.Win.UltraWinToolbars.PopupMenuTool = CType(Bouton.PopupItem, Infragistics.Win.UltraWinToolbars.PopupMenuTool)
-                Menu.Tag = Bouton
-                f.GetType.GetMethod("toolBar_ToolClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, {Menu.Owner, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(Menu.Owner.Tools("mnuEditIndividuel"), Nothing)})
+                Dim Bouton As Button = TSGlobalTests.Champ(Of Button)(f, "cmdImprimerHote")
+                Assert.Equal(fMain.MenuTS.Tools("mnuEditIndividuel").CaptionResolved, Bouton.Text)
                 Bouton.PerformClick()
                 Application.DoEvents()
             End Using
             Assert.True(Messages.SequenceEqual({"frmCrystal"}), String.Join(" | ", Messages))
             Assert.Contains("ZZFICIMPRIME", Apercu)
         Finally
+            Variables.ConfigTS.SetValue("cmdImprimerHote", "")
             fMain.Dispose()
             Effacer()
             TSGlobalTests.Nettoyer()
