@@ -1298,6 +1298,9 @@ Namespace Infragistics.Win.UltraWinGrid
                     _original = True
                 End If
                 _row.EcrireValeur(_column.Key, value)
+                ' a text cell being edited shows the new value in its editor, which keeps it when the edit ends
+                Dim c As DataGridViewCell = CelluleGrille
+                If c IsNot Nothing AndAlso c.IsInEditMode AndAlso TypeOf c.DataGridView.EditingControl Is TextBox Then c.DataGridView.EditingControl.Text = If(value Is Nothing OrElse IsDBNull(value), "", value.ToString())
             End Set
         End Property
 

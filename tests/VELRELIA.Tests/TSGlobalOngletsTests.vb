@@ -185,8 +185,8 @@ Public Class TSGlobalOngletsTests
                 Dim grd As TS_Grid = Champ(Of TS_Grid)(Onglet, "grdHoteDocument")
                 Boutons.PerformAjouterClick()
                 Application.DoEvents()
-                TSGlobalTests.QuitterCellule(grd)
                 Assert.Equal(Document, CStr(grd.Rows(grd.Rows.Count - 1).Cells("Document_Fichier").Value))
+                TSGlobalTests.QuitterCellule(grd)
                 grd.Rows(grd.Rows.Count - 1).Cells("Document_Commentaire").Value = "ZZONG certificat"
                 grd.UpdateData()
                 Boutons.PerformValiderClick()
