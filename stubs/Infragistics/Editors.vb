@@ -78,6 +78,19 @@ Namespace Infragistics.Win.UltraWinEditors
             MyBase.OnDoubleClick(e)
             If ButtonsRight.Count > 0 Then RaiseEvent EditorButtonClick(Me, New EditorButtonEventArgs(ButtonsRight(0), Me))
         End Sub
+
+        ''' <summary>A right click offers every editor button of the box by its key.</summary>
+        Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+            If e.Button = MouseButtons.Right AndAlso ButtonsRight.Count > 1 AndAlso ContextMenuStrip Is Nothing Then
+                ContextMenu = Nothing
+                ContextMenuStrip = New ContextMenuStrip
+                For Each b As EditorButtonBase In ButtonsRight
+                    Dim Bouton As EditorButtonBase = b
+                    ContextMenuStrip.Items.Add(Bouton.Key, Nothing, Sub() RaiseEvent EditorButtonClick(Me, New EditorButtonEventArgs(Bouton, Me)))
+                Next
+            End If
+            MyBase.OnMouseDown(e)
+        End Sub
     End Class
 
     ''' <summary>Base of the numeric editors: a NumericUpDown whose Value may be Nothing.</summary>
