@@ -77,6 +77,7 @@ Public Class ChgEtabTests
         Dim nSauvegardes As Integer = If(Directory.Exists(sTemp), Directory.GetFiles(sTemp, "*.backup").Length, 0)
         Dim Messages As New List(Of String)
         Dim f As New VELRELIA.TSChgEtab.frmMain
+        Variables.fMain = f
         Try
             Using t As Timer = Repondre(Messages)
                 f.Show()
@@ -106,6 +107,7 @@ Public Class ChgEtabTests
                 r.Dispose()
             Next
             f.Dispose()
+            Variables.fMain = Nothing
             Environment.SetEnvironmentVariable("MONO_PATH", sMonoPath)
             ModulesTests.Executer(Nettoyer)
             GlobalInit.InitEtab(True)
@@ -119,6 +121,7 @@ Public Class ChgEtabTests
         Preparer()
         Dim Messages As New List(Of String)
         Dim f As New VELRELIA.TSChgEtab.frmMain
+        Variables.fMain = f
         Try
             Using t As Timer = Repondre(Messages)
                 f.Show()
@@ -137,6 +140,7 @@ Public Class ChgEtabTests
             Assert.DoesNotContain("Tom", Messages(0))
         Finally
             f.Dispose()
+            Variables.fMain = Nothing
             ModulesTests.Executer(Nettoyer)
             GlobalInit.InitEtab(True)
         End Try
@@ -149,6 +153,7 @@ Public Class ChgEtabTests
     Public Sub SoldeSelfVireAuCompteDuNouvelEtablissement()
         Preparer()
         Dim f As New VELRELIA.TSChgEtab.frmMain
+        Variables.fMain = f
         Dim BDD = Variables.BDD
         Try
             f.Show()
@@ -164,6 +169,7 @@ Public Class ChgEtabTests
                 "SELECT string_agg(Hote_Id || ':' || Compte_Id || ':' || COALESCE(Journal_Mnt_Debit::text, '-') || '/' || COALESCE(Journal_Mnt_Credit::text, '-'), ' ' ORDER BY Journal_Id) FROM TSC_Journal WHERE Journal_Acte = " & CInt(Acte.OD) & " AND Hote_Id IN (902601, 902602)")))
         Finally
             f.Dispose()
+            Variables.fMain = Nothing
             ModulesTests.Executer(Nettoyer)
             GlobalInit.InitEtab(True)
         End Try
