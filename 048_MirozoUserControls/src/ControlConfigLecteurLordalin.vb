@@ -220,10 +220,10 @@ Public Class ControlConfigLecteurLordalin
                 End If
             Next
 
-            ' Defaults the new row to the first type not used yet, skipping PIC. If every type is
+            ' Defaults the new row to the first type not used yet, skipping INCONNU. If every type is
             ' used, the row keeps the binding's first item.
             For Each enumType As Mirozo.Materiel.ConfigBadge.TypeBadge In System.Enum.GetValues(GetType(Mirozo.Materiel.ConfigBadge.TypeBadge))
-                If enumType <> Mirozo.Materiel.ConfigBadge.TypeBadge.PIC AndAlso typeBadgeSelecteds.Contains(enumType) = False Then
+                If enumType <> Mirozo.Materiel.ConfigBadge.TypeBadge.INCONNU AndAlso typeBadgeSelecteds.Contains(enumType) = False Then
                     cboBadgeNew.SelectedValue = CInt(enumType)
                     Exit For
                 End If
@@ -275,7 +275,7 @@ Public Class ControlConfigLecteurLordalin
         Dim listConfigBadge As New List(Of ConfigBadge)
         Dim listTypeBadgeConfigured As New List(Of TypeBadge)
 
-        Me._configLecteur.LecteurLordalin = New LecteurLordalin(EnumSousFonction.Configuration, _numCom)
+        Me._configLecteur.LecteurLordalin = New LecteurLordalin(EnumSousFonction.ECRITURE_PARAM, _numCom)
         ' Protocole and Buzzer are the combo indexes: buzzer 0 = no beep, 1 = short, 2 = long.
         ' After Init with nothing chosen, both are -1.
         Me._configLecteur.LecteurLordalin.Protocole = cboProtocole.SelectedIndex
@@ -291,41 +291,41 @@ Public Class ControlConfigLecteurLordalin
             Next
         Next
 
-        ' Output order follows this fixed chain, not row order. Rows Ravel then PVX give PVX then
-        ' Ravel. Remove drops one occurrence per pass. Types outside the chain never reach the
+        ' Output order follows this fixed chain, not row order. Rows AUTRE_CSN then VELRELIA give VELRELIA then
+        ' AUTRE_CSN. Remove drops one occurrence per pass. Types outside the chain never reach the
         ' list.
         For index = 0 To 5
-            If listTypeBadgeConfigured.Contains(TypeBadge.PVX) Then
-                listConfigBadge.Add(ConfigBadge.GetConfig(TypeBadge.PVX))
-                listTypeBadgeConfigured.Remove(TypeBadge.PVX)
+            If listTypeBadgeConfigured.Contains(TypeBadge.VELRELIA) Then
+                listConfigBadge.Add(ConfigBadge.GetConfig(TypeBadge.VELRELIA))
+                listTypeBadgeConfigured.Remove(TypeBadge.VELRELIA)
 
-            ElseIf listTypeBadgeConfigured.Contains(TypeBadge.Chesaltec) Then
-                listConfigBadge.Add(ConfigBadge.GetConfig(TypeBadge.Chesaltec))
-                listTypeBadgeConfigured.Remove(TypeBadge.Chesaltec)
+            ElseIf listTypeBadgeConfigured.Contains(TypeBadge.OCCITANIE) Then
+                listConfigBadge.Add(ConfigBadge.GetConfig(TypeBadge.OCCITANIE))
+                listTypeBadgeConfigured.Remove(TypeBadge.OCCITANIE)
 
-            ElseIf listTypeBadgeConfigured.Contains(TypeBadge.Novotec) Then
-                listConfigBadge.Add(ConfigBadge.GetConfig(TypeBadge.Novotec))
-                listTypeBadgeConfigured.Remove(TypeBadge.Novotec)
+            ElseIf listTypeBadgeConfigured.Contains(TypeBadge.GRAND_EST) Then
+                listConfigBadge.Add(ConfigBadge.GetConfig(TypeBadge.GRAND_EST))
+                listTypeBadgeConfigured.Remove(TypeBadge.GRAND_EST)
 
-            ElseIf listTypeBadgeConfigured.Contains(TypeBadge.Pyramide) Then
-                listConfigBadge.Add(ConfigBadge.GetConfig(TypeBadge.Pyramide))
-                listTypeBadgeConfigured.Remove(TypeBadge.Pyramide)
+            ElseIf listTypeBadgeConfigured.Contains(TypeBadge.AURA) Then
+                listConfigBadge.Add(ConfigBadge.GetConfig(TypeBadge.AURA))
+                listTypeBadgeConfigured.Remove(TypeBadge.AURA)
 
-            ElseIf listTypeBadgeConfigured.Contains(TypeBadge.Clipper8) Then
-                listConfigBadge.Add(ConfigBadge.GetConfig(TypeBadge.Clipper8))
-                listTypeBadgeConfigured.Remove(TypeBadge.Clipper8)
+            ElseIf listTypeBadgeConfigured.Contains(TypeBadge.MIFARE) Then
+                listConfigBadge.Add(ConfigBadge.GetConfig(TypeBadge.MIFARE))
+                listTypeBadgeConfigured.Remove(TypeBadge.MIFARE)
 
-            ElseIf listTypeBadgeConfigured.Contains(TypeBadge.Clipper6) Then
-                listConfigBadge.Add(ConfigBadge.GetConfig(TypeBadge.Clipper6))
-                listTypeBadgeConfigured.Remove(TypeBadge.Clipper6)
+            ElseIf listTypeBadgeConfigured.Contains(TypeBadge.KORRIGO) Then
+                listConfigBadge.Add(ConfigBadge.GetConfig(TypeBadge.KORRIGO))
+                listTypeBadgeConfigured.Remove(TypeBadge.KORRIGO)
 
-            ElseIf listTypeBadgeConfigured.Contains(TypeBadge.Ravel) Then
-                listConfigBadge.Add(ConfigBadge.GetConfig(TypeBadge.Ravel))
-                listTypeBadgeConfigured.Remove(TypeBadge.Ravel)
+            ElseIf listTypeBadgeConfigured.Contains(TypeBadge.AUTRE_CSN) Then
+                listConfigBadge.Add(ConfigBadge.GetConfig(TypeBadge.AUTRE_CSN))
+                listTypeBadgeConfigured.Remove(TypeBadge.AUTRE_CSN)
 
-            ElseIf listTypeBadgeConfigured.Contains(TypeBadge.Pyramide) Then
-                listConfigBadge.Add(ConfigBadge.GetConfig(TypeBadge.Pyramide))
-                listTypeBadgeConfigured.Remove(TypeBadge.Pyramide)
+            ElseIf listTypeBadgeConfigured.Contains(TypeBadge.AURA) Then
+                listConfigBadge.Add(ConfigBadge.GetConfig(TypeBadge.AURA))
+                listTypeBadgeConfigured.Remove(TypeBadge.AURA)
 
             End If
         Next
@@ -398,7 +398,7 @@ Public Class ControlConfigLecteurLordalin
             Me.cboBuzzer.SelectedIndex = fileLordalin.LecteurLordalin.Buzzer
 
             For Each cfgBadge As ConfigBadge In fileLordalin.LecteurLordalin.ListConfigsBadge
-                If cfgBadge.BadgeType <> TypeBadge.PIC Then
+                If cfgBadge.BadgeType <> TypeBadge.INCONNU Then
                     If cpt > 0 Then
                         AddConfigLecteur()
                     End If

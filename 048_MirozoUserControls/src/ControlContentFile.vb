@@ -163,7 +163,7 @@ Public Class ControlContentFile
                 Dim fileSourceFullPath As String = dossierLogs + "\" + cboLogFile.Text
                 Cursor.Current = Cursors.WaitCursor
 
-                If Not File.Exists(fileSourceFullPath) Then
+                If Not System.IO.File.Exists(fileSourceFullPath) Then
                     Throw New Exception("Impossible de trouver le fichier '" + fileSourceFullPath + "'.")
                 End If
 
@@ -175,9 +175,9 @@ Public Class ControlContentFile
                 ' rewritten from UTF-8 to the system ANSI code page so Notepad's /a switch reads
                 ' it correctly.
                 Dim fileDestDirectorySD As String = Path.GetTempPath()
-                File.Copy(dossierLogs + "\" + cboLogFile.Text, fileDestDirectorySD + cboLogFile.Text, True)
-                Dim sourceFile As String = File.ReadAllText(fileDestDirectorySD + cboLogFile.Text, Encoding.UTF8)
-                File.WriteAllText(fileDestDirectorySD + cboLogFile.Text, sourceFile, Encoding.Default)
+                System.IO.File.Copy(dossierLogs + "\" + cboLogFile.Text, fileDestDirectorySD + cboLogFile.Text, True)
+                Dim sourceFile As String = System.IO.File.ReadAllText(fileDestDirectorySD + cboLogFile.Text, Encoding.UTF8)
+                System.IO.File.WriteAllText(fileDestDirectorySD + cboLogFile.Text, sourceFile, Encoding.Default)
                 System.Diagnostics.Process.Start("notepad.exe", "/a " + fileDestDirectorySD + cboLogFile.Text)
             Catch ex As Exception
                 MessageBox.Show(ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -318,8 +318,8 @@ Public Class ControlContentFile
             pathFile &= IIf(pathFile.EndsWith("\"), "", "\")
             pathFile &= fileName
             ' A missing file leaves the list untouched.
-            If File.Exists(pathFile) Then
-                Dim lignes As String() = File.ReadAllLines(pathFile)
+            If System.IO.File.Exists(pathFile) Then
+                Dim lignes As String() = System.IO.File.ReadAllLines(pathFile)
 
                 Dim parties As String()
                 Dim items As New List(Of ListViewItem)
@@ -382,7 +382,7 @@ Public Class ControlContentFile
                     lsvBadges.Items(lsvBadges.Items.Count - 1).EnsureVisible()
                 End If
                 ' The temp file is deleted only after a load without error.
-                File.Delete(pathFile)
+                System.IO.File.Delete(pathFile)
                 Cursor.Current = Cursors.Default
             End If
         Catch ex As Exception

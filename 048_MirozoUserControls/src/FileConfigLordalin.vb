@@ -16,7 +16,7 @@ Public Class FileConfigLordalin
 	''' </summary>
 	Public Sub New(ByVal numCom As Integer)
 		MyBase.New(String.Format(FILE_LORDALIN, numCom), "")
-		_lecteurLordalin = New LecteurLordalin(LecteurLordalin.EnumSousFonction.MIROZO_TL, numCom)
+		_lecteurLordalin = New LecteurLordalin(LecteurLordalin.EnumSousFonction.ECRITURE_PARAM, numCom)
 		_lecteurLordalin.ListConfigsBadge = New List(Of Mirozo.Materiel.ConfigBadge)
 	End Sub
 

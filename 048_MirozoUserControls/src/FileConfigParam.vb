@@ -66,7 +66,7 @@ Public Class FileConfigParam
 
     End Sub
 
-    Private _appli As VELRELIA.Global.Appli = VELRELIA.Global.Appli.Incubateur
+    Private _appli As VELRELIA.Global.Appli = VELRELIA.Global.Appli.Self
     ''' <summary>
     ''' The enum is exposed as text holding its numeric value, the same form APPLI has in the file.
     ''' </summary>
@@ -494,11 +494,11 @@ Public Class FileConfigParam
         ' the operating mode.
         If (_materiel = CType(-1, EnumMateriel)) Then
             If (fonctionnement = EnumFonctionnement.TOURNIQUET) Then
-                _appli = VELRELIA.Global.Appli.Incubateur
+                _appli = VELRELIA.Global.Appli.Self
                 _materiel = EnumMateriel.DAPX
                 _typeMateriel = EnumTypeMateriel.AUCUN
             ElseIf (fonctionnement = EnumFonctionnement.DAP) Then
-                _appli = VELRELIA.Global.Appli.TemoinAssistanceDAP
+                _appli = VELRELIA.Global.Appli.Acces
                 _materiel = EnumMateriel.AUCUN
                 _typeMateriel = EnumTypeMateriel.AUCUN
             ElseIf (fonctionnement = EnumFonctionnement.RIEN) OrElse (fonctionnement = EnumFonctionnement.ACCES) Then
@@ -506,23 +506,23 @@ Public Class FileConfigParam
                 _materiel = EnumMateriel.BORNE_MURALE
                 _typeMateriel = EnumTypeMateriel.AUCUN
             ElseIf (fonctionnement = EnumTSFonctionnement.B1000_DROITE) Then
-                _appli = VELRELIA.Global.Appli.Incubateur
+                _appli = VELRELIA.Global.Appli.Self
                 _materiel = EnumMateriel.B1000X_DROITE
                 _typeMateriel = EnumTypeMateriel.AUCUN
             ElseIf (fonctionnement = EnumTSFonctionnement.B1000_GAUCHE) Then
-                _appli = VELRELIA.Global.Appli.Incubateur
+                _appli = VELRELIA.Global.Appli.Self
                 _materiel = EnumMateriel.B1000X_GAUCHE
                 _typeMateriel = EnumTypeMateriel.AUCUN
             ElseIf (fonctionnement = EnumTSFonctionnement.B1000_DROITE_TQ) Then
-                _appli = VELRELIA.Global.Appli.Incubateur
+                _appli = VELRELIA.Global.Appli.Self
                 _materiel = EnumMateriel.B1000X_DROITE
                 _typeMateriel = EnumTypeMateriel.TQ_TR49x
             ElseIf (fonctionnement = EnumTSFonctionnement.B1000_GAUCHE_TQ) Then
-                _appli = VELRELIA.Global.Appli.Incubateur
+                _appli = VELRELIA.Global.Appli.Self
                 _materiel = EnumMateriel.B1000X_GAUCHE
                 _typeMateriel = EnumTypeMateriel.TQ_TR49x
             ElseIf (fonctionnement = EnumTSFonctionnement.TOURNIQUET) Then
-                _appli = VELRELIA.Global.Appli.Incubateur
+                _appli = VELRELIA.Global.Appli.Self
                 _materiel = EnumMateriel.TOURNIQUET
                 _typeMateriel = EnumTypeMateriel.TQ_TR49x
             End If
@@ -541,7 +541,7 @@ Public Class FileConfigParam
 
         Dim sb As New System.Text.StringBuilder
 
-        If (_appli = VELRELIA.Global.Appli.TemoinAssistanceDAP OrElse _typeMateriel = EnumTypeMateriel.TQ_SANS_RETOUR) Then
+        If (_appli = VELRELIA.Global.Appli.Acces OrElse _typeMateriel = EnumTypeMateriel.TQ_SANS_RETOUR) Then
             sb.AppendLine("FONCTIONNEMENT=ACCES")
         ElseIf (_materiel = EnumMateriel.DAPX) Then
             sb.AppendLine("FONCTIONNEMENT=DAP")
