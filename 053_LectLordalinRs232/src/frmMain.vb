@@ -150,8 +150,8 @@ Public Class frmMain
         If cmdTestLectureBadge.Tag Is Nothing Then
             ModeControl(False)
             cmdTestLectureBadge.Text = "Arrêter le test"
-            ' The Lordalin protocol is read at 115200 baud, any other protocol at 9600.
-            SerialPort.BaudRate = CInt(IIf(ctrlLordalin.ConfigLecteurLordalin.LecteurLordalin.Protocole = LecteurLordalin.TypeProtocole.Lordalin, 115200, 9600))
+            ' The Mirozo protocol is read at 115200 baud, any other protocol at 9600.
+            SerialPort.BaudRate = CInt(IIf(ctrlLordalin.ConfigLecteurLordalin.LecteurLordalin.Protocole = LecteurLordalin.TypeProtocole.Mirozo, 115200, 9600))
             ThreadReadCom()
         Else
             ModeControl(True)
@@ -224,22 +224,22 @@ Public Class frmMain
             Me.Cursor = Cursors.WaitCursor
             Try
                 ' Lecture de la version
-                lect = New LecteurLordalin(LecteurLordalin.EnumSousFonction.LectureVersion, 1)
+                lect = New LecteurLordalin(LecteurLordalin.EnumSousFonction.DETECTION_LECT, 1)
                 datasCmd = lect.GetBytesLecteur(False)
                 SerialPort.Open()
                 TraceLog("Lecture de la version", False)
                 SerialPort.Write(datasCmd, 0, datasCmd.Length)
-                If ReadRs232(lect, LecteurLordalin.EnumEtape.ReponseVersion) Then
+                If ReadRs232(lect, LecteurLordalin.EnumEtape.DETECT_LECT_OK) Then
                     TraceLog(" => Ok")
                     lect.DecodeTrameLecteur(lect)
                     versionFirmware = lect.Version
 
                     ' Lecture des paramètres du lecteur
-                    lect = New LecteurLordalin(LecteurLordalin.EnumSousFonction.LectureParam, 1)
+                    lect = New LecteurLordalin(LecteurLordalin.EnumSousFonction.LECTURE_PARAM, 1)
                     datasCmd = lect.GetBytesLecteur(False)
                     TraceLog("Lecture des paramètres", False)
                     SerialPort.Write(datasCmd, 0, datasCmd.Length)
-                    If ReadRs232(lect, LecteurLordalin.EnumEtape.Param) Then
+                    If ReadRs232(lect, LecteurLordalin.EnumEtape.LECTURE_PARAM_OK) Then
                         TraceLog(" => Ok")
                         lect.DecodeTrameLecteur(lect)
                         Dim config As FileConfigLordalin = New FileConfigLordalin(1)
@@ -263,9 +263,9 @@ Public Class frmMain
                 End If
             Catch ex As Exception
                 TraceLog(vbCrLf + "ERREUR " + ex.Message)
-                ' An exception whose Source is "Materiel" is handled as a reader that answered.
+                ' An exception whose Source is "MirozoMateriel" (046) is handled as a reader that answered.
                 ' Any other exception leaves traite False and ends as "no reader detected".
-                If ex.Source.Equals("Materiel") Then
+                If ex.Source.Equals("MirozoMateriel") Then
                     MessageBox.Show("Le lecteur est détecté sur le port " + cboPortCom.Text + " mais la lecture des paramètres est impossible.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     traite = True
                     cmdTestLectureBadge.Enabled = False
@@ -305,7 +305,7 @@ Public Class frmMain
                     ' This is the control's own config object, so setting SousFonction here
                     ' changes the config that stays loaded in the control.
                     lect = ctrlLordalin.ConfigLecteurLordalin.LecteurLordalin
-                    lect.SousFonction = (LecteurLordalin.EnumSousFonction.EcritureParam)
+                    lect.SousFonction = (LecteurLordalin.EnumSousFonction.ECRITURE_PARAM)
                     pdata = lect.GetBytesLecteur(False)
                     SerialPort.PortName = Me.cboPortCom.Text
                     SerialPort.BaudRate = 115200
@@ -313,12 +313,12 @@ Public Class frmMain
                     SerialPort.Open()
                     TraceLog("Ecriture des paramètres", False)
                     SerialPort.Write(pdata, 0, pdata.Length)
-                    If ReadRs232(lect, LecteurLordalin.EnumEtape.RepParam) Then
+                    If ReadRs232(lect, LecteurLordalin.EnumEtape.ECRITURE_PARAM_OK) Then
                         TraceLog(" => Ok")
                         lect.DecodeTrameLecteur(lect)
-                        ' Success needs both a Repondre function and the RepParam step in the
+                        ' Success needs both the LECTEUR_LORDALIN function and the ECRITURE_PARAM_OK step in the
                         ' decoded reply.
-                        traiteOk = (lect.Fonction = Commande.EnumFonction.Repondre AndAlso lect.Etape = LecteurLordalin.EnumEtape.RepParam)
+                        traiteOk = (lect.Fonction = Commande.EnumFonction.LECTEUR_LORDALIN AndAlso lect.Etape = LecteurLordalin.EnumEtape.ECRITURE_PARAM_OK)
                         ctrlLordalin.ChargeConfig(ctrlLordalin.ConfigLecteurLordalin)
                     End If
                     TraceLog("")
@@ -441,8 +441,8 @@ Public Class frmMain
                             ' re-entered while this method is still on the stack.
                             Application.DoEvents()
                             lu = CByte(SerialPort.ReadByte)
-                            If ctrlLordalin.ConfigLecteurLordalin.LecteurLordalin.Protocole = LecteurLordalin.TypeProtocole.Wiegand Then
-                                ' In Wiegand mode a line feed (10) ends one badge line and is not
+                            If ctrlLordalin.ConfigLecteurLordalin.LecteurLordalin.Protocole = LecteurLordalin.TypeProtocole.Rs232 Then
+                                ' In Rs232 mode a line feed (10) ends one badge line and is not
                                 ' kept in the buffer.
                                 If lu = 10 Then
                                     AfficheBadgeLu(Encoding.UTF8.GetString(listDatas.ToArray()))
@@ -458,7 +458,7 @@ Public Class frmMain
 
                         Next
                     Else
-                        ' Protocols other than Wiegand are only parsed when the port is idle.
+                        ' Protocols other than Rs232 are only parsed when the port is idle.
                         ' Bytes pile up in listDatas while data keeps arriving.
                         Thread.Sleep(5)
                         Application.DoEvents()
@@ -548,36 +548,36 @@ Public Class frmMain
                 ' Reset du lecteur
                 mess = "Reset lecteur"
                 TraceLog(mess, False)
-                lect = New LecteurLordalin(LecteurLordalin.EnumSousFonction.Reset, 1, fileFirmware)
+                lect = New LecteurLordalin(LecteurLordalin.EnumSousFonction.MAJ_FIRMWARE, 1, fileFirmware)
                 datas = lect.GetBytesLecteur(False)
                 SerialPort.Write(datas, 0, datas.Length)
-                If ReadRs232(lect, LecteurLordalin.EnumEtape.ResetOk) Then
+                If ReadRs232(lect, LecteurLordalin.EnumEtape.RESET_SERVEUR) Then
                     mess = " => Ok"
                     TraceLog(mess)
 
                     ' Envoi du bootload ON
-                    lect.Etape = LecteurLordalin.EnumEtape.BootLoadOn
-                    lect.SousFonction = LecteurLordalin.EnumSousFonction.Reset
+                    lect.Etape = LecteurLordalin.EnumEtape.SEND_BOOTLOADER_ON
+                    lect.SousFonction = LecteurLordalin.EnumSousFonction.MAJ_FIRMWARE
                     datas = lect.GetBytesLecteur(False)
                     SerialPort.Write(datas, 0, datas.Length)
                     mess = "BootloadOn"
                     TraceLog(mess, False)
 
                     ' Lecture de la confirmation du bootload
-                    lect.Etape = LecteurLordalin.EnumEtape.ConfirmBootLoadOn
-                    lect.SousFonction = LecteurLordalin.EnumSousFonction.Reset
+                    lect.Etape = LecteurLordalin.EnumEtape.SEND_ACK_RESET
+                    lect.SousFonction = LecteurLordalin.EnumSousFonction.MAJ_FIRMWARE
                     datas = lect.GetBytesLecteur(False)
                     SerialPort.Write(datas, 0, datas.Length)
-                    If ReadRs232(lect, LecteurLordalin.EnumEtape.ResetOkAttenteFirmware) Then
+                    If ReadRs232(lect, LecteurLordalin.EnumEtape.BOOTLOADER_ON_OK) Then
                         mess = " => Ok"
                         TraceLog(mess)
 
                         ' attendre une demande d'envoi du firmware
                         mess = "Attente lecteur en réception"
                         TraceLog(mess, False)
-                        Dim etapeAttend As LecteurLordalin.EnumEtape = LecteurLordalin.EnumEtape.PrendreFirmware
+                        Dim etapeAttend As LecteurLordalin.EnumEtape = LecteurLordalin.EnumEtape.SEND_FIRMWARE
                         ' Each reply is checked against etapeAttend. Any step other than
-                        ' PrendreFirmware leaves the loop, and the check after the loop decides
+                        ' SEND_FIRMWARE leaves the loop, and the check after the loop decides
                         ' success.
                         While True
                             If Not ReadRs232(lect, etapeAttend) Then
@@ -585,7 +585,7 @@ Public Class frmMain
                             End If
                             ' Etape préparation réception firmware
                             Select Case lect.Etape
-                                Case LecteurLordalin.EnumEtape.PrendreFirmware
+                                Case LecteurLordalin.EnumEtape.SEND_FIRMWARE
                                     If premiereFois Then
                                         StatusStrip.Visible = True
                                         premiereFois = False
@@ -597,18 +597,18 @@ Public Class frmMain
                                     TraceLog(".", False)
                                     ' The 512 threshold picks the last send. While more than 512
                                     ' bytes remain, the reader is expected to ask again with
-                                    ' PrendreFirmware. Otherwise the next awaited step becomes
-                                    ' ConfirmSendFirmware.
+                                    ' SEND_FIRMWARE. Otherwise the next awaited step becomes
+                                    ' END_SEND_FIRMWARE.
                                     If lect.DatasFirmware Is Nothing OrElse lect.DatasFirmware.Count > 512 Then
                                         Console.WriteLine("envoi 512 octets")
-                                        lect.SousFonction = LecteurLordalin.EnumSousFonction.Reset
+                                        lect.SousFonction = LecteurLordalin.EnumSousFonction.MAJ_FIRMWARE
                                         datas = lect.GetBytesLecteur(False)
                                         SerialPort.Write(datas, 0, datas.Length)
                                     Else
-                                        lect.SousFonction = LecteurLordalin.EnumSousFonction.Reset
+                                        lect.SousFonction = LecteurLordalin.EnumSousFonction.MAJ_FIRMWARE
                                         datas = lect.GetBytesLecteur(False)
                                         SerialPort.Write(datas, 0, datas.Length)
-                                        etapeAttend = LecteurLordalin.EnumEtape.ConfirmSendFirmware
+                                        etapeAttend = LecteurLordalin.EnumEtape.END_SEND_FIRMWARE
                                         TraceLog(vbCrLf + "Reboot lecteur", False)
                                     End If
                                     ' Percentage sent. Example: LenDatasFirmware 2048 with 512
@@ -622,10 +622,10 @@ Public Class frmMain
                                     Exit While
                             End Select
                         End While
-                        If lect.Etape = LecteurLordalin.EnumEtape.ConfirmSendFirmware Then
+                        If lect.Etape = LecteurLordalin.EnumEtape.END_SEND_FIRMWARE Then
                             TraceLog(" => Ok")
                             ' Réinitialisation du lecteur avec les paramètres usines
-                            lect = New LecteurLordalin(LecteurLordalin.EnumSousFonction.LectureParamUsine, 1)
+                            lect = New LecteurLordalin(LecteurLordalin.EnumSousFonction.REBOOT, 1)
                             datas = lect.GetBytesLecteur(False)
                             SerialPort.Write(datas, 0, datas.Length)
                             ' The port must be closed first. ReadParamsLecteur sets PortName,
