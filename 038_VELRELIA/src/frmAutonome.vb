@@ -67,7 +67,7 @@ Public Class frmAutonome
 
         If IsSaisieValide() AndAlso MessageBox.Show("Envoyer les droits du badge " & txtBadge.Text & " ?", Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
             Dim fileCard As String = GetFileCard()
-            Dim fileName As String = IO.Path.GetFileName(fileCard)
+            Dim fileName As String = System.IO.Path.GetFileName(fileCard)
             ' The target folder takes the fourth character of the file name, e.g. "12345678.card"
             ' goes to "BASE\CARD4", so the name needs at least four characters.
             Dim folder As String = "BASE\CARD" & fileName.Substring(3, 1)
@@ -77,8 +77,8 @@ Public Class frmAutonome
             AddHandler Me._Socket.Receive, AddressOf _Socket_Receive
 
             ' The folder is created before the copy is queued, so the copy has a destination.
-            _Socket.Commandes.Add(New Materiel.Fichier(Materiel.Fichier.EnumSousFonction.Creer, folder, "", False))
-            _Socket.Commandes.Add(New Materiel.Fichier(Materiel.Fichier.EnumSousFonction.Copier, fileCard, folder & "\" & fileName, False))
+            _Socket.Commandes.Add(New Materiel.Fichier(Materiel.Fichier.EnumSousFonction.CreateDir, folder, "", False))
+            _Socket.Commandes.Add(New Materiel.Fichier(Materiel.Fichier.EnumSousFonction.SendFile, fileCard, folder & "\" & fileName, False))
 
             _Socket.SendCommandesFichier(-1)
 

@@ -35,25 +35,25 @@ Public Class frmLedWs
 
         Dim led As LedWs = Nothing
         Dim soc As SocketMirozo = SocketMirozo.GetInstance(_IP)
-        Dim anim As LedWs.EnumAnimation = LedWs.EnumAnimation.Fixe
+        Dim anim As LedWs.EnumAnimation = LedWs.EnumAnimation.AUCUN
 
         If optAnimClignottant.Checked Then
-            anim = LedWs.EnumAnimation.Clignottant
+            anim = LedWs.EnumAnimation.CLIGNOTTEMENT
         ElseIf optAnimChenillard.Checked Then
-            anim = LedWs.EnumAnimation.Chenillard
+            anim = LedWs.EnumAnimation.CHENILLARD_DROIT
         ElseIf optAnimAllerRetour.Checked Then
-            anim = LedWs.EnumAnimation.AllerRetour
+            anim = LedWs.EnumAnimation.ALLER_RETOUR
         ElseIf optAnimChenillardInv.Checked Then
-            anim = LedWs.EnumAnimation.ChenillardInv
+            anim = LedWs.EnumAnimation.CHENILLARD_GAUCHE
         ElseIf optAnimDapCroix.Checked Then
-            anim = LedWs.EnumAnimation.DapCroix
+            anim = LedWs.EnumAnimation.CROIX
         ElseIf optAnimDapFleche.Checked Then
-            anim = LedWs.EnumAnimation.DapFleche
+            anim = LedWs.EnumAnimation.FLECHE
         Else
             If chkMatriceDAP.Checked Then
-                anim = LedWs.EnumAnimation.Fixe
+                anim = LedWs.EnumAnimation.AUCUN
             Else
-                anim = LedWs.EnumAnimation.Fixe
+                anim = LedWs.EnumAnimation.AUCUN
             End If
         End If
 
@@ -325,7 +325,7 @@ Public Class frmLedWs
 
             ' The data is written as a gradient over every LED. DecodeFileLed reads back only its
             ' first and last colours.
-            list = New LedWs(LedWs.EnumCouleur.Matrice2, Convert.ToInt32(numNombreLED.Value)).GetDegrade(lblStartColor.BackColor, lblEndColor.BackColor, Convert.ToInt32(numNombreLED.Value))
+            list = New LedWs(LedWs.EnumCouleur.CUSTOM, Convert.ToInt32(numNombreLED.Value)).GetDegrade(lblStartColor.BackColor, lblEndColor.BackColor, Convert.ToInt32(numNombreLED.Value))
         End If
 
 

@@ -3,7 +3,7 @@ Imports VELRELIA.ClientWinSock
 Public Class frmSelectModeSelfTest
 
     Private WithEvents tmrModeTest As Timer = New Timer
-    Private TempsRestant As DateTime
+    Private TempsRestant As Date
     Private _IpServeur As String = ""
 
     Public Sub New(ByVal IpServeur As String)
@@ -104,7 +104,7 @@ Public Class frmSelectModeSelfTest
                 'Lance le décompte
                 tmrModeTest.Interval = 1000
                 ' The date part only needs to be valid; the hour stays 0.
-                TempsRestant = New DateTime(Now.Year, Now.Month, Now.Day, 0, 15, 0)
+                TempsRestant = New Date(Now.Year, Now.Month, Now.Day, 0, 15, 0)
                 tmrModeTest.Start()
             Else
                 'Désactive le test
