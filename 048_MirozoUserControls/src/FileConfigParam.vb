@@ -397,7 +397,7 @@ Public Class FileConfigParam
                             fonctionnement = EnumTSFonctionnement.TOURNIQUET
                         Else
                             ' Worked numbers: "ACCES" gives 2, which equals EnumFonctionnement.DAP
-                            ' and maps to TemoinAssistanceDAP. "DAP" gives 3, which equals
+                            ' and maps to Acces. "DAP" gives 3, which equals
                             ' EnumFonctionnement.TOURNIQUET and maps to DAPX. Both reproduce what
                             ' GetDataToSave wrote.
                             fonctionnement = System.Enum.Parse(GetType(EnumTSFonctionnement), values(1))
@@ -533,7 +533,7 @@ Public Class FileConfigParam
     End Function
 
     ''' <summary>
-    ''' Branch order sets precedence. TemoinAssistanceDAP or TQ_SANS_RETOUR writes ACCES even when
+    ''' Branch order sets precedence. Acces or TQ_SANS_RETOUR writes ACCES even when
     ''' the equipment is DAPX. Each name is chosen so the legacy mapping in ReadFileConfig gives
     ''' back the same application.
     ''' </summary>
