@@ -10,6 +10,7 @@ Public Class ControlConfigParam
     ''' </summary>
     Private rmMateriel As ResourceManager = New ResourceManager("Mirozo.UserControls.EnumMateriel", GetType(ControlConfigParam).Assembly)
     Private rmTypeMateriel As ResourceManager = New ResourceManager("Mirozo.UserControls.EnumTypeMateriel", GetType(ControlConfigParam).Assembly)
+    Private selectionEnCours As Boolean = False
     Private _configParam As FileConfigParam
     Private _errorMessage As String = ""
     Private modeExpert As Boolean = False
@@ -131,8 +132,13 @@ Public Class ControlConfigParam
         Dim TabRelais As Infragistics.Win.UltraWinTabControl.UltraTab = tabMain.Tabs("TabRelais")
         ' The Relais tab is shown only for application key 6 or type key 3; SelectTempoRelais and
         ' ChargeConfig apply the same rule.
+        ' Under Mono, SelectItemCombo's rebinding of cboMateriel raises this event again, which would
+        ' recurse without end: the rebinding is left to the first call.
+        If selectionEnCours Then Return
+        selectionEnCours = True
         TabRelais.Visible = ((CType(cboAppli.SelectedItem, KeyValuePair(Of Integer, String)).Key = 6) OrElse (CType(cboTypeMateriel.SelectedItem, KeyValuePair(Of Integer, String)).Key = 3))
         SelectItemCombo(sender)
+        selectionEnCours = False
         OnSelectedFonctionnement(e)
     End Sub
 

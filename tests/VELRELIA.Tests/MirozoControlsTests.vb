@@ -73,6 +73,32 @@ Public Class MirozoControlsTests
         End Try
     End Sub
 
+    ' 048 : le param.ini d'une version antérieure (son mode de FONCTIONNEMENT seul) chargé dans le
+    ' panneau des paramètres : un DAP y est l'application Self avec un DAPX, un accès l'application
+    ' Accès, des codes que la liste des applications propose.
+    <Fact>
+    Public Sub AncienParamIniChargeDansLePanneau()
+        Directory.CreateDirectory(Dossier)
+        Dim f As New Form
+        Dim Panneau As New Mirozo.UserControls.ControlConfigParam
+        Try
+            f.Controls.Add(Panneau)
+            f.Show()
+            Application.DoEvents()
+            For Each Cas As String() In {({"DAP", "Self", "DAPX"}), ({"ACCES", "Accès", "Aucun"})}
+                File.WriteAllLines(Path.Combine(Dossier, "param.ini"), {"FONCTIONNEMENT=" & Cas(0), "BUZZER=1"})
+                Dim Param As New Mirozo.UserControls.FileConfigParam("")
+                Assert.True(Param.ReadConfig(Dossier))
+                Assert.True(Panneau.ChargeConfig(Param))
+                Application.DoEvents()
+                Assert.Equal({Cas(1), Cas(2)}, {ModulesTests.Ctrl(Of ComboBox)(Panneau, "cboAppli").Text, ModulesTests.Ctrl(Of ComboBox)(Panneau, "cboMateriel").Text})
+            Next
+        Finally
+            f.Dispose()
+            Directory.Delete(Dossier, True)
+        End Try
+    End Sub
+
     ' 038 frmLedWs (et la matrice de LED de 048) : un fichier d'animation de la matrice du DAP
     ' ouvert montre l'animation, la durée, les répétitions et les couleurs ; Exporter le réécrit tel
     ' quel.
