@@ -10,7 +10,7 @@ Public Class MirozoControlsTests
 
     ''' <summary>
     ''' Dans un choix de fichier, la personne tape le chemin et valide (Ouvrir, Enregistrer) ; les
-    ''' autres boîtes sont relevées et fermées.
+    ''' autres boîtes sont relevées (leurs textes) et fermées.
     ''' </summary>
     Private Shared Function Boites(ByVal Messages As List(Of String), ByVal Fichier As String) As Timer
         Dim t As New Timer With {.Interval = 100}
@@ -23,7 +23,8 @@ Public Class MirozoControlsTests
                                        Nom.Text = Fichier
                                        Valider.PerformClick()
                                    Else
-                                       Messages.Add(String.Join(" ", TSGlobalTests.Textes(dlg)))
+                                       ' La boîte de message de Mono dessine son texte : il est relevé dans ses champs.
+                                       Messages.Add(String.Join(" ", TSGlobalTests.Textes(dlg).Concat(dlg.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(dlg))))))
                                        dlg.Close()
                                    End If
                                Next
@@ -70,6 +71,30 @@ Public Class MirozoControlsTests
         Finally
             f.Dispose()
             Directory.Delete(Dossier, True)
+        End Try
+    End Sub
+
+    ' 053 : Lire sur un port où aucun lecteur ne répond (le port que Windows listerait : Mono nomme
+    ' les siens /dev/tty*) ; l'outil le dit et le journal montre l'erreur du port.
+    <Fact>
+    Public Sub LireSansLecteurBranche()
+        Dim Messages As New List(Of String)
+        Dim f As New LectLordalinRs232.frmMain
+        Try
+            f.Show()
+            Application.DoEvents()
+            Dim Ports As ComboBox = ModulesTests.Ctrl(Of ComboBox)(f, "cboPortCom")
+            Ports.Items.Add(New KeyValuePair(Of Integer, String)(72, "COM72"))
+            Ports.SelectedIndex = 0
+            Using t As Timer = Boites(Messages, "")
+                ModulesTests.Ctrl(Of Button)(f, "cmdLire").PerformClick()
+                Application.DoEvents()
+            End Using
+            Assert.Equal(1, Messages.Count)
+            Assert.Contains("Aucun lecteur détecté sur le port COM72.", Messages(0))
+            Assert.Contains("ERREUR", ModulesTests.Ctrl(Of TextBox)(f, "txtDebug").Text)
+        Finally
+            f.Dispose()
         End Try
     End Sub
 
