@@ -275,6 +275,12 @@ CREATE OR REPLACE FUNCTION nbhote(varchar, int4, int4, bool) RETURNS int4 AS $$
     AND ($4 OR TSF_Division.Division_Sortante = False OR TSF_Hote.Division_Id IS Null);
 $$ LANGUAGE sql STABLE;
 
+-- getfile : le nom du fichier d'un chemin, sans son dossier (074 frmPhoto : changement du
+-- dossier des photos).
+CREATE OR REPLACE FUNCTION getfile(text) RETURNS text AS $$
+  SELECT regexp_replace($1, '^.*[\\/]', '');
+$$ LANGUAGE sql IMMUTABLE;
+
 -- maj_solde (V50)
 CREATE OR REPLACE FUNCTION maj_solde()
   RETURNS trigger AS
