@@ -229,6 +229,32 @@ Public Class TSGlobalPhotoTests
         End Try
     End Sub
 
+    ' Photos, onglet Configuration, bouton du dossier des photos : le nouveau dossier choisi, Oui :
+    ' chaque photo enregistrée y est cherchée sous son nom de fichier ; un élève sans photo reste sans.
+    <Fact>
+    Public Sub PhotosChangeesDeDossier()
+        Fixtures()
+        ModulesTests.Executer("UPDATE TSF_Hote SET Hote_Photo = 'C:\Anciennes\ZZPHOUN_BOB.jpg' WHERE Hote_Id = 990911")
+        Dim Messages As New List(Of String)
+        Dim fMain As New TSGlobalTests.FenetreTS
+        Variables.fMain = fMain
+        Try
+            Using t As Timer = Boites(Messages, Dossier)
+                Dim f As frmPhoto = Ouvrir(Of frmPhoto)(fMain)
+                Champ(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(f, "tabPhoto").Tabs("Config").Selected = True
+                Application.DoEvents()
+                BoutonDuChamp(Champ(Of Control)(f, "txtRepertoirePhoto"))
+            End Using
+            Assert.Equal(1, Messages.Count)
+            Assert.Equal(Dossier & "\ZZPHOUN_BOB.jpg", CStr(ModulesTests.Valeur("SELECT Hote_Photo FROM TSF_Hote WHERE Hote_Id = 990911")))
+            Assert.True(IsDBNull(ModulesTests.Valeur("SELECT Hote_Photo FROM TSF_Hote WHERE Hote_Id = 990912")))
+        Finally
+            fMain.Dispose()
+            Variables.fMain = Nothing
+            Nettoyer()
+        End Try
+    End Sub
+
     ' Spécial > Attribution des cartes : la personne saisit le numéro de carte d'un élève,
     ' Enregistrer : la carte et sa valeur codée sont écrites.
     <Fact>
