@@ -33,6 +33,16 @@ Public Class MirozoControlsTests
         Return t
     End Function
 
+    ''' <summary>
+    ''' Les fichiers des tests sont effacés, le dossier reste : la boîte de fichier de Mono rouvre
+    ''' le dernier dossier choisi, et sans lui se plaint d'un bureau (Desktop) absent.
+    ''' </summary>
+    Private Shared Sub Nettoyer()
+        For Each Fichier As String In Directory.GetFiles(Dossier)
+            File.Delete(Fichier)
+        Next
+    End Sub
+
     Private Shared Function Tous(ByVal c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Tous(x)))
     End Function
@@ -70,7 +80,7 @@ Public Class MirozoControlsTests
             Assert.Equal({"PROTOCOLE=Rs232", "BUZZER=BuzzerLong", "TYPE_BADGE0=VELRELIA", "TYPE_BADGE1=AUTRE_CSN"}, File.ReadAllLines(Ecrit))
         Finally
             f.Dispose()
-            Directory.Delete(Dossier, True)
+            Nettoyer()
         End Try
     End Sub
 
@@ -120,7 +130,7 @@ Public Class MirozoControlsTests
             Next
         Finally
             f.Dispose()
-            Directory.Delete(Dossier, True)
+            Nettoyer()
         End Try
     End Sub
 
@@ -155,7 +165,7 @@ Public Class MirozoControlsTests
             Assert.Equal(Octets.ToArray(), File.ReadAllBytes(Ecrit))
         Finally
             f.Dispose()
-            Directory.Delete(Dossier, True)
+            Nettoyer()
         End Try
     End Sub
 
