@@ -216,7 +216,10 @@ Public Class CAD30
 
             Me.COM.PortName = "COM" + _PortCom.ToString
             ' DataReceived fires as soon as one byte is available.
-            COM.ReceivedBytesThreshold = 1
+            Try
+                COM.ReceivedBytesThreshold = 1
+            Catch ex As NotImplementedException ' Mono : ni seuil ni DataReceived, ReadByteThread relève le port
+            End Try
             COM.Open()
             OnReceiveInfos("Connecté au port " & COM.PortName & vbCrLf)
 
@@ -561,6 +564,11 @@ Public Class CAD30
             ' The timer thread only raises a flag. All protocol writes caused by a timeout
             ' happen here, on the reader thread, between bytes.
             TraitementTimeOut()
+            ' Mono raises no DataReceived: the bytes waiting on the port are read here too.
+            Try
+                If COM.IsOpen AndAlso COM.BytesToRead > 0 Then NextByte(True)
+            Catch ex As InvalidOperationException ' port fermé entre-temps par Close
+            End Try
             octet = NextByte()
             If octet = -1 Then
                 ' The NAK is deferred until the buffer is empty. A burst of unexpected bytes

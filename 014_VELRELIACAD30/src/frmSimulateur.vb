@@ -258,20 +258,16 @@ Public Class frmSimulateur
             Else
                 Dim retourMode As Boolean = True
                 Select Case e.Demande
-                    Case DemandeCAD30.NumDemande.Etat
+                    Case DemandeCAD30.NumDemande.EtatCAD30
                     Case DemandeCAD30.NumDemande.Solvabilite
-                        If e.Etat = EMVBase.CREtat.Aboutie AndAlso e.Solvabilite.SolvabiliteAboutie Then
+                        If e.Etat = EMVBase.CREtat.Disponible AndAlso e.Solvabilite.SolvabiliteAboutie Then
                             ' Only a valid CB card is recorded with the entered amount; any other
                             ' card type sends 0, the same amount the cancel button uses.
-                            Dim montant As Integer = CInt(IIf(e.Solvabilite.TypeCarte = EMVSolvabilite.CRTypeCarte.CB_Valide, txtMontant.Value * 100, 0))
+                            Dim montant As Integer = CInt(IIf(e.Solvabilite.TypeCarte = EMVSolvabilite.CRTypeCarte.CarteDePaiement, txtMontant.Value * 100, 0))
                             CB.startDemandeWithTempo(New DemandeCAD30(DemandeCAD30.NumDemande.Enregistrement), montant)
                             ' A follow-up request is under way, so the controls stay locked.
                             retourMode = False
                         End If
-                    Case DemandeCAD30.NumDemande.EtatCyclique
-                        ' Setting the box raises CheckedChanged only when it was unchecked; that
-                        ' handler then sets CB.EtatCyclique and sends the first status request.
-                        chkCycle.Checked = True ' force le mode clyclyque de la classe
                     Case DemandeCAD30.NumDemande.Consultation
                         AfficheInfosConsultation(e.Consultation, e.Etat)
                     Case DemandeCAD30.NumDemande.Abandon
@@ -388,9 +384,9 @@ Public Class frmSimulateur
         End If
         txtInfos.AppendText(vbNewLine)
         txtInfos.SelectionColor = Color.Red
-        If etat = EMVBase.CREtat.ModNonDispo Then
+        If etat = EMVBase.CREtat.NonDisponible Then
             txtInfos.AppendText("Module non disponible" & vbNewLine)
-        ElseIf etat = EMVBase.CREtat.ModMaintenance Then
+        ElseIf etat = EMVBase.CREtat.ModeMaintenance Then
             txtInfos.AppendText("Module en mode maintenance" & vbNewLine)
         End If
 
@@ -432,7 +428,7 @@ Public Class frmSimulateur
                     txtInfos.SelectionFont = New Font(txtInfos.Font, Drawing.FontStyle.Bold)
                     txtInfos.AppendText("  Etat du fichier : ")
                     txtInfos.SelectionFont = New Font(txtInfos.Font, Drawing.FontStyle.Regular)
-                    txtInfos.SelectionColor = IIf(appli.EtatFichier = EMVConsultation.CREtatFichier.FichierInvalide, Color.Red, Color.Green)
+                    txtInfos.SelectionColor = IIf(appli.EtatFichier = EMVConsultation.CREtatFichier.Plein, Color.Red, Color.Green)
                     txtInfos.AppendText(appli.EtatFichierText & vbNewLine & vbNewLine)
 
                 End If
