@@ -246,15 +246,6 @@ namespace LormeLor{
 	}
 
 	/// <summary>
-	/// Empty dispatch interface named as the class's event source; the class gets its event members
-	/// from __ElneNor_Event.
-	/// </summary>
-	[Guid("C4A0CC75-2760-11D0-B4D9-004F49060030")]
-	[InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
-	public interface __ElneNor{
-	}
-
-	/// <summary>
 	/// COM-imported class: the runtime creates it through the registered CLSID in the Guid
 	/// attribute, so the component must be registered on the machine before it can be created. Its
 	/// members are extern and have no managed body.
@@ -454,7 +445,20 @@ namespace LormeLor{
 		[DispId(1610810988)]
 		public virtual extern  bool SetNetworkParams([In, MarshalAs(UnmanagedType.BStr)]  string HostName,  [In]  bool DHCPEnabled, [In, MarshalAs(UnmanagedType.BStr)]  string IP, [In, MarshalAs(UnmanagedType.BStr)]  string Gateway, [In, MarshalAs(UnmanagedType.BStr)]  string Mask, [In, MarshalAs(UnmanagedType.BStr)]  string DNS1, [In, MarshalAs(UnmanagedType.BStr)]  string DNS2,  [In]  int MasterPort,  [In]  int OfficePort,  [In]  int Seed);
 		[DispId(1610811015)]
-		public virtual extern  bool EmptyCashBoxEx([In]  LC_CashBoxes CashBox);
+		public virtual extern  bool EmptyCashBoxEx([In]  LC_CashBoxes CashBox);		public virtual extern event __ElneNor_BarCodeReadEventHandler BarCodeRead;
+		public virtual extern event __ElneNor_BarCodeStoredEventHandler BarCodeStored;
+		public virtual extern event __ElneNor_DisabledEventHandler Disabled;
+		public virtual extern event __ElneNor_LowLevelEventHandler LowLevel;
+		public virtual extern event __ElneNor_MaxCoinsWarningEventHandler MaxCoinsWarning;
+		public virtual extern event __ElneNor_NoteHeldInBezelEventHandler NoteHeldInBezel;
+		public virtual extern event __ElneNor_ProcessInterruptedEventHandler ProcessInterrupted;
+		public virtual extern event __ElneNor_ProtectedValueNoteEventHandler ProtectedValueNote;
+		public virtual extern event __ElneNor_PropertiesChangedRemotelyEventHandler PropertiesChangedRemotely;
+		public virtual extern event __ElneNor_StateChangeEventHandler StateChange;
+		public virtual extern event __ElneNor_ValueINEventHandler __ElneNor_Event_ValueIN;
+		public virtual extern event __ElneNor_ValueOUTEventHandler __ElneNor_Event_ValueOUT;
+		public virtual extern event __ElneNor_ValueToCashBoxEventHandler __ElneNor_Event_ValueToCashBox;
+		public virtual extern event __ElneNor_WarningEventHandler Warning;
 	}
 
 }
