@@ -7,6 +7,9 @@ dotnet build VELRELIA.slnx -nologo -v q -clp:ErrorsOnly || { echo "0 passed, 1 f
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 out=$(mktemp)
 export MONO_IOMAP=all LANG=fr_FR.UTF-8
+# Mono's file dialogs open in the last folder used (~/.mono/mwf_config), else in ~/Desktop: a test's folder,
+# deleted after it, must not leave the next dialog on an error box.
+mkdir -p "$HOME/Desktop"
 xvfb-run -a mono "$runner" tests/VELRELIA.Tests/bin/Debug/net48/VELRELIA.Tests.dll -noappdomain -parallel none -noshadow "$@" 2>&1 | tee "$out"
 line=$(grep -E "Total: [0-9]+" "$out" | tail -1)
 total=$(sed -E 's/.*Total: ([0-9]+).*/\1/' <<<"$line")
