@@ -154,6 +154,13 @@ Partial Public Class frmTransPIC
         CB = Titre
         TotalTTC = MontantTotal
         MoyenPaiement = InfoEncaiss
+        ' Noms employés par le monnayeur (030, reçu de rechargement)
+        LibelleTicket = Titre
+        NomTitulaire = Nom
+        PrenomTitulaire = Prenom
+        Total_Cash = MontantTotal
+        DetailEncaissement = InfoEncaiss
+        CurrencySymbol = Monnaie
     End Enum
 
     Public Enum ChampsUtilsTicketCB

@@ -247,8 +247,8 @@ Partial Public Class COINCO_Guardian6000
 
         If ModeDebug_InhiberMonnayeur = True Then Return True
 
-        Dim FinTest As DateTime = DateTime.Now.AddMilliseconds(TimeOut)
-        While DateTime.Now < FinTest
+        Dim FinTest As System.DateTime = System.DateTime.Now.AddMilliseconds(TimeOut)
+        While System.DateTime.Now < FinTest
 
             If CoincoChangerAPI.DeviceChangerEnabled Then Return True
             Threading.Thread.Sleep(100)

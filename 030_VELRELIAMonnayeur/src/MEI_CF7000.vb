@@ -212,7 +212,7 @@ Public Class MEI_CF7000
             tmrAffichage.Interval = 1000
             tmrAffichage.Start()
 
-            Audio.Player.PlaySound(Global.Variables.AppDir & "\Ressources\Sons\can_drop.wav")
+            Audio.Player.PlaySound([Global].Variables.AppDir & "\Ressources\Sons\can_drop.wav")
 
             If optTypePaiement.Value = "fixe" Then
                 ' Example: article 1,50 with credit 2,00 gives -0,50. This is clamped to 0, which
@@ -606,7 +606,7 @@ Public Class MEI_CF7000
     ''' </summary>
     Public Overrides Function WaitOpenCom(ByVal TimeOut As Integer) As Boolean
 
-        Dim h As DateTime
+        Dim h As System.DateTime
 
         If ModeDebug_InhiberMonnayeur Then Return True
 

@@ -50,6 +50,7 @@ Partial Public Class Journal
         EncaissementCarnetCollector = CJ
         Depot_Caution = Caution
         Encaissement_FORFAIT = ELRETRA
+        Self = Encaissement
     End Enum
 
     Public Enum TypeTransf
