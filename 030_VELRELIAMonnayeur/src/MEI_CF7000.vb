@@ -402,6 +402,7 @@ Public Class MEI_CF7000
                         _EtatMonnayeur = EtatMonnayeur.Disponible
                         RaiseEvent StateChange(Me, _EtatMonnayeur)
                         ModeControlDebug(False)
+                        ModeControlInit(False)
                         lblMntTube.Text = _Monnayeur.QryTubeTotals().ToString("C")
                     Case CType(1, MEI.CF7000Coin.ChangerStatus)
                         _EtatMonnayeur = EtatMonnayeur.NonDisponible
