@@ -20,6 +20,11 @@ Partial Public Class COINCO_Guardian6000
 
     Public Event ErrorMessage(ByVal ErrorMessage As String)
 
+    ' Les erreurs de MonnayeurBase (fin de transaction) parviennent à l'hôte par l'événement de cette classe
+    Private Sub MonnayeurBase_ErrorMessage(ByVal ErrorMessage As String) Handles MyBase.ErrorMessage
+        RaiseEvent ErrorMessage(ErrorMessage)
+    End Sub
+
 #Region " Variables globales "
 
     Private Enum TypeEtatAffichage

@@ -17,6 +17,11 @@ Public Class MEI_CF7000
     Public Event StateChange(ByVal sender As Object, ByVal e As EtatMonnayeur)
     Public Event ErrorMessage(ByVal ErrorMessage As String)
 
+    ' Les erreurs de MonnayeurBase (fin de transaction) parviennent à l'hôte par l'événement de cette classe
+    Private Sub MonnayeurBase_ErrorMessage(ByVal ErrorMessage As String) Handles MyBase.ErrorMessage
+        RaiseEvent ErrorMessage(ErrorMessage)
+    End Sub
+
     Private Enum TypeEtatAffichage
         idle1
         prevend
@@ -543,6 +548,8 @@ Public Class MEI_CF7000
     ''' </summary>
     Public Overrides Sub CloseDialogue()
 
+        ' Plus de monnayeur : le timer de la vente s'arrête (il lirait _Monnayeur)
+        tmrAffichage.Enabled = False
         Try
 
             _Monnayeur.EndTransaction()

@@ -14,50 +14,83 @@ Public Class MonnayeurTests
         End While
     End Sub
 
-    ' Vente à montant fixe de 1,50 € : la borne ouvre le monnayeur et lance la transaction, l'hôte
-    ' insère une pièce de 2 € ; la vente est validée seule, 0,50 € rendu depuis les tubes, le
-    ' crédit de 150 écrit au journal (TSC_Journal) sur le compte self de l'hôte, et EndTransaction
-    ' signale le succès.
-    <Fact>
-    Public Sub VenteEnEspecesCrediteLeCompteDeLHote()
-        ModulesTests.Demarrer()
-        Dim Nettoyer = Sub() ModulesTests.Executer("DELETE FROM TSC_JournalEncaiss WHERE Journal_Id IN (SELECT Journal_Id FROM TSC_Journal WHERE Journal_Piece IN (SELECT Journal_Piece FROM TSC_Journal WHERE Hote_Id = 903001))",
-                                                      "DELETE FROM TSC_Journal WHERE Journal_Piece IN (SELECT Journal_Piece FROM TSC_Journal WHERE Hote_Id = 903001)",
-                                                      "DELETE FROM TSC_CptAffect WHERE CptAffect_Id = 903001", "DELETE FROM TSC_Compte WHERE Compte_Id = 903001", "DELETE FROM TSF_Hote WHERE Hote_Id = 903001")
-        Nettoyer()
-        ModulesTests.Executer("INSERT INTO TSC_Compte (Compte_Id, Compte_Cpt_Affect, Compte_Lib) VALUES (903001, '4119', 'Self élèves monnayeur')",
-                              "INSERT INTO TSC_CptAffect (CptAffect_Id, Etab_Id, Compte_Id, CptAffect_Application) VALUES (903001, 1, 903001, " & CInt(CompteAffecte.SelfEleves) & ")",
-                              "INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_EleNom, Hote_ElePre, Hote_Mode) VALUES (903001, 1, " & CInt(TypeHote.Eleve) & ", 'ZZMONNAYEUR', 'Un', " & CInt(Mode.Argent) & ")")
+    ''' <summary>
+    ''' Comme la borne : le contrôle dans sa fenêtre, le rendeur branché, OpenDialogue puis une vente
+    ''' à prix fixe de Prix centimes ; l'hôte 903001 insère Piece. Rend la fin de transaction et les erreurs reçues.
+    ''' </summary>
+    Private Shared Function Vendre(ByVal Monnayeur As MEI_CF7000, ByVal Prix As Integer, ByVal Piece As Decimal, ByVal Erreurs As List(Of String)) As EndTransactionEventArgs
         Dim Borne As New Form With {.Size = New Size(800, 620)}
         Dim Changeur As New MEI.Coins.Changeur(2D, 5, 1D, 5, 0.5D, 5, 0.2D, 5)
+        Dim Fin As EndTransactionEventArgs = Nothing
         MEI.Coins.CF7XXX.Peripherique = Changeur
         Try
-            Dim Monnayeur As New MEI_CF7000 With {.ShowBoutons = False, .Appli_Id = Appli.Self, .Etab_Id = 1, .Hote_Id = 903001, .Hote_Elecom = TypeHote.Eleve, .TypeEncaissement = Journal.TypeEncaiss.Encaissement}
-            Dim Fin As EndTransactionEventArgs = Nothing
-            Dim Erreurs As New List(Of String)
+            Monnayeur.ShowBoutons = False
+            Monnayeur.Appli_Id = Appli.Self
+            Monnayeur.Etab_Id = 1
+            Monnayeur.Hote_Id = 903001
+            Monnayeur.Hote_Elecom = TypeHote.Eleve
             AddHandler Monnayeur.EndTransaction, Sub(s, e) Fin = e
             AddHandler Monnayeur.ErrorMessage, Sub(m) Erreurs.Add(m)
             Borne.Controls.Add(Monnayeur)
             Borne.Show()
             Application.DoEvents()
-
             Monnayeur.OpenDialogue()
-            Assert.True(Monnayeur.StartTransaction(150))
-            Assert.True(Changeur.InsererPiece(2D))
-            Attendre(Function() Fin IsNot Nothing, 20)
+            Assert.True(Monnayeur.StartTransaction(Prix))
+            Assert.True(Changeur.InsererPiece(Piece))
+            Attendre(Function() Fin IsNot Nothing OrElse Erreurs.Count > 0, 20)
+            ' La borne reste ouverte après la vente : le timer du contrôle ne doit plus rien lire
+            Attendre(Function() False, 2)
+            Return Fin
+        Finally
+            MEI.Coins.CF7XXX.Peripherique = Nothing
+            Borne.Close()
+        End Try
+    End Function
+
+    Private Shared Sub Nettoyer()
+        ModulesTests.Executer("DELETE FROM TSC_JournalEncaiss WHERE Journal_Id IN (SELECT Journal_Id FROM TSC_Journal WHERE Journal_Piece IN (SELECT Journal_Piece FROM TSC_Journal WHERE Hote_Id = 903001))",
+                              "DELETE FROM TSC_Journal WHERE Journal_Piece IN (SELECT Journal_Piece FROM TSC_Journal WHERE Hote_Id = 903001)",
+                              "DELETE FROM TSC_CptAffect WHERE CptAffect_Id = 903001", "DELETE FROM TSC_Compte WHERE Compte_Id = 903001", "DELETE FROM TSF_Hote WHERE Hote_Id = 903001")
+    End Sub
+
+    ' Vente à montant fixe de 1,50 € : une pièce de 2 € valide la vente seule, 0,50 € est rendu, le
+    ' crédit de 150 est écrit au journal (TSC_Journal) sur le compte self de l'hôte, EndTransaction
+    ' signale le succès et le monnayeur est refermé.
+    <Fact>
+    Public Sub VenteEnEspecesCrediteLeCompteDeLHote()
+        ModulesTests.Demarrer()
+        Nettoyer()
+        ModulesTests.Executer("INSERT INTO TSC_Compte (Compte_Id, Compte_Cpt_Affect, Compte_Lib) VALUES (903001, '4119', 'Self élèves monnayeur')",
+                              "INSERT INTO TSC_CptAffect (CptAffect_Id, Etab_Id, Compte_Id, CptAffect_Application) VALUES (903001, 1, 903001, " & CInt(CompteAffecte.SelfEleves) & ")",
+                              "INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_EleNom, Hote_ElePre, Hote_Mode) VALUES (903001, 1, " & CInt(TypeHote.Eleve) & ", 'ZZMONNAYEUR', 'Un', " & CInt(Mode.Argent) & ")")
+        Try
+            Dim Monnayeur As New MEI_CF7000 With {.TypeEncaissement = Journal.TypeEncaiss.Encaissement}
+            Dim Erreurs As New List(Of String)
+            Dim Fin = Vendre(Monnayeur, 150, 2D, Erreurs)
 
             Assert.Empty(Erreurs)
             Assert.NotNull(Fin)
             Assert.True(Fin.Succes)
             Assert.Equal(1.5D, Fin.Montant)
             Assert.Equal(150, CInt(ModulesTests.Valeur("SELECT Journal_Mnt_Credit FROM TSC_Journal WHERE Hote_Id = 903001 AND Compte_Id = 903001")))
-            ' La vente finie, le monnayeur est refermé
             Assert.Equal(modData.EtatMonnayeur.NonDisponible, Monnayeur.GetEtat())
         Finally
-            MEI.Coins.CF7XXX.Peripherique = Nothing
-            Borne.Close()
             Nettoyer()
         End Try
+    End Sub
+
+    ' Une fin de transaction qui échoue (ici le reçu : une carte PIC sans objet transaction) lève
+    ' ErrorMessage dans MonnayeurBase ; l'hôte, abonné à l'événement du MEI_CF7000 qui le masque,
+    ' doit l'entendre, faute de quoi la borne attend une fin qui ne vient jamais.
+    <Fact>
+    Public Sub ErreurDeFinDeTransactionParvientALHote()
+        ModulesTests.Demarrer()
+        Dim Monnayeur As New MEI_CF7000 With {.PIC = New VELRELIA.DriverPIC.CartePIC()}
+        Dim Erreurs As New List(Of String)
+        Dim Fin = Vendre(Monnayeur, 100, 1D, Erreurs)
+
+        Assert.Null(Fin)
+        Assert.Single(Erreurs)
     End Sub
 
 End Class
