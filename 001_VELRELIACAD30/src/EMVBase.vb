@@ -13,6 +13,8 @@ Public MustInherit Class EMVBase
         NonDisponible
         ModeMaintenance
         EnAttente
+        ' Nom employé par Verif2 (081, autre version)
+        OK = Disponible
     End Enum
 #End Region
 

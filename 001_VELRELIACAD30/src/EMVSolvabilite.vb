@@ -34,6 +34,8 @@ Public Class EMVSolvabilite
         CarteDeTest
         CarteMONEO
         CarteGENERIQUE
+        ' Nom employé par Verif2 (081, autre version)
+        Credit = CarteDePaiement
     End Enum
 
     Private _CartePresente As Boolean

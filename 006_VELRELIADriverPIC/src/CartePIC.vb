@@ -42,6 +42,10 @@ Public Class CartePIC
         Totalisateur
         Depileur ' DES DEUX OFFREURS EN SERIE
         DAP
+        ' Noms employés par Verif2 (081, autre version)
+        PIC = Lecteur
+        Clavier = Lecteur
+        GRAPHIQUE = Afficheur
     End Enum
     ''' <summary>
     ''' Inactif is 0, Actif 1 and HS 2. New members go at the end to keep these numbers.

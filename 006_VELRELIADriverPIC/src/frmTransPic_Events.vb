@@ -18,6 +18,9 @@ Partial Public Class frmTransPIC
         Vert
         Rouge
         RougeClignotant
+        ' Noms employés par Verif2 (081, autre version)
+        ACCES = Vert
+        RETARD = Rouge
     End Enum
 
     Public Enum Defilement
@@ -434,6 +437,9 @@ Sortie:
         Impulsion
         Travail
         Repos
+        ' Noms employés par Verif2 (081, autre version)
+        Ouvert = Travail
+        Fermer = Repos
     End Enum
 
     ''' <summary>

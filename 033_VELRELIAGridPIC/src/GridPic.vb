@@ -47,6 +47,9 @@ Public Class GridPic
         [Lib]
         Active
         Borne
+        ' Noms employés par Verif2 (081, autre version)
+        Statut = Type
+        Label = [Lib]
     End Enum
 
     ''' <summary>
@@ -66,6 +69,15 @@ Public Class GridPic
         CBDEPIL
         PICDAP
         BLUETOOTH
+        ' Noms employés par Verif2 (081, autre version), par lettre de type comme 052
+        autobornes = BLUETOOTH
+        RELAI = CBRS232
+        TERMINAL = CBTTL
+        AFFICHEUR = CBAFF
+        [OPTION] = CBTOT
+        PhotoCopieur = CBDEPIL
+        Depileur = CBDEPIL
+        Biom = CBHYBRIDE
     End Enum
 
 #End Region

@@ -628,7 +628,7 @@ Partial Public Class frmMain
                             Case "optCBDateHeure"
 
                                 ' Met à jour la date et l'heure
-                                CB.DemandeMiseAHeure(DateTime.Now)
+                                CB.DemandeMiseAHeure(System.DateTime.Now)
 
                                 Exit For
 

@@ -576,11 +576,11 @@ Partial Public Class frmMain
                         If cmdPICEnvoyer.Tag = Nothing Then
                             cmdPICEnvoyer.Tag = True
 
-                            _TransPic.Afficher___Obsolete___Utiliser___Trans_Afficher(carte.Afficheur, "-test afficheur-", "*TEST AFFICHEUR*", frmTransPIC.Duree.Demi)
+                            _TransPic.Afficher___Obsolete___Utiliser___Trans_Afficher(carte.Afficheur, "-test afficheur-", "*TEST AFFICHEUR*")
 
                         Else
                             cmdPICEnvoyer.Tag = Nothing
-                            _TransPic.Afficher___Obsolete___Utiliser___Trans_Afficher(carte.Afficheur, "*TEST AFFICHEUR*", "-test afficheur-", frmTransPIC.Duree.Demi)
+                            _TransPic.Afficher___Obsolete___Utiliser___Trans_Afficher(carte.Afficheur, "*TEST AFFICHEUR*", "-test afficheur-")
 
                         End If
 

@@ -12,10 +12,13 @@ End Enum
 Public Class InfoLecteur
     Public NumCom As Integer
     Public FileName As String = ""
+    Public Codage As Char
 End Class
 
 Public Class EndDownloadEventArgs
     Inherits EventArgs
+    ' Les lignes lues sur le lecteur
+    Public Data As String() = New String() {}
 End Class
 
 Public Class ErreurEventArgs

@@ -77,7 +77,7 @@ Public Class CEDevice
     ''' Version de l'application mobile : un dossier ne dit pas ce qui est installé, "Inconnue" ;
     ''' FichierTemp (le texte lu) reste vide.
     ''' </summary>
-    Public Function GetVersionTSMobile(ByVal RepertoireTemp As String, ByRef FichierTemp As String) As String
+    Public Function GetVersionTSMobile(ByVal RepertoireTemp As String, Optional ByRef FichierTemp As String = "") As String
         FichierTemp = ""
         Return "Inconnue"
     End Function
