@@ -47,9 +47,6 @@ Public Class GridPic
         [Lib]
         Active
         Borne
-        ' Noms employés par Verif2 (081, autre version)
-        Statut = Type
-        Label = [Lib]
     End Enum
 
     ''' <summary>

@@ -57,7 +57,7 @@ Partial Public Class frmMain
             GridPic.CreateGridPic()
             If (VELRELIA.Global.GlobalInit.InitGlobalConfigEVROTEC(PathConfig)) Then
                 GridPic.RestaureFromXml(VELRELIA.Global.Variables.ConfigEVROTEC)
-                GridPic.SortColumn(GridPic.ColKey.Label, Infragistics.Win.UltraWinGrid.SortIndicator.Ascending)
+                GridPic.SortColumn(GridPic.ColKey.[Lib], Infragistics.Win.UltraWinGrid.SortIndicator.Ascending)
 
                 cboImprimateType.SelectedIndex = ConfigEVROTEC.Value("iCFTImpModel", 0)
                 cboImprimanteCOM.SelectedIndex = ConfigEVROTEC.Value("iCFTImpPortCom", 0)

@@ -58,7 +58,7 @@ Partial Public Class frmMain
             lblLastDetect.Text &= vbCrLf & "Essayez sur un autre port COM."
             DetectError = True
         Else
-            GridPic.CellBackColor(GridPic.ColKey.Statut, Color.Coral)
+            GridPic.CellBackColor(GridPic.ColKey.Type, Color.Coral)
             lblLastDetect.Text = ""
             ' Hashtable keys come out in no set order, so they are copied to an Integer array and
             ' sorted to list the addresses in ascending order. CopyTo into this array needs every
@@ -98,7 +98,7 @@ Partial Public Class frmMain
                     GridPic.OnDetect(CStr(.Adresse), oInfo, .Programme, .Version)
                     ' Detected boards get GreenYellow over the coral set on the status column
                     ' before the loop.
-                    GridPic.CellBackColor(CStr(.Adresse), GridPic.ColKey.Statut, Color.GreenYellow)
+                    GridPic.CellBackColor(CStr(.Adresse), GridPic.ColKey.Type, Color.GreenYellow)
 
                 End With
             Next keyVar

@@ -14,6 +14,7 @@ Partial Class frmMain
         Me.tmrRs232 = New System.Windows.Forms.Timer(Me.components)
         Me.tmrScrut = New System.Windows.Forms.Timer(Me.components)
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
+        Me._Biometrie = New Biometrie()
         Me.tabMain = New System.Windows.Forms.TabControl()
         Me.tabPageEVROTEC = New System.Windows.Forms.TabPage()
         Me.GridPic = New VELRELIA.GridPIC.GridPic()

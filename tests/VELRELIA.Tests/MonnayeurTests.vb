@@ -16,7 +16,7 @@ Public Class MonnayeurTests
 
     ''' <summary>
     ''' Comme la borne : le contrôle dans sa fenêtre, le rendeur branché, OpenDialogue puis une vente
-    ''' à prix fixe de Prix centimes ; l'hôte 903001 insère Piece. Rend la fin de transaction et les erreurs reçues.
+    ''' à prix fixe de Prix centimes ; l'hôte 903001 (établissement 903001, à part des autres tests) insère Piece. Rend la fin de transaction et les erreurs reçues.
     ''' </summary>
     Private Shared Function Vendre(ByVal Monnayeur As MEI_CF7000, ByVal Prix As Integer, ByVal Piece As Decimal, ByVal Erreurs As List(Of String)) As EndTransactionEventArgs
         Dim Borne As New Form With {.Size = New Size(800, 620)}
@@ -26,7 +26,7 @@ Public Class MonnayeurTests
         Try
             Monnayeur.ShowBoutons = False
             Monnayeur.Appli_Id = Appli.Self
-            Monnayeur.Etab_Id = 1
+            Monnayeur.Etab_Id = 903001
             Monnayeur.Hote_Id = 903001
             Monnayeur.Hote_Elecom = TypeHote.Eleve
             AddHandler Monnayeur.EndTransaction, Sub(s, e) Fin = e
@@ -61,8 +61,8 @@ Public Class MonnayeurTests
         ModulesTests.Demarrer()
         Nettoyer()
         ModulesTests.Executer("INSERT INTO TSC_Compte (Compte_Id, Compte_Cpt_Affect, Compte_Lib) VALUES (903001, '4119', 'Self élèves monnayeur')",
-                              "INSERT INTO TSC_CptAffect (CptAffect_Id, Etab_Id, Compte_Id, CptAffect_Application) VALUES (903001, 1, 903001, " & CInt(CompteAffecte.SelfEleves) & ")",
-                              "INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_EleNom, Hote_ElePre, Hote_Mode) VALUES (903001, 1, " & CInt(TypeHote.Eleve) & ", 'ZZMONNAYEUR', 'Un', " & CInt(Mode.Argent) & ")")
+                              "INSERT INTO TSC_CptAffect (CptAffect_Id, Etab_Id, Compte_Id, CptAffect_Application) VALUES (903001, 903001, 903001, " & CInt(CompteAffecte.SelfEleves) & ")",
+                              "INSERT INTO TSF_Hote (Hote_Id, Etab_Id, Hote_EleCom, Hote_EleNom, Hote_ElePre, Hote_Mode) VALUES (903001, 903001, " & CInt(TypeHote.Eleve) & ", 'ZZMONNAYEUR', 'Un', " & CInt(Mode.Argent) & ")")
         Try
             Dim Monnayeur As New MEI_CF7000 With {.TypeEncaissement = Journal.TypeEncaiss.Encaissement}
             Dim Erreurs As New List(Of String)
@@ -91,6 +91,86 @@ Public Class MonnayeurTests
 
         Assert.Null(Fin)
         Assert.Single(Erreurs)
+    End Sub
+
+    ''' <summary>
+    ''' Verif2 comme Sub Main l'ouvre, dans un dossier de travail à lui (Verif2.cfg y est créé) ;
+    ''' Mener conduit la fenêtre, puis elle est fermée et la configuration globale rendue.
+    ''' </summary>
+    Private Shared Sub Verif2(ByVal Mener As Action(Of Form))
+        Dim Dossier As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "VELRELIAVerif2Tests")
+        System.IO.Directory.CreateDirectory(Dossier)
+        Dim Avant As String = Environment.CurrentDirectory
+        Dim Cfg = Variables.ConfigEVROTEC
+        Dim Messages As New List(Of String)
+        Dim t = ModulesTests.FermerBoites(Messages)
+        Environment.CurrentDirectory = Dossier
+        Dim f As New Global.Verif2.frmMain()
+        Try
+            f.Show()
+            Application.DoEvents()
+            Assert.Empty(Messages)
+            Mener(f)
+        Finally
+            f.Close()
+            t.Stop()
+            Environment.CurrentDirectory = Avant
+            Variables.ConfigEVROTEC = Cfg
+        End Try
+    End Sub
+
+    ' 081, onglet Configuration : F9 détecte les cartes PIC sur le port choisi ; sans bus PIC sur
+    ' ce port, le message de détection le dit en rouge.
+    <Fact>
+    Public Sub Verif2DetectionSansBusPIC()
+        Verif2(Sub(f)
+                   Dim Message = ModulesTests.Ctrl(Of Label)(f, "lblLastDetect")
+                   ModulesTests.Ctrl(Of ComboBox)(f, "cboCOMLecteur").Text = "COM9"
+                   ModulesTests.Ctrl(Of Button)(f, "cmdDetecter").PerformClick()
+                   Assert.Contains("COM 9", Message.Text)
+                   Assert.Equal(Color.Red, Message.ForeColor)
+                   Assert.True(ModulesTests.Ctrl(Of Button)(f, "cmdDetecter").Enabled)
+               End Sub)
+    End Sub
+
+    ' 081, onglet Monnayeur : l'ouverture d'un monnayeur absent (NRI C2 par USB, Coinco par le
+    ' pilote MDB) le dit dans le journal et rend les boutons pour un autre essai.
+    <Fact>
+    Public Sub Verif2MonnayeurAbsent()
+        Verif2(Sub(f)
+                   Dim Journal = ModulesTests.Ctrl(Of TextBox)(f, "txtLogMonnayeur")
+                   Dim Ouvrir = ModulesTests.Ctrl(Of Button)(f, "cmdMonnayeurOpen")
+                   Dim Choix = ModulesTests.Ctrl(Of ComboBox)(f, "cboMonnayeurSelect")
+                   ModulesTests.Ctrl(Of TabControl)(f, "tabMain").SelectedTab = ModulesTests.Ctrl(Of TabPage)(f, "tabPageMonnayeur")
+                   Assert.Equal("NRI C2", Choix.Text)
+                   Ouvrir.PerformClick()
+                   Assert.Contains("Monnayeur hors service", Journal.Text)
+                   Assert.True(Ouvrir.Enabled)
+                   Choix.Enabled = True
+                   Choix.SelectedIndex = 1
+                   Journal.Clear()
+                   Ouvrir.PerformClick()
+                   Assert.Contains("cai_mdb_w32", Journal.Text)
+                   Assert.True(Ouvrir.Enabled AndAlso Choix.Enabled)
+               End Sub)
+    End Sub
+
+    ' 081, onglets Carte bancaire et Lecteur portable : le CAD30 et le Zebex absents de leur port.
+    <Fact>
+    Public Sub Verif2CarteBancaireEtLecteurPortableAbsents()
+        Verif2(Sub(f)
+                   Dim Onglets = ModulesTests.Ctrl(Of TabControl)(f, "tabMain")
+                   Onglets.SelectedTab = ModulesTests.Ctrl(Of TabPage)(f, "tabPageCB")
+                   ModulesTests.Ctrl(Of ComboBox)(f, "cboCOMCarteBleue").Text = "COM9"
+                   ModulesTests.Ctrl(Of Button)(f, "cmdCBOpen").PerformClick()
+                   Assert.True(ModulesTests.Ctrl(Of Button)(f, "cmdCBOpen").Enabled)
+                   Assert.False(ModulesTests.Ctrl(Of Button)(f, "cmdCBClose").Enabled)
+                   Onglets.SelectedTab = ModulesTests.Ctrl(Of TabPage)(f, "tabPageLectPortable")
+                   ModulesTests.Ctrl(Of ComboBox)(f, "cboCOMLectPortable").Text = "COM9"
+                   ModulesTests.Ctrl(Of Button)(f, "cmdZebexEnvoyer").PerformClick()
+                   Application.DoEvents()
+                   Assert.Contains("COM9", ModulesTests.Ctrl(Of TextBox)(f, "txtLogLectPortable").Text)
+               End Sub)
     End Sub
 
 End Class
