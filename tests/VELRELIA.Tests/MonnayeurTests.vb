@@ -144,6 +144,7 @@ Public Class MonnayeurTests
                    ModulesTests.Ctrl(Of TabControl)(f, "tabMain").SelectedTab = ModulesTests.Ctrl(Of TabPage)(f, "tabPageMonnayeur")
                    Assert.Equal("NRI C2", Choix.Text)
                    Ouvrir.PerformClick()
+                   Assert.Contains("Ouverture des ports USB", Journal.Text)
                    Assert.Contains("Monnayeur hors service", Journal.Text)
                    Assert.True(Ouvrir.Enabled)
                    Choix.Enabled = True
