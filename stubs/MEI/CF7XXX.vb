@@ -218,10 +218,10 @@ Namespace MEI.Coins
         ''' <summary>Rend Montant avec les pièces des tubes ; chaque pièce rendue est signalée, puis la fin (valeur 0).</summary>
         Public Sub DispenseChange(ByVal Montant As Decimal)
             VerifierOuvert()
-            Dim Reste As Decimal = Rendre(System.Math.Min(Montant, _Credit), True)
-            _Credit -= System.Math.Min(Montant, _Credit) - Reste
+            Dim ARendre As Decimal = System.Math.Min(Montant, _Credit)
+            Rendre(ARendre, True)
             ' Ce que les tubes ne peuvent rendre n'est plus dû par le rendeur
-            If Reste > 0 Then _Credit = System.Math.Max(0D, _Credit - Reste)
+            _Credit -= ARendre
             SignalerRendu(0)
         End Sub
 
