@@ -18,6 +18,9 @@ Partial Public Class frmTransPIC
         Vert
         Rouge
         RougeClignotant
+        ' Noms employés par Verif2 (081, autre version)
+        ACCES = Vert
+        RETARD = Rouge
     End Enum
 
     Public Enum Defilement
@@ -154,6 +157,13 @@ Partial Public Class frmTransPIC
         CB = Titre
         TotalTTC = MontantTotal
         MoyenPaiement = InfoEncaiss
+        ' Noms employés par le monnayeur (030, reçu de rechargement)
+        LibelleTicket = Titre
+        NomTitulaire = Nom
+        PrenomTitulaire = Prenom
+        Total_Cash = MontantTotal
+        DetailEncaissement = InfoEncaiss
+        CurrencySymbol = Monnaie
     End Enum
 
     Public Enum ChampsUtilsTicketCB
@@ -427,6 +437,9 @@ Sortie:
         Impulsion
         Travail
         Repos
+        ' Noms employés par Verif2 (081, autre version)
+        Ouvert = Travail
+        Fermer = Repos
     End Enum
 
     ''' <summary>

@@ -66,6 +66,15 @@ Public Class GridPic
         CBDEPIL
         PICDAP
         BLUETOOTH
+        ' Noms employés par Verif2 (081, autre version), par lettre de type comme 052
+        autobornes = BLUETOOTH
+        RELAI = CBRS232
+        TERMINAL = CBTTL
+        AFFICHEUR = CBAFF
+        [OPTION] = CBTOT
+        PhotoCopieur = CBDEPIL
+        Depileur = CBDEPIL
+        Biom = CBHYBRIDE
     End Enum
 
 #End Region
