@@ -49,6 +49,17 @@ Public Class TSGlobalPhotoTests
         Return TSGlobalTests.Champ(Of T)(f, Nom)
     End Function
 
+    ''' <summary>
+    ''' Les fenêtres de photos sont fermées comme la personne les ferme (Ferme arrête les fils qui
+    ''' remplissent l'arbre), puis la fenêtre principale.
+    ''' </summary>
+    Private Shared Sub Fermer(ByVal fMain As Form)
+        For Each f As frmPhoto In Application.OpenForms.OfType(Of frmPhoto).ToList()
+            f.Close()
+        Next
+        fMain.Dispose()
+    End Sub
+
     ''' <summary>Attend, en laissant les fenêtres vivre, que la condition soit vraie.</summary>
     Private Shared Sub Attendre(ByVal Condition As Func(Of Boolean))
         Dim Fin As Date = Now.AddSeconds(20)
@@ -129,7 +140,7 @@ Public Class TSGlobalPhotoTests
             End Using
             Assert.Equal(Dossier & "\Autre.JPG", CStr(ModulesTests.Valeur("SELECT Hote_Photo FROM TSF_Hote WHERE Hote_Id = 990911")))
         Finally
-            fMain.Dispose()
+            Fermer(fMain)
             Nettoyer()
         End Try
     End Sub
@@ -161,7 +172,7 @@ Public Class TSGlobalPhotoTests
             Assert.Equal(Path.Combine(Dossier, "ZZPHOUN_BOB.jpg"), CStr(ModulesTests.Valeur("SELECT Hote_Photo FROM TSF_Hote WHERE Hote_Id = 990911")))
             Assert.True(IsDBNull(ModulesTests.Valeur("SELECT Hote_Photo FROM TSF_Hote WHERE Hote_Id = 990912")))
         Finally
-            fMain.Dispose()
+            Fermer(fMain)
             Nettoyer()
         End Try
     End Sub
@@ -189,7 +200,7 @@ Public Class TSGlobalPhotoTests
             Assert.Contains(Messages, Function(m) m.Contains("supprimer un chemin de photo"))
             Assert.Equal(Dossier & "/ZZPHOUN_BOB.jpg", CStr(ModulesTests.Valeur("SELECT Hote_Photo FROM TSF_Hote WHERE Hote_Id = 990912")))
         Finally
-            fMain.Dispose()
+            Fermer(fMain)
             File.Delete(Filtre)
             Nettoyer()
         End Try
@@ -224,7 +235,7 @@ Public Class TSGlobalPhotoTests
             End Using
             Assert.True(File.Exists(Path.Combine(Optimisees, "Autre.JPG")))
         Finally
-            fMain.Dispose()
+            Fermer(fMain)
             Nettoyer()
         End Try
     End Sub
@@ -249,7 +260,7 @@ Public Class TSGlobalPhotoTests
             Assert.Equal(Dossier & "\ZZPHOUN_BOB.jpg", CStr(ModulesTests.Valeur("SELECT Hote_Photo FROM TSF_Hote WHERE Hote_Id = 990911")))
             Assert.True(IsDBNull(ModulesTests.Valeur("SELECT Hote_Photo FROM TSF_Hote WHERE Hote_Id = 990912")))
         Finally
-            fMain.Dispose()
+            Fermer(fMain)
             Variables.fMain = Nothing
             Nettoyer()
         End Try
@@ -285,7 +296,7 @@ Public Class TSGlobalPhotoTests
             Assert.NotEqual(0L, CLng(ModulesTests.Valeur("SELECT COALESCE(Hote_Carte_Codee, 0) FROM TSF_Hote WHERE Hote_Id = 990911")))
             Assert.Equal(4712, CInt(ModulesTests.Valeur("SELECT Hote_Carte FROM TSF_Hote WHERE Hote_Id = 990912")))
         Finally
-            fMain.Dispose()
+            Fermer(fMain)
             Nettoyer()
         End Try
     End Sub
@@ -311,7 +322,7 @@ Public Class TSGlobalPhotoTests
             Assert.Equal(0, CInt(ModulesTests.Valeur("SELECT Hote_Carte FROM TSF_Hote WHERE Hote_Id = 990912")))
             Assert.Equal(4711, CInt(ModulesTests.Valeur("SELECT Hote_Carte FROM TSF_Hote WHERE Hote_Id = 990911")))
         Finally
-            fMain.Dispose()
+            Fermer(fMain)
             Nettoyer()
         End Try
     End Sub
