@@ -20,6 +20,11 @@ Partial Public Class COINCO_Guardian6000
 
     Public Event ErrorMessage(ByVal ErrorMessage As String)
 
+    ' Les erreurs de MonnayeurBase (fin de transaction) parviennent à l'hôte par l'événement de cette classe
+    Private Sub MonnayeurBase_ErrorMessage(ByVal ErrorMessage As String) Handles MyBase.ErrorMessage
+        RaiseEvent ErrorMessage(ErrorMessage)
+    End Sub
+
 #Region " Variables globales "
 
     Private Enum TypeEtatAffichage
@@ -247,8 +252,8 @@ Partial Public Class COINCO_Guardian6000
 
         If ModeDebug_InhiberMonnayeur = True Then Return True
 
-        Dim FinTest As DateTime = DateTime.Now.AddMilliseconds(TimeOut)
-        While DateTime.Now < FinTest
+        Dim FinTest As System.DateTime = System.DateTime.Now.AddMilliseconds(TimeOut)
+        While System.DateTime.Now < FinTest
 
             If CoincoChangerAPI.DeviceChangerEnabled Then Return True
             Threading.Thread.Sleep(100)

@@ -17,6 +17,11 @@ Public Class MEI_CF7000
     Public Event StateChange(ByVal sender As Object, ByVal e As EtatMonnayeur)
     Public Event ErrorMessage(ByVal ErrorMessage As String)
 
+    ' Les erreurs de MonnayeurBase (fin de transaction) parviennent à l'hôte par l'événement de cette classe
+    Private Sub MonnayeurBase_ErrorMessage(ByVal ErrorMessage As String) Handles MyBase.ErrorMessage
+        RaiseEvent ErrorMessage(ErrorMessage)
+    End Sub
+
     Private Enum TypeEtatAffichage
         idle1
         prevend
@@ -212,7 +217,7 @@ Public Class MEI_CF7000
             tmrAffichage.Interval = 1000
             tmrAffichage.Start()
 
-            Audio.Player.PlaySound(Global.Variables.AppDir & "\Ressources\Sons\can_drop.wav")
+            Audio.Player.PlaySound([Global].Variables.AppDir & "\Ressources\Sons\can_drop.wav")
 
             If optTypePaiement.Value = "fixe" Then
                 ' Example: article 1,50 with credit 2,00 gives -0,50. This is clamped to 0, which
@@ -402,6 +407,7 @@ Public Class MEI_CF7000
                         _EtatMonnayeur = EtatMonnayeur.Disponible
                         RaiseEvent StateChange(Me, _EtatMonnayeur)
                         ModeControlDebug(False)
+                        ModeControlInit(False)
                         lblMntTube.Text = _Monnayeur.QryTubeTotals().ToString("C")
                     Case CType(1, MEI.CF7000Coin.ChangerStatus)
                         _EtatMonnayeur = EtatMonnayeur.NonDisponible
@@ -542,6 +548,8 @@ Public Class MEI_CF7000
     ''' </summary>
     Public Overrides Sub CloseDialogue()
 
+        ' Plus de monnayeur : le timer de la vente s'arrête (il lirait _Monnayeur)
+        tmrAffichage.Enabled = False
         Try
 
             _Monnayeur.EndTransaction()
@@ -606,7 +614,7 @@ Public Class MEI_CF7000
     ''' </summary>
     Public Overrides Function WaitOpenCom(ByVal TimeOut As Integer) As Boolean
 
-        Dim h As DateTime
+        Dim h As System.DateTime
 
         If ModeDebug_InhiberMonnayeur Then Return True
 
