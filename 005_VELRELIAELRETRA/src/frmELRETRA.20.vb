@@ -31,8 +31,8 @@ Imports System.Text
 Partial Public Class frmELRETRA
 	Inherits VELRELIA.Forms.FormTS
 
-    Private Function Edition_BordereauBourse() As Data.DataSet
-        Dim Dt_BordereauBourse As Data.DataSet = Nothing
+    Private Function Edition_BordereauBourse() As System.Data.DataSet
+        Dim Dt_BordereauBourse As System.Data.DataSet = Nothing
         Dim sSQL As String
         Dim sOrder As String = "ASC"
         dProgress = 0

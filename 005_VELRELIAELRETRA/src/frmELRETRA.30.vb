@@ -44,122 +44,23 @@ Partial Public Class frmELRETRA
     ''' <summary>
     ''' The outer Editions tab is always selected first, whatever document is requested.
     ''' </summary>
-    Public Sub AfficheEdit(Optional ByVal EditionChoisie As ELRETRA_Edition = ELRETRA_Edition.Aucune)
+    Public Sub AfficheEdit(Optional ByVal EditionChoisie As ELRETRA_Edition = 0)
         'Focus sur les editions
         tabELRETRA.SelectedTab = tabELRETRA.Tabs("Editions")
 
-        ' The default Aucune matches no case, so the Editions tab is shown with its category tab
-        ' and options left as they were. Any enum value not listed here behaves the same way.
+        ' The menu names a category of editions: its tab is selected. Any other value leaves the
+        ' category tab as it was.
         Select Case EditionChoisie
-            '------Constat
-            Case ELRETRA_Edition.Constat_Lettre_Envoi
-                ' The category tab is selected before its option set is set, so the preselected
-                ' document is on the visible page.
+            Case ELRETRA_Edition.EditionConstat
                 tabEdition.SelectedTab = tabEdition.Tabs("Constat")
-                ' The option value is the enum member's name as text, so each option item's value
-                ' must match the ELRETRA_Edition member name exactly, or no option is selected.
-                optEditionConstat.Value = ELRETRA_Edition.Constat_Lettre_Envoi.ToString
-
-            Case ELRETRA_Edition.Constat_Lettre_Non_Envoi
-                tabEdition.SelectedTab = tabEdition.Tabs("Constat")
-                optEditionConstat.Value = ELRETRA_Edition.Constat_Lettre_Non_Envoi.ToString
-
-            Case ELRETRA_Edition.Constat_BSR_Bail_Emphy
-                tabEdition.SelectedTab = tabEdition.Tabs("Constat")
-                optEditionConstat.Value = ELRETRA_Edition.Constat_BSR_Bail_Emphy.ToString
-
-            Case ELRETRA_Edition.Constat_Surloyer_Bail
-                tabEdition.SelectedTab = tabEdition.Tabs("Constat")
-                optEditionConstat.Value = ELRETRA_Edition.Constat_Surloyer_Bail.ToString
-
-            Case ELRETRA_Edition.Constat_BSR_Modif_SurLoyer
-                tabEdition.SelectedTab = tabEdition.Tabs("Constat")
-                optEditionConstat.Value = ELRETRA_Edition.Constat_BSR_Modif_SurLoyer.ToString
-
-            Case ELRETRA_Edition.Constat_Attestation
-                tabEdition.SelectedTab = tabEdition.Tabs("Constat")
-                optEditionConstat.Value = ELRETRA_Edition.Constat_Attestation.ToString
-
-            '------Avis
-            Case ELRETRA_Edition.Avis_Financier
+            Case ELRETRA_Edition.EditionAvis
                 tabEdition.SelectedTab = tabEdition.Tabs("Avis")
-                optEditionAvis.Value = ELRETRA_Edition.Avis_Financier.ToString
-
-            Case ELRETRA_Edition.Avis_Strategique
-                tabEdition.SelectedTab = tabEdition.Tabs("Avis")
-                optEditionAvis.Value = ELRETRA_Edition.Avis_Strategique.ToString
-
-            Case ELRETRA_Edition.Avis_Frais_Gestion_Comourbo
-                tabEdition.SelectedTab = tabEdition.Tabs("Avis")
-                optEditionAvis.Value = ELRETRA_Edition.Avis_Frais_Gestion_Comourbo.ToString
-
-            Case ELRETRA_Edition.Avis_Frais_Gestion
-                tabEdition.SelectedTab = tabEdition.Tabs("Avis")
-                optEditionAvis.Value = ELRETRA_Edition.Avis_Frais_Gestion.ToString
-
-            Case ELRETRA_Edition.Avis_Frais_Gestion_Visite
-                tabEdition.SelectedTab = tabEdition.Tabs("Avis")
-                optEditionAvis.Value = ELRETRA_Edition.Avis_Frais_Gestion_Visite.ToString
-
-            '------Bourse subv rap
-            Case ELRETRA_Edition.Subv_Financement_Etude_acquis
+            Case ELRETRA_Edition.EditionBourse
                 tabEdition.SelectedTab = tabEdition.Tabs("BourSubvRap")
-                optEditionBourSubvRap.Value = ELRETRA_Edition.Subv_Financement_Etude_acquis.ToString
-
-            Case ELRETRA_Edition.Subv_Financement_Etude_locatif
-                tabEdition.SelectedTab = tabEdition.Tabs("BourSubvRap")
-                optEditionBourSubvRap.Value = ELRETRA_Edition.Subv_Financement_Etude_locatif.ToString
-
-            Case ELRETRA_Edition.Subv_OS_Logement
-                tabEdition.SelectedTab = tabEdition.Tabs("BourSubvRap")
-                optEditionBourSubvRap.Value = ELRETRA_Edition.Subv_OS_Logement.ToString
-
-            Case ELRETRA_Edition.Subv_Etat_Presence
-                tabEdition.SelectedTab = tabEdition.Tabs("BourSubvRap")
-                optEditionBourSubvRap.Value = ELRETRA_Edition.Subv_Etat_Presence.ToString
-
-            Case ELRETRA_Edition.Rap_Etape_1
-                tabEdition.SelectedTab = tabEdition.Tabs("BourSubvRap")
-                optEditionBourSubvRap.Value = ELRETRA_Edition.Rap_Etape_1.ToString
-
-            '------Gestion et finance
-            Case ELRETRA_Edition.GF_Fiche_Evaluation
+            Case ELRETRA_Edition.EditionGestionnaireFin
                 tabEdition.SelectedTab = tabEdition.Tabs("GestionFinance")
-                optEditionGestionFinance.Value = ELRETRA_Edition.GF_Fiche_Evaluation.ToString
-
-            Case ELRETRA_Edition.GF_Synthese_Information
-                tabEdition.SelectedTab = tabEdition.Tabs("GestionFinance")
-                optEditionGestionFinance.Value = ELRETRA_Edition.GF_Synthese_Information.ToString
-
-            Case ELRETRA_Edition.GF_Etablissement_Etude_Compico
-                tabEdition.SelectedTab = tabEdition.Tabs("GestionFinance")
-                optEditionGestionFinance.Value = ELRETRA_Edition.GF_Etablissement_Etude_Compico.ToString
-
-            Case ELRETRA_Edition.GF_Fiche_Financiere
-                tabEdition.SelectedTab = tabEdition.Tabs("GestionFinance")
-                optEditionGestionFinance.Value = ELRETRA_Edition.GF_Fiche_Financiere.ToString
-
-            Case ELRETRA_Edition.GF_Contrat_Tripartite
-                tabEdition.SelectedTab = tabEdition.Tabs("GestionFinance")
-                optEditionGestionFinance.Value = ELRETRA_Edition.GF_Contrat_Tripartite.ToString
-
-            '------Contentieux
-            Case ELRETRA_Edition.Contentieux_Expedition
+            Case ELRETRA_Edition.EditionContentieux
                 tabEdition.SelectedTab = tabEdition.Tabs("Contentieux")
-                optEditionContentieux.Value = ELRETRA_Edition.Contentieux_Expedition.ToString
-
-            Case ELRETRA_Edition.Contentieux_Accorde
-                tabEdition.SelectedTab = tabEdition.Tabs("Contentieux")
-                optEditionContentieux.Value = ELRETRA_Edition.Contentieux_Accorde.ToString
-
-            Case ELRETRA_Edition.Contentieux_Refuse
-                tabEdition.SelectedTab = tabEdition.Tabs("Contentieux")
-                optEditionContentieux.Value = ELRETRA_Edition.Contentieux_Refuse.ToString
-
-            Case ELRETRA_Edition.Contentieux_SolliciteAgrement
-                tabEdition.SelectedTab = tabEdition.Tabs("Contentieux")
-                optEditionContentieux.Value = ELRETRA_Edition.Contentieux_SolliciteAgrement.ToString
-
         End Select
 
     End Sub

@@ -1175,4 +1175,53 @@ Partial Class frmPaiementSepare
 
     End Sub
 
+    Friend WithEvents tabPagePaiementSepare As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents grpFiltre As System.Windows.Forms.GroupBox
+    Friend WithEvents lblTitrePeriode As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents imgInfo As Infragistics.Win.UltraWinEditors.UltraPictureBox
+    Friend WithEvents lblTexteAstuce1 As System.Windows.Forms.Label
+    Friend WithEvents cmdAppliquer As VELRELIA.ControlsLook.TS_BoutonAppliquer
+    Friend WithEvents lblTitreMoyPaiement As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitreTotalPaiementSepare As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblTitrePaiementSepare As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents tabPageHistorique As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents cboPeriodeHisto As VELRELIA.ControlsLook.TS_ComboPeriode
+    Friend WithEvents lblTitrePeriodeHisto As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cboEtabHisto As VELRELIA.ControlsLook.TS_ComboEtab
+    Friend WithEvents cmdAppliquerHistorique As VELRELIA.ControlsLook.TS_BoutonAppliquer
+    Friend WithEvents grdSourceHisto As VELRELIA.ControlsLook.TS_SelectGrid
+    Friend WithEvents grdModePaiement As VELRELIA.ControlsLook.TS_SelectGrid
+    Friend WithEvents grpCritere As System.Windows.Forms.GroupBox
+    Friend WithEvents tsPeriode As VELRELIA.ControlsLook.TS_Periode
+    Friend WithEvents cmdImprimerHisto As VELRELIA.ControlsLook.TS_BoutonPrint
+    Friend WithEvents grdHoteHisto As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents lblTitreHistorique As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents BoutonsSupprimerPaiementSepare As VELRELIA.ControlsLook.TS_BoutonsEditDetail
+    Friend WithEvents tabPagePaiementSepareAttente As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraPictureBox1 As Infragistics.Win.UltraWinEditors.UltraPictureBox
+    Friend WithEvents UltraGroupBox1 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents cmdValiderDiskTG As System.Windows.Forms.Button
+    Friend WithEvents pnlDiskTGDateComp As System.Windows.Forms.Panel
+    Friend WithEvents lblDiskTGDateComp As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents cmdRegenererDiskTG As System.Windows.Forms.Button
+    Friend WithEvents cboEtabDiskTG As VELRELIA.ControlsLook.TS_ComboEtab
+    Friend WithEvents UltraLabel1 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents grdDiskTG As VELRELIA.ControlsLook.TS_Grid
+    Friend WithEvents BoutonsSupprimerDiskTG As VELRELIA.ControlsLook.TS_BoutonsEditDetail
+    Friend WithEvents tapPageTropPayeSeparement As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents UltraPictureBox2 As Infragistics.Win.UltraWinEditors.UltraPictureBox
+    Friend WithEvents lblTexteAstuceTropPayeSeparement As System.Windows.Forms.Label
+    Friend WithEvents cmdCorriger As VELRELIA.ControlsLook.TS_BoutonExecuter
+    Friend WithEvents cmdAppliquerTropPayeSeparement As VELRELIA.ControlsLook.TS_BoutonAppliquer
+    Friend WithEvents lblTitrePeriodeTropPayeSeparement As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cboPeriodeTropPayeSeparement As VELRELIA.ControlsLook.TS_ComboPeriode
+    Friend WithEvents cboEtabTropPayeSeparement As VELRELIA.ControlsLook.TS_ComboEtab
+    Friend WithEvents lblTitreTropPayeSeparement As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraTabSharedControlsPage1 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
+    Friend WithEvents ToolTip As Infragistics.Win.UltraWinToolTip.UltraToolTipManager
+    Friend WithEvents cmdImprimerBrouillard As Infragistics.Win.Misc.UltraButton
 End Class

@@ -382,7 +382,7 @@ Fin:
     ''' it through the Crystal form. An empty grid prints nothing.
     ''' </summary>
     Private Sub EditionImpression()
-        Dim dsEtat As New Data.DataSet
+        Dim dsEtat As New System.Data.DataSet
         Dim numEtat As Integer
         Dim CheminFichierXML As String
         Dim NomEtatWithoutExtension As String = String.Empty
