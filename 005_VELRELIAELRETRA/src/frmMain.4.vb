@@ -499,7 +499,7 @@ Partial Class frmMain
 
             Case "mnuOutilMaintenance"
                 If Autorisation.AccesMenu(Droit.ELRETRA_Doublon, e.Tool, True) Then
-                    Dim myMaintenance As New frmMaintenance()
+                    Dim myMaintenance As New VELRELIA.TSMaintenance.frmMaintenance()
                     myMaintenance.ShowDialog()
                 End If
 

@@ -548,12 +548,12 @@ Partial Public Class frmRemboursement
 
         grdTypeAvance.Charger(TypeGrille._ELRETRATypeAvance)
         cboEtab.Init()
-        cboPeriode.Init(Appli.ann038)
+        cboPeriode.Init(VELRELIA.Global.Appli.ann038)
 
         SelectListeMoyPaiement()
 
         'Init Filter
-        filterHote.Fichier = FilterDir & "\" & Appli.ann020
+        filterHote.Fichier = FilterDir & "\" & VELRELIA.Global.Appli.ann020
 
         'Init
         txtDetail.Text = rmActe.GetString(Ressources.Act.ELRETRAAppliquerExcedents) & " Excédent ELRETRA"

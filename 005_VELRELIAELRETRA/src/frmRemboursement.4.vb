@@ -195,7 +195,7 @@ FinRemboursement:
             Exit Sub
         End If
 
-        Titre = "REMBOURSEMENTS ELRETRA " & ControlChars.CrLf & " Du " & DateTime.Now.ToShortDateString & ControlChars.CrLf & "Période scolaire " & cboPeriode.Texte
+        Titre = "REMBOURSEMENTS ELRETRA " & ControlChars.CrLf & " Du " & Date.Now.ToShortDateString & ControlChars.CrLf & "Période scolaire " & cboPeriode.Texte
         Me.EditionRemboursementHisto(dstRemb, Titre)
     End Sub
 #End Region

@@ -415,7 +415,7 @@ Fin:
             If System.IO.File.Exists(CheminFichierXML) Then
                 System.IO.File.Delete(CheminFichierXML)
             End If
-            dsEtat.WriteXml(CheminFichierXML, Data.XmlWriteMode.WriteSchema)
+            dsEtat.WriteXml(CheminFichierXML, System.Data.XmlWriteMode.WriteSchema)
 
             With New frmCrystal(cboImprimante.PrinterName)
                 .PrintEtat(numEtat, 1, NomEtatWithoutExtension, "")

@@ -95,20 +95,20 @@ Partial Public Class frmSubvention
             .Columns("Regime_Ids").Hidden = True
 
             .Columns("SubventionVar_Id").ValueList = ListSubventionVar(False)
-            .Columns("SubventionVar_Id").Style = ColumnStyle.DropDownList
+            .Columns("SubventionVar_Id").Style = UltraWinGrid.ColumnStyle.DropDownList
             .Columns("SubventionVar_Id").ButtonDisplayStyle = ButtonDisplayStyle.OnCellActivate
 
             .Columns("Bareme_Id").ValueList = ListBareme()
-            .Columns("Bareme_Id").Style = ColumnStyle.DropDownList
+            .Columns("Bareme_Id").Style = UltraWinGrid.ColumnStyle.DropDownList
             .Columns("Bareme_Id").ButtonDisplayStyle = ButtonDisplayStyle.OnCellActivate
 
             .Columns("Regime_Libs").CellActivation = Activation.NoEdit
 
-            .Columns("SubventionVarTranche_Mnt").Style = ColumnStyle.Double
-            .Columns("SubventionVarTranche_Mnt_RP20").Style = ColumnStyle.Double
-            .Columns("SubventionVarTranche_Mnt_RP30").Style = ColumnStyle.Double
-            .Columns("SubventionVarTranche_Mnt_RP40").Style = ColumnStyle.Double
-            .Columns("SubventionVarTranche_Mnt_RP100").Style = ColumnStyle.Double
+            .Columns("SubventionVarTranche_Mnt").Style = UltraWinGrid.ColumnStyle.Double
+            .Columns("SubventionVarTranche_Mnt_RP20").Style = UltraWinGrid.ColumnStyle.Double
+            .Columns("SubventionVarTranche_Mnt_RP30").Style = UltraWinGrid.ColumnStyle.Double
+            .Columns("SubventionVarTranche_Mnt_RP40").Style = UltraWinGrid.ColumnStyle.Double
+            .Columns("SubventionVarTranche_Mnt_RP100").Style = UltraWinGrid.ColumnStyle.Double
 
             .Columns("SubventionVarTranche_Mnt").CellAppearance.TextHAlign = HAlign.Right
             .Columns("SubventionVarTranche_Mnt_RP20").CellAppearance.TextHAlign = HAlign.Right

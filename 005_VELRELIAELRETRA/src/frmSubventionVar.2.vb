@@ -102,7 +102,7 @@ Partial Public Class frmSubventionVar
             Case "DossiersSaisis"
                 ' Decided per establishment. It selects both the layout and whether the
                 ' revenue option is passed.
-                bAvecRegimeDeBase = Collectivite.IsEtabConcerne(CInt(cboEtabEdition.Value), CollectiviteSpecificite.DerogationRegimeDeBase)
+                bAvecRegimeDeBase = VELRELIA.Global.Collectivite.IsEtabConcerne(CInt(cboEtabEdition.Value), CollectiviteSpecificite.DerogationRegimeDeBase)
                 Ds = EditionDossiersSaisis(bAvecRegimeDeBase)
                 IdEdition = 406
                 Tri = triDossiersSaisis
@@ -143,7 +143,7 @@ Partial Public Class frmSubventionVar
                 Dim codePostal As String = Data.GetEtabCodePostal(CInt(cboEtabEdition.Value))
                 ' This must use the same test as AjusterOptEdition. Otherwise the option label
                 ' would name one council while the other council's document is printed.
-                If codePostal.StartsWith("92") OrElse Collectivite.IsSpecificiteUtilisee(CollectiviteSpecificite.DerogationRegimeDeBase) Then
+                If codePostal.StartsWith("92") OrElse VELRELIA.Global.Collectivite.IsSpecificiteUtilisee(CollectiviteSpecificite.DerogationRegimeDeBase) Then
                     Ds = EditionDocumentOfficielCG92()
                     IdEdition = 1190
                     NomEdition = "Montant de l'aide départementale du 92"
@@ -425,7 +425,7 @@ Partial Public Class frmSubventionVar
         ' label stays as it was, and the lines after the Try still run.
         Try
             codePostal = Data.GetEtabCodePostal(CInt(cboEtabEdition.Value))
-            If codePostal.StartsWith("92") OrElse Collectivite.IsSpecificiteUtilisee(CollectiviteSpecificite.DerogationRegimeDeBase) Then
+            If codePostal.StartsWith("92") OrElse VELRELIA.Global.Collectivite.IsSpecificiteUtilisee(CollectiviteSpecificite.DerogationRegimeDeBase) Then
                 VELRELIA.[Global].Controls.RenommeItemDansUltraOptionSet(optEdition, "DocumentOfficiel", "Document pour le Conseil Général du 92")
             Else
                 VELRELIA.[Global].Controls.RenommeItemDansUltraOptionSet(optEdition, "DocumentOfficiel", "Document pour le Conseil Général du Nord (NORDEP)")

@@ -17,7 +17,7 @@ Partial Public Class frmSubventionVar
 		Dim strSQL As String
 		Dim donnees As New DataSet
 
-		If Collectivite.IsEtabConcerne(cboEtabEdition.Value, CollectiviteSpecificite.UtiliseVariableFoyer) Then
+		If VELRELIA.Global.Collectivite.IsEtabConcerne(cboEtabEdition.Value, CollectiviteSpecificite.UtiliseVariableFoyer) Then
 			Dim strJournalNumSerie As String = ""
 			Dim strPresentielNumSerie As String = ""
 			Dim bolAvecBaremes As Boolean = False

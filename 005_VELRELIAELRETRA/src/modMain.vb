@@ -12,7 +12,7 @@ Module modMain
     ''' Procedure de demarrage du logiciel
     ''' </summary>
     ''' <remarks></remarks>
-    Public Sub Demarrage()
+    Public Function Demarrage() As Boolean
         Dim fVerifConfig As frmVerifConfig
 
         'Charge la config TS
@@ -30,7 +30,7 @@ Module modMain
             ' Si toujours pas de config, quitter le logiciel
             If Not VELRELIA.Global.GlobalInit.InitGlobalConfigTS() Then
                 FermeAppli()
-                Exit Sub
+                Return False
             End If
         End If
 
@@ -43,7 +43,7 @@ Module modMain
                 If ((VELRELIA.Global.Variables.ConfigEVROTEC.Value("bCheminLocal", False) And VELRELIA.Global.Variables.ConfigEVROTEC.Value("bCheminLocalement", False)) = False) Then
                     msgBox.Show("Lancement des Droits Constatés impossible", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     FermeAppli()
-                    Exit Sub
+                    Return False
                 End If
             End If
         End If
@@ -51,14 +51,14 @@ Module modMain
         ' application even though the first load succeeded.
         If Not VELRELIA.Global.GlobalInit.InitGlobalConfigTS() Then
             FermeAppli()
-            Exit Sub
+            Return False
         End If
 
 
         ' Every step below reads or writes the database, so a failed connection ends startup.
         If Not VELRELIA.Global.GlobalInit.InitConnexionBDD() Then
             FermeAppli()
-            Exit Sub
+            Return False
         End If
 
         Call VELRELIA.Global.GlobalInit.CheckUpdateDispo("-s")
@@ -72,7 +72,7 @@ Module modMain
             ' Si retour 0 -> Sortir du soft
             If VELRELIA.Global.Variables.User_Id = 0 Then
                 FermeAppli()
-                Exit Sub
+                Return False
             End If
         End If
 
@@ -81,19 +81,19 @@ Module modMain
 
         If VELRELIA.Global.GlobalInit.InitGlobalData("TS", True) = False Then
             FermeAppli()
-            Exit Sub
+            Return False
         End If
 
-        If VELRELIA.Global.Variables.ListAppli(VELRELIA.Global.Application.ELRETRA).IsActivate() = False Then
+        If VELRELIA.Global.Variables.ListAppli(VELRELIA.Global.TypeAppli.ELRETRA).IsActivate() = False Then
             msgBox.Show("Le module Droits Constatés n'est pas activé sur votre installation du logiciel LorbeVo." & vbCrLf & "Veuillez contacter VELRELIA pour vous le procurer.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             FermeAppli()
-            Exit Sub
+            Return False
         End If
 
         'Vérifier les droits de l'utilisateur
         If VELRELIA.Global.Autorisation.TypeAcces(VELRELIA.Global.Droit.DroitsConstate, True) = VELRELIA.Global.TypeAcces.Interdit Then
             FermeAppli()
-            Exit Sub
+            Return False
         End If
 
         'Afficher les notes provenant du SAV
@@ -112,7 +112,7 @@ Module modMain
         If (VerifierListeEditionsELRETRA() = False) Then
             msgBox.Show("Erreur d'initialisation des éditions du module Droits Constatés", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             FermeAppli()
-            Exit Sub
+            Return False
         End If
 
         'Vérifier si la config a été faite
@@ -124,7 +124,8 @@ Module modMain
             fVerifConfig = Nothing
         End If
 
-    End Sub
+        Return True
+    End Function
 
     Public Sub FermeAppli()
         ' Each Show is modal and blocks until OK. The loop repeats for as long as other message
