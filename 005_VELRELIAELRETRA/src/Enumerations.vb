@@ -13,3 +13,12 @@ Public Enum IsJourAutorise
     Oui
     Non
 End Enum
+
+''' <summary>
+''' Créances d'une saisie multiple dont l'établissement n'est pas autorisé (frmSaisieMultiple).
+''' </summary>
+Public Enum Etats_Creances
+    Normal = 0
+    Supprime = 1
+    SupprimesTout = 2
+End Enum

@@ -174,9 +174,9 @@ Public Class frmListeBlocage
         strSQL &= "   CASE TSF_Hote.Hote_Mode "
         ' Maps the known Hote_Mode codes to labels from the Mode resources. Any other code yields
         ' NULL.
-        strSQL &= "" + vbTab + "    WHEN " & VELRELIA.Global.ETypeHote.TitulaireAncien & " THEN '" & rmMode.GetObject(VELRELIA.Global.ETypeHote.TitulaireAncien) & "' "
-        strSQL &= "" + vbTab + "    WHEN " & VELRELIA.Global.ETypeHote.TitulaireRentre & " THEN '" & rmMode.GetObject(VELRELIA.Global.ETypeHote.TitulaireRentre) & "' "
-        strSQL &= "" + vbTab + "    WHEN " & VELRELIA.Global.ETypeHote.Stagiaire & " THEN '" & rmMode.GetObject(VELRELIA.Global.ETypeHote.Stagiaire) & "' "
+        strSQL &= "" + vbTab + "    WHEN " & TypeHote.TitulaireAncien & " THEN '" & rmMode.GetObject(TypeHote.TitulaireAncien) & "' "
+        strSQL &= "" + vbTab + "    WHEN " & TypeHote.TitulaireRentre & " THEN '" & rmMode.GetObject(TypeHote.TitulaireRentre) & "' "
+        strSQL &= "" + vbTab + "    WHEN " & TypeHote.Stagiaire & " THEN '" & rmMode.GetObject(TypeHote.Stagiaire) & "' "
         strSQL &= "   END AS Hote_Mode, "
         strSQL &= "   TSF_Division.Division_Divcod, TSF_Regime.Regime_Lib, "
         strSQL &= "   Creance_Lib, "
@@ -191,7 +191,7 @@ Public Class frmListeBlocage
         strSQL &= "" + vbTab + "  LEFT JOIN TSF_Division ON TSF_Hote.Division_Id = TSF_Division.Division_Id "
         strSQL &= " WHERE True "
         If Not CBool(ListParametre.Item("UseStagiaire").Parametre_Valeur) Then
-            strSQL &= "" + vbTab + "AND TSF_Hote.Hote_Elecom <> " & VELRELIA.Global.ETypeHote.Stagiaire & " "
+            strSQL &= "" + vbTab + "AND TSF_Hote.Hote_Elecom <> " & TypeHote.Stagiaire & " "
         End If
         ' The IS Null branch keeps hosts that have no division. Without it, the LEFT JOIN would
         ' drop them.

@@ -272,7 +272,7 @@ Rollback: ' procédure de retour en arrière
   Private Sub cmdAppliquer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdAppliquer.Click
     If Not IsSaisieValideGrid() Then Exit Sub
 
-    Cursor.Current = rAffichage.Affichage.Curseur(Affichage.Affichage.Curseurs.Attente)
+    Cursor.Current = Affichage.Affichage.Curseur(Affichage.Affichage.Curseurs.Attente)
 
     'Récupération du nombre de créances sur lesquelles il va y avoir une modification
     Dim nbModif As Integer = 0
@@ -404,7 +404,7 @@ Rollback: ' procédure de retour en arrière
   End Sub
 
   Private Sub SelectListeCreance()
-    Cursor.Current = rAffichage.Affichage.Curseur(Affichage.Affichage.Curseurs.Chargement)
+    Cursor.Current = Affichage.Affichage.Curseur(Affichage.Affichage.Curseurs.Chargement)
     fMain.ProgressBar.Position = 0
     fMain.ProgressBar.Visible = True
 
@@ -463,7 +463,7 @@ Rollback: ' procédure de retour en arrière
     Me.grdCreance.EndUpdate()
 
     fMain.ProgressBar.Visible = False
-    Cursor.Current = rAffichage.Affichage.Curseur(Affichage.Affichage.Curseurs.Defaut)
+    Cursor.Current = Affichage.Affichage.Curseur(Affichage.Affichage.Curseurs.Defaut)
   End Sub
 
   Private Sub ModifGridCreance()

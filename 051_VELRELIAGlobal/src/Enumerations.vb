@@ -374,6 +374,9 @@ Public Enum Acte
     ActionCulturelle = 1584
     Subvention = 1585
     Dotation = 1586
+    ' 005 : virements divers des bourses
+    nVirDivBourse = 1587
+    nVirDivBourseSupp = 1588
 End Enum
 
 Public Enum ActionPresentMax
@@ -1933,6 +1936,11 @@ Public Enum Mode
     Normal = 86
     Recovery = 87
     [New] = 88
+    ' 005 : régimes et modes des hôtes des Droits Constatés
+    Temporaire = 89
+    Permanent = 90
+    DemiPensionnaire = Demipension
+    Semi = Demipension
 End Enum
 
 Public Enum ModeCafet
@@ -2014,6 +2022,14 @@ Public Enum RappelFamille
     AutresRappels = 8
     Hote_Forfait = 9
     RM_Subvention = 10
+    ' 005
+    RO = RemiseOrdre
+    BourseEleve = Bourse
+    nRappelBourse = Bourse
+    nRappelSubvTaux = Subvention
+    Remise_Majoration = 11
+    BourseEtab = 12
+    RP = 13
 End Enum
 
 Public Enum RetourMonnaieType
@@ -2206,6 +2222,8 @@ Public Enum TypeAppli
     ImpressionCarte = Appli.ImpressionCarte
     Charlemagne = Appli.Charlemagne
     TSConfig = Appli.Collectivite
+    ' 005 : les cartes de remplacement
+    CARTE_REMPLACEMENT = Appli.ImpressionCarte
 End Enum
 
 Public Enum TypeCompteEtab
@@ -2343,6 +2361,9 @@ Public Enum TypeHote
     Groupe = 95
     Service = 96
     Receptionnaire = 97
+    ' 005 frmListeBlocage
+    TitulaireAncien = 98
+    TitulaireRentre = 99
 End Enum
 
 ''' <summary>
