@@ -6,6 +6,10 @@ Public Enum EditionELRETRA_Condition
     ResteDuNonPreleve
     Excedent
     Soldee
+    ' Noms employés par frmELRETRA (autre version de l'énumération)
+    RestDu = ResteDuNonPreleve
+    PasDeRestDu = ResteDuPreleve
+    CreanceSoldeeSigneCP = Soldee
 End Enum
 Public Enum EditionELRETRA_Position
     Haut = 0
@@ -13,4 +17,5 @@ Public Enum EditionELRETRA_Position
     Talon
     Visa
     Bas
+    Facture
 End Enum

@@ -22,3 +22,14 @@ Public Enum Etats_Creances
     Supprime = 1
     SupprimesTout = 2
 End Enum
+
+''' <summary>
+''' Les éditions du contentieux par leur numéro (Edition_Num de ELRETRA_Edition, fichier de filtre).
+''' </summary>
+Public Enum EditionFiles
+    Contentieux_1160 = 1160
+    Contentieux_1161 = 1161
+    Contentieux_1162 = 1162
+    Contentieux_1163 = 1163
+    Contentieux_1164 = 1164
+End Enum

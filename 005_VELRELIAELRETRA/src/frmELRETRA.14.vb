@@ -265,64 +265,64 @@ Partial Public Class frmELRETRA
         listCodes.Add(listselect.Clone)
         ' Notice texts (1121) are filtered by both position and condition. Reminder and invoice
         ' texts are filtered by position only.
-        [Global].Controls.RempliCombo(SQL & 1121 & " And EditionTexte_Position = " & Edition.Position.Haut & " And EditionTexte_Condition = " & Condition.RestDu & " Order by EditionTexte_Lib", Me.cboEditionAvisRestDuSsPrelevHaut, "EditionTexte_Id", "EditionTexte_Lib", listCodes(0))
+        [Global].Controls.RempliCombo(SQL & 1121 & " And EditionTexte_Position = " & EditionELRETRA_Position.Haut & " And EditionTexte_Condition = " & Condition.RestDu & " Order by EditionTexte_Lib", Me.cboEditionAvisRestDuSsPrelevHaut, "EditionTexte_Id", "EditionTexte_Lib", listCodes(0))
 
         listCodes.Add(listselect.Clone)
-        [Global].Controls.RempliCombo(SQL & 1121 & " And EditionTexte_Position = " & Edition.Position.Bas & " And EditionTexte_Condition = " & Condition.RestDu & " Order by EditionTexte_Lib", Me.cboEditionAvisRestDuSsPrelevBas, "EditionTexte_Id", "EditionTexte_Lib", listCodes(1))
+        [Global].Controls.RempliCombo(SQL & 1121 & " And EditionTexte_Position = " & EditionELRETRA_Position.Bas & " And EditionTexte_Condition = " & Condition.RestDu & " Order by EditionTexte_Lib", Me.cboEditionAvisRestDuSsPrelevBas, "EditionTexte_Id", "EditionTexte_Lib", listCodes(1))
 
         listCodes.Add(listselect.Clone)
-        [Global].Controls.RempliCombo(SQL & 1121 & " And EditionTexte_Position = " & Edition.Position.Talon & " And EditionTexte_Condition = " & Condition.RestDu & " Order by EditionTexte_Lib", Me.cboEditionAvisRestDuSsPrelevTalon, "EditionTexte_Id", "EditionTexte_Lib", listCodes(2))
+        [Global].Controls.RempliCombo(SQL & 1121 & " And EditionTexte_Position = " & EditionELRETRA_Position.Talon & " And EditionTexte_Condition = " & Condition.RestDu & " Order by EditionTexte_Lib", Me.cboEditionAvisRestDuSsPrelevTalon, "EditionTexte_Id", "EditionTexte_Lib", listCodes(2))
 
         listCodes.Add(listselect.Clone)
-        [Global].Controls.RempliCombo(SQL & 1121 & " And EditionTexte_Position = " & Edition.Position.Haut & " And EditionTexte_Condition = " & Condition.PasDeRestDu & " Order by EditionTexte_Lib", Me.cboEditionAvisRestDuAvecPrelevHaut, "EditionTexte_Id", "EditionTexte_Lib", listCodes(3))
+        [Global].Controls.RempliCombo(SQL & 1121 & " And EditionTexte_Position = " & EditionELRETRA_Position.Haut & " And EditionTexte_Condition = " & Condition.PasDeRestDu & " Order by EditionTexte_Lib", Me.cboEditionAvisRestDuAvecPrelevHaut, "EditionTexte_Id", "EditionTexte_Lib", listCodes(3))
 
         listCodes.Add(listselect.Clone)
-        [Global].Controls.RempliCombo(SQL & 1121 & " And EditionTexte_Position = " & Edition.Position.Bas & " And EditionTexte_Condition = " & Condition.PasDeRestDu & " Order by EditionTexte_Lib", Me.cboEditionAvisRestDuAvecPrelevBas, "EditionTexte_Id", "EditionTexte_Lib", listCodes(4))
+        [Global].Controls.RempliCombo(SQL & 1121 & " And EditionTexte_Position = " & EditionELRETRA_Position.Bas & " And EditionTexte_Condition = " & Condition.PasDeRestDu & " Order by EditionTexte_Lib", Me.cboEditionAvisRestDuAvecPrelevBas, "EditionTexte_Id", "EditionTexte_Lib", listCodes(4))
 
         listCodes.Add(listselect.Clone)
-        [Global].Controls.RempliCombo(SQL & 1121 & " And EditionTexte_Position = " & Edition.Position.Talon & " And EditionTexte_Condition = " & Condition.PasDeRestDu & " Order by EditionTexte_Lib", Me.cboEditionAvisRestDuAvecPrelevTalon, "EditionTexte_Id", "EditionTexte_Lib", listCodes(5))
+        [Global].Controls.RempliCombo(SQL & 1121 & " And EditionTexte_Position = " & EditionELRETRA_Position.Talon & " And EditionTexte_Condition = " & Condition.PasDeRestDu & " Order by EditionTexte_Lib", Me.cboEditionAvisRestDuAvecPrelevTalon, "EditionTexte_Id", "EditionTexte_Lib", listCodes(5))
 
         listCodes.Add(listselect.Clone)
-        [Global].Controls.RempliCombo(SQL & 1121 & " And EditionTexte_Position = " & Edition.Position.Haut & " And EditionTexte_Condition = " & Condition.Excedent & " Order by EditionTexte_Lib", Me.cboEditionAvisExcedentHaut, "EditionTexte_Id", "EditionTexte_Lib", listCodes(6))
+        [Global].Controls.RempliCombo(SQL & 1121 & " And EditionTexte_Position = " & EditionELRETRA_Position.Haut & " And EditionTexte_Condition = " & Condition.Excedent & " Order by EditionTexte_Lib", Me.cboEditionAvisExcedentHaut, "EditionTexte_Id", "EditionTexte_Lib", listCodes(6))
 
         listCodes.Add(listselect.Clone)
-        [Global].Controls.RempliCombo(SQL & 1121 & " And EditionTexte_Position = " & Edition.Position.Bas & " And EditionTexte_Condition = " & Condition.Excedent & " Order by EditionTexte_Lib", Me.cboEditionAvisExcedentBas, "EditionTexte_Id", "EditionTexte_Lib", listCodes(7))
+        [Global].Controls.RempliCombo(SQL & 1121 & " And EditionTexte_Position = " & EditionELRETRA_Position.Bas & " And EditionTexte_Condition = " & Condition.Excedent & " Order by EditionTexte_Lib", Me.cboEditionAvisExcedentBas, "EditionTexte_Id", "EditionTexte_Lib", listCodes(7))
 
         listCodes.Add(listselect.Clone)
-        [Global].Controls.RempliCombo(SQL & 1121 & " And EditionTexte_Position = " & Edition.Position.Talon & " And EditionTexte_Condition = " & Condition.Excedent & " Order by EditionTexte_Lib", Me.cboEditionAvisExcedentTalon, "EditionTexte_Id", "EditionTexte_Lib", listCodes(8))
+        [Global].Controls.RempliCombo(SQL & 1121 & " And EditionTexte_Position = " & EditionELRETRA_Position.Talon & " And EditionTexte_Condition = " & Condition.Excedent & " Order by EditionTexte_Lib", Me.cboEditionAvisExcedentTalon, "EditionTexte_Id", "EditionTexte_Lib", listCodes(8))
 
         listCodes.Add(listselect.Clone)
-        [Global].Controls.RempliCombo(SQL & 1121 & " And EditionTexte_Position = " & Edition.Position.Haut & " And EditionTexte_Condition = " & Condition.CreanceSoldeeSigneCP & " Order by EditionTexte_Lib", Me.cboEditionAvisCreanceSoldeeHaut, "EditionTexte_Id", "EditionTexte_Lib", listCodes(9))
+        [Global].Controls.RempliCombo(SQL & 1121 & " And EditionTexte_Position = " & EditionELRETRA_Position.Haut & " And EditionTexte_Condition = " & Condition.CreanceSoldeeSigneCP & " Order by EditionTexte_Lib", Me.cboEditionAvisCreanceSoldeeHaut, "EditionTexte_Id", "EditionTexte_Lib", listCodes(9))
 
         listCodes.Add(listselect.Clone)
-        [Global].Controls.RempliCombo(SQL & 1121 & " And EditionTexte_Position = " & Edition.Position.Bas & " And EditionTexte_Condition = " & Condition.CreanceSoldeeSigneCP & " Order by EditionTexte_Lib", Me.cboEditionAvisCreanceSoldeeBas, "EditionTexte_Id", "EditionTexte_Lib", listCodes(10))
+        [Global].Controls.RempliCombo(SQL & 1121 & " And EditionTexte_Position = " & EditionELRETRA_Position.Bas & " And EditionTexte_Condition = " & Condition.CreanceSoldeeSigneCP & " Order by EditionTexte_Lib", Me.cboEditionAvisCreanceSoldeeBas, "EditionTexte_Id", "EditionTexte_Lib", listCodes(10))
 
         listCodes.Add(listselect.Clone)
-        [Global].Controls.RempliCombo(SQL & 1121 & " And EditionTexte_Position = " & Edition.Position.Talon & " And EditionTexte_Condition = " & Condition.CreanceSoldeeSigneCP & " Order by EditionTexte_Lib", Me.cboEditionAvisCreanceSoldeeTalon, "EditionTexte_Id", "EditionTexte_Lib", listCodes(11))
+        [Global].Controls.RempliCombo(SQL & 1121 & " And EditionTexte_Position = " & EditionELRETRA_Position.Talon & " And EditionTexte_Condition = " & Condition.CreanceSoldeeSigneCP & " Order by EditionTexte_Lib", Me.cboEditionAvisCreanceSoldeeTalon, "EditionTexte_Id", "EditionTexte_Lib", listCodes(11))
 
         listCodes.Add(listselect.Clone)
-        [Global].Controls.RempliCombo(SQL & 1122 & " And EditionTexte_Position = " & Edition.Position.Bas & " Order by EditionTexte_Lib", Me.cboEditionRelance1Bas, "EditionTexte_Id", "EditionTexte_Lib", listCodes(12))
+        [Global].Controls.RempliCombo(SQL & 1122 & " And EditionTexte_Position = " & EditionELRETRA_Position.Bas & " Order by EditionTexte_Lib", Me.cboEditionRelance1Bas, "EditionTexte_Id", "EditionTexte_Lib", listCodes(12))
 
         listCodes.Add(listselect.Clone)
-        [Global].Controls.RempliCombo(SQL & 1122 & " And EditionTexte_Position = " & Edition.Position.Talon & " Order by EditionTexte_Lib", Me.cboEditionRelance1Talon, "EditionTexte_Id", "EditionTexte_Lib", listCodes(13))
+        [Global].Controls.RempliCombo(SQL & 1122 & " And EditionTexte_Position = " & EditionELRETRA_Position.Talon & " Order by EditionTexte_Lib", Me.cboEditionRelance1Talon, "EditionTexte_Id", "EditionTexte_Lib", listCodes(13))
 
         listCodes.Add(listselect.Clone)
-        [Global].Controls.RempliCombo(SQL & 1123 & " And EditionTexte_Position = " & Edition.Position.Bas & " Order by EditionTexte_Lib", Me.cboEditionRelance2Bas, "EditionTexte_Id", "EditionTexte_Lib", listCodes(14))
+        [Global].Controls.RempliCombo(SQL & 1123 & " And EditionTexte_Position = " & EditionELRETRA_Position.Bas & " Order by EditionTexte_Lib", Me.cboEditionRelance2Bas, "EditionTexte_Id", "EditionTexte_Lib", listCodes(14))
 
         listCodes.Add(listselect.Clone)
-        [Global].Controls.RempliCombo(SQL & 1123 & " And EditionTexte_Position = " & Edition.Position.Talon & " Order by EditionTexte_Lib", Me.cboEditionRelance2Talon, "EditionTexte_Id", "EditionTexte_Lib", listCodes(15))
+        [Global].Controls.RempliCombo(SQL & 1123 & " And EditionTexte_Position = " & EditionELRETRA_Position.Talon & " Order by EditionTexte_Lib", Me.cboEditionRelance2Talon, "EditionTexte_Id", "EditionTexte_Lib", listCodes(15))
 
         listCodes.Add(listselect.Clone)
-        [Global].Controls.RempliCombo(SQL & 1124 & " And EditionTexte_Position = " & Edition.Position.Bas & " Order by EditionTexte_Lib", Me.cboEditionRelance3Bas, "EditionTexte_Id", "EditionTexte_Lib", listCodes(16))
+        [Global].Controls.RempliCombo(SQL & 1124 & " And EditionTexte_Position = " & EditionELRETRA_Position.Bas & " Order by EditionTexte_Lib", Me.cboEditionRelance3Bas, "EditionTexte_Id", "EditionTexte_Lib", listCodes(16))
 
         listCodes.Add(listselect.Clone)
-        [Global].Controls.RempliCombo(SQL & 1124 & " And EditionTexte_Position = " & Edition.Position.Talon & " Order by EditionTexte_Lib", Me.cboEditionRelance3Talon, "EditionTexte_Id", "EditionTexte_Lib", listCodes(17))
+        [Global].Controls.RempliCombo(SQL & 1124 & " And EditionTexte_Position = " & EditionELRETRA_Position.Talon & " Order by EditionTexte_Lib", Me.cboEditionRelance3Talon, "EditionTexte_Id", "EditionTexte_Lib", listCodes(17))
 
         listCodes.Add(listselect.Clone)
-        [Global].Controls.RempliCombo(SQL & 1125 & " And EditionTexte_Position = " & Edition.Position.Facture & " Order by EditionTexte_Lib", Me.cboEditionFacture, "EditionTexte_Id", "EditionTexte_Lib", listCodes(18))
+        [Global].Controls.RempliCombo(SQL & 1125 & " And EditionTexte_Position = " & EditionELRETRA_Position.Facture & " Order by EditionTexte_Lib", Me.cboEditionFacture, "EditionTexte_Id", "EditionTexte_Lib", listCodes(18))
 
         ' Lecture du fichier de sélection preecedent.
-        Conf = New XMLEdit(Variables.EditionDir & "\" & etat.ELRETRA)
+        Conf = New XMLEdit(Variables.EditionDir & "\" & CStr(Edition.ELRETRA.LieesAuxAvis))
         ' Runs after every combo and sort list is filled, so the restored selection lands on
         ' controls that already hold their items.
         Call Conf.ReadSelect(Me.tabPageEditionAvis)

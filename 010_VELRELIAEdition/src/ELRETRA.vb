@@ -97,6 +97,8 @@ Public Enum ELRETRA
     RappelsAttribues                        = 1135
     ListeDesAttributionsDeRappels           = 11351
     EditionBourse                           = 1136
+    ' Nom employé par 005 frmELRETRA (autre version de l'énumération)
+    BourseSubventionRapprochement           = LieesAuxBourSubvRap
 #End Region
 
 #Region "Liées Aux Finances"

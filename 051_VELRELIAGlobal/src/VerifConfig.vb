@@ -28,6 +28,8 @@ Public Class VerifConfig
         ' Noms employés par 072 TS (frmVerifConfig)
         NotOk = Erreur
         Avert = Avertissement
+        ' Nom employé par 005 (frmVerifConfig)
+        Alert = Erreur
     End Enum
 
     ''' <summary>
