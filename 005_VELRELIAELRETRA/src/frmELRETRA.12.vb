@@ -87,7 +87,7 @@ Partial Public Class frmELRETRA
         sSQL &= "   AND (SubventionAttrib_Mnt > 0 OR SubventionAttrib_Taux > 0)"
         sSQL &= " ORDER BY SubventionAttrib_Num "
         If Not BDD.ExecuteSelect(sSQL, "Subvention", dsSubvention) Then
-            msgBox.Show(BDD.ErrorMessage, Application.ProductName, 0, 16)
+            msgBox.Show(BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return -1
         End If
 
@@ -337,7 +337,7 @@ Partial Public Class frmELRETRA
         ' A claim with no positive rate returns 0 and leaves drCreance unchanged.
         sSQL &= "   AND RMVar_Taux > 0 "
         If Not BDD.ExecuteSelect(sSQL, "Bourse", dsBourse) Then
-            msgBox.Show(BDD.ErrorMessage, Application.ProductName, 0, 16)
+            msgBox.Show(BDD.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return -1
         End If
 

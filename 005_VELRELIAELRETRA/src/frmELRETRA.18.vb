@@ -389,7 +389,7 @@ Partial Public Class frmELRETRA
         End If
 
         ' Test si une ressource de barème est utilisée
-        bAfficherRessourceBareme = IsBaremeLibUtiliseEtNettoyage(dsTemp.Tables("Relance"), False)
+        bAfficherRessourceBareme = Bareme.IsBaremeLibUtiliseEtNettoyage(dsTemp.Tables("Relance"), False)
         htab.Add("bAfficherTranche", bAfficherRessourceBareme)
 
         nCountRow = dsTemp.Tables("Relance").Rows.Count

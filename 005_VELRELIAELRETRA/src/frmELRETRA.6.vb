@@ -369,7 +369,7 @@ Partial Public Class frmELRETRA
     Private Sub ChargeTabPageHistorique()
         AccesTab(Droit.ELRETRA_Historique, tabELRETRA.Tabs("Historique"))
         ' Duplicates stay available for any access level except Aucun.
-        cmdDuplicata.Enabled = TypeAcces(Droit.ELRETRA_HistoDuplicatas, True) <> VELRELIA.Global.TypeAcces.Aucun
+        cmdDuplicata.Enabled = Autorisation.TypeAcces(Droit.ELRETRA_HistoDuplicatas, True) <> VELRELIA.Global.TypeAcces.Aucun
 
         AccesControl(Droit.ELRETRA_HistoDisquette, cmdRegenererDiskTransfert)
 

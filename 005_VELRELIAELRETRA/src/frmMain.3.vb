@@ -96,7 +96,7 @@ Partial Public Class frmMain
         dtLastUse = Today
 
         ' Suite saisie date ordinateur
-        If GetLastDateBFM() >= Today Then
+        If GetLastDateBFM(0) >= Today Then
             ' This check runs even after the user accepted a backward date change. A day on or
             ' before the date from GetLastDateBFM always closes the application.
             MessageBox.Show("La date de votre ordinateur est située dans une période clôturée." & vbCrLf & vbCrLf & "Cette manipulation étant non autorisée," & vbCrLf & "les Droits Constatés vont maintenant se fermer.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)

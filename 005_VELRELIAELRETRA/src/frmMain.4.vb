@@ -177,8 +177,7 @@ Partial Class frmMain
 
 
             Case "mnuEditEcran"
-                Dim aff As New VELRELIA.Affichage.Affichage
-                aff.PrintScreen(Me)
+                VELRELIA.Affichage.Affichage.PrintScreen(Me)
 
 
             Case "mnuEditIndividuel"

@@ -36,7 +36,7 @@ Partial Public Class frmMain
         ' LA LECTURE DANS LES DROITS CONSTATES
         Dim iPIDTS As Integer = 0
         Try
-            Using _serialPort As System.IO.Ports.SerialPort = New System.IO.Ports.SerialPort("COM" & VELRELIA.Global.Variables.ConfigTS.Value("iChequeCOM", 1))
+            Using _serialPort As System.IO.Ports.SerialPort = New System.IO.Ports.SerialPort("COM" & CStr(VELRELIA.Global.Variables.ConfigTS.Value("iChequeCOM", 1)))
                 Do
                     Try
                         _serialPort.Open()

@@ -69,6 +69,10 @@ Partial Public Class frmMain
     End Function
 
     Private Function AfficherForm(ByVal frm As Object, ByVal typeFrm As System.Type, ByVal Hote_EleCom As TypeHote) As Form
+        Return AfficherForm(frm, typeFrm, Hote_EleCom, -1)
+    End Function
+
+    Private Function AfficherForm(ByVal frm As Object, ByVal typeFrm As System.Type, ByVal Hote_EleCom As TypeHote, ByVal Hote_Id As Integer) As Form
         If (Not Affichage.Affichage.IsInstance(frm)) Then frm = Activator.CreateInstance(typeFrm)
         ' On minimise la taille avant affichage pour provoquer le redimensionement
         frm.Size = New Size(1, 1)
@@ -76,6 +80,7 @@ Partial Public Class frmMain
         If (Not frm.Visible) Then
             frm.MdiParent = Me
             If (Hote_EleCom <> TypeHote.Vide) Then frm.Hote_EleCom = Hote_EleCom
+            If (Hote_Id <> -1) Then frm.Hote_Id = Hote_Id
             frm.ChargeFeuille()
         Else
             frm.Visible = True

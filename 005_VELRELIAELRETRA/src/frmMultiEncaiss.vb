@@ -526,7 +526,7 @@ Annuler:
         Dim iCreance_Id As Integer
         Dim iTypeAvance As Integer
         Dim compte_Id As Integer
-        Dim dtDate As DateTime
+        Dim dtDate As Date
         Dim decPourcentage As Decimal
 
         Dim bTraitement As Boolean = False

@@ -953,7 +953,7 @@ Fin:
         Req = "  SELECT DISTINCT Creance_Id "
         Req += " FROM TSC_JournalCreance "
         Req += " INNER JOIN TSC_Journal ON TSC_JournalCreance.Journal_Id = TSC_Journal.Journal_Id "
-        Req += " WHERE Journal_Acte = " & VELRELIA.Global.ELRETRA.ELRETRAActe.Reaffectation
+        Req += " WHERE Journal_Acte = " & VELRELIA.Global.Acte.Reaffectation
         Req &= " AND Journal_Piece = " & row.Cells.Item("Journal_Piece").Value
 
         If Not Variables.BDD.ExecuteSelect(Req, "Creances", di) Then

@@ -71,7 +71,7 @@ Partial Public Class frmRemboursement
         End If
 
         ' Recording needs rows to refund and creation rights on the refund management resource.
-        cmdExecuter.Enabled = (grdTypeAvance.Rows.Count > 0 AndAlso Autorisation.TypeAcces(Ressources.Droit.gr_DRCGESREMB) = TypeAcces.tacCreation)
+        cmdExecuter.Enabled = (grdTypeAvance.Rows.Count > 0 AndAlso Autorisation.TypeAcces(Droit.gr_DRCGESREMB) = TypeAcces.tacCreation)
 
         ' With a single advance type there are no child rows to expand, and spreading an amount is
         ' allowed. With several types, rows expand and spreading is disabled, because it only sets
@@ -541,10 +541,10 @@ Partial Public Class frmRemboursement
 
     Private Sub ChargeTabPageRemboursement()
         'Contrôles / Propriétés
-        Autorisation.AccesTab(Ressources.Droit.gr_DRCGESREMB, tabRemboursement.Tabs("Remboursement"))
+        Autorisation.AccesTab(Droit.gr_DRCGESREMB, tabRemboursement.Tabs("Remboursement"))
 
         'Datas
-        cmdExecuter.AccesBoutons(Ressources.Droit.gr_DRCGESREMB)
+        cmdExecuter.AccesBoutons(Droit.gr_DRCGESREMB)
 
         grdTypeAvance.Charger(TypeGrille._ELRETRATypeAvance)
         cboEtab.Init()
@@ -556,7 +556,7 @@ Partial Public Class frmRemboursement
         filterHote.Fichier = FilterDir & "\" & VELRELIA.Global.Appli.ann020
 
         'Init
-        txtDetail.Text = rmActe.GetString(Ressources.Act.ELRETRAAppliquerExcedents) & " Excédent ELRETRA"
+        txtDetail.Text = rmActe.GetString(Acte.ELRETRAAppliquerExcedents) & " Excédent ELRETRA"
     End Sub
 
 #End Region

@@ -294,7 +294,7 @@ Partial Module modFonctions 'IMPORTANT : ajouter le mot clé (Partial) dans la d
 
         ' An unknown edition returns False without a message and changes nothing.
         Select Case _NumEdition
-            Case Accueil.Edition.ELRETRA_AvisDetaille
+            Case VELRELIA.Edition.ELRETRA.AvisDetaille
                 sLibEdition = "Avis détaillé"
                 ' The wording is plural as soon as the list holds a comma, for example "12,45"
                 ' gives "ces avis détaillés".
@@ -303,17 +303,17 @@ Partial Module modFonctions 'IMPORTANT : ajouter le mot clé (Partial) dans la d
                 ' so only these four columns can be set.
                 sName = "Creance_Avis_Detail"
 
-            Case Accueil.Edition.ELRETRA_Relance_1
+            Case VELRELIA.Edition.ELRETRA.Relance1
                 sLibEdition = "Relance n°1"
                 sLibCreance = IIf(_lstCreanceId.Contains(","), "ces relances n°1", "cette relance n°1")
                 sName = "Creance_Relance1"
 
-            Case Accueil.Edition.ELRETRA_Relance_2
+            Case VELRELIA.Edition.ELRETRA.Relance2
                 sLibEdition = "Relance n°2"
                 sLibCreance = IIf(_lstCreanceId.Contains(","), "ces relances n°2", "cette relance n°2")
                 sName = "Creance_Relance2"
 
-            Case Accueil.Edition.ELRETRA_Relance_3
+            Case VELRELIA.Edition.ELRETRA.Relance3
                 sLibEdition = "Relance n°3"
                 sLibCreance = IIf(_lstCreanceId.Contains(","), "ces relances n°3", "cette relance n°3")
                 sName = "Creance_Relance3"

@@ -109,4 +109,7 @@ Public Class Constantes
 
     ' ### ELRETRA
     Public Const KIOSK_COMPTE_ELRETRA As String = "Forfait Cantine/Héberg."
+    ' Noms employés par 005 (titres des éditions)
+    Public Const Vide As String = ""
+    Public Const saut_ligne As String = vbCrLf
 End Class

@@ -43,6 +43,9 @@ Partial Public Class ELRETRA
         CreancesZero
         CreancesAvecResteDu
         CreanceBeneficiaire = CreancesAvecResteDu
+        ' Nom(s) employé(s) par 005 ELRETRA (autre version de l'énumération)
+        Avance = CreancesAvecAvance
+        Original = Toutes
     End Enum
 
 

@@ -377,6 +377,8 @@ Public Enum Acte
     ' 005 : virements divers des bourses
     nVirDivBourse = 1587
     nVirDivBourseSupp = 1588
+    ' Nom(s) employé(s) par 005 ELRETRA (autre version de l'énumération)
+    ELRETRAAppliquerExcedents = RemboursementExcedentELRETRA
 End Enum
 
 Public Enum ActionPresentMax
@@ -1689,6 +1691,8 @@ Public Enum Droit
     vueCommerEtens = 413
     vueEleve = 414
     [Select] = 415
+    ' Nom(s) employé(s) par 005 ELRETRA (autre version de l'énumération)
+    gr_DRCGESREMB = Remboursement
 End Enum
 
 Public Enum EtatCarteJet
@@ -2134,6 +2138,9 @@ Public Enum Tri
     Usage_Groupe = 76
     Ascendant = 77
     Descendant = 78
+    ' Nom(s) employé(s) par 005 ELRETRA (autre version de l'énumération)
+    NumDossier = 79
+    AnneeScolaireDossier = 80
 End Enum
 
 Public Enum TriCarteJetable

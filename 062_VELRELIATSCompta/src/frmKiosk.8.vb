@@ -8,6 +8,8 @@ Partial Public Class frmKiosk
         TS
         ' Nom employé par 072 TS (Comptabilité > Valider les chèques des bornes)
         appliCompta = TS
+        ' Nom(s) employé(s) par 005 ELRETRA (autre version de l'énumération)
+        Cheque = ELRETRA
     End Enum
 
 #Region "Modifier Grid Monnayeur"

@@ -7,6 +7,10 @@ Public Class frmPropagerMontant
         MontantAPrendre = 0
         PourcentageSolde = 1
         MontantALaisser = 2
+        ' Nom(s) employé(s) par 005 ELRETRA (autre version de l'énumération)
+        Montant = MontantAPrendre
+        Pourcentage = PourcentageSolde
+        Laisser = MontantALaisser
     End Enum
 
     Private _TypePropagation As TypePropagationMontant = TypePropagationMontant.MontantAPrendre
