@@ -33,3 +33,11 @@ Public Enum EditionFiles
     Contentieux_1163 = 1163
     Contentieux_1164 = 1164
 End Enum
+
+''' <summary>
+''' Le moyen de paiement d'un chèque lu, passé à l'encaissement (frmEncaiss.AjoutEncaiss) : les moyens
+''' de paiement (TSC_MoyPaiement) sont ceux du site, aucun n'est choisi d'avance (-99, comme sans chèque).
+''' </summary>
+Public Enum TypeReglement
+    Cheque = -99
+End Enum

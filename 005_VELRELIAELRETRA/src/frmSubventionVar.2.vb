@@ -386,7 +386,7 @@ Partial Public Class frmSubventionVar
     ''' When only one aid exists, it is selected so the user does not have to pick it.
     ''' </summary>
     Private Sub InitComboSubventionVar(ByRef cbo As UltraCombo)
-        Call RempliCombo(ListSubvention(True), cbo)
+        Call RempliCombo(ListSubventionVar(True), cbo)
         If cbo.Rows.Count = 1 Then cbo.Rows(0).Selected = True
     End Sub
 
