@@ -34,6 +34,17 @@ Partial Public Class frmELRETRA
         Next
         Me.SuspendLayout()
         Me.pnlForm.SuspendLayout()
+        For Each t As UltraTabControl In {tabELRETRA, tabEdition, tabConfiguration}
+            t.BeginInit()
+        Next
+
+        ' Les choix d'édition : les valeurs que leurs ValueChanged (et les éditions) attendent.
+        Options(optEditionConstat, "BordereauConstat", "StatistiquesConstat", "RemisesPrincipe", "RemisesOrdre", "DuplicataBordereau", "ControleCoherence")
+        Options(optEditionAvis, "AvisDetaille", "Relance1", "Relance2", "Relance3", "Facture")
+        Options(optEditionBourSubvRap, "BordereauBourse", "BoursesAttribuees", "SubventionsAttribuees", "StatistiquesBoursesSubventions", "RappelsAttribues")
+        Options(optEditionGestionFinance, "CreancesEnAttente", "AvancesEnAttente", "Encaissement", "AppelPaiement", "HistoriqueELRETRA")
+        Options(optEditionContentieux, "AutorisationPoursuite", "LettreContentieuse", "LettreRecouvrement", "EtatExecutoire")
+        Options(optEditionSubvention, "Deductibles", "NonDeductibles")
 
         Onglets(tabELRETRA, {"Historique", "Editions", "Configuration"}, {tabPageHistorique, tabPageELRETRAEdition, tabPageELRETRAConfiguration})
         Onglets(tabEdition, {"Constat", "Avis", "BourSubvRap", "GestionFinance", "Contentieux"}, _
@@ -46,7 +57,7 @@ Partial Public Class frmELRETRA
         Dim Flux As New Dictionary(Of String, FlowLayoutPanel)
         For Each p As PropertyInfo In Proprietes
             Dim c As Control = TryCast(p.GetValue(Me), Control)
-            If c Is Nothing OrElse TypeOf c Is UltraTabControl OrElse TypeOf c Is UltraTabPageControl OrElse TypeOf c Is UltraTabSharedControlsPage Then Continue For
+            If c Is Nothing OrElse TypeOf c Is Form OrElse TypeOf c Is UltraTabControl OrElse TypeOf c Is UltraTabPageControl OrElse TypeOf c Is UltraTabSharedControlsPage Then Continue For
             c.Name = p.Name
             If TypeOf c Is Infragistics.Win.UltraWinGrid.UltraGrid Then c.Size = New Size(560, 220)
             Dim Page As String = Nothing
@@ -66,10 +77,19 @@ Partial Public Class frmELRETRA
         tabELRETRA.Dock = DockStyle.Fill
         Me.pnlForm.Controls.Add(tabELRETRA)
         Me.pnlForm.Controls.Add(Bas)
+        For Each t As UltraTabControl In {tabELRETRA, tabEdition, tabConfiguration}
+            t.EndInit()
+        Next
         Me.Name = "frmELRETRA"
         Me.Text = "Droits Constatés"
         Me.pnlForm.ResumeLayout(False)
         Me.ResumeLayout(False)
+    End Sub
+
+    Private Shared Sub Options(ByVal opt As Infragistics.Win.UltraWinEditors.UltraOptionSet, ByVal ParamArray Valeurs() As String)
+        For Each v As String In Valeurs
+            opt.Items.Add(v, v)
+        Next
     End Sub
 
     Private Shared Sub Onglets(ByVal tab As UltraTabControl, ByVal Cles() As String, ByVal Pages() As UltraTabPageControl)

@@ -1,0 +1,80 @@
+Imports System.IO
+Imports System.Reflection
+Imports Xunit
+Imports VELRELIA.Global
+Imports Infragistics.Win.UltraWinToolbars
+
+' 005 ELRETRA, les Droits Constatés : le démarrage de ELRETRA.exe (modMain.Demarrage) sur la base
+' locale et les fenêtres que son menu ouvre, comme AfficherForm les ouvre.
+Public Class ElretraTests
+
+    ''' <summary>La configuration, la connexion, l'utilisateur et la config du module, comme Demarrage les charge.</summary>
+    Private Shared Function Demarrer() As VELRELIA.ELRETRA.frmMain
+        ModulesTests.Demarrer()
+        VELRELIA.Global.ELRETRA.ChargerConfigGlobale()
+        Dim f As New VELRELIA.ELRETRA.frmMain
+        Variables.fMain = f
+        Return f
+    End Function
+
+    ''' <summary>Un clic sur l'entrée du menu (MenuELRETRA.ToolClick).</summary>
+    Private Shared Sub Cliquer(ByVal f As VELRELIA.ELRETRA.frmMain, ByVal Cle As String)
+        GetType(VELRELIA.ELRETRA.frmMain).GetMethod("MenuELRETRA_ToolClick", BindingFlags.Instance Or BindingFlags.NonPublic) _
+            .Invoke(f, {f.MenuELRETRA, New ToolClickEventArgs(f.MenuELRETRA.Tools(Cle), Nothing)})
+        Application.DoEvents()
+    End Sub
+
+    ' ELRETRA.exe 1 admin : la configuration, la base et l'utilisateur passent ; la base livrée n'a pas
+    ' le module Droits Constatés (TSF_Appli 11 sans clé) : le démarrage le dit et s'arrête.
+    <Fact>
+    Public Sub DemarrageRefuseSansLeModule()
+        ModulesTests.Demarrer()
+        Dim Dossier As String = Path.Combine(Path.GetTempPath(), "VELRELIAElretraTests")
+        Directory.CreateDirectory(Dossier)
+        Dim Cfg As New VELRELIA.Config.XMLConfig(Path.Combine(Dossier, "TS.CFG"))
+        Cfg.SetValue("sCheminLocal", Dossier)
+        Cfg.SetValue("sIpServerBDD", "127.0.0.1")
+        Cfg.SetValue("sPortServerBDD", "5432")
+        Dim ConfigDir As String = Variables._ConfigDir
+        Variables._ConfigDir = Dossier
+        VELRELIA.ELRETRA.My.MyProject.Application.SplashScreen = New VELRELIA.ELRETRA.frmSplashELRETRA
+        Dim Messages As New List(Of String)
+        Try
+            Using t As Timer = ModulesTests.FermerBoites(Messages)
+                Assert.False(VELRELIA.ELRETRA.modMain.Demarrage())
+            End Using
+            Assert.Contains(Messages, Function(m) m.Contains("Le module Droits Constatés n'est pas activé"))
+        Finally
+            Variables._ConfigDir = ConfigDir
+            VELRELIA.ELRETRA.My.MyProject.Application.SplashScreen.Dispose()
+            ModulesTests.Demarrer()
+        End Try
+    End Sub
+
+    ' Le menu ouvre ses fenêtres sur la base locale : la fiche des élèves (celle de 074), l'état des
+    ' créances, la saisie multiple et les fenêtres de paramétrage.
+    <Fact>
+    Public Sub MenuOuvreSesFenetres()
+        Dim f As VELRELIA.ELRETRA.frmMain = Demarrer()
+        Dim Messages As New List(Of String)
+        Dim Erreurs As New List(Of String)
+        Dim h As Threading.ThreadExceptionEventHandler = Sub(s, ev) Erreurs.Add(ev.Exception.ToString)
+        AddHandler Application.ThreadException, h
+        Try
+            Using t As Timer = ModulesTests.FermerBoites(Messages)
+                f.InitMenu()
+                For Each Cle As String In {"mnuFichierEleves", "mnuElretraConstat", "mnuElretraRMO", "mnuConfigPeriodes", "mnuConfigMotifRO", "mnuConfigEditionPerso", "mnuConfigStatELRETRA", "mnuConfigSubventions"}
+                    Cliquer(f, Cle)
+                Next
+            End Using
+            Assert.Equal(New String() {}, Messages.Concat(Erreurs).ToArray)
+            Assert.Equal({"frmELRETRA", "frmEdition", "frmHote", "frmMotifRO", "frmPeriode", "frmSaisieMultiple", "frmStatELRETRA", "frmSubvention"}, _
+                         f.MdiChildren.Select(Function(c) c.GetType.Name).OrderBy(Function(n) n, StringComparer.Ordinal).ToArray)
+        Finally
+            RemoveHandler Application.ThreadException, h
+            Variables.fMain = Nothing
+            f.Dispose()
+        End Try
+    End Sub
+
+End Class
