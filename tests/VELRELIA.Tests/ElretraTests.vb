@@ -77,4 +77,67 @@ Public Class ElretraTests
         End Try
     End Sub
 
+    ''' <summary>Ouvre la fenêtre par son entrée du menu et la rend (fille MDI de frmMain).</summary>
+    Private Shared Function Ouvrir(Of T As Form)(ByVal f As VELRELIA.ELRETRA.frmMain, ByVal Cle As String) As T
+        Cliquer(f, Cle)
+        Return f.MdiChildren.OfType(Of T).Single()
+    End Function
+
+    ' Configuration > Périodes : sur l'année scolaire choisie, Ajouter, la personne donne le libellé,
+    ' les jours et les dates, Valider ; la période des Droits Constatés est enregistrée (TSC_Periode,
+    ' Appli_Id 11) et la liste la montre.
+    <Fact>
+    Public Sub PeriodeAjoutee()
+        Dim f As VELRELIA.ELRETRA.frmMain = Demarrer()
+        VELRELIA.ELRETRA.modMain.VerifierAnneeScolaire()
+        VELRELIA.ELRETRA.modMain.VerifierAnneeCivile()
+        Dim Messages As New List(Of String)
+        Try
+            Using t As Timer = ModulesTests.FermerBoites(Messages)
+                Dim fp As VELRELIA.ELRETRA.frmPeriode = Ouvrir(Of VELRELIA.ELRETRA.frmPeriode)(f, "mnuConfigPeriodes")
+                Dim Annee As Integer = CInt(fp.cboAnneeScolaire.Text.Split("/"c)(0))
+                ModulesTests.Executer("DELETE FROM TSC_Periode WHERE Periode_Lib = 'ZZ900501'")
+                fp.BoutonsPeriode.PerformAjouterClick()
+                Dim r = fp.grdPeriode.Rows(fp.grdPeriode.Rows.Count - 1)
+                r.Cells("Periode_Lib").Value = "ZZ900501"
+                r.Cells("Periode_Nbr_Jours").Value = 20
+                r.Cells("Periode_Debut").Value = New Date(Annee, 11, 1)
+                r.Cells("Periode_Fin").Value = New Date(Annee, 11, 30)
+                fp.BoutonsPeriode.PerformValiderClick()
+                Application.DoEvents()
+                Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+                Assert.Equal(1L, CLng(ModulesTests.Valeur("SELECT COUNT(*) FROM TSC_Periode WHERE Periode_Lib = 'ZZ900501' AND Appli_Id = 11 AND Periode_Nbr_Jours = 20")))
+                Assert.Contains(fp.grdPeriode.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow), Function(l) CStr(l.Cells("Periode_Lib").Value) = "ZZ900501")
+            End Using
+        Finally
+            ModulesTests.Executer("DELETE FROM TSC_Periode WHERE Periode_Lib = 'ZZ900501'")
+            Variables.fMain = Nothing
+            f.Dispose()
+        End Try
+    End Sub
+
+    ' Configuration > Motifs de remise d'ordre : Ajouter, le libellé, Valider ; le motif est
+    ' enregistré actif (ELRETRA_ROMotif).
+    <Fact>
+    Public Sub MotifDeRemiseDOrdreAjoute()
+        Dim f As VELRELIA.ELRETRA.frmMain = Demarrer()
+        Dim Messages As New List(Of String)
+        Try
+            ModulesTests.Executer("DELETE FROM ELRETRA_ROMotif WHERE ROMotif_Lib = 'ZZ900502'")
+            Using t As Timer = ModulesTests.FermerBoites(Messages)
+                Dim fm As VELRELIA.ELRETRA.frmMotifRO = Ouvrir(Of VELRELIA.ELRETRA.frmMotifRO)(f, "mnuConfigMotifRO")
+                fm.BoutonsMotifs.PerformAjouterClick()
+                fm.grdMotifs.Rows(fm.grdMotifs.Rows.Count - 1).Cells("ROMotif_Lib").Value = "ZZ900502"
+                fm.BoutonsMotifs.PerformValiderClick()
+                Application.DoEvents()
+            End Using
+            Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+            Assert.Equal(True, ModulesTests.Valeur("SELECT ROMotif_Actif FROM ELRETRA_ROMotif WHERE ROMotif_Lib = 'ZZ900502'"))
+        Finally
+            ModulesTests.Executer("DELETE FROM ELRETRA_ROMotif WHERE ROMotif_Lib = 'ZZ900502'")
+            Variables.fMain = Nothing
+            f.Dispose()
+        End Try
+    End Sub
+
 End Class
