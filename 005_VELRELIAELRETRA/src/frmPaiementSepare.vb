@@ -29,7 +29,7 @@ Partial Public Class frmPaiementSepare
     ''' The confirmation states how many rows are selected. After the correction all tabs are
     ''' flagged for reload.
     ''' </summary>
-    Private Sub cmdCorriger_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdCorriger_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCorriger.Click
         Dim Question As String = String.Empty
         Question = rmMessage.GetString(Me.Name & ".MsgBoxCorrigerConfirm1") & _
                     grdTropPayeSeparement.NbSelect.ToString & " "
@@ -45,11 +45,11 @@ Partial Public Class frmPaiementSepare
     ''' <summary>
     ''' A new establishment or period clears the overpayment grid.
     ''' </summary>
-    Private Sub cboEtabTropPayeSeparement_RowSelected(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowSelectedEventArgs)
+    Private Sub cboEtabTropPayeSeparement_RowSelected(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowSelectedEventArgs) Handles cboEtabTropPayeSeparement.RowSelected
         InitGridTropPayeSeparement(True)
     End Sub
 
-    Private Sub cboPeriodeTropPayeSeparement_RowSelected(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowSelectedEventArgs)
+    Private Sub cboPeriodeTropPayeSeparement_RowSelected(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowSelectedEventArgs) Handles cboPeriodeTropPayeSeparement.RowSelected
         InitGridTropPayeSeparement(True)
     End Sub
 

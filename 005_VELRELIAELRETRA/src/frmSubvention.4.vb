@@ -16,6 +16,34 @@ Partial Public Class frmSubvention
 #End Region
 
 #Region " BARREME "
+    Private Sub BoutonsBareme_AjouterClick() Handles BoutonsBareme.AjouterClick
+        ' Les tranches pilotées par la Région (RENMEMEX) ne sont pas modifiables, comme à la suppression.
+        If VELRELIA.Global.Collectivite.IsSpecificiteUtilisee(CollectiviteSpecificite.RENMEMEX) Then
+            msgBox.Show("Les tranches de barèmes étant pilotées par la Région Ile de France (module RENMEMEX), elles ne sont pas modifiables.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            BoutonsBareme.Cancel = True
+            Exit Sub
+        End If
+        grdBareme.ModeEdit = ModeEdit.Ajout
+        ModeSaisieSubvention(True)
+        grdBareme.Bands(0).AddNew()
+        grdBareme.CellFocus(grdBareme.Rows.Count - 1, "Bareme_Lib")
+    End Sub
+
+    Private Sub BoutonsBareme_ModifierClick() Handles BoutonsBareme.ModifierClick
+        If VELRELIA.Global.Collectivite.IsSpecificiteUtilisee(CollectiviteSpecificite.RENMEMEX) Then
+            msgBox.Show("Les tranches de barèmes étant pilotées par la Région Ile de France (module RENMEMEX), elles ne sont pas modifiables.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            BoutonsBareme.Cancel = True
+            Exit Sub
+        End If
+        If grdBareme.Rows.Count > 0 Then
+            grdBareme.ModeEdit = ModeEdit.Modification
+            ModeSaisieSubvention(True)
+            If grdBareme.ActiveRow IsNot Nothing Then grdBareme.CellFocus(grdBareme.ActiveRow.Index, "Bareme_Lib")
+        Else
+            BoutonsBareme.Cancel = True
+        End If
+    End Sub
+
     Private Sub BoutonsBareme_SupprimerClick() Handles BoutonsBareme.SupprimerClick
 
         ' The regional-control check runs before the selection check, so no selection or
