@@ -556,7 +556,7 @@ Public Enum Appli
     EspaceNum = 33
     Collectivite = 34
     ' Noms employés par les autres parties (autre version de l'énumération)
-    _INB_Ref_Periode_ELRETRA = 35
+    _INB_Ref_Periode_ELRETRA = DroitConstates
     AC1000ETH = 36
     ACCE = Acces
     AAV = ArticleAVendre
@@ -605,7 +605,7 @@ Public Enum Appli
     AutomateCaisse = 72
     Billetterie = 73
     BL = 74
-    BourseSubvention = 75
+    BourseSubvention = DroitConstates
     BOUTIQUE = 76
     CAFE = Cafeteria
     Cafet = Cafeteria
@@ -633,7 +633,7 @@ Public Enum Appli
     Controles = 98
     COPI = Photocopie
     Copie = 99
-    Creance = 100
+    Creance = DroitConstates
     cSelf = 101
     Cuisine = 102
     CVA = 103
@@ -739,7 +739,7 @@ Public Enum Appli
     Resto = Self
     Resto_Cafet = Cafeteria
     Resto_Scolaire = 191
-    RONDEAU = 192
+    RONDEAU = DroitConstates
     RouteurTicket = 193
     RSACCompact = 194
     Saisie = 195
