@@ -28,7 +28,7 @@ Partial Public Class frmMain
         MenuELRETRA.Tools("mnuElretraSubventionVar").SharedProps.Visible = VELRELIA.Global.ELRETRA.Config_bUseSubventionVar
         MenuELRETRA.Tools("mnuEditSubventionVar").SharedProps.Visible = VELRELIA.Global.ELRETRA.Config_bUseSubventionVar
 
-        bVisible = Variables.ListAppli(Application_TypeID.CARTE_REMPLACEMENT).IsActivate()
+        bVisible = Variables.ListAppli(Application_TypeID.ImpressionCarte).IsActivate()
         MenuELRETRA.Tools("mnuFichierCarteRemplace").SharedProps.Visible = bVisible
 
         ' CBool throws if the stored value is neither boolean text nor a number, and the rest of

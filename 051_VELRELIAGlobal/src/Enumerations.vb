@@ -2229,8 +2229,6 @@ Public Enum TypeAppli
     ImpressionCarte = Appli.ImpressionCarte
     Charlemagne = Appli.Charlemagne
     TSConfig = Appli.Collectivite
-    ' 005 : les cartes de remplacement
-    CARTE_REMPLACEMENT = Appli.ImpressionCarte
 End Enum
 
 Public Enum TypeCompteEtab
