@@ -177,8 +177,7 @@ Partial Class frmMain
 
 
             Case "mnuEditEcran"
-                Dim aff As New VELRELIA.Affichage.Affichage
-                aff.PrintScreen(Me)
+                VELRELIA.Affichage.Affichage.PrintScreen(Me)
 
 
             Case "mnuEditIndividuel"
@@ -499,7 +498,7 @@ Partial Class frmMain
 
             Case "mnuOutilMaintenance"
                 If Autorisation.AccesMenu(Droit.ELRETRA_Doublon, e.Tool, True) Then
-                    Dim myMaintenance As New frmMaintenance()
+                    Dim myMaintenance As New VELRELIA.TSMaintenance.frmMaintenance()
                     myMaintenance.ShowDialog()
                 End If
 

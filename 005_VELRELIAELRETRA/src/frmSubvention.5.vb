@@ -382,7 +382,7 @@ Fin:
     ''' it through the Crystal form. An empty grid prints nothing.
     ''' </summary>
     Private Sub EditionImpression()
-        Dim dsEtat As New Data.DataSet
+        Dim dsEtat As New System.Data.DataSet
         Dim numEtat As Integer
         Dim CheminFichierXML As String
         Dim NomEtatWithoutExtension As String = String.Empty
@@ -415,7 +415,7 @@ Fin:
             If System.IO.File.Exists(CheminFichierXML) Then
                 System.IO.File.Delete(CheminFichierXML)
             End If
-            dsEtat.WriteXml(CheminFichierXML, Data.XmlWriteMode.WriteSchema)
+            dsEtat.WriteXml(CheminFichierXML, System.Data.XmlWriteMode.WriteSchema)
 
             With New frmCrystal(cboImprimante.PrinterName)
                 .PrintEtat(numEtat, 1, NomEtatWithoutExtension, "")

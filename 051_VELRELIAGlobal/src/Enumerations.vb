@@ -374,6 +374,11 @@ Public Enum Acte
     ActionCulturelle = 1584
     Subvention = 1585
     Dotation = 1586
+    ' 005 : virements divers des bourses
+    nVirDivBourse = 1587
+    nVirDivBourseSupp = 1588
+    ' Nom(s) employé(s) par 005 ELRETRA (autre version de l'énumération)
+    ELRETRAAppliquerExcedents = RemboursementExcedentELRETRA
 End Enum
 
 Public Enum ActionPresentMax
@@ -551,7 +556,7 @@ Public Enum Appli
     EspaceNum = 33
     Collectivite = 34
     ' Noms employés par les autres parties (autre version de l'énumération)
-    _INB_Ref_Periode_ELRETRA = 35
+    _INB_Ref_Periode_ELRETRA = DroitConstates
     AC1000ETH = 36
     ACCE = Acces
     AAV = ArticleAVendre
@@ -600,7 +605,7 @@ Public Enum Appli
     AutomateCaisse = 72
     Billetterie = 73
     BL = 74
-    BourseSubvention = 75
+    BourseSubvention = DroitConstates
     BOUTIQUE = 76
     CAFE = Cafeteria
     Cafet = Cafeteria
@@ -628,7 +633,7 @@ Public Enum Appli
     Controles = 98
     COPI = Photocopie
     Copie = 99
-    Creance = 100
+    Creance = DroitConstates
     cSelf = 101
     Cuisine = 102
     CVA = 103
@@ -734,7 +739,7 @@ Public Enum Appli
     Resto = Self
     Resto_Cafet = Cafeteria
     Resto_Scolaire = 191
-    RONDEAU = 192
+    RONDEAU = DroitConstates
     RouteurTicket = 193
     RSACCompact = 194
     Saisie = 195
@@ -1686,6 +1691,8 @@ Public Enum Droit
     vueCommerEtens = 413
     vueEleve = 414
     [Select] = 415
+    ' Nom(s) employé(s) par 005 ELRETRA (autre version de l'énumération)
+    gr_DRCGESREMB = Remboursement
 End Enum
 
 Public Enum EtatCarteJet
@@ -1933,6 +1940,11 @@ Public Enum Mode
     Normal = 86
     Recovery = 87
     [New] = 88
+    ' 005 : régimes et modes des hôtes des Droits Constatés
+    Temporaire = 89
+    Permanent = 90
+    DemiPensionnaire = Demipension
+    Semi = Demipension
 End Enum
 
 Public Enum ModeCafet
@@ -2014,6 +2026,14 @@ Public Enum RappelFamille
     AutresRappels = 8
     Hote_Forfait = 9
     RM_Subvention = 10
+    ' 005
+    RO = RemiseOrdre
+    BourseEleve = Bourse
+    nRappelBourse = Bourse
+    nRappelSubvTaux = Subvention
+    Remise_Majoration = 11
+    BourseEtab = 12
+    RP = 13
 End Enum
 
 Public Enum RetourMonnaieType
@@ -2118,6 +2138,9 @@ Public Enum Tri
     Usage_Groupe = 76
     Ascendant = 77
     Descendant = 78
+    ' Nom(s) employé(s) par 005 ELRETRA (autre version de l'énumération)
+    NumDossier = 79
+    AnneeScolaireDossier = 80
 End Enum
 
 Public Enum TriCarteJetable
@@ -2343,6 +2366,9 @@ Public Enum TypeHote
     Groupe = 95
     Service = 96
     Receptionnaire = 97
+    ' 005 frmListeBlocage
+    TitulaireAncien = 98
+    TitulaireRentre = 99
 End Enum
 
 ''' <summary>
