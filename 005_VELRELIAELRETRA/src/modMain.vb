@@ -128,6 +128,11 @@ Module modMain
     End Function
 
     Public Sub FermeAppli()
+        ' Une seule fermeture : Application.Exit redéclenche la fermeture de frmMain (sous Mono sans
+        ' garde), dont le gestionnaire rappelle FermeAppli.
+        Static bFermeture As Boolean
+        If bFermeture Then Exit Sub
+        bFermeture = True
         ' Each Show is modal and blocks until OK. The loop repeats for as long as other message
         ' boxes remain counted as open.
         While VELRELIA.Message.frmMessageBox.NbMessageBoxOuvertes > 0
