@@ -89,6 +89,9 @@ Public Class ElretraTests
     <Fact>
     Public Sub PeriodeAjoutee()
         Dim f As VELRELIA.ELRETRA.frmMain = Demarrer()
+        ' Les années que le démarrage ajoute sont ôtées après le test (d'autres tests posent les leurs).
+        Dim AnneeSco As Object = ModulesTests.Valeur("SELECT COALESCE(MAX(AnneeSco_Id), 0) FROM TSC_AnneeSco")
+        Dim AnneeCivile As Object = ModulesTests.Valeur("SELECT COALESCE(MAX(AnneeCivile_Id), 0) FROM TSC_AnneeCivile")
         VELRELIA.ELRETRA.modMain.VerifierAnneeScolaire()
         VELRELIA.ELRETRA.modMain.VerifierAnneeCivile()
         Dim Messages As New List(Of String)
@@ -110,7 +113,8 @@ Public Class ElretraTests
                 Assert.Contains(fp.grdPeriode.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow), Function(l) CStr(l.Cells("Periode_Lib").Value) = "ZZ900501")
             End Using
         Finally
-            ModulesTests.Executer("DELETE FROM TSC_Periode WHERE Periode_Lib = 'ZZ900501'")
+            ModulesTests.Executer("DELETE FROM TSC_Periode WHERE Periode_Lib = 'ZZ900501'", _
+                                  "DELETE FROM TSC_AnneeSco WHERE AnneeSco_Id > " & AnneeSco.ToString, "DELETE FROM TSC_AnneeCivile WHERE AnneeCivile_Id > " & AnneeCivile.ToString)
             Variables.fMain = Nothing
             f.Dispose()
         End Try
