@@ -1686,7 +1686,7 @@ Public Class Convert
     Public Shared Function IsBitTrue(ByVal Champs As String, ByVal Pos As Integer) As Boolean
         If Champs Is Nothing Or Champs = "" Then Return False
         '
-        If Pos > Champs.Trim().Length Then Return False
+        If Pos < 1 OrElse Pos > Champs.Trim().Length Then Return False
         '
         Return (CStr(Champs(Pos - 1)) = "1")
     End Function

@@ -370,7 +370,7 @@ Public Class MaintenanceTests
             ModulesTests.Ouvrir(CType(Variables.fMain, Form), fSelf)
             fSelf.DMM = Nothing
             fSelf.DMM.Values = {"990771"}
-            fSelf.DMM.Date_Action = Date.Now.AddMinutes(-5)
+            fSelf.DMM.Date_Action = Date.Now.AddSeconds(-1)
             fSelf.DMM.Usage = Usage.Dejeuner
             fSelf.DMM.Borne = 1
             fSelf.DMM.Nombre = 1

@@ -42,6 +42,8 @@ Public Class SelfTests
         Assert.True(GlobalInit.InitGlobalData("Self"))
         Self.modMain.InitEcran()
         Self.modMain.UsageActuel = Repas
+        ' Avant 5 h, aucun repas n'a de plage : la borne est mise hors plage horaire (son interrupteur).
+        Self.modMain.PlageHoraireActive = Date.Now.Hour >= 5
         Self.modMain.FichierRepas.SetNomFicRepas(False)
         ' Limite de couverts de la borne, comme frmMain_Load (ChargeLimiteCouvert) la lit.
         Self.modMain.HtLimiteCouvert = New Hashtable From {{1, Resto.GetLimiteCouvert(Appli.Self, Repas, 1, Date.Now.DayOfWeek)}}
