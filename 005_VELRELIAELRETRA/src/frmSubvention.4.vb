@@ -16,13 +16,19 @@ Partial Public Class frmSubvention
 #End Region
 
 #Region " BARREME "
+    ''' <summary>
+    ''' Les tranches pilotées par la Région (RENMEMEX) ne sont ni ajoutées, ni modifiées, ni supprimées :
+    ''' la personne en est avertie et l'action du bouton est annulée.
+    ''' </summary>
+    Private Function IsBaremePiloteParRegion() As Boolean
+        If Not VELRELIA.Global.Collectivite.IsSpecificiteUtilisee(CollectiviteSpecificite.RENMEMEX) Then Return False
+        msgBox.Show("Les tranches de barèmes étant pilotées par la Région Ile de France (module RENMEMEX), elles ne sont pas modifiables.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        BoutonsBareme.Cancel = True
+        Return True
+    End Function
+
     Private Sub BoutonsBareme_AjouterClick() Handles BoutonsBareme.AjouterClick
-        ' Les tranches pilotées par la Région (RENMEMEX) ne sont pas modifiables, comme à la suppression.
-        If VELRELIA.Global.Collectivite.IsSpecificiteUtilisee(CollectiviteSpecificite.RENMEMEX) Then
-            msgBox.Show("Les tranches de barèmes étant pilotées par la Région Ile de France (module RENMEMEX), elles ne sont pas modifiables.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            BoutonsBareme.Cancel = True
-            Exit Sub
-        End If
+        If IsBaremePiloteParRegion() Then Exit Sub
         grdBareme.ModeEdit = ModeEdit.Ajout
         ModeSaisieSubvention(True)
         grdBareme.Bands(0).AddNew()
@@ -30,11 +36,7 @@ Partial Public Class frmSubvention
     End Sub
 
     Private Sub BoutonsBareme_ModifierClick() Handles BoutonsBareme.ModifierClick
-        If VELRELIA.Global.Collectivite.IsSpecificiteUtilisee(CollectiviteSpecificite.RENMEMEX) Then
-            msgBox.Show("Les tranches de barèmes étant pilotées par la Région Ile de France (module RENMEMEX), elles ne sont pas modifiables.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            BoutonsBareme.Cancel = True
-            Exit Sub
-        End If
+        If IsBaremePiloteParRegion() Then Exit Sub
         If grdBareme.Rows.Count > 0 Then
             grdBareme.ModeEdit = ModeEdit.Modification
             ModeSaisieSubvention(True)
@@ -49,11 +51,7 @@ Partial Public Class frmSubvention
         ' The regional-control check runs before the selection check, so no selection or
         ' confirmation is asked for while RENMEMEX drives the scales. Cancel is raised as on every
         ' refused action.
-        If VELRELIA.Global.Collectivite.IsSpecificiteUtilisee(CollectiviteSpecificite.RENMEMEX) Then
-            msgBox.Show("Les tranches de barèmes étant pilotées par la Région Ile de France (module RENMEMEX), elles ne sont pas modifiables.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            BoutonsBareme.Cancel = True
-            Exit Sub
-        End If
+        If IsBaremePiloteParRegion() Then Exit Sub
 
         If grdBareme.Selected.Rows.Count > 0 Then
             If IsSupprimableBareme() Then

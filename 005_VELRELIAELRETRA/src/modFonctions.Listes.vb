@@ -145,32 +145,7 @@ Partial Module modFonctions
     Public Function MontantEnToutesLettres(ByVal Montant As Decimal, Optional ByVal Devise As String = "Euro", Optional ByVal Centime As String = "Centime") As String
         Dim Entier As Long = CLng(Math.Floor(Math.Abs(Montant)))
         Dim Cents As Integer = CInt(Math.Round((Math.Abs(Montant) - Entier) * 100))
-        Dim Texte As String = NombreEnLettres(Entier) & " " & Devise & If(Entier > 1, "s", "")
-        If Cents > 0 Then Texte &= " et " & NombreEnLettres(Cents) & " " & Centime & If(Cents > 1, "s", "")
-        Return If(Montant < 0, "moins ", "") & Texte
-    End Function
-
-    Private Function NombreEnLettres(ByVal n As Long) As String
-        Dim Unites() As String = {"zéro", "un", "deux", "trois", "quatre", "cinq", "six", "sept", "huit", "neuf", "dix", "onze", "douze", "treize", "quatorze", "quinze", "seize"}
-        Dim Dizaines() As String = {"", "dix", "vingt", "trente", "quarante", "cinquante", "soixante", "soixante", "quatre-vingt", "quatre-vingt"}
-        If n < 17 Then Return Unites(CInt(n))
-        If n < 100 Then
-            Dim d As Integer = CInt(n \ 10), u As Integer = CInt(n Mod 10)
-            If d = 7 OrElse d = 9 Then Return Dizaines(d) & If(d = 7 AndAlso u = 1, " et ", "-") & NombreEnLettres(10 + u)
-            If u = 0 Then Return Dizaines(d) & If(d = 8, "s", "")
-            Return Dizaines(d) & If(u = 1 AndAlso d < 8, " et ", "-") & Unites(u)
-        End If
-        If n < 1000 Then
-            Dim c As Integer = CInt(n \ 100), r As Long = n Mod 100
-            Dim t As String = If(c = 1, "cent", Unites(c) & " cent" & If(r = 0, "s", ""))
-            Return t & If(r > 0, " " & NombreEnLettres(r), "")
-        End If
-        If n < 1000000 Then
-            Dim m As Long = n \ 1000, r As Long = n Mod 1000
-            Return If(m = 1, "mille", NombreEnLettres(m) & " mille") & If(r > 0, " " & NombreEnLettres(r), "")
-        End If
-        Dim mi As Long = n \ 1000000, re As Long = n Mod 1000000
-        Return NombreEnLettres(mi) & " million" & If(mi > 1, "s", "") & If(re > 0, " " & NombreEnLettres(re), "")
+        Return VELRELIA.Conversion.Convert.NumToText(Montant, Devise & If(Entier > 1, "s", ""), 2, Centime & If(Cents > 1, "s", ""))
     End Function
 
 End Module
